@@ -1,0 +1,164 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class BrotherProgrammer
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.chkCnfg = New System.Windows.Forms.CheckBox()
+        Me.chkTrim = New System.Windows.Forms.CheckBox()
+        Me.lblTrimLeft = New System.Windows.Forms.Label()
+        Me.lblCnfgLeft = New System.Windows.Forms.Label()
+        Me.lblUserLeft = New System.Windows.Forms.Label()
+        Me.btnCheckMtpLeft = New System.Windows.Forms.Button()
+        Me.btnProgram = New System.Windows.Forms.Button()
+        Me.chkUser = New System.Windows.Forms.CheckBox()
+        Me.txtLog = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'chkCnfg
+        '
+        Me.chkCnfg.AutoSize = True
+        Me.chkCnfg.Location = New System.Drawing.Point(7, 65)
+        Me.chkCnfg.Name = "chkCnfg"
+        Me.chkCnfg.Size = New System.Drawing.Size(55, 17)
+        Me.chkCnfg.TabIndex = 530
+        Me.chkCnfg.Text = "CNFG"
+        Me.chkCnfg.UseVisualStyleBackColor = True
+        '
+        'chkTrim
+        '
+        Me.chkTrim.AutoSize = True
+        Me.chkTrim.Enabled = False
+        Me.chkTrim.Location = New System.Drawing.Point(7, 86)
+        Me.chkTrim.Name = "chkTrim"
+        Me.chkTrim.Size = New System.Drawing.Size(46, 17)
+        Me.chkTrim.TabIndex = 531
+        Me.chkTrim.Text = "Trim"
+        Me.chkTrim.UseVisualStyleBackColor = True
+        '
+        'lblTrimLeft
+        '
+        Me.lblTrimLeft.BackColor = System.Drawing.Color.White
+        Me.lblTrimLeft.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblTrimLeft.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTrimLeft.Location = New System.Drawing.Point(59, 85)
+        Me.lblTrimLeft.Name = "lblTrimLeft"
+        Me.lblTrimLeft.Size = New System.Drawing.Size(25, 18)
+        Me.lblTrimLeft.TabIndex = 527
+        Me.lblTrimLeft.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblCnfgLeft
+        '
+        Me.lblCnfgLeft.BackColor = System.Drawing.Color.White
+        Me.lblCnfgLeft.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblCnfgLeft.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblCnfgLeft.Location = New System.Drawing.Point(59, 64)
+        Me.lblCnfgLeft.Name = "lblCnfgLeft"
+        Me.lblCnfgLeft.Size = New System.Drawing.Size(25, 18)
+        Me.lblCnfgLeft.TabIndex = 525
+        Me.lblCnfgLeft.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblUserLeft
+        '
+        Me.lblUserLeft.BackColor = System.Drawing.Color.White
+        Me.lblUserLeft.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblUserLeft.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblUserLeft.Location = New System.Drawing.Point(59, 106)
+        Me.lblUserLeft.Name = "lblUserLeft"
+        Me.lblUserLeft.Size = New System.Drawing.Size(25, 18)
+        Me.lblUserLeft.TabIndex = 529
+        Me.lblUserLeft.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'btnCheckMtpLeft
+        '
+        Me.btnCheckMtpLeft.BackColor = System.Drawing.Color.White
+        Me.btnCheckMtpLeft.Location = New System.Drawing.Point(155, 133)
+        Me.btnCheckMtpLeft.Name = "btnCheckMtpLeft"
+        Me.btnCheckMtpLeft.Size = New System.Drawing.Size(110, 27)
+        Me.btnCheckMtpLeft.TabIndex = 575
+        Me.btnCheckMtpLeft.Text = "Check MTP Left"
+        Me.btnCheckMtpLeft.UseVisualStyleBackColor = False
+        '
+        'btnProgram
+        '
+        Me.btnProgram.BackColor = System.Drawing.Color.White
+        Me.btnProgram.Enabled = False
+        Me.btnProgram.Location = New System.Drawing.Point(307, 133)
+        Me.btnProgram.Name = "btnProgram"
+        Me.btnProgram.Size = New System.Drawing.Size(95, 27)
+        Me.btnProgram.TabIndex = 578
+        Me.btnProgram.Text = "Program"
+        Me.btnProgram.UseVisualStyleBackColor = False
+        '
+        'chkUser
+        '
+        Me.chkUser.AutoSize = True
+        Me.chkUser.BackColor = System.Drawing.Color.White
+        Me.chkUser.Location = New System.Drawing.Point(7, 107)
+        Me.chkUser.Name = "chkUser"
+        Me.chkUser.Size = New System.Drawing.Size(48, 17)
+        Me.chkUser.TabIndex = 596
+        Me.chkUser.Text = "User"
+        Me.chkUser.UseVisualStyleBackColor = False
+        '
+        'txtLog
+        '
+        Me.txtLog.Location = New System.Drawing.Point(2, 173)
+        Me.txtLog.Multiline = True
+        Me.txtLog.Name = "txtLog"
+        Me.txtLog.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtLog.Size = New System.Drawing.Size(593, 85)
+        Me.txtLog.TabIndex = 600
+        '
+        'BrotherProgrammer
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.White
+        Me.ClientSize = New System.Drawing.Size(596, 260)
+        Me.Controls.Add(Me.txtLog)
+        Me.Controls.Add(Me.lblTrimLeft)
+        Me.Controls.Add(Me.chkUser)
+        Me.Controls.Add(Me.lblCnfgLeft)
+        Me.Controls.Add(Me.lblUserLeft)
+        Me.Controls.Add(Me.btnProgram)
+        Me.Controls.Add(Me.btnCheckMtpLeft)
+        Me.Controls.Add(Me.chkTrim)
+        Me.Controls.Add(Me.chkCnfg)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "BrotherProgrammer"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Brother Programmer"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents chkCnfg As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTrim As System.Windows.Forms.CheckBox
+    Friend WithEvents lblTrimLeft As System.Windows.Forms.Label
+    Friend WithEvents lblCnfgLeft As System.Windows.Forms.Label
+    Friend WithEvents lblUserLeft As System.Windows.Forms.Label
+    Friend WithEvents btnCheckMtpLeft As System.Windows.Forms.Button
+    Friend WithEvents btnProgram As System.Windows.Forms.Button
+    Friend WithEvents chkUser As System.Windows.Forms.CheckBox
+    Friend WithEvents txtLog As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,22 @@
+Public Class EvsanorR1MicFileSelector
+    Private _selectedIndex As Integer
+
+    ''' <summary>
+    ''' Stays 0 unless OK was clicked.
+    ''' </summary>
+    Public ReadOnly Property SelectedMicIndex() As Integer
+        Get
+            Return _selectedIndex
+        End Get
+    End Property
+
+    Private Sub AcadiaMicFileSelector_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Items must be added before the form loads; setting index 0 on an empty list throws.
+        cboConfigSelector.SelectedIndex = 0
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        _selectedIndex = cboConfigSelector.SelectedIndex
+        Me.Close()
+    End Sub
+End Class

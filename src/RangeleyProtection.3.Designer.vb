@@ -1,0 +1,4 @@
+Partial Class RangeleyProtection
+    Inherits System.Windows.Forms.Form
+
+End Class

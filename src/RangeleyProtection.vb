@@ -1,0 +1,4 @@
+Partial Public Class RangeleyProtection
+    Inherits System.Windows.Forms.Form
+
+End Class

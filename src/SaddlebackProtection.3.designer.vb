@@ -1,0 +1,4 @@
+Partial Class SaddlebackProtection
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,192 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SugarloafR1ATA
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.btnApply = New System.Windows.Forms.Button()
+        Me.btnRestoreDefault = New System.Windows.Forms.Button()
+        Me.chkRealTimeTuning = New System.Windows.Forms.CheckBox()
+        Me.btnCancel = New System.Windows.Forms.Button()
+        Me.btnOK = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.cboLoop = New System.Windows.Forms.ComboBox()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
+        Me.tssMessage = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.btnHelp = New System.Windows.Forms.Button()
+        Me.PanelcboLoop = New System.Windows.Forms.Panel()
+        Me.StatusStrip1.SuspendLayout()
+        Me.PanelcboLoop.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'btnApply
+        '
+        Me.btnApply.Location = New System.Drawing.Point(339, 367)
+        Me.btnApply.Name = "btnApply"
+        Me.btnApply.Size = New System.Drawing.Size(65, 23)
+        Me.btnApply.TabIndex = 886
+        Me.btnApply.Text = "Apply"
+        Me.btnApply.UseVisualStyleBackColor = True
+        '
+        'btnRestoreDefault
+        '
+        Me.btnRestoreDefault.BackColor = System.Drawing.Color.Gainsboro
+        Me.btnRestoreDefault.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnRestoreDefault.Location = New System.Drawing.Point(410, 367)
+        Me.btnRestoreDefault.Name = "btnRestoreDefault"
+        Me.btnRestoreDefault.Size = New System.Drawing.Size(99, 23)
+        Me.btnRestoreDefault.TabIndex = 885
+        Me.btnRestoreDefault.Text = "Restore Default"
+        Me.btnRestoreDefault.UseVisualStyleBackColor = False
+        '
+        'chkRealTimeTuning
+        '
+        Me.chkRealTimeTuning.AutoSize = True
+        Me.chkRealTimeTuning.Location = New System.Drawing.Point(82, 371)
+        Me.chkRealTimeTuning.Name = "chkRealTimeTuning"
+        Me.chkRealTimeTuning.Size = New System.Drawing.Size(110, 17)
+        Me.chkRealTimeTuning.TabIndex = 884
+        Me.chkRealTimeTuning.Text = "Real Time Tuning"
+        Me.chkRealTimeTuning.UseVisualStyleBackColor = True
+        Me.chkRealTimeTuning.Visible = False
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Location = New System.Drawing.Point(268, 367)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(65, 23)
+        Me.btnCancel.TabIndex = 883
+        Me.btnCancel.Text = "Cancel"
+        Me.btnCancel.UseVisualStyleBackColor = True
+        '
+        'btnOK
+        '
+        Me.btnOK.Location = New System.Drawing.Point(193, 367)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(65, 23)
+        Me.btnOK.TabIndex = 882
+        Me.btnOK.Text = "OK"
+        Me.btnOK.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 351)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(64, 13)
+        Me.Label1.TabIndex = 889
+        Me.Label1.Text = "Select Loop"
+        '
+        'cboLoop
+        '
+        Me.cboLoop.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cboLoop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboLoop.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cboLoop.FormattingEnabled = True
+        Me.cboLoop.Location = New System.Drawing.Point(0, 0)
+        Me.cboLoop.Name = "cboLoop"
+        Me.cboLoop.Size = New System.Drawing.Size(64, 21)
+        Me.cboLoop.TabIndex = 888
+        '
+        'StatusStrip1
+        '
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tssMessage, Me.ToolStripStatusLabel1})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 395)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Size = New System.Drawing.Size(552, 22)
+        Me.StatusStrip1.TabIndex = 890
+        Me.StatusStrip1.Text = "StatusStrip1"
+        '
+        'tssMessage
+        '
+        Me.tssMessage.AutoSize = False
+        Me.tssMessage.Name = "tssMessage"
+        Me.tssMessage.Size = New System.Drawing.Size(530, 17)
+        Me.tssMessage.Text = "Ready"
+        Me.tssMessage.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ToolStripStatusLabel1
+        '
+        Me.ToolStripStatusLabel1.AutoSize = False
+        Me.ToolStripStatusLabel1.Name = "ToolStripStatusLabel1"
+        Me.ToolStripStatusLabel1.Size = New System.Drawing.Size(650, 17)
+        Me.ToolStripStatusLabel1.Text = "Ready"
+        Me.ToolStripStatusLabel1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'btnHelp
+        '
+        Me.btnHelp.BackColor = System.Drawing.Color.Transparent
+        Me.btnHelp.BackgroundImage = My.Resources.Resources.HelpFileIcon
+        Me.btnHelp.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.btnHelp.FlatAppearance.BorderSize = 0
+        Me.btnHelp.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btnHelp.Location = New System.Drawing.Point(515, 363)
+        Me.btnHelp.Name = "btnHelp"
+        Me.btnHelp.Size = New System.Drawing.Size(31, 31)
+        Me.btnHelp.TabIndex = 891
+        Me.btnHelp.UseVisualStyleBackColor = False
+        '
+        'PanelcboLoop
+        '
+        Me.PanelcboLoop.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.PanelcboLoop.Controls.Add(Me.cboLoop)
+        Me.PanelcboLoop.Location = New System.Drawing.Point(10, 368)
+        Me.PanelcboLoop.Name = "PanelcboLoop"
+        Me.PanelcboLoop.Size = New System.Drawing.Size(66, 23)
+        Me.PanelcboLoop.TabIndex = 892
+        '
+        'SugarloafR1ATA
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(552, 417)
+        Me.Controls.Add(Me.PanelcboLoop)
+        Me.Controls.Add(Me.btnHelp)
+        Me.Controls.Add(Me.StatusStrip1)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.btnApply)
+        Me.Controls.Add(Me.btnRestoreDefault)
+        Me.Controls.Add(Me.chkRealTimeTuning)
+        Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.btnOK)
+        Me.Name = "SugarloafR1ATA"
+        Me.Text = "XDPE132G5C ATA"
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
+        Me.PanelcboLoop.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents btnApply As System.Windows.Forms.Button
+    Friend WithEvents btnRestoreDefault As System.Windows.Forms.Button
+    Friend WithEvents chkRealTimeTuning As System.Windows.Forms.CheckBox
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cboLoop As System.Windows.Forms.ComboBox
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents tssMessage As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents PanelcboLoop As System.Windows.Forms.Panel
+End Class
