@@ -3,7 +3,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class EvsanorR1PIDUC
     Inherits System.Windows.Forms.UserControl
 
-    Const MAXLOADLINEVALUE As Single = 2.1
 
     ''' <summary>
     ''' Fills both combo boxes and both data arrays row by row, then returns the number of rows

@@ -3,7 +3,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class RangeleyPIDUC
     Inherits System.Windows.Forms.UserControl
 
-    Private Const MAXLOADLINEVALUE As Single = 2.1
 
     ''' <summary>
     ''' Rebuilds both lists and fills both arrays in lockstep, one high-side and one low-side record

@@ -5,7 +5,6 @@ Partial Public Class SaddlebackPIDUC
     ''' This value is also written as the Rds10v of the IRFH8311 entries, so changing it changes
     ''' that part's data as well.
     ''' </summary>
-    Private Const MAXLOADLINEVALUE As Single = 2.1!
 
     ''' <summary>
     ''' Fills both part lists and the hsMosfet/lsMosfet arrays in lockstep, so combo index i and

@@ -3,8 +3,6 @@ Option Strict On
 Partial Public Class SaddlebackR1DesignWizard
     Inherits System.Windows.Forms.Form
 
-    Private DeviceInDesign As DeviceClass, _
-            TabIndex_DesignInput As Integer
 
     Public WithEvents nudL1Bank1ESR As System.Windows.Forms.NumericUpDown
     Public WithEvents nudL1Bank1Cap As System.Windows.Forms.NumericUpDown

@@ -1,7 +1,6 @@
 Partial Public Class SaddlebackR1PIDUC
     Inherits System.Windows.Forms.UserControl
 
-    Const MAXLOADLINEVALUE As Single = 2.1
 
 
     ''' <summary>

@@ -7,7 +7,6 @@ Partial Public Class SugarloafR0PIDUC
     ''' Besides being the loadline default, this constant is written as the Rds10v of both IRFH8311
     ''' entries, so changing it also changes that part's data.
     ''' </summary>
-    Private Const MAXLOADLINEVALUE As Single = 2.1F 'this default loadline set to 2.1mo for GUI standar
 #End Region
 
 #Region "Private MOSFET + Peripheral Select"

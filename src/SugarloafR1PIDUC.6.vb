@@ -3,7 +3,6 @@ Imports System.Math
 
 Partial Public Class SugarloafR1PIDUC
     Inherits System.Windows.Forms.UserControl
-
     Private Const MAXLOADLINEVALUE As Single = 2.1
 
     ''' <summary>

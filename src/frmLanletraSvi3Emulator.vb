@@ -126,9 +126,6 @@ Partial Public Class frmLanletraSvi3Emulator
     ''' <summary>
     ''' The license time is held as three separate integers, each starting at 0.
     ''' </summary>
-    Dim LicenseHour As Integer
-    Dim LicenseMin As Integer
-    Dim LicenseSec As Integer
 #End Region
 
 End Class
