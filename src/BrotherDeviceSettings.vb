@@ -154,11 +154,11 @@ Public Class BrotherDeviceSettings
         ' With the defaults, 0.5 × 9.46 A is about 4.73, which rounds to 5, so the trim is 6.
         vdrvramptimeoutTrim = (oringFETRdson * 1000 * idrvstpcmd) \ 1 + 1     ' Min: 1us, 1us per trim LSB, no offset
 
-        Add(RecRegValueList, CInt(rsense))
-        Add(RecRegValueList, iccacthrTrim)
-        Add(RecRegValueList, delvrefOvpTrim)
-        Add(RecRegValueList, dsdrvacqrThrTrim)
-        Add(RecRegValueList, vdrvramptimeoutTrim)
+        ' In RecRegList order; rsense is held in ohms and the field is in mohms. No value is
+        ' calculated for the hysteresis, so it keeps the device's.
+        RecRegValueList = {CInt(rsense * 1000), iccacthrTrim, delvrefOvpTrim, dsdrvacqrThrTrim,
+                           GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.ORFET_THRESH_HYST), vdrvramptimeoutTrim}
+        GenerateRecommendedList()
     End Sub
 
     Private Sub GenerateRecommendedList()
@@ -193,7 +193,7 @@ Public Class BrotherDeviceSettings
             ' The write is attempted only when I2C is reported OK or forced, and the tool is
             ' online.
             If (Device(SelectedDeviceIndex).i2cOK Or ForceI2cPMBusOk) And OnlineMode Then
-                i2cWriteBrotherDevice()
+                tempResult = i2cWriteBrotherDevice()
                 Select Case tempResult
                     Case 0
                         tssMessage.Text = "Ready"

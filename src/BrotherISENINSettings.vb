@@ -59,6 +59,32 @@ Public Class BrotherISENINSettings
     End Sub
 
     Private Sub CalculateRecommendedValues()
+        ' Effective phase number
+        Dim phase As Integer = phaseNum - redundancy
+        If phase < 1 Then phase = 1
+        If vinNom <= 0 Or outputInductance <= 0 Or Fsw <= 0 Then Exit Sub
+
+        ' Inductor ripple at the highest input voltage: (Vin - Vout) * D / (L * Fsw), D = Vout / Vin.
+        Dim duty As Single = voutMax / vinNom
+        Dim ripple As Single = (vinNom - voutMax) * duty / (outputInductance * Fsw)
+
+        ' High threshold: peak phase current with margin, 5 mV/A, 25 mV base and 25 mV steps.
+        Dim iPhaseHigh As Single = (ioutMax / phase + ripple / 2) * iPhaseHighMargin
+        RecRegValueList(1) = CInt(Math.Max(0, Math.Min(15, (iPhaseHigh * 5 - 25) / 25)))
+
+        ' Low threshold: negative ripple peak at no load with margin, -25 mV base and -5 mV steps.
+        Dim iPhaseLow As Single = ripple / 2 * iPhaseHighMargin
+        RecRegValueList(2) = CInt(Math.Max(0, Math.Min(15, (iPhaseLow * 5 - 25) / 5)))
+
+        ' Deglitch: the longest setting shorter than the on-time D / Fsw.
+        Dim deglitchNs() As Integer = {0, 100, 200, 400, 800, 1000, 1200, 1400}
+        Dim onTimeNs As Single = duty / Fsw * 10 ^ 9
+        RecRegValueList(0) = 0
+        For i As Integer = 0 To deglitchNs.Length - 1
+            If deglitchNs(i) < onTimeNs Then RecRegValueList(0) = i
+        Next
+
+        GenerateRecommendedList()
     End Sub
 
     Private Sub GenerateRecommendedList()
@@ -96,7 +122,7 @@ Public Class BrotherISENINSettings
         End If
 
         If (Device(SelectedDeviceIndex).i2cOK Or ForceI2cPMBusOk) And OnlineMode Then
-            i2cWriteBrotherDevice()
+            result = i2cWriteBrotherDevice()
             Select Case result
                 Case I2cFunctionResult.OK
                     tssMessage.Text = "Ready"

@@ -13,11 +13,11 @@ Public Class BrotherOffsetAdjustment
         ' Set Orfet Neg Current Offset.
         SetValue(nudOrfetNegCurrentOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.CNFG_ORFET_NEG_CURR_TRIM))
         ' Set Iout Buffer Offset.
-        SetValue(nudIoutBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.IOB_IOUT_TRIM))
+        SetValue(nudIoutBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.CNFG_IOB_IOUT_TRIM))
         ' Set Tout Buffer Offset.
-        SetValue(nudToutBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.IOB_TOUT_TRIM))
+        SetValue(nudToutBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.CNFG_IOB_TOUT_TRIM))
         ' Set Vref Buffer Offset.
-        SetValue(nudVrefBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.IOB_VREF_TRIM))
+        SetValue(nudVrefBufferOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.CNFG_IOB_VREF_TRIM))
         ' Set OVP Offset.
         SetValue(nudOVPOffset, GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.CNFG_OVP_OFFSET_TRIM))
     End Sub
@@ -98,7 +98,7 @@ Public Class BrotherOffsetAdjustment
             ' If online mode and i2cOK Or ForceI2CPMBusOK then
             If (Device(SelectedDeviceIndex).i2cOK Or ForceI2cPMBusOk = True) And OnlineMode = True Then
                 ' Write register.
-                i2cWriteBrotherDevice()
+                mStatus = i2cWriteBrotherDevice()
                 ' Update status.
                 If mStatus = 0 Then
                     tssMessage.Text = "Ready"

@@ -443,8 +443,8 @@ ShowUserLeft:
             End If
 
             'Turn ON current source and gate on
-            flagW = UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_ISRC_ON, 1)
-            flagW = UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_GATE_ON, 1)
+            UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_ISRC_ON, 1)
+            UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_GATE_ON, 1)
             'Keep it on, but turn infet fast off
             flagW = WriteWordRegister(SelectedDeviceIndex, Brother.FORCE_INFET_FAST_OFF, 0)
             generatePwmEnable = True
@@ -468,7 +468,7 @@ ShowUserLeft:
         ' are cleared even when the status read failed.
         If generatePwmEnable Then
 
-            flagW = UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_ISRC_ON, 0)
+            UpdateWordRegisterValue(SelectedDeviceIndex, Brother.FORCE_INFET_ISRC_ON, 0)
             flagW = WriteWordRegister(SelectedDeviceIndex, Brother.FORCE_INFET_GATE_ON, 0)
 
             flagW = WriteWordRegister(SelectedDeviceIndex, Brother.FORCE_NVM_TRIM_LOADED, 0)
@@ -512,7 +512,7 @@ ShowUserLeft:
         Dim flagW, flagR As Integer
 
         'Set register data
-        flagW = UpdateWordRegisterValue(SelectedDeviceIndex, Brother.TRIM_LOCK, 0)
+        UpdateWordRegisterValue(SelectedDeviceIndex, Brother.TRIM_LOCK, 0)
         'write register
         Dim byte1 As String = GetWordRegisterData(SelectedDeviceIndex, Brother.TRIM_LOCK.Address)
         flagW = i2cWriteWord(Brother.TRIM_LOCK.Address)

@@ -34,7 +34,7 @@ Public Class BrotherRegMapDecoder
         Dim strValue As String = ""
 
         ' Get Register Design
-        reg = EvsanorRegisterDesigner.EvsanorRegDesigner
+        reg = BrotherRegisterDesigner.BrotherRegDesigner
 
         ' reg has eight columns per row, so Length / 8 is the row count; a 501 x 8 table gives
         ' 4008 / 8 = 501 rows.

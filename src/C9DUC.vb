@@ -49,7 +49,7 @@ Public Class C9DUC
         uiData(1) = CByte("&H" + txtMFRDate.Text.PadLeft(4, "0").Substring(0, 2))
 
 
-        RetValue = UsbCommandModule.pmbWriteBlock(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, &H9D, uiData)
+        RetValue = UsbCommandModule.pmbWriteBlock(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, CByte(&H9D), uiData)
         '
         If RetValue = 0 Then
             picWrite.Image = My.Resources.Ok

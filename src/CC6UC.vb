@@ -24,7 +24,7 @@ Public Class CC6UC
             ' For other families, neither the display nor the exponent changes.
             Select Case Device(SelectedDeviceIndex).Family
                 Case "Saddleback", "SaddlebackR1", "Evsanor", "EvsanorR1", "Rangeley", "SugarloafR0", "SugarloafR1"
-                    Str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(Loopindex))
+                    Str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(Loopindex, 1))
                     ' Dropping the top three bits keeps the 5-bit exponent field of VOUT_MODE.
                     Str = Str.Substring(3)
                     exponent = Sbin2Sng(Str)

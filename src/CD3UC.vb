@@ -37,7 +37,7 @@ Public Class CD3UC
                 Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
 
                     'Convert the Register 20h into a binary string
-                    str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index))
+                    str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index, 1))
 
                     'Remove the mode of VOUT_MODE
                     str = str.Substring(3)
@@ -179,7 +179,7 @@ Public Class CD3UC
             Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
 
                 'Convert the Register 20h into a binary string
-                str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index))
+                str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index, 1))
 
                 'Remove the mode of VOUT_MODE
                 str = str.Substring(3)
@@ -214,7 +214,7 @@ Public Class CD3UC
 
             Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 'Convert the Register 20h into a binary string
-                str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index))
+                str = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(index, 1))
                 'Remove the mode of VOUT_MODE
                 str = str.Substring(3)
                 'Convert the exponent bin to sng using the sbin2sng function

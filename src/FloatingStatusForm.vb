@@ -1,9 +1,10 @@
 Public Class FloatingStatusForm
     Public DeviceStatusAdded As Boolean = False
     ''' <summary>
-    ''' Read once when the form is created; later selection changes don't update it.
+    ''' Read once when the form is created; later selection changes don't update it. Nothing while
+    ''' the board has no device yet.
     ''' </summary>
-    Dim currentDeviceStatus As DeviceStatusUC = DeviceStatus(SelectedDeviceIndex)
+    Dim currentDeviceStatus As DeviceStatusUC = If(SelectedDeviceIndex < DeviceStatus.Count, DeviceStatus(SelectedDeviceIndex), Nothing)
     Private drag As Boolean
     Private mousex As Integer
     Private mousey As Integer

@@ -332,7 +332,7 @@ Partial Public Class I2CBusDebugger
             Return anInstance
         End Get
     End Property
-    Private Sub RentalsForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub RentalsForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' A closed form cannot be shown again, so clearing the field makes Instance build a new
         ' one.
         anInstance = Nothing                                            'Singleton code forces recreate when opened again

@@ -37,7 +37,7 @@ Partial Public Class I2CBusDebugger
                             psCommands = EvsanorPMBusCommandSwitcher
                     End Select
 
-                    For Each Command In psCommands
+                    For Each Command As stPMBusCommand In psCommands
                         ' These three codes get no test row, but they still receive the 0x03 write
                         ' at the end of this loop.
                         If Command.Code = &H12 Or Command.Code = &H15 Or Command.Code = &H16 Then
@@ -158,7 +158,7 @@ Partial Public Class I2CBusDebugger
 
                                         ' This goes through the block write, unlike the word
                                         ' writes in the "W"/"RW" case.
-                                        pmbWriteBlock(SelectedDeviceIndex, LoopNumber, &H5, WriteData)
+                                        pmbWriteBlock(SelectedDeviceIndex, LoopNumber, CByte(&H5), WriteData)
 
                                         If (NackPosition <> 0) Then
                                             ' The readback uses the chosen command's code and

@@ -182,6 +182,7 @@ Partial Public Class MainForm
                     SVI3Loop.PopulateSvi3RegisterListView()
 
                     pnlSVI3.Show()
+                    CurrentPanel = pnlSVI3
                 Else
                     ActivePanel = "PMBus"
 

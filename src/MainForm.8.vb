@@ -321,43 +321,49 @@ Partial Public Class MainForm
 
             Timer1.Enabled = True
 
-            ' Read all the register values to the RAM for all devices on board.
-            If TotalDevice > 0 Then
-                trvDeviceMgr.SelectedNode = trvDeviceMgr.Nodes(0)
-                ' The read routines take no device argument. SelectedDeviceIndex is moved to i
-                ' before each call and stays on the last device when the loop ends.
-                For i As Integer = 0 To TotalDevice - 1
-                    SelectedDeviceIndex = i
-                    ' Report progress to the Message bar
-                    tssMessage.Text = "Reading registers ... " & Format((i + 1) / TotalDevice, "0%")
-                    ' Families not listed here are not read. Read return values are ignored here.
-                    Select Case Device(i).Family
-                        Case "Evsanor"
-                            i2cReadEvsanorDevice()
-                        Case "EvsanorR1"
-                            i2cReadEvsanorR1Device()
-                        Case "Saddleback"
-                            i2cReadSaddlebackDevice()
-                        Case "SaddlebackR1"
-                            i2cReadSaddlebackR1Device()
-                        Case "SugarloafR0"
-                            i2cReadSugarloafR0Device()
-                        Case "SugarloafR1"
-                            i2cReadsugarloafR1Device()
-                        Case "Rangeley"
-                            i2cReadRangeleyDevice()
-                        Case "Manhattan"
-                            i2cReadAllRegister()
-                        Case "Brother"
-                            i2cReadBrotherDevice()
-                    End Select
-                Next
-            End If
+            ReadBoard()
             ' Report Status
             tssMessage.Text = "Ready"
             tssMessage.BackColor = Color.White
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Reads all the register values to the RAM for all devices on board.
+    ''' </summary>
+    Private Sub ReadBoard()
+        If TotalDevice > 0 Then
+            trvDeviceMgr.SelectedNode = trvDeviceMgr.Nodes(0)
+            ' The read routines take no device argument. SelectedDeviceIndex is moved to i
+            ' before each call and stays on the last device when the loop ends.
+            For i As Integer = 0 To TotalDevice - 1
+                SelectedDeviceIndex = i
+                ' Report progress to the Message bar
+                tssMessage.Text = "Reading registers ... " & Format((i + 1) / TotalDevice, "0%")
+                ' Families not listed here are not read. Read return values are ignored here.
+                Select Case Device(i).Family
+                    Case "Evsanor"
+                        i2cReadEvsanorDevice()
+                    Case "EvsanorR1"
+                        i2cReadEvsanorR1Device()
+                    Case "Saddleback"
+                        i2cReadSaddlebackDevice()
+                    Case "SaddlebackR1"
+                        i2cReadSaddlebackR1Device()
+                    Case "SugarloafR0"
+                        i2cReadSugarloafR0Device()
+                    Case "SugarloafR1"
+                        i2cReadsugarloafR1Device()
+                    Case "Rangeley"
+                        i2cReadRangeleyDevice()
+                    Case "Manhattan"
+                        i2cReadAllRegister()
+                    Case "Brother"
+                        i2cReadBrotherDevice()
+                End Select
+            Next
+        End If
     End Sub
 #End Region
 

@@ -778,7 +778,7 @@ Public Class ManhattanChecker
     ''' Fills the list view from the entries already in ManhattanCheckerList and leaves every X
     ''' column blank.
     ''' </summary>
-    Private Sub ConfigurationChecker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfigurationChecker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim arrColorBand As Color() = {White, LightGray}
         Dim i As Integer

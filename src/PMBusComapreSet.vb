@@ -73,6 +73,24 @@ Public Class PMBusComapreSet
     End Property
 
 
+    ''' <summary>
+    ''' The data of one configuration (0 or 1), as DataList(index).
+    ''' </summary>
+    Default Public Property Item(ByVal index As Integer) As String
+        Get
+            Return _dataList(index)
+        End Get
+        Set(ByVal value As String)
+            _dataList(index) = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Data(ByVal index As Integer) As String
+        Get
+            Return _dataList(index)
+        End Get
+    End Property
+
     Public Property IsDifferent() As Boolean
         Get
             Return _isDifferent

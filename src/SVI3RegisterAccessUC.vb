@@ -27,7 +27,7 @@ Public Class SVI3RegisterAccessUC
         RaiseEvent nudRegValueSvi3PageChangeEvent(Me, e) 'RaiseEvent CLIENTS
     End Sub
 
-    Private Sub lblSvi3PageRegisterValue_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lblSvi3PageRegisterValue_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblSvi3PageRegisterValue.TextChanged
         RaiseEvent lblSvi3PageRegisterValueChangeEvent(Me, e) 'RaiseEvent CLIENTS
     End Sub
 

@@ -372,7 +372,8 @@ Partial Public Class SvidMFEmulator
                     System.Threading.Thread.Sleep(5)
                     ' Character 2 of the binary form of register 10 gives the alert pin level read
                     ' back; "0" is taken as L.
-                    If Hex2Bin(Hex(ReadFpgaReg(10)).PadLeft(2, "0"c), -1).Substring(2, 1) = "0" Then
+                    ReadFpgaReg(10)
+                    If Hex2Bin(Hex(FpgaRxData(0)).PadLeft(2, "0"c), -1).Substring(2, 1) = "0" Then
                         lpRxAlert = "L"
                     Else
                         lpRxAlert = "H"
@@ -405,7 +406,10 @@ Partial Public Class SvidMFEmulator
 
                 ' Registers 12 and 13 form a 16-bit count, scaled by 41.67 ns. Example: 16 and 1
                 ' give 272 counts, which is 11334 ns, shown as 11.33 μs.
-                tempTime = (ReadFpgaReg(12) + ReadFpgaReg(13) * 256) * 41.67
+                ReadFpgaReg(12)
+                Dim tmpL As Byte = FpgaRxData(0)
+                ReadFpgaReg(13)
+                tempTime = (tmpL + FpgaRxData(0) * 256) * 41.67
                 If tempTime > 999.0F Then
                     tempTime = tempTime * 0.001
                     lblStDvidTime.Text = Format(tempTime, "###0.00") & " μs"
@@ -452,7 +456,10 @@ Partial Public Class SvidMFEmulator
                     System.Threading.Thread.Sleep(5)
                     ReceiveSvidFrame()
                     System.Threading.Thread.Sleep(5)
-                    tempTime = (ReadFpgaReg(12) + ReadFpgaReg(13) * 256) * 41.67
+                    ReadFpgaReg(12)
+                    Dim tmpL As Byte = FpgaRxData(0)
+                    ReadFpgaReg(13)
+                    tempTime = (tmpL + FpgaRxData(0) * 256) * 41.67
                     If tempTime > 999.0F Then
                         tempTime = tempTime * 0.001
                         lblStDvidTime.Text = Format(tempTime, "###0.00") & " μs"

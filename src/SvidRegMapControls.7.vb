@@ -262,7 +262,7 @@ Partial Public Class SvidRegMapControls
         Dim tempLen As Integer = data.Length
         ' The loop runs 4 minus the length times, e.g. "1F" becomes "001F"; four or more digits
         ' are left as they are.
-        For add = tempLen To 3
+        For add As Integer = tempLen To 3
             data = "0" & data
         Next
         Return data

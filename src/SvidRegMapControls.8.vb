@@ -214,14 +214,20 @@ Partial Public Class SvidRegMapControls
     End Function
 
     Public Sub performI2CWrite(ByVal deviceAddress As Integer, regAddress As Integer, ByVal regData As String)
-
+        i2cWriteReg(CByte(deviceAddress), CByte(regAddress), CByte(regData))
     End Sub
+
+    Private Function performI2CRead(ByVal deviceAddress As Integer, ByVal regAddress As Integer) As Integer
+        Return I2cReadReg(CByte(deviceAddress), CByte(regAddress))
+    End Function
 
     Public Sub performWrite(ByVal deviceAddress As Integer, ByVal regAddress As Integer, ByVal regData As String)
-
+        i2cWriteReg(CByte(deviceAddress), CByte(regAddress), CByte(Hex2Int(regData)))
     End Sub
     Private Sub performWriteAll()
-
+        For i = 0 To EndRegister
+            performWrite(deviceAddress, i, Device(SelectedDeviceIndex).Buffer(i))
+        Next
 
     End Sub
     ''' <summary>
@@ -233,11 +239,14 @@ Partial Public Class SvidRegMapControls
     Private Function performRead(ByVal deviceAddress As Integer, ByVal regAddress As Integer) As String
         Dim readCode As String = ""
 
+        readCode = adjustLength(Hex(I2cReadReg(CByte(deviceAddress), CByte(regAddress))))
         Return readCode
 
     End Function
     Private Sub performReadAll()
-
+        For i = 0 To EndRegister
+            Device(SelectedDeviceIndex).Buffer(i) = performRead(deviceAddress, i)
+        Next
     End Sub
 
     Private Sub performSVIDWrite(ByVal regAddress As Integer, ByVal regData As String)
@@ -245,7 +254,7 @@ Partial Public Class SvidRegMapControls
         If ProtectionPinLow Then
             PinLow()
         End If
-
+        SvidWriteReg16(adjustSVIDAdressLength(Hex(regAddress)), adjustLength(regData))
     End Sub
     Private Function performSVIDRead(ByVal regAddress As Integer)
         If ProtectionPinLow Then
@@ -253,6 +262,9 @@ Partial Public Class SvidRegMapControls
         End If
 
         Dim regVal As Integer
+        If SvidReadReg16(adjustSVIDAdressLength(Hex(regAddress))) = 0 Then
+            regVal = Bin2Int(Int2Bin(FpgaRxData(8), 8).Substring(2, 6) & Int2Bin(FpgaRxData(9), 8).Substring(0, 2), False)
+        End If
         Return regVal
     End Function
 

@@ -15,18 +15,36 @@ Public Class SvpPMBus
     Const WRITE_ONLY As String = "W"
 
     Private Sub SvpPMBus_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' The combo box must hold at least one item by the time the form loads. Setting index 0 on
-        ' an empty list throws ArgumentOutOfRangeException.
-        cboPMBusCommands.SelectedIndex = 0
+        ' The commands of the selected device's family, as its command table lists them.
+        If GlobalVariables.SelectedDeviceIndex < GlobalVariables.Device.Count Then
+            For Each command As GlobalVariables.stPMBusCommand In UtilityModule.PMBusCommandTable(GlobalVariables.SelectedDeviceIndex)
+                cboPMBusCommands.Items.Add(Hex(command.Code).PadLeft(2, "0"c) & " " & command.Command)
+            Next
+        End If
+        If cboPMBusCommands.Items.Count > 0 Then cboPMBusCommands.SelectedIndex = 0
     End Sub
 
     Private Sub btnRunPMBusTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunPMBusTest.Click
         txtTestResults.Clear()
         Dim family As String = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
+        RunValidDataTest(UtilityModule.PMBusCommandTable(GlobalVariables.SelectedDeviceIndex)(cboPMBusCommands.SelectedIndex))
     End Sub
 
     Private Sub btnTestAllTests_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestAllTests.Click
         txtTestResults.Clear()
+        For Each command As GlobalVariables.stPMBusCommand In UtilityModule.PMBusCommandTable(GlobalVariables.SelectedDeviceIndex)
+            RunValidDataTest(command)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The valid-data check of one command on each loop of the device, when Valid Data is ticked.
+    ''' </summary>
+    Private Sub RunValidDataTest(ByVal command As GlobalVariables.stPMBusCommand)
+        If Not chkValidData.Checked Then Exit Sub
+        For loopIndex As Integer = 0 To GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).NumberOfLoops - 1
+            RockyR2SwitcherValidDataTest(loopIndex, command, PMBusDataGenerator.GenerateValidPMBusData(GlobalVariables.SelectedDeviceIndex, loopIndex, command, False, "STANDARD"))
+        Next
     End Sub
 
     Private Sub AcadiaR1ValidDataTest(ByVal loopindex As Integer, ByVal command As GlobalVariables.stPMBusCommand, ByVal lstArrayByte As List(Of Byte()))

@@ -1,0 +1,3 @@
+Public Class HelpBodePlot
+
+End Class

@@ -1,0 +1,678 @@
+' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends) and
+' the chips on its I2C bus. Which chips sit on the bus comes from a plain settings file whose path is in
+' the environment variable BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the
+' frame and the chips' register memory.
+Option Strict Off
+Imports System.IO
+
+Public Class EmulatedChip
+    Public Name As String = ""
+    Public I2cAddress As Integer = -1
+    Public PMBusAddresses As New List(Of Integer)
+    Public ProductId As Byte
+    Public Silicon As Byte
+    ''' <summary>3072 bytes reached in pages of 256 through register 0xFF; False: 256 flat registers.</summary>
+    Public Paged As Boolean = True
+    Public Memory(3071) As Byte
+    Public Page As Integer
+    Public Pointer As Integer
+    Public PMBusPage As Integer
+    Public LastWrite As Byte() = {}
+    ''' <summary>The MTP/OTP command register; a command written there completes at once.</summary>
+    Public CommandRegister As Integer = -1
+    Public Masks As New Dictionary(Of Integer, Byte)
+
+    Public Function RegisterIndex(register As Integer) As Integer
+        If Paged Then Return (Page * 256 + register) Mod Memory.Length
+        Return register And &HFF
+    End Function
+
+    ''' <summary>Where command c of loop n lives: (n + 1) * 0x400 + 0x200 + 2c.</summary>
+    Public Function Slot(loopIndex As Integer, command As Integer) As Integer
+        Return (loopIndex + 1) * &H400 + &H200 + 2 * command
+    End Function
+
+    Public Function Peek(index As Integer) As Byte
+        Return Memory(index Mod Memory.Length)
+    End Function
+
+    Public Sub Poke(index As Integer, value As Byte)
+        Memory(index Mod Memory.Length) = value
+    End Sub
+
+    ''' <summary>A command written to the command register is done: 256-register chips clear its top 3
+    ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its low byte.</summary>
+    Public Sub Written(index As Integer)
+        If index <> CommandRegister Then Exit Sub
+        If Paged Then
+            Memory(index) = CByte((Memory(index) Or &H80) And &HBF)
+        Else
+            Memory(index) = CByte(Memory(index) And &H1F)
+        End If
+    End Sub
+End Class
+
+Public Class EmulatedAdapter
+
+    Public Const EnvironmentVariable As String = "BELBETIA_ADAPTER"
+
+    Public Serial As String = "usb4bl1"
+    Public PartCode As Byte = 3
+    Public RevisionCode As Byte = 0
+    Public MajorVersion As Integer = 59
+    Public MinorVersion As Integer = 0
+    Public BusMillivolts As Integer = 3300
+    Public EnableHigh As Boolean = True
+    Public SpeedKHz As Integer = 100
+    Public Chips As New List(Of EmulatedChip)
+    Public FpgaRegisters(255) As Byte
+    Public FpgaFrames(255 * 9 + 8) As Byte
+    Public AvsFrames(255 * 8 + 7) As Byte
+
+    Private ReadOnly replies As New Queue(Of Byte)
+    Private Shared loadedPath As String
+    Private Shared loaded As EmulatedAdapter
+
+    ''' <summary>The adapter described by the file in BELBETIA_ADAPTER, or Nothing when there is none.</summary>
+    Public Shared ReadOnly Property Current As EmulatedAdapter
+        Get
+            Dim path = Environment.GetEnvironmentVariable(EnvironmentVariable)
+            If String.IsNullOrEmpty(path) OrElse Not File.Exists(path) Then
+                loadedPath = Nothing
+                loaded = Nothing
+            ElseIf path <> loadedPath Then
+                loaded = Load(path)
+                loadedPath = path
+            End If
+            Return loaded
+        End Get
+    End Property
+
+    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip.</summary>
+    Public Shared Function Load(path As String) As EmulatedAdapter
+        Dim adapter As New EmulatedAdapter
+        Dim chip As EmulatedChip = Nothing
+        Dim section = ""
+        For Each raw In File.ReadAllLines(path)
+            Dim line = raw.Split("#"c, ";"c)(0).Trim()
+            If line = "" Then Continue For
+            If line.StartsWith("[") Then
+                section = line.Trim("["c, "]"c).Trim().ToLowerInvariant()
+                If section = "chip" Then
+                    chip = New EmulatedChip
+                    adapter.Chips.Add(chip)
+                End If
+                Continue For
+            End If
+            Dim eq = line.IndexOf("="c)
+            If eq < 0 Then Continue For
+            Dim key = line.Substring(0, eq).Trim().ToLowerInvariant()
+            Dim value = line.Substring(eq + 1).Trim()
+            If section = "adapter" Then
+                Select Case key
+                    Case "serial" : adapter.Serial = value
+                    Case "part" : adapter.PartCode = CByte(Number(value))
+                    Case "revision" : adapter.RevisionCode = CByte(Number(value))
+                    Case "version"
+                        Dim parts = value.Split("."c)
+                        adapter.MajorVersion = Number(parts(0))
+                        If parts.Length > 1 Then adapter.MinorVersion = Number(parts(1))
+                    Case "bus_millivolts" : adapter.BusMillivolts = Number(value)
+                    Case "enable" : adapter.EnableHigh = Number(value) <> 0
+                End Select
+            ElseIf chip IsNot Nothing Then
+                Select Case key
+                    Case "name" : chip.Name = value
+                    Case "i2c" : chip.I2cAddress = Number(value)
+                    Case "pmbus"
+                        For Each item In value.Split(","c)
+                            If item.Trim() <> "" Then chip.PMBusAddresses.Add(Number(item))
+                        Next
+                    Case "product_id" : chip.ProductId = CByte(Number(value))
+                    Case "silicon" : chip.Silicon = CByte(Number(value))
+                    Case "command_register" : chip.CommandRegister = Number(value)
+                    Case "registers"
+                        chip.Paged = Number(value) > 256
+                        If Not chip.Paged Then ReDim chip.Memory(255)
+                End Select
+            End If
+        Next
+        Return adapter
+    End Function
+
+    Private Shared Function Number(text As String) As Integer
+        text = text.Trim()
+        If text.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then Return Convert.ToInt32(text.Substring(2), 16)
+        If text.Length = 3 AndAlso text.StartsWith("'") AndAlso text.EndsWith("'") Then Return AscW(text(1))
+        Return CInt(text)
+    End Function
+
+    Public Sub Flush()
+        replies.Clear()
+    End Sub
+
+    Public Function Send(count As Integer) As Byte()
+        Dim n = Math.Min(count, replies.Count)
+        Dim result(n - 1) As Byte
+        For i = 0 To n - 1
+            result(i) = replies.Dequeue()
+        Next
+        Return result
+    End Function
+
+    Private Sub Reply(bytes As IEnumerable(Of Byte))
+        For Each b In bytes
+            replies.Enqueue(b)
+        Next
+    End Sub
+
+#Region "Bus"
+    Public Function ChipAt(address7 As Integer) As EmulatedChip
+        For Each c In Chips
+            If c.I2cAddress = address7 OrElse c.PMBusAddresses.Contains(address7) Then Return c
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function IsPMBus(chip As EmulatedChip, address7 As Integer) As Boolean
+        Return chip.I2cAddress <> address7
+    End Function
+
+    ''' <summary>One write transaction. Returns 0, or the 1-based position of the byte that was NACKed.</summary>
+    Public Function BusWrite(address7 As Integer, data As Byte(), Optional readFollows As Boolean = False) As Integer
+        Dim chip = ChipAt(address7)
+        If chip Is Nothing Then Return 1
+        If data.Length = 0 Then Return 0
+        If IsPMBus(chip, address7) AndAlso readFollows Then chip.LastWrite = data : Return 0
+        If IsPMBus(chip, address7) Then
+            ' a trailing byte that is the packet error code of the rest is not data
+            Dim n = data.Length - 1
+            If n >= 2 AndAlso data(n) = Pec(New Byte() {CByte(address7 << 1)}.Concat(data.Take(n)).ToArray()) Then data = data.Take(n).ToArray()
+            Return PMBusWrite(chip, data)
+        End If
+        Dim register = data(0)
+        For i = 1 To data.Length - 1
+            If chip.Paged AndAlso register = &HFF Then
+                chip.Page = data(i) Mod (chip.Memory.Length \ 256)
+            Else
+                chip.Memory(chip.RegisterIndex(register)) = data(i)
+                chip.Written(chip.RegisterIndex(register))
+            End If
+            register = CByte((register + 1) And &HFF)
+        Next
+        chip.Pointer = If(data.Length = 1, data(0), register)
+        Return 0
+    End Function
+
+    ''' <summary>A read (after the write of the same transaction, if any); Nothing on a NACK.</summary>
+    Public Function BusRead(address7 As Integer, written As Byte(), count As Integer) As Byte()
+        Dim chip = ChipAt(address7)
+        If chip Is Nothing Then Return Nothing
+        If IsPMBus(chip, address7) Then Return PMBusRead(chip, If(written.Length > 0, written, chip.LastWrite), count)
+        Dim result(count - 1) As Byte
+        Dim register = chip.Pointer
+        For i = 0 To count - 1
+            If chip.Paged AndAlso register = &HFF Then
+                result(i) = CByte(chip.Page)
+            Else
+                result(i) = chip.Memory(chip.RegisterIndex(register))
+            End If
+            register = (register + 1) And &HFF
+        Next
+        chip.Pointer = register
+        Return result
+    End Function
+
+    ''' <summary>PMBus commands, on the loop PAGE selects: PAGE, PAGE_PLUS_WRITE, WRITE_PROTECT, CLEAR_FAULTS,
+    ''' SMBALERT_MASK, the indirect register access (D0, and D1 on 256-register chips), the rest stored as sent.</summary>
+    Private Function PMBusWrite(chip As EmulatedChip, data As Byte()) As Integer
+        chip.LastWrite = data
+        Dim command = data(0)
+        If IsWriteProtected(chip, chip.PMBusPage, command) AndAlso data.Length > 1 Then Return 3
+        Select Case command
+            Case &H0
+                If data.Length > 1 Then chip.PMBusPage = data(1)
+            Case &H3
+                ForEachLoop(chip, chip.PMBusPage, Sub(l) Array.Clear(chip.Memory, chip.Slot(l, &H78), 2 * (&H80 - &H78 + 1)))
+            Case &H5
+                ' block: count, page, command, data
+                If data.Length >= 4 Then
+                    Dim inner(data.Length - 4) As Byte
+                    Array.Copy(data, 3, inner, 0, inner.Length)
+                    Dim page = chip.PMBusPage
+                    chip.PMBusPage = data(2)
+                    Dim nack = PMBusWrite(chip, inner)
+                    chip.PMBusPage = page
+                    chip.LastWrite = data
+                    If nack <> 0 Then Return nack + 2
+                End If
+            Case &H1B
+                If data.Length >= 3 Then ForEachLoop(chip, chip.PMBusPage, Sub(l) chip.Masks(l * 256 + data(1)) = data(2))
+            Case &HD0
+                If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 Then
+                    Dim index = data(2) + data(3) * 256
+                    chip.Poke(index, data(4))
+                    chip.Poke(index + 1, data(5))
+                    chip.Written(index)
+                End If
+            Case &HD1
+                If Not chip.Paged AndAlso data.Length >= 3 Then
+                    chip.Memory(data(1)) = data(2)
+                    chip.Written(data(1))
+                End If
+            Case Else
+                If data.Length > 1 Then ForEachLoop(chip, chip.PMBusPage, Sub(l) Store(chip, l, data))
+        End Select
+        Return 0
+    End Function
+
+    Private Shared Sub ForEachLoop(chip As EmulatedChip, page As Integer, action As Action(Of Integer))
+        If page = &HFF Then
+            action(0)
+            action(1)
+        Else
+            action(page And 1)
+        End If
+    End Sub
+
+    Private Shared Function IsWriteProtected(chip As EmulatedChip, page As Integer, command As Byte) As Boolean
+        Dim wp = chip.Peek(chip.Slot(page And 1, &H10))
+        Select Case wp
+            Case &H80 : Return command <> &H10
+            Case &H40 : Return Not {&H10, &H1, &H0}.Contains(command)
+            Case &H20 : Return Not {&H10, &H1, &H0, &H2, &H21}.Contains(command)
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>Stores the bytes after the command at its slot; OPERATION and the VOUT settings set READ_VOUT.</summary>
+    Private Shared Sub Store(chip As EmulatedChip, loopIndex As Integer, data As Byte())
+        Dim slot = chip.Slot(loopIndex, data(0))
+        For i = 1 To data.Length - 1
+            chip.Poke(slot + i - 1, data(i))
+        Next
+        Select Case data(0)
+            Case &H1, &H21, &H25, &H26
+                Dim operation = chip.Peek(chip.Slot(loopIndex, &H1))
+                Dim source = &H21
+                If (operation And &H30) = &H10 Then source = &H26
+                If (operation And &H30) = &H20 Then source = &H25
+                Dim readVout = chip.Slot(loopIndex, &H8B)
+                If (operation And &H80) = 0 Then
+                    chip.Poke(readVout, 0) : chip.Poke(readVout + 1, 0)
+                Else
+                    chip.Poke(readVout, chip.Peek(chip.Slot(loopIndex, source)))
+                    chip.Poke(readVout + 1, chip.Peek(chip.Slot(loopIndex, source) + 1))
+                End If
+        End Select
+    End Sub
+
+    Private Function PMBusRead(chip As EmulatedChip, written As Byte(), count As Integer) As Byte()
+        Dim result(count - 1) As Byte
+        If written.Length = 0 Then Return result
+        Dim command = written(0)
+        Dim loopIndex = chip.PMBusPage And 1
+        Select Case command
+            Case &H0
+                result(0) = CByte(chip.PMBusPage)
+            Case &H6
+                ' process call: count, page, command; answer: count, data
+                If written.Length >= 4 AndAlso count > 0 Then
+                    Dim page = chip.PMBusPage
+                    chip.PMBusPage = written(2)
+                    Dim data = PMBusRead(chip, New Byte() {written(3)}, count - 1)
+                    chip.PMBusPage = page
+                    result(0) = CByte(count - 1)
+                    Array.Copy(data, 0, result, 1, count - 1)
+                End If
+            Case &H1B
+                Dim status = written(written.Length - 1)
+                Dim mask As Byte = 0
+                chip.Masks.TryGetValue(loopIndex * 256 + status, mask)
+                result(0) = mask
+            Case &HD0
+                If chip.Paged AndAlso written.Length >= 3 Then
+                    Dim index = written(1) + written(2) * 256
+                    For i = 0 To count - 1
+                        result(i) = chip.Peek(index + i)
+                    Next
+                ElseIf written.Length >= 2 Then
+                    For i = 0 To count - 1
+                        result(i) = chip.Memory((written(1) + i) And &HFF)
+                    Next
+                End If
+            Case Else
+                Dim slot = chip.Slot(loopIndex, command)
+                For i = 0 To count - 1
+                    result(i) = chip.Peek(slot + i)
+                Next
+        End Select
+        Return result
+    End Function
+#End Region
+
+#Region "Frames"
+    ''' <summary>Takes one frame [lenLo, lenHi, command, arguments] and queues its reply.</summary>
+    Public Sub Receive(frame As Byte())
+        If frame.Length = 1 AndAlso frame(0) = 1 Then
+            Reply({CByte((MajorVersion \ 256) And &HFF), CByte(MajorVersion And &HFF)})     ' old adapters' version
+            Exit Sub
+        End If
+        If frame.Length < 3 Then Exit Sub
+        Dim length = frame(0) + frame(1) * 256
+        Dim command = frame(2)
+        If frame.Length = 3 AndAlso length <> 1 Then Exit Sub       ' the old adapters' set-flag frame
+        Dim f = frame
+        Select Case command
+            Case &H1
+                Reply({CByte(MajorVersion And &HFF), CByte(MajorVersion \ 256), PartCode, RevisionCode, CByte(MinorVersion And &HFF), CByte(MinorVersion \ 256)})
+            Case &H21
+                Dim word = BusMillivolts \ 8
+                Reply({CByte(word And &HFF), CByte(word \ 256), 0, 0})
+            Case &H1F
+                Reply({CByte(If(EnableHigh, &H80, 0))})
+            Case &H0
+                SpeedKHz = f(3)
+            Case &H3
+                Reply({CByte(BusWrite(f(3) >> 1, Slice(f, 5, f(4))))})
+            Case &H4
+                ReplyRead(f(3) >> 1, New Byte() {}, f(4), 0)
+            Case &H5
+                Dim written = Slice(f, 6, f(5))
+                Dim nack = BusWrite(f(3) >> 1, written, True)
+                ReplyRead(f(3) >> 1, written, f(4), nack)
+            Case &H6
+                Dim count = f(4) + f(5) * 256
+                Dim data = Slice(f, 6, count + 1)
+                Reply({CByte(BusWrite(f(3) >> 1, data))})
+            Case &H2
+                Dim nack = BusWrite(f(4) >> 1, {f(3)}, True)
+                ReplyRead(f(4) >> 1, {f(3)}, 256, nack)
+            Case &H9
+                MultiTransaction(f)
+            Case &HB
+                Scan(f(3) <> 0)
+            Case &HC
+                PageRead(f)
+            Case &HD
+                PageWrite(f)
+            Case &H7
+                BoardStatus(f)
+            Case &HE
+                DeviceStatus(f)
+            Case &H8
+                PMBusDump(f)
+            Case &HF
+                Array.Copy(f, 4, FpgaFrames, f(13) * 9, 9)
+            Case &H10
+                Reply(Slice(FpgaFrames, 0, 64))
+            Case &H11
+                FpgaRegisters(f(4)) = f(5)
+            Case &H12
+                Reply({FpgaRegisters(f(4))})
+            Case &H13
+                Reply(Slice(FpgaFrames, (f(4) * 64 + f(5)) Mod (FpgaFrames.Length - 64), 64))
+            Case &H14
+                Reply(Slice(FpgaRegisters, f(3), 8))
+            Case &H15
+                FpgaRegisters(&H15) = f(3)
+            Case &H1B
+                Reply(Slice(AvsFrames, 0, 4 * f(4)))
+            Case &H1C
+                Array.Copy(f, 4, AvsFrames, f(12) * 8, 8)
+        End Select
+    End Sub
+
+    Private Shared Function Slice(source As Byte(), start As Integer, count As Integer) As Byte()
+        Dim result(Math.Max(count, 0) - 1) As Byte
+        For i = 0 To count - 1
+            If start + i < source.Length Then result(i) = source(start + i)
+        Next
+        Return result
+    End Function
+
+    ''' <summary>NACK byte and count data bytes (zeros after a NACK).</summary>
+    Private Sub ReplyRead(address7 As Integer, written As Byte(), count As Integer, nack As Integer)
+        Dim data As Byte() = Nothing
+        If nack = 0 Then data = BusRead(address7, written, count)
+        If data Is Nothing Then
+            If nack = 0 Then nack = 1 + written.Length
+            ReDim data(count - 1)
+        End If
+        Reply({CByte(nack)})
+        Reply(data)
+    End Sub
+
+    ''' <summary>0x09: [mode, count, records]; a write record is [a8, n, bytes], a read record [a8|1, nW, bytes, nR].
+    ''' Mode 0 sends them one by one, mode 1 as a group. Reply: NACK position and every byte read.</summary>
+    Private Sub MultiTransaction(f As Byte())
+        Dim records = f(4)
+        Dim p = 5
+        Dim nack = 0
+        Dim readBytes As New List(Of Byte)
+        For r = 1 To records
+            If p + 1 >= f.Length Then Exit For
+            Dim a8 = f(p)
+            Dim n = f(p + 1)
+            Dim bytes = Slice(f, p + 2, n)
+            If (a8 And 1) = 0 Then
+                If nack = 0 Then
+                    Dim result = BusWrite(a8 >> 1, bytes)
+                    If result <> 0 Then nack = p - 4 + result - 1
+                End If
+                p += 2 + n
+            Else
+                Dim count = f(p + 2 + n)
+                Dim data As Byte() = Nothing
+                If nack = 0 Then
+                    Dim result = If(n > 0, BusWrite(a8 >> 1, bytes, True), 0)
+                    If result <> 0 Then
+                        nack = p - 4 + result - 1
+                    Else
+                        data = BusRead(a8 >> 1, bytes, count)
+                        If data Is Nothing Then nack = p - 4
+                    End If
+                End If
+                If data Is Nothing Then ReDim data(count - 1)
+                readBytes.AddRange(data)
+                p += 3 + n
+            End If
+        Next
+        Reply({CByte(Math.Min(nack, 255))})
+        Reply(readBytes)
+    End Sub
+
+    ''' <summary>0x0B: five 128-byte tables by 7-bit address: ACK, product ID, PMBus address 1 and 2, silicon.</summary>
+    Private Sub Scan(includeReserved As Boolean)
+        Dim table(639) As Byte
+        For address = 0 To 127
+            If Not includeReserved AndAlso ((address >= &H40 AndAlso address <= &H47) OrElse (address >= &H70 AndAlso address <= &H77)) Then Continue For
+            Dim chip = ChipAt(address)
+            If chip Is Nothing Then Continue For
+            table(address) = 1
+            If chip.I2cAddress = address Then
+                table(128 + address) = chip.ProductId
+                If chip.PMBusAddresses.Count > 0 Then table(256 + address) = CByte(chip.PMBusAddresses(0))
+                If chip.PMBusAddresses.Count > 1 Then table(384 + address) = CByte(chip.PMBusAddresses(1))
+                table(512 + address) = chip.Silicon
+            End If
+        Next
+        Reply(table)
+    End Sub
+
+    ''' <summary>0x0C: [a8, nPages, page...] gives the NACK byte and 256 bytes a page; byte 0xFF reads the page number.</summary>
+    Private Sub PageRead(f As Byte())
+        Dim chip = ChipAt(f(3) >> 1)
+        Dim pages = f(4)
+        Reply({CByte(If(chip Is Nothing, 1, 0))})
+        For i = 0 To pages - 1
+            Dim page = f(5 + i)
+            Dim data(255) As Byte
+            If chip IsNot Nothing Then
+                BusWrite(chip.I2cAddress, New Byte() {&HFF, page})
+                BusWrite(chip.I2cAddress, New Byte() {0})
+                data = BusRead(chip.I2cAddress, New Byte() {}, 256)
+            End If
+            Reply(data)
+        Next
+    End Sub
+
+    ''' <summary>0x0D: [a8, nPages, {page, registers 00..FE}...]; the pages are counted from the bytes sent.</summary>
+    Private Sub PageWrite(f As Byte())
+        Dim address7 = f(3) >> 1
+        Dim nack = 0
+        Dim p = 5
+        While p < f.Length AndAlso nack = 0
+            Dim registers = Slice(f, p + 1, Math.Min(255, f.Length - p - 1))
+            nack = BusWrite(address7, New Byte() {&HFF, f(p)})
+            If nack = 0 Then nack = BusWrite(address7, New Byte() {0}.Concat(registers).ToArray())
+            p += 256
+        End While
+        If f.Length <= 5 Then nack = BusWrite(address7, New Byte() {})
+        Reply({CByte(nack)})
+    End Sub
+
+    Private Shared Function HasPMBusByte(subCommand As Byte) As Boolean
+        Return subCommand <> &HB AndAlso subCommand <> &H7
+    End Function
+
+    Private Function Alive(address8 As Integer) As Byte
+        Return CByte(If(ChipAt(address8 >> 1) Is Nothing, 0, 2))
+    End Function
+
+    ''' <summary>Telemetry words of one loop from its PMBus commands, low byte first.</summary>
+    Private Function LoopBytes(chip As EmulatedChip, loopIndex As Integer, ParamArray layout As Integer()) As List(Of Byte)
+        Dim result As New List(Of Byte)
+        For Each item In layout
+            Dim command = item And &HFF
+            Dim size = item >> 8
+            For i = 0 To size - 1
+                result.Add(If(chip Is Nothing, CByte(0), chip.Peek(chip.Slot(loopIndex, command) + i)))
+            Next
+        Next
+        Return result
+    End Function
+
+    ' size << 8 | command: READ_VIN, READ_IIN, VOUT_MODE, READ_VOUT, READ_IOUT, READ_TEMPERATURE_1,
+    ' STATUS_WORD, OPERATION, ON_OFF_CONFIG, STATUS_MFR_SPECIFIC (the fail code)
+    Private Shared ReadOnly BoardLoop As Integer() = {&H288, &H289, &H120, &H28B, &H28C, &H28D, &H279, &H101, &H102, &H180}
+    Private Shared ReadOnly ManhattanLoop As Integer() = {&H288, &H28B, &H28C, &H28D, &H279, &H101, &H102, &H180}
+    Private Shared ReadOnly StatusLoop As Integer() = {&H288, &H289, &H120, &H28B, &H28C, &H28D, &H279, &H101, &H180}
+
+    ''' <summary>0x07: [nDev, {sub, productID, a8, [pmb8]}...]; one record per device in the layout its family parses.</summary>
+    Private Sub BoardStatus(f As Byte())
+        Dim p = 4
+        For d = 1 To f(3)
+            Dim subCommand = f(p)
+            Dim a8 = f(p + 2)
+            Dim pmb8 = If(HasPMBusByte(subCommand), f(p + 3), 0)
+            p += If(HasPMBusByte(subCommand), 4, 3)
+            Dim chip = ChipAt(a8 >> 1)
+            Select Case subCommand
+                Case &H0
+                    Reply({Alive(a8), Alive(pmb8)})
+                    Reply(LoopBytes(chip, 0, ManhattanLoop))
+                Case &HB
+                    Reply({Alive(a8)})
+                    Reply(New Byte(7) {})
+                Case &H7
+                    Reply({Alive(a8)})
+                    Reply(New Byte(14) {})
+                Case Else
+                    Reply({Alive(a8), Alive(pmb8), CByte(0), CByte(0)})
+                    Reply(LoopBytes(chip, 0, BoardLoop))
+                    Reply(LoopBytes(chip, 1, BoardLoop))
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]; chip-level sensors the chips here do not model read 0.</summary>
+    Private Sub DeviceStatus(f As Byte())
+        Dim subCommand = f(4)
+        Dim a8 = f(6)
+        Dim pmb8 = If(HasPMBusByte(subCommand), f(7), 0)
+        Dim chip = ChipAt(a8 >> 1)
+        Select Case subCommand
+            Case &H0
+                Reply({Alive(a8), Alive(pmb8)})
+                Reply(LoopBytes(chip, 0, ManhattanLoop).Take(12))
+            Case &HB
+                Reply({Alive(a8)})
+                Reply(New Byte(6) {})
+            Case &H7
+                Reply({Alive(a8)})
+                Reply(New Byte(26) {})
+            Case Else
+                ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
+                ' and currents (and Vaux on the 0x10/0x14 families), then the two loops
+                Dim chipBytes = If(subCommand = &H9, 15, If(subCommand = &HC, 22, 42))
+                Reply({Alive(a8), Alive(pmb8)})
+                Reply(New Byte(chipBytes - 1) {})
+                For l = 0 To 1
+                    Reply(LoopBytes(chip, l, StatusLoop))
+                    If subCommand = &H10 OrElse subCommand = &H14 Then Reply(New Byte(1) {})
+                Next
+        End Select
+    End Sub
+
+    ''' <summary>0x08: [familyCode, pmb8, loop, 0]: every command of the family's PMBus command table read in
+    ''' turn, in the record layout UsbCommandModule.ReadPMBusCommand takes apart.</summary>
+    Private Sub PMBusDump(f As Byte())
+        Dim family = f(3)
+        Dim a8 = f(4)
+        Dim chip = ChipAt(a8 >> 1)
+        Dim tableName = "", size = 329
+        Select Case family
+            Case &H0 : tableName = "ManhattanPMBusCommand" : size = 249
+            Case &H9 : tableName = "EvsanorPMBusCommandSwitcher"
+            Case &HC : tableName = "SaddlebackPMBusCommandSwitcher" : size = 332
+            Case &H10 : tableName = "SugarloafR0PMBusCommandSwitcher"
+            Case &H14 : tableName = "RangeleyPMBusCommandSwitcher"
+        End Select
+        Dim newLayout = family >= &H10
+        Dim dump As New List(Of Byte)
+        Dim table = GetType(EmulatedAdapter).Assembly.GetType("BelbeTia.PMBusCommandList")?.GetField(tableName)?.GetValue(Nothing)
+        If chip IsNot Nothing AndAlso table IsNot Nothing Then
+            BusWrite(a8 >> 1, New Byte() {0, f(5)})
+            For Each entry In CType(table, Array)
+                Dim code As Byte = entry.Code
+                Dim kind As String = entry.Type
+                Dim bytes As Integer = entry.NumberOfBytes
+                dump.Add(0)
+                If kind = "W" Then Continue For
+                If entry.Command = "SMBALERT_MASK" Then
+                    Dim statuses As Byte() = If(family = 0, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E}, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E, &H80})
+                    For Each status In statuses
+                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 1)(0)
+                        dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
+                    Next
+                    Continue For
+                End If
+                Dim data = PMBusRead(chip, {code}, If(kind = "B", bytes + 1, bytes))
+                If newLayout AndAlso kind <> "B" Then dump.Add(code)
+                dump.AddRange(data)
+                Dim framed As New List(Of Byte) From {a8, code, CByte(a8 Or 1)}
+                framed.AddRange(data)
+                If Not newLayout OrElse kind = "B" Then dump.Add(Pec(framed.ToArray()))
+            Next
+        End If
+        While dump.Count < size
+            dump.Add(0)
+        End While
+        Reply(dump.Take(size))
+    End Sub
+
+    ''' <summary>SMBus packet error code: CRC-8, polynomial 0x07.</summary>
+    Private Shared Function Pec(bytes As Byte()) As Byte
+        Dim crc = 0
+        For Each b In bytes
+            crc = crc Xor b
+            For i = 1 To 8
+                crc = If((crc And &H80) <> 0, ((crc << 1) Xor &H7) And &HFF, (crc << 1) And &HFF)
+            Next
+        Next
+        Return CByte(crc)
+    End Function
+#End Region
+
+End Class
