@@ -54,7 +54,7 @@ Public Class C80UC
         End Set
     End Property
 
-    Private Sub btnRead_Click(sender As Object, e As EventArgs)
+    Private Sub btnRead_Click(sender As Object, e As EventArgs) Handles btnRead.Click
         Dim rData As Byte
         Dim ii As Integer
 

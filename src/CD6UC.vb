@@ -77,18 +77,18 @@ Public Class CD6UC
         ' Prepare Errata if needed
         Select Case Device(SelectedDeviceIndex).Family
             Case "Evsanor"
-                With EvsanorRegisterList.Evsanor
+                With New EvsanorRegisterList.Evsanor
                     ' Register fields give Offset counted from bit 15 of a 16-bit register, so 15
                     ' - Offset turns it into a bit number counted from the LSB. Example: Offset 2
                     ' and Length 7 print as bits 13:7.
                     AppendRegularText(txtHelp, "Note: The " & .I2C_PMB_ADDR_LOCK.Name.ToUpper & " bit (I2C register " & Hex(.I2C_PMB_ADDR_LOCK.Address).PadLeft(4, "0") & "h, bit " & ConfigureBit - .I2C_PMB_ADDR_LOCK.Offset & ") must be set to a 0 to unlock the " & .I2C_DEVICE_ADDR.Name.ToUpper & " register (I2C register " & Hex(.I2C_DEVICE_ADDR.Address).PadLeft(4, "0") & "h, bits " & ConfigureBit - .I2C_DEVICE_ADDR.Offset & ":" & ConfigureBit - .I2C_DEVICE_ADDR.Offset - .I2C_DEVICE_ADDR.Length + 1 & " before this command will take effect.")
                 End With
             Case "EvsanorR1"
-                With EvsanorR1RegisterList.EvsanorR1
+                With New EvsanorR1RegisterList.EvsanorR1
                     AppendRegularText(txtHelp, "Note: The " & .I2C_PMB_ADDR_LOCK.Name.ToUpper & " bit (I2C register " & Hex(.I2C_PMB_ADDR_LOCK.Address).PadLeft(4, "0") & "h, bit " & ConfigureBit - .I2C_PMB_ADDR_LOCK.Offset & ") must be set to a 0 to unlock the " & .I2C_DEVICE_ADDR.Name.ToUpper & " register (I2C register " & Hex(.I2C_DEVICE_ADDR.Address).PadLeft(4, "0") & "h, bits " & ConfigureBit - .I2C_DEVICE_ADDR.Offset & ":" & ConfigureBit - .I2C_DEVICE_ADDR.Offset - .I2C_DEVICE_ADDR.Length + 1 & " before this command will take effect.")
                 End With
             Case "Saddleback"
-                With SaddlebackRegisterList.Saddleback
+                With New SaddlebackRegisterList.Saddleback
                     AppendRegularText(txtHelp, "Note: The " & .I2C_PMB_ADDR_LOCK.Name.ToUpper & " bit (I2C register " & Hex(.I2C_PMB_ADDR_LOCK.Address).PadLeft(4, "0") & "h, bit " & ConfigureBit - .I2C_PMB_ADDR_LOCK.Offset & ") must be set to a 0 to unlock the " & .I2C_DEVICE_ADDR.Name.ToUpper & " register (I2C register " & Hex(.I2C_DEVICE_ADDR.Address).PadLeft(4, "0") & "h, bits " & ConfigureBit - .I2C_DEVICE_ADDR.Offset & ":" & ConfigureBit - .I2C_DEVICE_ADDR.Offset - .I2C_DEVICE_ADDR.Length + 1 & " before this command will take effect.")
                 End With
             Case "SaddlebackR1"

@@ -88,7 +88,12 @@ Public Class DeviceClass
                 Family = "Saddleback"
                 FamilyCode = &HC
                 ProductID = &H6C
-            Case "IR35219", "IR35219R0"
+            Case "IR35219R0"
+                ' The IR35219's silicon 0, as the scan names it.
+                Family = "Saddleback"
+                FamilyCode = &HC
+                ProductID = &H76
+            Case "IR35219"
                 Family = "SaddlebackR1"
                 FamilyCode = &HC
                 ProductID = &H76
@@ -173,7 +178,7 @@ Public Class DeviceClass
         End Structure
 
         Private _loopStatus(5) As Single
-        Private _pmbusReadBuffer As Object
+        Private _pmbusReadBuffer As PMBusReadBufferClass
 
         Public Property LoopText As String
         Public Property PMBusAddress As Byte
@@ -304,8 +309,7 @@ Public Class DeviceClass
 
         Public Sub New(ByVal family As String, ByVal loopIndex As Integer)
             LoopText = "Loop " & (loopIndex + 1)
-            Dim bufferType As Type = GetType(LoopClass).Assembly.GetType("BelbeTia.PMBusReadBufferClass")
-            If bufferType IsNot Nothing Then _pmbusReadBuffer = Activator.CreateInstance(bufferType, family)
+            _pmbusReadBuffer = New PMBusReadBufferClass(family)
         End Sub
     End Class
 End Class

@@ -12,6 +12,12 @@ Module EvsanorR1RegisterList
 Public Class EvsanorR1
     ' Block bounds are byte addresses. Trim blocks are the spans below the first configuration
     ' register of the common page and of each loop page; the PMBus images fill &H600-&H7FF and &HA00-&HBFF.
+    Public Shared ComTrimStart As Integer = &H8
+    Public Shared ComTrimEnd As Integer = &H1F
+    Public Shared L0_TrimStart As Integer = &H400
+    Public Shared L0_TrimEnd As Integer = &H41F
+    Public Shared L1_TrimStart As Integer = &H800
+    Public Shared L1_TrimEnd As Integer = &H81F
 
     Public Shared AVS_ALERT_REQ_DISABLE As New stRegisterList("avs_alert_req_disable", &H24, 0, 1)
     Public Shared AVS_IDLE_ENTER_DELAY As New stRegisterList("avs_idle_enter_delay", &H24, 1, 7)
@@ -327,5 +333,10 @@ Public Class EvsanorR1
     Public Shared PX_FILT_I As New stRegisterList("px_filt_i", &H60, 0, 16)
     Public Shared PX_SELECT As New stRegisterList("px_select", &H80, 12, 4)
     Public Shared TRIM_LOCK As New stRegisterList("trim_lock", &H94, 15, 1)
+    Public Shared CNFG_FIRST_USER_IMAGE As New stRegisterList("cnfg_first_user_image", &H2, 11, 5)
+    Public Shared NVM_PTR_CNFG As New stRegisterList("nvm_ptr_cnfg", &H5E, 1, 5)
+    Public Shared NVM_PTR_TRIM As New stRegisterList("nvm_ptr_trim", &H62, 13, 3)
+    Public Shared NVM_PTR_USER_LSB As New stRegisterList("nvm_ptr_user_lsb", &H64, 0, 16)
+    Public Shared NVM_PTR_USER_MSB As New stRegisterList("nvm_ptr_user_msb", &H66, 5, 11)
 End Class
 End Module

@@ -22,6 +22,10 @@ Public Class Evsanor
     Public Shared ComRWEnd As Integer = &HF7
     Public Shared ComUserROStart As Integer = &HF8
     Public Shared ComUserROEnd As Integer = &HFF
+    Public Shared L0_TrimStart As Integer = &H400
+    Public Shared L0_TrimEnd As Integer = &H41F
+    Public Shared L1_TrimStart As Integer = &H800
+    Public Shared L1_TrimEnd As Integer = &H81F
 
     Public Shared AVS_ALERT_REQ_DISABLE As New stRegisterList("avs_alert_req_disable", &H24, 0, 1)
     Public Shared AVS_IDLE_ENTER_DELAY As New stRegisterList("avs_idle_enter_delay", &H24, 1, 7)
@@ -338,5 +342,10 @@ Public Class Evsanor
     Public Shared PRODUCT_ID As New stRegisterList("product_id", &HFC, 8, 8)
     Public Shared PX_FILT_I As New stRegisterList("px_filt_i", &H60, 0, 16)
     Public Shared PX_SELECT As New stRegisterList("px_select", &H80, 12, 4)
+    Public Shared CNFG_FIRST_USER_IMAGE As New stRegisterList("cnfg_first_user_image", &H2, 11, 5)
+    Public Shared NVM_PTR_CNFG As New stRegisterList("nvm_ptr_cnfg", &H5E, 1, 5)
+    Public Shared NVM_PTR_TRIM As New stRegisterList("nvm_ptr_trim", &H62, 13, 3)
+    Public Shared NVM_PTR_USER_LSB As New stRegisterList("nvm_ptr_user_lsb", &H64, 0, 16)
+    Public Shared NVM_PTR_USER_MSB As New stRegisterList("nvm_ptr_user_msb", &H66, 5, 11)
 End Class
 End Module

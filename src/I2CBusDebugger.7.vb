@@ -31,9 +31,11 @@ Partial Public Class I2CBusDebugger
             pmbWrite(deviceIndex, loopNumber, &H10, New Byte() {WriteProtectValue})
             For Each Command As stPMBusCommand In psCommands
                 If Command.Type <> "RW" Or Command.NumberOfBytes = 0 Or Command.Code = &H10 Then Continue For
-                Dim ValidData As List(Of Byte()) = PMBusDataGenerator.GenerateValidPMBusData(deviceIndex, loopNumber, Command, False, "STANDARD")
-                If ValidData.Count = 0 Then Continue For
                 Dim OriginalData() As Byte = pmbRead(deviceIndex, loopNumber, Command.Code, Command.NumberOfBytes)
+                ' Only a value other than the present one shows whether the write took.
+                Dim ValidData As List(Of Byte()) = PMBusDataGenerator.GenerateValidPMBusData(deviceIndex, loopNumber, Command, False, "STANDARD").
+                    Where(Function(d) Not d.Take(Command.NumberOfBytes).SequenceEqual(OriginalData.Take(Command.NumberOfBytes))).ToList()
+                If ValidData.Count = 0 Then Continue For
                 Dim WriteData() As Byte = ValidData(rn.Next(0, ValidData.Count))
                 pmbWrite(deviceIndex, loopNumber, Command.Code, WriteData)
                 Dim Nack As Integer = NackPosition

@@ -365,13 +365,14 @@ Partial Public Class MainForm
                     Dim IsBoard As Boolean = False
 
                     ' In version 4 the second line is read directly, with no skipping of blank or
-                    ' comment lines, and it names the board whether or not it carries a culture.
+                    ' comment lines; a culture line is followed by the line that names the board.
                     line = sr.ReadLine()
                     If line.Contains("Culture") Then
                         OldCulture = Thread.CurrentThread.CurrentCulture
                         OldNumberFormat = New CultureInfo(OldCulture.Name).NumberFormat
-                        FirstName = line.Substring(line.IndexOf("Culture ") + 8)
-                        Dim NewCulture As CultureInfo = CultureInfo.CreateSpecificCulture(FirstName)
+                        ' The culture name is followed by the decimal separator character.
+                        FirstName = line.Substring(line.IndexOf("Culture ") + 8, line.Length - line.IndexOf("Culture ") - 9)
+                        Dim NewCulture As CultureInfo = CType(CultureInfo.CreateSpecificCulture(FirstName).Clone(), CultureInfo)
                         ' The decimal separator is taken from the last character of this line and
                         ' overrides the culture's default, so numbers saved with either "." or ","
                         ' convert back to the same values.
@@ -381,6 +382,7 @@ Partial Public Class MainForm
                         ' devices are read.
                         Thread.CurrentThread.CurrentCulture = NewCulture
                         IsBoard = True
+                        line = sr.ReadLine()
                     End If
 
                     InitializeDevMgr()

@@ -283,7 +283,12 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tsmSVIDSniffer_Click(sender As Object, e As EventArgs) Handles tsmSvidSniffer.Click
-
+        If UsbCommandModule.DonglePN = "SVID002" Then
+            Dim frm As New SVIDSniffer
+            frm.Show()
+        Else
+            MsgBox("You need an SVID002 dongle to use this feature.")
+        End If
     End Sub
 
     Private Sub tsbfrmLanletraSvi2_Click(sender As System.Object, e As System.EventArgs) Handles tsmLanletraSvi2Emulator.Click

@@ -564,7 +564,7 @@ Partial Public Class MainForm
     '  Outputs:  None
     '-----------------------------------------------------------------------------------------------
     Private Sub SVIDReadRegisterToolStripMenuItem_Click(ByVal sender As System.Object, _
-                                                        ByVal e As System.EventArgs)
+                                                        ByVal e As System.EventArgs) Handles SVIDReadRegisterToolStripMenuItem.Click
 
         If (DonglePN = "SVID002") Then
             SvidRegMapControls.Show()

@@ -64,6 +64,7 @@ Partial Class MainForm
         Me.tsmSvidDFEmulator = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
         Me.tsmSvidSniffer = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SVIDReadRegisterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuLANLETRA = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmLanletraSvi2Emulator = New System.Windows.Forms.ToolStripMenuItem()
@@ -495,7 +496,7 @@ Partial Class MainForm
         '
         'mnuIntelSVID
         '
-        Me.mnuIntelSVID.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmSvidMFEmulator, Me.tsmSvidDFEmulator, Me.ToolStripSeparator4, Me.tsmSvidSniffer, Me.ToolStripMenuItem1})
+        Me.mnuIntelSVID.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmSvidMFEmulator, Me.tsmSvidDFEmulator, Me.ToolStripSeparator4, Me.tsmSvidSniffer, Me.ToolStripMenuItem1, Me.SVIDReadRegisterToolStripMenuItem})
         Me.mnuIntelSVID.Name = "mnuIntelSVID"
         Me.mnuIntelSVID.Size = New System.Drawing.Size(69, 20)
         Me.mnuIntelSVID.Text = "Intel SVID"
@@ -529,6 +530,12 @@ Partial Class MainForm
         '
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Size = New System.Drawing.Size(223, 6)
+        '
+        'SVIDReadRegisterToolStripMenuItem
+        '
+        Me.SVIDReadRegisterToolStripMenuItem.Name = "SVIDReadRegisterToolStripMenuItem"
+        Me.SVIDReadRegisterToolStripMenuItem.Size = New System.Drawing.Size(226, 22)
+        Me.SVIDReadRegisterToolStripMenuItem.Text = "SVID Read Register"
         '
         'mnuLANLETRA
         '

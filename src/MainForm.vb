@@ -86,6 +86,7 @@ Partial Public Class MainForm
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents tsmSvidSniffer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SVIDReadRegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmLanletraSvi2Emulator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tsmAutomaticallyWriteConfigFileAfterLoading As System.Windows.Forms.ToolStripMenuItem

@@ -600,8 +600,9 @@ Public Class RangeleyRegisterClass
     Public L1_CMD_MFR_REG_ACCESS As New stRegisterList("MFR_REG_ACCESS", &HBA0, 0, 16)
     Public L1_CMD_MFR_I2C_ADDRESS As New stRegisterList("MFR_I2C_ADDRESS", &HBAC, 0, 16)
 
-    ' The SVI3 VR page rows ocp_fault_delay, ocp_thresh, ocp_warn_min_pulse, ocp_warn_thresh of each loop would take the names of the svi3_ rows above
-    ' and are left out; the register map reads them from the designer table.
+    ' The SVI3 VR page rows ocp_fault_delay, ocp_thresh, ocp_warn_min_pulse, ocp_warn_thresh
+    ' of each loop would take the names of the svi3_ rows above and are left out; the register map reads
+    ' them from the designer table.
 
     ' No table or code gives the place of the fields below (lock, NVM, status and trim registers and the
     ' like): each takes free bits of the block its name implies (Cnfg &H0-&H7, Trim &H8-&H2F, User &H30-&H83,

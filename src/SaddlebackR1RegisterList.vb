@@ -409,6 +409,10 @@ Public Class SaddlebackR1RegisterClass
     Public PROG_PIN_VALUE As New stRegisterList("prog_pin_value", &H64, 8, 8)
     Public PX_FILT_I As New stRegisterList("px_filt_i", &H66, 0, 16)
     Public PX_SELECT As New stRegisterList("px_select", &HA0, 12, 4)
+    Public NVM_PTR_CNFG As New stRegisterList("nvm_ptr_cnfg", &H64, 1, 5)
+    Public NVM_PTR_TRIM As New stRegisterList("nvm_ptr_trim", &H68, 13, 3)
+    Public NVM_PTR_USER_LSB As New stRegisterList("nvm_ptr_user_lsb", &H6A, 0, 16)
+    Public NVM_PTR_USER_MSB As New stRegisterList("nvm_ptr_user_msb", &H6C, 3, 13)
 
     ' One hex string per byte address (0-3071): the bits the fields of the OTP configuration take in that
     ' byte; trim, status and command bytes are 00.

@@ -412,6 +412,11 @@ Public Class Saddleback
     Public Shared PX_SELECT As New stRegisterList("px_select", &HA0, 12, 4)
     Public Shared TRIM_TRY_PASSWORD As New stRegisterList("trim_try_password", &HA8, 0, 16)
     Public Shared VOUT_FILTER_EN As New stRegisterList("vout_filter_en", &H20, 0, 1)
+    Public Shared CNFG_FIRST_USER_IMAGE As New stRegisterList("cnfg_first_user_image", &H2, 11, 5)
+    Public Shared NVM_PTR_CNFG As New stRegisterList("nvm_ptr_cnfg", &H64, 1, 5)
+    Public Shared NVM_PTR_TRIM As New stRegisterList("nvm_ptr_trim", &H68, 13, 3)
+    Public Shared NVM_PTR_USER_LSB As New stRegisterList("nvm_ptr_user_lsb", &H6A, 0, 16)
+    Public Shared NVM_PTR_USER_MSB As New stRegisterList("nvm_ptr_user_msb", &H6C, 3, 13)
 
     ' One hex string per byte address (0-3071): the bits the fields of the OTP configuration take in that
     ' byte; trim, status and command bytes are 00.

@@ -59,7 +59,8 @@ Public Class SvpPMBus
     Private Sub RockyR2SwitcherValidDataTest(ByVal loopIndex As Integer, ByVal command As GlobalVariables.stPMBusCommand, ByVal lstArrayByte As List(Of Byte()))
         Dim status As Integer
         Dim data, data_read As Byte()
-        Dim data_in As Byte()
+        ' The cases that take one value use the last valid one (the value read last).
+        Dim data_in As Byte() = lstArrayByte.LastOrDefault()
         Dim success As Boolean = True
         ' Absolute window in volts, applied as an exclusive band: 1 V passes only for readings
         ' strictly between 0.95 and 1.05.

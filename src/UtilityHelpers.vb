@@ -193,17 +193,19 @@ Partial Module UtilityModule
 
 #Region "Help text"
     Public Sub AppendRegularText(ByVal box As RichTextBox, ByVal text As String)
-        box.SelectionStart = box.TextLength
-        box.SelectionLength = 0
-        box.SelectionFont = New Font(box.Font, FontStyle.Regular)
-        box.SelectedText = text
+        AppendStyledText(box, text, FontStyle.Regular)
     End Sub
 
     Public Sub AppendBoldText(ByVal box As RichTextBox, ByVal text As String)
-        box.SelectionStart = box.TextLength
-        box.SelectionLength = 0
-        box.SelectionFont = New Font(box.Font, FontStyle.Bold)
-        box.SelectedText = text
+        AppendStyledText(box, text, FontStyle.Bold)
+    End Sub
+
+    Private Sub AppendStyledText(ByVal box As RichTextBox, ByVal text As String, ByVal style As FontStyle)
+        Dim start As Integer = box.TextLength
+        box.AppendText(text)
+        box.Select(start, box.TextLength - start)
+        box.SelectionFont = New Font(box.Font, style)
+        box.Select(box.TextLength, 0)
     End Sub
 #End Region
 

@@ -4,7 +4,7 @@
 Partial Module UtilityModule
 
     ''' <summary>
-    ''' Evsanor and EvsanorR1. Where the two tables differ, family picks the text.
+    ''' Evsanor and EvsanorR1, whose tables give the same texts for these fields.
     ''' </summary>
     Private Function DecodeRegisterValueEvsanor(ByVal family As String, ByVal command As String, ByVal value As Integer) As String
 
@@ -177,6 +177,8 @@ Partial Module UtilityModule
                     Case 3
                         Temp = "protect_all"
                 End Select
+            Case "imon_max_code"
+                Temp = (2 ^ (value + 5)).ToString & " A"
             Case "telemetry_bw"
                 Select Case value
                     Case 0
@@ -248,8 +250,12 @@ Partial Module UtilityModule
                 Temp = (value * 0.125).ToString & " V"
             Case "isns_vaux_gain1", "isns_vaux_gain2"
                 Temp = (value / 64).ToString
+            Case "isyn_p"
+                Temp = (2 ^ (value - 8)).ToString
             Case "isyn_ig_window"
                 Temp = (value * 160).ToString & " ns"
+            Case "isyn_i"
+                Temp = (2 ^ (value - 14)).ToString
             Case "pwm_neg_dly", "pwm_pos_dly"
                 Temp = (value * 10).ToString & " ns"
             Case "psi_oc_en"
@@ -304,6 +310,14 @@ Partial Module UtilityModule
                 Temp = (value * 333).ToString & " ns"
             Case "hspb_thresh"
                 Temp = (value).ToString & " A"
+            Case "kp", "kpole1"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 9)).ToString
+            Case "ki"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 21)).ToString
+            Case "kd"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 10)).ToString
+            Case "kpole2"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 8)).ToString
             Case "diode_emu_thresh"
                 Temp = (value * 4).ToString & " mv"
             Case "de_off_time_adj"
@@ -315,7 +329,8 @@ Partial Module UtilityModule
     End Function
 
     ''' <summary>
-    ''' Saddleback and SaddlebackR1. Fields that read as on Evsanor are passed to its decoder.
+    ''' Saddleback and SaddlebackR1 (where the two tables differ, family picks the text). Fields that read as
+    ''' on Evsanor are passed to its decoder.
     ''' regMap is the caller's register image; no field here needs it.
     ''' </summary>
     Private Function DecodeRegisterValueSaddleback(ByVal family As String, ByVal command As String, ByVal value As Integer, ByVal regMap() As String) As String
@@ -350,14 +365,44 @@ Partial Module UtilityModule
                 End Select
             Case "ph9_current_offset", "ph10_current_offset"
                 Temp = (Bin2Int(Int2Bin(value, 6), True) / 4).ToString & " A"
+            Case "current_limit_i"
+                Temp = (2 ^ (value - 13)).ToString
+            Case "phase_drop_dly"
+                Temp = (2 ^ (1 + value)).ToString
             Case "phase_high_fault_thr"
                 Temp = (value * 5).ToString & " A"
             Case "fine_vout_adjust"
                 Temp = (value * 5 / 8).ToString & " mV"
             Case "lspb_thr"
                 Temp = (value * 4).ToString & " A"
+            Case "kp"
+                If family = "SaddlebackR1" Then
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 7)).ToString
+                Else
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 9)).ToString
+                End If
+            Case "ki"
+                If family = "SaddlebackR1" Then
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 18)).ToString
+                Else
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 21)).ToString
+                End If
+            Case "kd"
+                If family = "SaddlebackR1" Then
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 3)).ToString
+                Else
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 10)).ToString
+                End If
+            Case "kpole2"
+                If family = "SaddlebackR1" Then
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 9)).ToString
+                Else
+                    Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 8)).ToString
+                End If
             Case "min_off_time"
                 Temp = (value * 41.66).ToString & " ns"
+            Case "current_limit_p"
+                Temp = (2 ^ (value - 3)).ToString
             Case Else
                 Temp = DecodeRegisterValueEvsanor(family, command, value)
         End Select
@@ -365,7 +410,7 @@ Partial Module UtilityModule
     End Function
 
     ''' <summary>
-    ''' SugarloafR1 (XDPE132G5B).
+    ''' SugarloafR1.
     ''' </summary>
     Private Function DecodeRegisterValueSugarloafR1(ByVal family As String, ByVal command As String, ByVal value As Integer) As String
 
@@ -492,6 +537,8 @@ Partial Module UtilityModule
                     Case 3
                         Temp = "protect_all"
                 End Select
+            Case "imon_max_code"
+                Temp = (2 ^ (value + 5)).ToString & " A"
             Case "err_lth", "fc_entry_err_th", "fc_exit_err_th", "hspb_err_th"
                 Temp = (value * 4).ToString & " mV"
             Case "fc_entry_slope_th", "fc_exit_slope_th"
@@ -533,8 +580,12 @@ Partial Module UtilityModule
                 Temp = (value / 64).ToString
             Case "tc_offset"
                 Temp = (Bin2Int(Int2Bin(value, 4), True) * 0.122E-3).ToString
+            Case "isyn_p"
+                Temp = (2 ^ (value - 8)).ToString
             Case "isyn_ig_window"
                 Temp = (value * 160).ToString & " ns"
+            Case "isyn_i"
+                Temp = (2 ^ (value - 14)).ToString
             Case "pwm_neg_dly", "pwm_pos_dly"
                 Temp = (value * 10).ToString & " ns"
             Case "psi_oc_limit", "svi_iout_oc_fault_limit"
@@ -580,6 +631,16 @@ Partial Module UtilityModule
                 End Select
             Case "hspb_enter_latency", "hspb_exit_latency"
                 Temp = (value * 333).ToString & " ns"
+            Case "kp"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 8)).ToString
+            Case "ki"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 18)).ToString
+            Case "kd"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 2)).ToString
+            Case "kpole1"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 9)).ToString
+            Case "kpole2"
+                Temp = ((4 + (value And 3)) * 2 ^ ((value >> 2) - 8)).ToString
             Case "diode_emu_thresh"
                 Temp = (value * 4).ToString & " mv"
             Case "de_off_time_adj"
@@ -593,7 +654,7 @@ Partial Module UtilityModule
     End Function
 
     ''' <summary>
-    ''' SugarloafR0 (XDPE132G5A): the fields whose text differs from SugarloafR1; the rest read as on R1.
+    ''' SugarloafR0: the fields whose text differs from SugarloafR1; the rest read as on R1.
     ''' </summary>
     Private Function DecodeRegisterValueSugarloafR0(ByVal family As String, ByVal command As String, ByVal value As Integer) As String
 
@@ -615,6 +676,12 @@ Partial Module UtilityModule
                 Temp = (value * 5 / 256).ToString
             Case "isns_d_gain"
                 Temp = (Bin2Int(Int2Bin(value, 4), True) / 8).ToString
+            Case "kp"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 9)).ToString
+            Case "ki"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 19)).ToString
+            Case "kd"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 4)).ToString
             Case "de_off_time_adj"
                 Temp = (value * 62.5).ToString & " ns"
             Case Else
@@ -624,8 +691,7 @@ Partial Module UtilityModule
     End Function
 
     ''' <summary>
-    ''' Rangeley (XDPE132G5C), including the SVI3 fields: the fields whose text differs from SugarloafR1; the rest
-    ''' read as on R1.
+    ''' Rangeley, including the SVI3 fields: the fields whose text differs from SugarloafR1; the rest read as on R1.
     ''' </summary>
     Private Function DecodeDeviceRegisterValue(ByVal family As String, ByVal command As String, ByVal value As Integer) As String
 
@@ -650,6 +716,12 @@ Partial Module UtilityModule
                 Temp = (Bin2Int(Int2Bin(value, 8), True) / 128).ToString & " A"
             Case "iin_fixed_offset"
                 Temp = (Bin2Int(Int2Bin(value, 8), True) / 32).ToString & " A"
+            Case "ll_bps_bw"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 20)).ToString
+            Case "ll_ls_bw", "ll_lr_bw"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 15)).ToString
+            Case "kd"
+                Temp = ((16 + (value And 15)) * 2 ^ ((value >> 4) - 1)).ToString
             Case "de_off_time_adj"
                 Temp = (value * 62.5).ToString & " ns"
             Case "svi3_max_vout_supported"

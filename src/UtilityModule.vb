@@ -8,10 +8,9 @@ Partial Module UtilityModule
     Function DecodeRegister(ByVal register As stRegisterList) As String
         Dim regVal As Integer
 
-        ' Word-wide reads for most families, a single register read for Manhattan; any other
-        ' family leaves regVal at 0 and decodes that.
+        ' Word-wide reads for most families, a single register read for Manhattan.
         Select Case Device(SelectedDeviceIndex).Family
-            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
+            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley", "Brother"
 
                 regVal = GetWordRegisterValue(SelectedDeviceIndex, register)
 

@@ -184,12 +184,7 @@ Public Class EmulatedAdapter
         If chip Is Nothing Then Return 1
         If data.Length = 0 Then Return 0
         If IsPMBus(chip, address7) AndAlso readFollows Then chip.LastWrite = data : Return 0
-        If IsPMBus(chip, address7) Then
-            ' a trailing byte that is the packet error code of the rest is not data
-            Dim n = data.Length - 1
-            If n >= 2 AndAlso data(n) = Pec(New Byte() {CByte(address7 << 1)}.Concat(data.Take(n)).ToArray()) Then data = data.Take(n).ToArray()
-            Return PMBusWrite(chip, data)
-        End If
+        If IsPMBus(chip, address7) Then Return PMBusWrite(chip, data)
         Dim register = data(0)
         For i = 1 To data.Length - 1
             If chip.Paged AndAlso register = &HFF Then
@@ -309,7 +304,7 @@ Public Class EmulatedAdapter
 
     Private Function PMBusRead(chip As EmulatedChip, written As Byte(), count As Integer) As Byte()
         Dim result(count - 1) As Byte
-        If written.Length = 0 Then Return result
+        If written.Length = 0 OrElse count = 0 Then Return result
         Dim command = written(0)
         Dim loopIndex = chip.PMBusPage And 1
         Select Case command
@@ -452,31 +447,26 @@ Public Class EmulatedAdapter
         Dim readBytes As New List(Of Byte)
         For r = 1 To records
             If p + 1 >= f.Length Then Exit For
+            Dim start = p
             Dim a8 = f(p)
             Dim n = f(p + 1)
             Dim bytes = Slice(f, p + 2, n)
+            Dim result As Integer
             If (a8 And 1) = 0 Then
-                If nack = 0 Then
-                    Dim result = BusWrite(a8 >> 1, bytes)
-                    If result <> 0 Then nack = p - 4 + result - 1
-                End If
+                result = BusWrite(a8 >> 1, bytes)
                 p += 2 + n
             Else
                 Dim count = f(p + 2 + n)
+                result = If(n > 0, BusWrite(a8 >> 1, bytes, True), 0)
                 Dim data As Byte() = Nothing
-                If nack = 0 Then
-                    Dim result = If(n > 0, BusWrite(a8 >> 1, bytes, True), 0)
-                    If result <> 0 Then
-                        nack = p - 4 + result - 1
-                    Else
-                        data = BusRead(a8 >> 1, bytes, count)
-                        If data Is Nothing Then nack = p - 4
-                    End If
-                End If
+                If result = 0 Then data = BusRead(a8 >> 1, bytes, count)
+                If result = 0 AndAlso data Is Nothing Then result = 1
                 If data Is Nothing Then ReDim data(count - 1)
                 readBytes.AddRange(data)
                 p += 3 + n
             End If
+            ' each record is a transaction of its own; the reply gives the first NACK
+            If nack = 0 AndAlso result <> 0 Then nack = start - 5 + result
         Next
         Reply({CByte(Math.Min(nack, 255))})
         Reply(readBytes)
@@ -644,16 +634,22 @@ Public Class EmulatedAdapter
                     Dim statuses As Byte() = If(family = 0, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E}, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E, &H80})
                     For Each status In statuses
                         Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 1)(0)
-                        dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
+                        If newLayout Then
+                            dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
+                        Else
+                            dump.AddRange({CByte(0), status, mask})
+                        End If
                     Next
                     Continue For
                 End If
+                ' after the lead (NACK) byte: a status byte (the new layout: the command code), then the data;
+                ' a block's count and data, then its PEC in the new layout
                 Dim data = PMBusRead(chip, {code}, If(kind = "B", bytes + 1, bytes))
-                If newLayout AndAlso kind <> "B" Then dump.Add(code)
+                If Not newLayout OrElse kind <> "B" Then dump.Add(If(newLayout, code, CByte(0)))
                 dump.AddRange(data)
                 Dim framed As New List(Of Byte) From {a8, code, CByte(a8 Or 1)}
                 framed.AddRange(data)
-                If Not newLayout OrElse kind = "B" Then dump.Add(Pec(framed.ToArray()))
+                If newLayout AndAlso kind = "B" Then dump.Add(Pec(framed.ToArray()))
             Next
         End If
         While dump.Count < size

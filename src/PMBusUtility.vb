@@ -1,0 +1,96 @@
+Imports BelbeTia.GlobalVariables
+
+''' <summary>
+''' Look-ups in the family command tables of PMBusCommandList. A table's row is also the row of the
+''' loop's PMBusReadBuffer, since ReadPMBusCommand and UpdatePMBusBuffer fill row j from entry j.
+''' </summary>
+Partial Module UtilityModule
+
+    ''' <summary>
+    ''' The code-ordered command table of a device's family (the one PMBusReadBuffer follows).
+    ''' </summary>
+    Friend Function PMBusCommandTable(ByVal deviceIndex As Integer) As stPMBusCommand()
+        Select Case Device(deviceIndex).Family
+            Case "Evsanor", "EvsanorR1"
+                Return EvsanorPMBusCommandSwitcher
+            Case "Saddleback", "SaddlebackR1"
+                Return SaddlebackPMBusCommandSwitcher
+            Case "Manhattan", "ManhattanSVID"
+                Return ManhattanPMBusCommand
+            Case "SugarloafR0", "SugarloafR1"
+                Return SugarloafR0PMBusCommandSwitcher
+            Case "Rangeley"
+                Return RangeleyPMBusCommandSwitcher
+        End Select
+        Return New stPMBusCommand() {}
+    End Function
+
+    ''' <summary>
+    ''' Row of the first entry named commandName in the device's table; -1 if the table has none.
+    ''' </summary>
+    Public Function CommandName2Index(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal commandName As String) As Integer
+        Dim table() As stPMBusCommand = PMBusCommandTable(deviceIndex)
+        For i As Integer = 0 To table.Length - 1
+            If table(i).Command = commandName Then Return i
+        Next
+        Return -1
+    End Function
+
+    Public Function Command2Index(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal commandName As String) As Integer
+        Return CommandName2Index(deviceIndex, loopIndex, commandName)
+    End Function
+
+    Public Function Command2Code(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal commandName As String) As Byte
+        Return PMBusCommandTable(deviceIndex)(CommandName2Index(deviceIndex, loopIndex, commandName)).Code
+    End Function
+
+    ''' <summary>
+    ''' The first table entry with this code; an empty entry if the family has none.
+    ''' </summary>
+    Public Function Command2Structure(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal commandCode As Byte) As stPMBusCommand
+        For Each entry As stPMBusCommand In PMBusCommandTable(deviceIndex)
+            If entry.Code = commandCode Then Return entry
+        Next
+        Return New stPMBusCommand
+    End Function
+
+    ''' <summary>
+    ''' LINEAR11 word as a 16-character bit string: 5-bit two's complement exponent, then the 11-bit
+    ''' two's complement mantissa value / 2^exponent (rounded). 300 with exponent 1 gives
+    ''' 0000100010010110 (exponent 1, mantissa 150).
+    ''' </summary>
+    Public Function Value2LinearDataFormat(ByVal value As Single, ByVal exponent As Integer) As String
+        Dim mantissa As Integer = CInt(Math.Round(value / (2 ^ exponent)))
+        Dim exponentBits As String = Convert.ToString(exponent And &H1F, 2).PadLeft(5, "0"c)
+        Dim mantissaBits As String = Convert.ToString(mantissa And &H7FF, 2).PadLeft(11, "0"c)
+        Return exponentBits & mantissaBits
+    End Function
+
+    ''' <summary>
+    ''' Adds the bits of the PMBus-area register at address to the packed bit string, on its left,
+    ''' so the callers can cut bytes from the right in address order. The width is the total Length
+    ''' of the family register list's fields at that address (8 when the list names none); the bits
+    ''' are the register's low bits.
+    ''' </summary>
+    Public Function PMBusPackData(ByVal buffer() As String, ByVal family As String, ByVal address As Integer, ByVal packed As String) As String
+        Dim width As Integer = 0
+        Dim listModule As Type = GetType(UtilityModule).Assembly.GetType("BelbeTia." & family & "RegisterList")
+        If listModule IsNot Nothing Then
+            For Each listField As Reflection.FieldInfo In listModule.GetFields()
+                Dim list As Object = listField.GetValue(Nothing)
+                If list Is Nothing Then Continue For
+                For Each field As Reflection.FieldInfo In list.GetType().GetFields()
+                    If field.FieldType Is GetType(stRegisterList) Then
+                        Dim register As stRegisterList = CType(field.GetValue(list), stRegisterList)
+                        If register.Address = address Then width += register.Length
+                    End If
+                Next
+            Next
+        End If
+        If width = 0 Or width > 8 Then width = 8
+
+        Dim bits As String = Convert.ToString(Convert.ToInt32(buffer(address), 16), 2).PadLeft(8, "0"c)
+        Return bits.Substring(8 - width) & packed
+    End Function
+
+End Module

@@ -1,0 +1,83 @@
+''' <summary>
+''' The program's bus calls (UsbCommandModule) against the adapter stand-in, pointed at a settings file
+''' written to a temp dir.
+''' </summary>
+Public Class AdapterTests
+    Implements IDisposable
+
+    Private ReadOnly previousSettings As String = Environment.GetEnvironmentVariable("BELBETIA_ADAPTER")
+    Private ReadOnly previousOnlineMode As Boolean = GlobalVariables.OnlineMode
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", previousSettings)
+        GlobalVariables.OnlineMode = previousOnlineMode
+    End Sub
+
+    Private Const OneChip As String = "[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
+                                      "[chip]" & vbLf & "i2c = 0x12" & vbLf & "pmbus = 0x52" & vbLf & "product_id = 'j'" & vbLf
+
+    ''' <summary>Points the stand-in at the settings, starts the program's USB timer and waits until it has opened the adapter.</summary>
+    Private Shared Sub Connect(settings As String)
+        Dim file = Path.Combine(Path.GetTempPath(), "adapter-" & Guid.NewGuid().ToString("N") & ".ini")
+        IO.File.WriteAllText(file, settings)
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", file)
+        UsbCommandModule.InitializeUsbTimer()
+        Dim until = Now.AddSeconds(10)
+        While Not UsbCommandModule.UsbOk AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(UsbCommandModule.UsbOk)
+        GlobalVariables.OnlineMode = True
+    End Sub
+
+    Private Shared Sub SelectDevice(partNumber As String, i2cAddress As Byte)
+        GlobalVariables.Device.Clear()
+        GlobalVariables.Device.Add(New DeviceClass(partNumber))
+        GlobalVariables.Device(0).i2cAddress = i2cAddress
+        GlobalVariables.SelectedDeviceIndex = 0
+    End Sub
+
+    <Fact>
+    Public Sub ByteAndWordWrittenAreReadBack()
+        Connect(OneChip)
+        SelectDevice("IR35221", &H12)
+        Dim image = GlobalVariables.Device(0).Buffer
+
+        image(&H421) = "A5"
+        Assert.Equal(0, UsbCommandModule.i2cWriteRegister(&H421))
+        image(&H421) = "00"
+        Assert.Equal(0, UsbCommandModule.I2cReadRegister(&H421))
+        Assert.Equal("A5", image(&H421))
+
+        image(&H530) = "34" : image(&H531) = "12"
+        Assert.Equal(0, UsbCommandModule.i2cWriteWord(&H530))
+        image(&H530) = "00" : image(&H531) = "00"
+        Assert.Equal(0, UsbCommandModule.i2cReadWord(&H530))
+        Assert.Equal("1234", image(&H531) & image(&H530))
+    End Sub
+
+    <Fact>
+    Public Sub ScanFindsExactlyTheChipsOfTheSettingsFile()
+        Connect(OneChip &
+                "[chip]" & vbLf & "i2c = 0x31" & vbLf & "pmbus = 0x61" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf &
+                "[chip]" & vbLf & "i2c = 0x18" & vbLf & "pmbus = 0x5E, 0x5F" & vbLf & "product_id = 0x8D" & vbLf)
+
+        Assert.Equal(0, UsbCommandModule.I2cScanAddress(False))
+
+        Dim found = Enumerable.Range(0, 128).
+            Where(Function(a) UsbCommandModule.ScanBuffer(a) = 1 AndAlso UtilityModule.ValidPartNumber(a)).
+            Select(Function(a) Hex(a) & " " & IDtoPN(UsbCommandModule.ScanBuffer(128 + a), UsbCommandModule.ScanBuffer(512 + a)))
+        Assert.Equal({"12 IR35221", "18 XDPE162C5", "31 IR38064"}, found.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AbsentAddressTakesTheNackPath()
+        Connect(OneChip)
+        SelectDevice("IR35221", &H13)
+
+        Assert.Equal(-2, UsbCommandModule.I2cReadRegister(&H421))
+        Assert.Equal(-2, UsbCommandModule.UsbError)
+    End Sub
+
+End Class

@@ -1,0 +1,145 @@
+Imports System.Runtime.CompilerServices
+
+''' <summary>
+''' The PMBus loop panel on the adapter stand-in's chips: a loop's commands read and written
+''' through their panels, the status labels of continuous reading, and the table look-ups.
+''' </summary>
+Public Class PMBusTests
+
+    ''' <summary>
+    ''' Connects to the adapter stand-in, adds one device at its emulated chip, selects loop 0 and
+    ''' opens the loop panel as MainForm does for a loop node.
+    ''' </summary>
+    Private Shared Function OpenLoop(partNumber As String, i2cAddress As Byte, pmbusAddress As Byte, ByRef host As Form, <CallerFilePath> Optional source As String = "") As PMBusLoopUC
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Path.Combine(Path.GetDirectoryName(source), "..", "stubs", "adapter.ini"))
+        EmulatedAdapter.Current.Chips.ForEach(Sub(c) Array.Clear(c.Memory, 0, c.Memory.Length))
+        SI_Open(0, hUSBDevice)
+        UsbOk = True
+        InitializeUsbTimer()
+        GlobalVariables.OnlineMode = True
+        GlobalVariables.Xscale = 1
+        GlobalVariables.Yscale = 1
+        GlobalVariables.Device.Clear()
+        Dim device As New DeviceClass(partNumber)
+        device.i2cAddress = i2cAddress
+        device.i2cOK = 2
+        device.LoopNumber(0).PMBusAddress = pmbusAddress
+        device.LoopNumber(0).PMBusOK = 2
+        GlobalVariables.Device.Add(device)
+        GlobalVariables.TotalDevice = 1
+        GlobalVariables.SelectedDeviceIndex = 0
+        GlobalVariables.SelectedLoopIndex = 0
+
+        host = New Form With {.Size = New Size(950, 620)}
+        Dim loopPanel As New PMBusLoopUC
+        host.Controls.Add(loopPanel)
+        host.Show()
+        loopPanel.ucPMBusCommand.LoadPMBusCommand(device.Family)
+        loopPanel.ucPMBusCommand.AdjustCommand()
+        loopPanel.PopulateCommand()
+        loopPanel.AddStatusLabel()
+        Return loopPanel
+    End Function
+
+    ''' <summary>Picks the command from the loop's list and returns the panel it shows.</summary>
+    Private Shared Function Pick(Of T As Control)(loopPanel As PMBusLoopUC, command As String) As T
+        Dim item = loopPanel.lvwCommands.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = command)
+        item.Selected = True
+        Return loopPanel.ucPMBusCommand.Controls.OfType(Of T)().Single(Function(c) c.Visible)
+    End Function
+
+    Private Shared Function Chip(address As Integer) As EmulatedChip
+        Return EmulatedAdapter.Current.ChipAt(address)
+    End Function
+
+    <Fact>
+    Public Sub ReadsAndWritesCommandsThroughTheirPanels()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            ' A byte: OT_FAULT_RESPONSE.
+            Dim otResponse = Pick(Of C50UC)(loopPanel, "OT_FAULT_RESPONSE")
+            otResponse.radShutdown.Checked = True
+            otResponse.btnWrite.PerformClick()
+            Assert.Equal(&H80, rail.Peek(rail.Slot(0, &H50)))
+            rail.Poke(rail.Slot(0, &H50), 0)
+            otResponse.btnRead.PerformClick()
+            Assert.True(otResponse.radIgnore.Checked)
+
+            ' A word scaled by VOUT_MODE: exponent -9 (VOUT_MODE 17h), VOUT_OV_FAULT_LIMIT 1.5 V = 0300h.
+            rail.Poke(rail.Slot(0, &H20), &H17)
+            rail.Poke(rail.Slot(0, &H40), &H0)
+            rail.Poke(rail.Slot(0, &H40) + 1, &H3)
+            loopPanel.btnReadOnce.PerformClick()
+            Dim ovFault = Pick(Of C40UC)(loopPanel, "VOUT_OV_FAULT_LIMIT")
+            Assert.Equal(1.5D, ovFault.nudVout.Value)
+            ovFault.nudVout.Value = 1.25D
+            ovFault.btnWrite.PerformClick()
+            Assert.Equal(&H280, rail.Peek(rail.Slot(0, &H40)) + 256 * rail.Peek(rail.Slot(0, &H40) + 1))
+
+            ' A LINEAR11 word: IOUT_OC_FAULT_LIMIT.
+            Dim ocFault = Pick(Of C46UC)(loopPanel, "IOUT_OC_FAULT_LIMIT")
+            ocFault.nudIoutOCFaultLimit.Value = 60
+            ocFault.btnWrite.PerformClick()
+            Dim word = rail.Peek(rail.Slot(0, &H46)) + 256 * rail.Peek(rail.Slot(0, &H46) + 1)
+            Assert.Equal(60.0F, LinearDataFormat2Value(New Byte() {CByte(word And &HFF), CByte(word >> 8)}))
+
+            ' A block: MFR_MODEL.
+            Dim model = Pick(Of C9AUC)(loopPanel, "MFR_MODEL")
+            model.txtMFRModel.Text = "1234"
+            model.btnWrite.PerformClick()
+            model.txtMFRModel.Text = ""
+            model.btnRead.PerformClick()
+            Assert.Equal("1234", model.txtMFRModel.Text)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ContinuousReadingRefreshesTheStatusLabels()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            EnableLoopReadPMBus(0) = False
+            loopPanel.btnContinuous.PerformClick()
+            Assert.True(UsbCommandModule.EnableReadPMBus)
+            Assert.False(loopPanel.btnReadOnce.Enabled)
+
+            ' OT_FAULT: STATUS_WORD bit 2 (TEMPERATURE), STATUS_TEMPERATURE bit 7; the USB timer
+            ' reads the loop while the PMBus panel is the active one.
+            rail.Poke(rail.Slot(0, &H79), &H4)
+            rail.Poke(rail.Slot(0, &H7D), &H80)
+            GlobalVariables.ActivePanel = "PMBus"
+            Dim deadline = DateTime.Now.AddSeconds(6)
+            Dim temperature = loopPanel.pnlStatus.Controls.OfType(Of Label)().First(Function(l) l.Text = "2: TEMPERATURE")
+            While temperature.BackColor <> Color.Red And DateTime.Now < deadline
+                Application.DoEvents()
+            End While
+            Assert.Equal(Color.Red, temperature.BackColor)
+        Finally
+            loopPanel.btnContinuous.PerformClick()
+            GlobalVariables.ActivePanel = ""
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FindsACommandInEachFamilyTable()
+        Dim families = {"IR38064", "IR35221", "IR35223", "XDPE132G5A", "XDPE162C5"}
+        GlobalVariables.Device.Clear()
+        For Each partNumber In families
+            GlobalVariables.Device.Add(New DeviceClass(partNumber))
+        Next
+        Dim tables = {ManhattanPMBusCommand, EvsanorPMBusCommandSwitcher, SaddlebackPMBusCommandSwitcher, SugarloafR0PMBusCommandSwitcher, RangeleyPMBusCommandSwitcher}
+        For d = 0 To families.Length - 1
+            Dim row = CommandName2Index(d, 0, "VOUT_COMMAND")
+            Assert.Equal("VOUT_COMMAND", tables(d)(row).Command)
+            Assert.Equal(CByte(&H21), Command2Code(d, 0, "VOUT_COMMAND"))
+            Assert.Equal("OPERATION", Command2Structure(d, 0, &H1).Command)
+        Next
+    End Sub
+
+End Class
