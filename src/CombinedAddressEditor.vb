@@ -68,6 +68,7 @@ Public Class CombinedAddressEditor
         newLabel.Location = New System.Drawing.Point(98 * GlobalVariables.Xscale, 18 * GlobalVariables.Yscale)
         newLabel.Text = "I2C 0x"
         newLabel.Size = New System.Drawing.Size(40, 13)
+        newLabel.AutoSize = True
         newLabel.BackColor = Color.Transparent
         Me.Controls.Add(newLabel)
 
@@ -88,6 +89,7 @@ Public Class CombinedAddressEditor
         newLabel.Text = "Node Text"
         newLabel.Location = New System.Drawing.Point(200 * GlobalVariables.Xscale, 18 * GlobalVariables.Yscale)
         newLabel.Size = New System.Drawing.Size(57, 13)
+        newLabel.AutoSize = True
         newLabel.BackColor = Color.Transparent
         Me.Controls.Add(newLabel)
 
@@ -114,6 +116,7 @@ Public Class CombinedAddressEditor
                 newLabel.Location = New System.Drawing.Point(15 * GlobalVariables.Xscale, (54 + 35 * i) * GlobalVariables.Yscale)
                 newLabel.Text = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(i).LoopText
                 newLabel.Size = New System.Drawing.Size(60, 13)
+                newLabel.AutoSize = True
                 newLabel.BackColor = Color.Transparent
                 Me.Controls.Add(newLabel)
 
@@ -122,6 +125,7 @@ Public Class CombinedAddressEditor
                 newLabel.Location = New System.Drawing.Point(80 * GlobalVariables.Xscale, (54 + 35 * i) * GlobalVariables.Yscale)
                 newLabel.Text = "PMBus 0x"
                 newLabel.Size = New System.Drawing.Size(58, 13)
+                newLabel.AutoSize = True
                 newLabel.BackColor = Color.Transparent
                 Me.Controls.Add(newLabel)
 
@@ -161,6 +165,7 @@ Public Class CombinedAddressEditor
                 newLabel.Text = "Node Text"
                 newLabel.Location = New System.Drawing.Point(200 * GlobalVariables.Xscale, (54 + 35 * i) * GlobalVariables.Yscale)
                 newLabel.Size = New System.Drawing.Size(57, 13)
+                newLabel.AutoSize = True
                 newLabel.BackColor = Color.Transparent
                 Me.Controls.Add(newLabel)
 

@@ -106,7 +106,4 @@ Public Class EvsanorLoadlineNTC
     End Sub
 
 
-    Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As EventArgs)
-        EvsanorLoadlineNTCHelp.Show()
-    End Sub
 End Class

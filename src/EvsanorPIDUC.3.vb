@@ -252,7 +252,7 @@ Partial Public Class EvsanorPIDUC
                 'ploting the axis to show the 360deg, -270 deg and other so on labels
                 picBodePlot.Invalidate()
 
-            Case "tabZoutPlot"
+            Case "tabOutputImpedance"
                 Call CalculateBodePhaseGain()
                 'ploting the axis to show the 360deg, -270 deg and other so on labels
                 picZoutPlot.Invalidate()

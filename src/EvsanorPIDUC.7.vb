@@ -4,24 +4,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class EvsanorPIDUC
     Inherits System.Windows.Forms.UserControl
 
-    Public Structure stMosfet
-        Dim PartNo As String
-        Dim Rds As Single
-        Dim Rds10v As Single
-        Dim Rg As Single
-        Dim Vsp As Single
-        Dim Vth As Single
-        Dim Ciss As Single
-        Dim Coss As Single
-        Dim Qg As Single
-        Dim Qgs As Single
-        Dim Qrr As Single
-    End Structure
-
-    Public Structure stBode
-        Dim Phase As Single
-        Dim Gain As Single
-    End Structure
 
     ''' <summary>
     ''' This selects which loop's presets, and which of the L0 or L1 register sets, the save and

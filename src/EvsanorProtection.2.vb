@@ -47,14 +47,14 @@ Partial Public Class EvsanorProtection
             Else
                 lowbyte = &H80
             End If
-            Call UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.L0_CMD_VIN_OV_FAULT_LIMIT, lowbyte)
+            Call UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H56, lowbyte, 0)
 
             If cboVin2OVResponse.SelectedIndex = 0 Then
                 lowbyte = 0
             Else
                 lowbyte = &H80
             End If
-            Call UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.L1_CMD_VIN_OV_FAULT_LIMIT, lowbyte)
+            Call UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H56, lowbyte, 0)
 
             'Vin ov fault limit
             Call encodePmbValue(&H55, trkVin1OVFaultLimit.Value / 16, lowbyte, highByte)

@@ -142,9 +142,6 @@ Public Class EvsanorR1LoadlineNTC
         Me.Close()
     End Sub
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.Forms.EvsanorLoadlineNTCHelp.Show()
-    End Sub
 
 
 End Class

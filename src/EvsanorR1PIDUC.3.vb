@@ -245,7 +245,7 @@ Partial Public Class EvsanorR1PIDUC
         If tbName = "tabBodePlot" Then
             CalculateBodePhaseGain()
             picBodePlot.Invalidate()
-        ElseIf tbName = "tabZoutPlot" Then
+        ElseIf tbName = "tabOutputImpedance" Then
             CalculateBodePhaseGain()
             picZoutPlot.Invalidate()
         End If

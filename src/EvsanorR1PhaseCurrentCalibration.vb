@@ -61,7 +61,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
         Dim LogPath As String
 
         'we do a little checking here
-        If Device(deviceIndex).Family <> "Evsanor" Then
+        If Device(deviceIndex).Family <> "EvsanorR1" Then
             MsgBox("This functionality is only available on Evsanor devices.")
             Exit Sub
         End If

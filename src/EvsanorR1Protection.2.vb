@@ -53,10 +53,10 @@ Partial Public Class EvsanorR1Protection
         ' Only the first response choice writes 0; any other selection writes 0x80. The next
         ' encode overwrites bytLowByte before it is used again.
         If cboVin1OVResponse.SelectedIndex = 0 Then bytLowByte = 0 Else bytLowByte = &H80
-        UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorR1.L0_CMD_VIN_OV_FAULT_LIMIT, bytLowByte)
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H56, bytLowByte, 0)
 
         If cboVin2OVResponse.SelectedIndex = 0 Then bytLowByte = 0 Else bytLowByte = &H80
-        UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorR1.L1_CMD_VIN_OV_FAULT_LIMIT, bytLowByte)
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H56, bytLowByte, 0)
 
         encodePmbValue(&H55, CSng((trkVin1OVFaultLimit.Value / 16)), bytLowByte, bytHighByte)
         UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H55, bytLowByte, bytHighByte)

@@ -46,4 +46,12 @@ Partial Public Class EvsanorR1Protection
     ''' </summary>
     Const LOOP_2 As Integer = 1
 
+    Private Sub Protection_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        RestoreProtection(Me)
+        trkLoop1MaxTemp_Scroll(Nothing, Nothing)
+        trkLoop2MaxTemp_Scroll(Nothing, Nothing)
+        trkLoop1OVtpThresh_Scroll(Nothing, Nothing)
+        trkLoop2OvtpThresh_Scroll(Nothing, Nothing)
+    End Sub
+
 End Class

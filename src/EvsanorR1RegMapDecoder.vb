@@ -24,7 +24,7 @@ Public Class EvsanorR1RegMapDecoder
         Dim iIncrement As Integer = 0
         Dim iTotalElements As Integer = 0
 
-        reg = EvsanorRegisterDesigner.EvsanorRegDesigner
+        reg = EvsanorR1RegisterDesigner.EvsanorR1RegDesigner
 
         ' Row count assumes 8 columns per row, e.g. 501 rows give 4008 elements and 4008 / 8 =
         ' 501.

@@ -580,6 +580,14 @@ Partial Public Class MultiDeviceProgrammer
         command = command - command Mod 2
         skip.Add(command)
         skip.Add(command + 1)
+        ' The trim lock and password the programmer itself sets around a Sugarloaf command
+        For Each control As String In {"TRIM_LOCK", "TRIM_TRY_PASSWORD"}
+            Dim register As Object = FamilyField(Device(index).Family, control)
+            If register IsNot Nothing And Device(index).Family.StartsWith("Sugarloaf") Then
+                skip.Add(register.Address - register.Address Mod 2)
+                skip.Add(register.Address - register.Address Mod 2 + 1)
+            End If
+        Next
         Dim trim() As Integer = TrimBlocks(Device(index).Family)
         Dim ok As Boolean = True
 

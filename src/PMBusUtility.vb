@@ -67,30 +67,55 @@ Partial Module UtilityModule
     End Function
 
     ''' <summary>
-    ''' Adds the bits of the PMBus-area register at address to the packed bit string, on its left,
-    ''' so the callers can cut bytes from the right in address order. The width is the total Length
-    ''' of the family register list's fields at that address (8 when the list names none); the bits
-    ''' are the register's low bits.
+    ''' Adds the fields of the PMBus-area register at address to the packed bit string, on its left,
+    ''' so the callers can cut bytes from the right in address order. Registers are 16-bit words at
+    ''' even addresses (high byte at address + 1); each field of the family's register list at that
+    ''' address gives Length bits from Offset, counted from bit 15. A word with no field listed is
+    ''' packed whole; an odd address adds nothing (its bits come with the word).
     ''' </summary>
     Public Function PMBusPackData(ByVal buffer() As String, ByVal family As String, ByVal address As Integer, ByVal packed As String) As String
-        Dim width As Integer = 0
-        Dim listModule As Type = GetType(UtilityModule).Assembly.GetType("BelbeTia." & family & "RegisterList")
-        If listModule IsNot Nothing Then
-            For Each listField As Reflection.FieldInfo In listModule.GetFields()
-                Dim list As Object = listField.GetValue(Nothing)
-                If list Is Nothing Then Continue For
-                For Each field As Reflection.FieldInfo In list.GetType().GetFields()
-                    If field.FieldType Is GetType(stRegisterList) Then
-                        Dim register As stRegisterList = CType(field.GetValue(list), stRegisterList)
-                        If register.Address = address Then width += register.Length
-                    End If
-                Next
-            Next
-        End If
-        If width = 0 Or width > 8 Then width = 8
+        If address Mod 2 = 1 Then Return packed
 
-        Dim bits As String = Convert.ToString(Convert.ToInt32(buffer(address), 16), 2).PadLeft(8, "0"c)
-        Return bits.Substring(8 - width) & packed
+        Dim word As String = Convert.ToString(Convert.ToInt32(buffer(address + 1) & buffer(address), 16), 2).PadLeft(16, "0"c)
+        Dim fields As New List(Of stRegisterList)
+        For Each register As stRegisterList In FamilyRegisters(family)
+            If register.Address = address Then fields.Add(register)
+        Next
+        If fields.Count = 0 Then Return word & packed
+
+        Dim bits As String = ""
+        For Each field As stRegisterList In fields.OrderBy(Function(f) f.Offset)
+            bits &= word.Substring(field.Offset, field.Length)
+        Next
+        Return bits & packed
+    End Function
+
+    ''' <summary>
+    ''' Every stRegisterList of the family's register list module (&lt;family&gt;RegisterList),
+    ''' whether its instance field holds them or its class as Shared fields.
+    ''' </summary>
+    Private Function FamilyRegisters(ByVal family As String) As List(Of stRegisterList)
+        Dim registers As New List(Of stRegisterList)
+        Dim listModule As Type = GetType(UtilityModule).Assembly.GetType("BelbeTia." & family & "RegisterList")
+        If listModule Is Nothing Then Return registers
+        Dim holders As New List(Of Object)
+        For Each listField As Reflection.FieldInfo In listModule.GetFields()
+            holders.Add(listField.GetValue(Nothing))
+        Next
+        For Each listType As Type In GetType(UtilityModule).Assembly.GetTypes()
+            If listType.Name = family OrElse listType.DeclaringType Is listModule Then
+                For Each field As Reflection.FieldInfo In listType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
+                    If field.FieldType Is GetType(stRegisterList) Then registers.Add(CType(field.GetValue(Nothing), stRegisterList))
+                Next
+            End If
+        Next
+        For Each holder As Object In holders
+            If holder Is Nothing Then Continue For
+            For Each field As Reflection.FieldInfo In holder.GetType().GetFields()
+                If field.FieldType Is GetType(stRegisterList) Then registers.Add(CType(field.GetValue(holder), stRegisterList))
+            Next
+        Next
+        Return registers
     End Function
 
 End Module

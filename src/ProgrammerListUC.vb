@@ -5,7 +5,7 @@ Public Module EvsanorR1Public
     Public Const EVSANORR1_OTP_CNFG_MAX As Integer = 5
     Public Const EVSANORR1_OTP_TRIM_MAX As Integer = 3
 End Module
-Public Class EvsanorR1ProgrammerListUC
+Partial Public Class EvsanorR1ProgrammerListUC
 
     Private _configFile As String
 
@@ -45,6 +45,7 @@ Public Class EvsanorR1ProgrammerListUC
                         ' Addresses must fit the 0 to 3071 second index of EvsanorR1ConfigData.
                         If configNo < 3072 Then
                             configValue = configRecord.Substring(configRecord.IndexOf(" ") + 1, 2).ToUpper
+                            EvsanorR1ConfigData(row, configNo) = configValue
                         End If
                     End If
                     configRecord = configFile.ReadLine

@@ -31,7 +31,7 @@ Public Class RangeleyConfigFileListUC
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             'Set the form
-            lblConfigFile.Text = ofd.FileName.Substring(ofd.FileName.LastIndexOf("\") + 1)
+            lblConfigFile.Text = ofd.FileName.Substring(ofd.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
             _configFile = ofd.FileName
             Try
 
@@ -70,7 +70,7 @@ Public Class RangeleyConfigFileListUC
             End Try
 
             lblConfigFile.ForeColor = Color.Black
-            ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\"))
+            ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             ofd.Dispose()
             ofd = Nothing
         End If

@@ -123,14 +123,14 @@ Public Class RangeleyDeviceStatus
         Dim iCurrentActivePhasesLoop1 As Integer = UsbCommandModule.GetWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.LOOP_1_PHASE_ACTIVE_MAX)
         Dim iCurrentActivePhasesLoop2 As Integer = UsbCommandModule.GetWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.LOOP_2_PHASE_ACTIVE_MAX)
 
-        'Autosize the datagridview1
-        DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells
         ' Update the text box with readback from PHASE_ACTIVE_MAX register of each loop
         txtBoxL1CurMaxActivePhases.Text = CStr(iCurrentActivePhasesLoop1)
         txtBoxL2CurMaxActivePhases.Text = CStr(iCurrentActivePhasesLoop2)
 
         'Add column for datagridview1
         DataGridView1.ColumnCount = 3
+        'Autosize the datagridview1
+        DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells
         'Name the columns
         DataGridView1.Columns(0).Name = "Register"
         ' Check if any of the loop has current related ActivePhases.

@@ -7,7 +7,7 @@ Partial Public Class RangeleyPowerSaving
     ''' then the phase-shedding display. Loop 2 register values are read only when that loop has
     ''' phases.
     ''' </summary>
-    Private Sub PowerSavingForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PowerSavingForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = Device(SelectedDeviceIndex).PartNumber.ToString & " Power Saving"
         lblDriverType.Visible = False
         grpLoop1DE.BackgroundImage = My.Resources.DE_TriState

@@ -7,7 +7,7 @@ Partial Public Class RangeleyProtection
     ''' Runs once when the form opens. It sets the title, loads saved settings into the controls,
     ''' and then builds the summary from them.
     ''' </summary>
-    Private Sub ProtectionForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProtectionForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The title follows the device selected when the form opens. It is not updated if the
         ' selection changes later, and SelectedDeviceIndex must point to an existing entry in

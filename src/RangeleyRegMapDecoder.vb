@@ -6,9 +6,9 @@ Public Class RangeleyRegMapDecoder
 
     Public lvwDecode As ListView
     ''' <summary>
-    ''' Columns are name, value, decoded text and tab key. Rows 0 to 500 are shared with the export.
+    ''' Columns are name, value, decoded text and tab key. Rows 0 to 700 are shared with the export.
     ''' </summary>
-    Private lvwDecodeItem(500, 3) As String
+    Private lvwDecodeItem(700, 3) As String
     Private loop1StartIndex As Integer = 0
     Private loop2StartIndex As Integer = 0
     Private reg(500, 7) As String
@@ -36,7 +36,7 @@ Public Class RangeleyRegMapDecoder
         'calculate register quantity
         regQty = reg.Length / 8
 
-        ' Any exception, including running past row 500 of lvwDecodeItem, ends the fill silently.
+        ' Any exception, including running past row 700 of lvwDecodeItem, ends the fill silently.
         ' Rows filled so far are still shown.
         Try
             Do While (n < regQty)
@@ -166,7 +166,7 @@ Public Class RangeleyRegMapDecoder
             n = n + 1
         Next i
 
-        ' Loop 2 takes every remaining buffer row, up to 501, including cleared trailing rows.
+        ' Loop 2 takes every remaining buffer row, up to row 700, including cleared trailing rows.
         For i = loop2StartIndex To (lvwDecodeItem.Length / 4) - 1
             For j = 0 To 2
                 loop2Data(p, j) = lvwDecodeItem(i, j)

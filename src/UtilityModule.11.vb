@@ -180,7 +180,7 @@ Partial Module UtilityModule
         Dim AddressTemp As Integer
         Dim DataTemp As String
         Dim REGS As String() = New String(&HBFF) {}
-        Dim FrmSelector As New EvsanorMicFileSelector
+        Dim FrmSelector As New RangeleyMicFileSelector
         Dim ImageTemp(15, &HBFF) As String
         Dim configIndex As Integer
         Dim sCRC32 As String

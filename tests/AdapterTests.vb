@@ -72,6 +72,25 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerReadsBackWhatItWrote()
+        Connect(OneChip)
+        Dim debugger As New I2CBusDebugger
+        debugger.Show()
+        debugger.txtSlaveAddress.Text = "12"
+        debugger.nudNoTxData.Value = 2
+        debugger.txtTxData1.Text = "10"
+        debugger.txtTxData2.Text = "77"
+        debugger.btnSendOnly.PerformClick()
+
+        debugger.nudNoTxData.Value = 1
+        debugger.nudNoRxData.Value = 1
+        debugger.btnRead.PerformClick()
+
+        Assert.Equal("77", debugger.txtRxData1.Text)
+        debugger.Close()
+    End Sub
+
+    <Fact>
     Public Sub AbsentAddressTakesTheNackPath()
         Connect(OneChip)
         SelectDevice("IR35221", &H13)

@@ -143,6 +143,16 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
+    Public Sub BrotherDeviceSettingsSavesTheSenseResistorInMilliohms()
+        Connect("IR35220", &H10)
+        Using form As New BrotherDeviceSettings
+            form.Show()
+            form.btnApply.PerformClick()
+        End Using
+        Assert.Equal(2, GetWordRegisterValue(0, BrotherRegisterList.Brother.RSENSE_MOHMS))
+    End Sub
+
+    <Fact>
     Public Sub BrotherISENINSettingsSavesTheCalculatedThresholds()
         Connect("IR35220", &H10)
         Using form As New BrotherISENINSettings

@@ -121,6 +121,7 @@ Public Class PMBusTests
             Assert.Equal(Color.Red, temperature.BackColor)
         Finally
             loopPanel.btnContinuous.PerformClick()
+            EnableLoopReadPMBus(0) = True
             GlobalVariables.ActivePanel = ""
             host.Close()
         End Try

@@ -1,0 +1,227 @@
+Imports System.Runtime.CompilerServices
+
+''' <summary>
+''' Evsanor (IR35221 at 0x12) and EvsanorR1 (IR35221R1 at 0x13) screens as their device controls
+''' open them, against the adapter stand-in's chips (stubs/adapter.ini).
+''' </summary>
+Public Class EvsanorTests
+
+    ''' <summary>Connects the stand-in adapter, makes partNumber the only, selected device and reads it.</summary>
+    Private Shared Function Connect(partNumber As String, address As Byte, <CallerFilePath> Optional source As String = "") As EmulatedChip
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Path.Combine(Path.GetDirectoryName(source), "..", "stubs", "adapter.ini"))
+        Dim chip As EmulatedChip = EmulatedAdapter.Current.ChipAt(address)
+        Array.Clear(chip.Memory, 0, chip.Memory.Length)
+        SI_Open(0, hUSBDevice)
+        UsbOk = True
+        InitializeUsbTimer()
+        OnlineMode = True
+        Xscale = 1
+        Yscale = 1
+        Device.Clear()
+        Dim dev As New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2}
+        dev.LoopNumber(0).PMBusAddress = address + &H42
+        dev.LoopNumber(1).PMBusAddress = address + &H43
+        Device.Add(dev)
+        TotalDevice = 1
+        SelectedDeviceIndex = 0
+        Return chip
+    End Function
+
+    Private Shared Function Word(chip As EmulatedChip, register As stRegisterList) As Integer
+        Dim value As Integer = chip.Memory(register.Address + 1) * 256 + chip.Memory(register.Address)
+        Return (value >> (16 - register.Offset - register.Length)) And (2 ^ register.Length - 1)
+    End Function
+
+    Private Shared Sub Poke(chip As EmulatedChip, register As stRegisterList, value As Integer)
+        Dim shift As Integer = 16 - register.Offset - register.Length
+        Dim mask As Integer = (2 ^ register.Length - 1) << shift
+        Dim w As Integer = (chip.Memory(register.Address + 1) * 256 + chip.Memory(register.Address) And Not mask) Or (value << shift)
+        chip.Memory(register.Address) = CByte(w And &HFF)
+        chip.Memory(register.Address + 1) = CByte(w >> 8)
+    End Sub
+
+    Private Shared Function Shown(Of T As Control)(control As T) As T
+        Dim host As Form = TryCast(control, Form)
+        If host Is Nothing Then
+            host = New Form With {.Size = New Size(760, 640)}
+            host.Controls.Add(control)
+        End If
+        host.Show()
+        Application.DoEvents()
+        Return control
+    End Function
+
+    ''' <summary>Answers the next message box with the button of the given text.</summary>
+    Private Shared Function Answer(buttonText As String) As Timer
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
+                                      Dim b = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
+                                      If b IsNot Nothing Then b.PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        Return user
+    End Function
+
+    Private Shared Function TabControlOf(Of T As Control)(deviceControl As Control, tabName As String) As T
+        Return deviceControl.Controls.OfType(Of TabControl).First.TabPages(tabName).Controls.OfType(Of T).First
+    End Function
+
+    <Fact>
+    Public Sub RegisterMapWritesAFieldToTheChip()
+        Dim chip = Connect("IR35221R1", &H13)
+        Dim map = Shown(New EvsanorR1RegisterMapUC())
+        map.chkExpandAll.Checked = True
+        map.trvRegMap.SelectedNode = map.trvRegMap.Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).First(Function(n) n.Name = "fixed_ovp_thresh")
+        map.txtFieldValue.Text = "2"
+        map.btnApplyField.PerformClick()
+        Assert.Equal(2, Word(chip, EvsanorR1.FIXED_OVP_THRESH))
+    End Sub
+
+    <Fact>
+    Public Sub ConfigFileSavedWithPasswordLoadsBack()
+        Connect("IR35221", &H12)
+        Dim file As String = Path.GetTempFileName()
+        Device(0).Buffer(&H434) = "A7"
+        Dim user As New Timer With {.Interval = 50}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.OfType(Of EvsanorRegMapPassword).ToList
+                                      f.txtPassword.Text = "1234"
+                                      f.btnOK.PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        Dim map = Shown(New EvsanorRegisterMapUC())
+        map.GetType.GetMethod("SaveMap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New SaveFileDialog With {.FileName = file}})
+        user.Stop()
+        Device(0).Buffer(&H434) = "00"
+        Dim regs() As String = EvsanorRegisterMapUC.LoadEvsanorRegisterMap(0, New OpenFileDialog With {.FileName = file})
+        Assert.Equal("A7", regs(&H434))
+        Assert.Equal("12", regs(Evsanor.USER_PASSWORD.Address + 1))
+        ' An R0 file is refused as an R1 map.
+        Dim refuse = Answer("OK")
+        Assert.Null(EvsanorR1RegisterMapUC.LoadEvsanorR1RegisterMap(0, New OpenFileDialog With {.FileName = file}))
+        refuse.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub MultipleConfigFileImagePickedInTheMicSelectorLoads()
+        Connect("IR35221R1", &H13)
+        Dim form = Shown(New EvsanorMultipleConfigFileGenerator("EvsanorR1"))
+        Dim rows = form.pnlConfigFiles.Controls.OfType(Of EvsanorR1ProgrammerListUC).ToList
+        EvsanorR1ConfigData(0, &H22) = "01" : rows(0).FileName = "first.txt"
+        EvsanorR1ConfigData(1, &H22) = "02" : rows(1).FileName = "second.txt"
+        Dim mic As String = Path.GetTempFileName() & ".mic"
+        form.GetType.GetMethod("WriteMicFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {mic, rows.Take(2).Cast(Of UserControl).ToList})
+        ' The user picks the second image in the MIC file selector.
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.OfType(Of EvsanorR1MicFileSelector).ToList
+                                      f.cboConfigSelector.SelectedIndex = 1
+                                      f.btnOK.PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        Dim regs() As String = EvsanorR1RegisterMapUC.LoadEvsanorR1RegisterMap(0, New OpenFileDialog With {.FileName = mic})
+        user.Stop()
+        Assert.Equal("02", regs(&H22))
+    End Sub
+
+    <Fact>
+    Public Sub ComparatorMarksTheDifferingWords()
+        Connect("IR35221", &H12)
+        Dim form = Shown(New EvsanorComparator)
+        Dim sides = form.Controls.OfType(Of EvsanorComparatorUC).ToArray
+        Dim regs = Enumerable.Repeat("00", 3072).ToArray
+        sides(0).ShowMap(regs)
+        regs(&H22) = "01"
+        sides(1).ShowMap(regs)
+        form.btnCompare.PerformClick()
+        Assert.Equal(Color.Tomato, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
+        Assert.Equal(Color.White, sides(0).dgvRegisterMap(1, 2).Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub AtaFormShowsAndWritesTheLoopSettings()
+        Dim chip = Connect("IR35221R1", &H13)
+        Poke(chip, EvsanorR1.L0_FC_HTH, 5)
+        i2cReadEvsanorR1Device()
+        Dim form = Shown(New EvsanorR1ATA)
+        Dim loop1 = form.Controls.OfType(Of EvsanorR1ATAUC).First
+        Assert.Equal(5D, loop1.nudFcHth.Value)
+        loop1.nudFcP.Value = 3
+        form.btnOK.PerformClick()
+        Assert.Equal(3, Word(chip, EvsanorR1.L0_FC_P))
+        Assert.Equal(5, Word(chip, EvsanorR1.L0_FC_HTH))
+    End Sub
+
+    <Fact>
+    Public Sub LoadlineFormShowsAndWritesTheLoopSettings()
+        Dim chip = Connect("IR35221", &H12)
+        Poke(chip, Evsanor.L1_TC_OFFSET, 6)
+        i2cReadEvsanorDevice()
+        Dim form = Shown(New EvsanorLoadlineNTC)
+        Dim loops = form.Controls.OfType(Of EvsanorLoadlineNtcUC).ToArray
+        Assert.Equal(6D, loops(1).nudTcOffset.Value)
+        loops(0).nudLoadlineBW.Value = 9
+        form.btnApply.PerformClick()
+        Assert.Equal(9, Word(chip, Evsanor.L0_LOADLINE_BW))
+        Assert.Equal(6, Word(chip, Evsanor.L1_TC_OFFSET))
+    End Sub
+
+    <Fact>
+    Public Sub ProtectionFormOpensWithTheDeviceValuesAndKeepsTheVinOvResponse()
+        Dim chip = Connect("IR35221R1", &H13)
+        Poke(chip, EvsanorR1.L0_CMD_OT_FAULT_LIMIT, 110)
+        chip.Memory(chip.Slot(0, &H55)) = &HC0 : chip.Memory(chip.Slot(0, &H55) + 1) = &HE0
+        i2cReadEvsanorR1Device()
+        Dim form = Shown(New EvsanorR1Protection)
+        Assert.Equal(110, form.trkLoop1MaxTemp.Value)
+        Assert.Equal("110 C", form.lblL1OTP.Text)
+        form.cboVin1OVResponse.SelectedIndex = 1
+        form.btnApply.PerformClick()
+        Assert.Equal(&H80, CInt(chip.Memory(chip.Slot(0, &H56))))
+        Assert.Equal(&HE0C0, chip.Memory(chip.Slot(0, &H55) + 1) * 256 + chip.Memory(chip.Slot(0, &H55)))
+        Assert.Equal(110, Word(chip, EvsanorR1.L0_CMD_OT_FAULT_LIMIT))
+    End Sub
+
+    <Fact>
+    Public Sub PidPresetSavesAndLoadsTheCompensator()
+        Connect("IR35221R1", &H13)
+        Dim form = Shown(New EvsanorR1PID)
+        Dim pid = form.Controls.OfType(Of EvsanorR1PIDUC).First(Function(p) p.LoopNumber = 0)
+        SetValue(pid.nudKp, 40)
+        pid.btnSavePID.PerformClick()
+        SetValue(pid.nudKp, 10)
+        pid.btnLoadPID.PerformClick()
+        Assert.Equal(40D, pid.nudKp.Value)
+    End Sub
+
+    <Fact>
+    Public Sub SecurityWritesTheProtectionAndRefusesLockForeverWithoutOverride()
+        Dim chip = Connect("IR35221", &H12)
+        Dim form = Shown(New EvsanorSecurity)
+        form.radReadConfiguration.Checked = True
+        form.btnApply.PerformClick()
+        Assert.Equal(1, Word(chip, Evsanor.READ_PROTECT_SECTION))
+        form.radWriteLockForever.Checked = True
+        Dim ok = Answer("OK")
+        form.btnApply.PerformClick()
+        ok.Stop()
+        Assert.Equal(0, Word(chip, Evsanor.WRITE_PROTECT_MODE))
+    End Sub
+
+    <Fact>
+    Public Sub R1DecoderListsTheR1Registers()
+        Connect("IR35221R1", &H13)
+        Dim level As String = Board.UserLevel
+        Board.UserLevel = "FAE"
+        Dim form = Shown(New EvsanorR1RegMapDecoder)
+        Dim rows = form.lvwLoop1RegDecode.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
+        Board.UserLevel = level
+        Assert.NotEmpty(rows)
+        Assert.DoesNotContain("Enable Forced Off-time", rows)
+    End Sub
+
+End Class

@@ -1,0 +1,228 @@
+Imports System.Reflection
+
+''' <summary>
+''' SVID, SVI2/SVI3 and AVS screens, each opened as MainForm opens it (New form, Show), against the
+''' adapter stand-in (stubs/EmulatedAdapter.vb) set up as an SVID002 dongle.
+''' </summary>
+Public Class SvidTests
+
+    ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial and waits until the program's USB timer has found it.</summary>
+    Private Shared Function Connect(ByVal serial As String) As EmulatedAdapter
+        Dim ini As String = Path.Combine(Path.GetTempPath(), "svidtests_" & serial & ".ini")
+        File.WriteAllText(ini, "[adapter]" & vbLf & "serial = " & serial & vbLf & "part = 2" & vbLf & _
+                          "[chip]" & vbLf & "name = XDPE162C5" & vbLf & "i2c = 0x18" & vbLf & "pmbus = 0x5E, 0x5F" & vbLf & _
+                          "product_id = 0x8D" & vbLf & "silicon = 0" & vbLf)
+        Environment.SetEnvironmentVariable(EmulatedAdapter.EnvironmentVariable, ini)
+        UsbCommandModule.InitializeUsbTimer()
+        Dim until As Date = Now.AddSeconds(15)
+        While Not (UsbCommandModule.UsbOk And UsbCommandModule.UsbDeviceType = serial) And Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(UsbCommandModule.UsbOk)
+        Return EmulatedAdapter.Current
+    End Function
+
+    ''' <summary>Answers the next file dialog the program opens with this path.</summary>
+    Private Shared Sub AnswerFileDialog(ByVal fileName As String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType.FullName.Contains("DialogForm"))
+                               If dialog Is Nothing Then Exit Sub
+                               t.Stop()
+                               AllControls(dialog).OfType(Of ComboBox).First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                               AllControls(dialog).OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each c As Control In parent.Controls
+            all.Add(c)
+            all.AddRange(AllControls(c))
+        Next
+        Return all
+    End Function
+
+    Private Shared Sub AddMfFrame(ByVal frm As SvidMFEmulator, ByVal address As Integer, ByVal command As Integer, ByVal data As String)
+        frm.nudStAddress.Value = address
+        frm.nudStCommand.Value = command
+        frm.txtStData.Text = data
+        frm.btnStAdd.PerformClick()  ' Add
+        frm.btnStAdd.PerformClick()  ' Save
+    End Sub
+
+    Private Shared Function Row(ByVal item As ListViewItem, ByVal lastColumn As Integer) As String
+        Return String.Join(",", Enumerable.Range(0, lastColumn + 1).Select(Function(i) item.SubItems(i).Text))
+    End Function
+
+    <Fact>
+    Public Sub MfEmulatorFrameListIsSavedAndLoadedBack()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "svidtests_frames.csv")
+        IO.File.Delete(file)
+        Dim frm As New SvidMFEmulator
+        frm.Show()
+        AddMfFrame(frm, 5, 1, "3A")
+        AddMfFrame(frm, 10, 7, "0F")
+        AnswerFileDialog(file)
+        frm.btnStSave.PerformClick()
+
+        Dim frm2 As New SvidMFEmulator
+        frm2.Show()
+        AnswerFileDialog(file)
+        frm2.btnStLoad.PerformClick()
+
+        Assert.Equal(2, frm2.lvwSvidTool.Items.Count)
+        For i As Integer = 0 To 1
+            Assert.Equal(Row(frm.lvwSvidTool.Items(i), 12), Row(frm2.lvwSvidTool.Items(i), 12))
+        Next
+        frm.Close()
+        frm2.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MfEmulatorRunSendsTheFramesAndShowsTheReplies()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        adapter.FpgaRegisters(12) = 16
+        adapter.FpgaRegisters(13) = 1
+        Dim frm As New SvidMFEmulator
+        frm.Show()
+        AddMfFrame(frm, 5, 1, "3A")
+        frm.btnStRun.PerformClick()
+
+        ' "010" 0101 00001 00111010, parity 1, "011": sent as 4A 13 AB
+        Assert.Equal(New Byte() {&HAB, &H13, &H4A}, adapter.FpgaFrames.Take(3).ToArray)
+        Assert.Equal(0, CInt(adapter.FpgaRegisters(14)))
+        Assert.Equal(1, CInt(adapter.FpgaRegisters(10)))
+        ' The stand-in answers with its frame memory: AB 13 -> ack "10", data AC, alert high.
+        Dim item As ListViewItem = frm.lvwSvidTool.Items(0)
+        Assert.Equal("10", item.SubItems(13).Text)
+        Assert.Equal("0xAC", item.SubItems(14).Text)
+        Assert.Equal("H", item.SubItems(15).Text)
+        ' The DVID timer is registers 12 and 13 read back: 272 x 41.67 ns
+        Assert.Equal("11.33 μs", frm.lblStDvidTime.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SnifferCaptureLoadsIntoTheMfEmulator()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "svidtests_capture.csv")
+        IO.File.Delete(file)
+        Connect("sniffer")
+        Dim emulator As New SvidMFEmulator
+        emulator.Show()
+        emulator.btnScanSvidBus.PerformClick()   ' puts 16 frames on the bus
+
+        Dim sniffer As New SVIDSniffer
+        sniffer.Show()
+        sniffer.btnCapture.PerformClick()
+        sniffer.btnCapture.PerformClick()
+        Assert.Equal(16, sniffer.lvwSniffer.Items.Count)
+        AnswerFileDialog(file)
+        sniffer.btnSave.PerformClick()
+
+        AnswerFileDialog(file)
+        emulator.btnStLoad.PerformClick()
+        Assert.Equal(16, emulator.lvwSvidTool.Items.Count)
+        ' Frame 11 of the scan: start 2, address A, GetReg (7), data 00, parity as computed, end 011
+        Assert.Equal("11,1,2,A,7,00,E,3", Row(emulator.lvwSvidTool.Items(10), 7))
+        emulator.Close()
+        sniffer.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Svi2EmulatorRunSendsTheFrameList()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        Dim frm As New LanletraSvi2Emulator
+        frm.Show()
+        frm.btnS2Add.PerformClick()
+        frm.btnS2Add.PerformClick()
+        frm.btnS2Run.PerformClick()
+        Assert.Equal(1, frm.lvwLanletraSvi2.Items.Count)
+        ' The row's SOF "11000" leads byte 2 and its delay of 10 fills byte 3.
+        Assert.Equal(&B11000, CInt(adapter.FpgaFrames(2) >> 3))
+        Assert.Equal(10, CInt(adapter.FpgaFrames(3)))
+        Assert.Equal(1, CInt(adapter.FpgaRegisters(10)))
+        Assert.Equal(0, CInt(adapter.FpgaRegisters(14)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Svi3EmulatorSendsTheTransmitListAndFillsTheReceiveList()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        Dim frm As New frmLanletraSvi3Emulator
+        frm.Show()
+        frm.btnAdd.PerformClick()
+        frm.radCmdWrite.Checked = True
+        frm.nudAddress.Value = 3
+        frm.nudRegister.Value = &H12
+        frm.nudData.Value = &H34
+        frm.btnAdd.PerformClick()   ' Save
+        frm.btnSend.PerformClick()
+
+        ' SVI3 bit 0, address 0011, Write (100), register 12, data 34
+        Assert.Equal(New Byte() {&H34, &H12, &H1C}, adapter.FpgaFrames.Take(3).ToArray)
+        Assert.Equal(UtilityModule.CRC8(New Byte() {&H1C, &H12, &H34}, 3), adapter.FpgaFrames(8))
+        Dim reply As ListViewItem = frm.lvwReceive.Items(0)
+        Assert.Equal("Write", reply.SubItems(1).Text)
+        Assert.Equal("0x34", reply.SubItems(3).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Svi3LoopFieldWriteReadsBack()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        GlobalVariables.Device.Clear()
+        Dim device As New DeviceClass("XDPE162C5")
+        device.i2cAddress = &H18
+        device.i2cOK = 2
+        GlobalVariables.Device.Add(device)
+        GlobalVariables.TotalDevice = 1
+        GlobalVariables.SelectedDeviceIndex = 0
+        GlobalVariables.SelectedLoopIndex = 2
+
+        Dim host As New Form
+        Dim loopPage As New SVI3LoopXUC
+        host.Controls.Add(loopPage)
+        host.Show()
+        loopPage.PopulateSvi3RegisterListView()
+        Dim list As ListView = loopPage.PanelSvi3ListView.Controls.OfType(Of ListView).First
+        Dim item As ListViewItem = list.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(2).Text = "R/W")
+        item.Selected = True
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {EventArgs.Empty})
+
+        Dim access As SVI3RegisterAccessUC = loopPage.ucSvi3RegAccess
+        Dim value As Decimal = 1
+        access.nudRegValueSvi3Page.Value = value
+        access.btnWriteToRegSvi3Page.PerformClick()
+
+        For i As Integer = 0 To device.Buffer.Length - 1
+            device.Buffer(i) = "00"
+        Next
+        access.nudRegValueSvi3Page.Value = access.nudRegValueSvi3Page.Minimum
+        access.btnReadFromRegSvi3Page.PerformClick()
+        Assert.Equal(value, access.nudRegValueSvi3Page.Value)
+        host.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AvsFrameIsSentAndTheReplyRead()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        Dim frm As New AVSEmulator
+        frm.Show()
+        frm.cboAvsCmd.SelectedIndex = 2            ' Read
+        frm.nudSelect.Value = 1
+        frm.txtData.Text = "1234"
+        frm.btnSend.PerformClick()
+
+        ' 01 11 0 0000 0001 0001001000110100 + CRC-3: 70 08 91 A.
+        Assert.StartsWith("700891A", frm.txtTxFrame.Text)
+        Assert.Equal(frm.txtTxFrame.Text, Hex(BitConverter.ToUInt32(adapter.AvsFrames, 0)).PadLeft(8, "0"c))
+        ' The stand-in returns the frame it holds, so the reply is the frame itself with a good CRC.
+        Assert.Equal(frm.txtTxFrame.Text, frm.txtRxFrame.Text)
+        Assert.Equal("Good", frm.lblRxCrc.Text)
+        frm.Close()
+    End Sub
+
+End Class
