@@ -1,20 +1,11 @@
+''' <summary>
+''' The user password window of the Brother config file save (SaveBrotherR2RegisterMap): the same
+''' window as RangeleyRegMapPassword.
+''' </summary>
 Public Class BrotherRegMapPassword
+    Inherits RangeleyRegMapPassword
 
-    ''' <summary>
-    ''' Replaces the whole designer label text, including its trailing 0x prefix.
-    ''' </summary>
     Public Sub New(ByVal LabelString As String)
-
-        ' This call is required by the designer.
-        InitializeComponent()
-
-        ' Add any initialization after the InitializeComponent() call.
-        lblPasswordString.Text = LabelString
-
-    End Sub
-
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
+        MyBase.New(LabelString)
     End Sub
 End Class

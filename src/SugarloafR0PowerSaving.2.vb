@@ -5,7 +5,7 @@ Partial Public Class SugarloafR0PowerSaving
     ''' Fills both loops' power-saving controls from the selected device's registers, then shows
     ''' each loop's input and output voltage.
     ''' </summary>
-    Private Sub PowerSavingForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PowerSavingForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The index is read once, so every register read below targets the same device.
         Dim DeviceIndex As Integer = GlobalVariables.SelectedDeviceIndex
 

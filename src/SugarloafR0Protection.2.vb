@@ -8,7 +8,7 @@ Partial Public Class SugarloafR0Protection
     ''' AddHandler. Settings are restored before the summary is built, so the summary shows the
     ''' restored values instead of the designer defaults.
     ''' </summary>
-    Private Sub ProtectionForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ProtectionForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         RestoreSettings()
         UpdateSummary()
     End Sub

@@ -332,7 +332,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
     ''' DEVICE_PERSONALITY is used directly as the combo index, so it must be below the combo's item
     ''' count or the assignment throws ArgumentOutOfRangeException.
     ''' </summary>
-    Private Sub SugarloafConfigurationChecker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SugarloafConfigurationChecker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim L0_voutModeVal As Integer
         Dim L1_voutModeVal As Integer
         Dim L0_voutCommandVal As Integer
@@ -357,6 +357,8 @@ Partial Public Class SugarloafR1ConfigurationChecker
 
         '-----Record original tab size-----'
         formLoaded = True
+        ReDim errorItemColumnWidthCoefficient(lvwErrorItems.Columns.Count - 1)
+        ReDim warningItemColumnWidthCoefficient(lvwWarningItems.Columns.Count - 1)
         ' formLoaded makes AdjustTabSize and the form resize handler act; each coefficient array
         ' must already hold at least as many entries as its list has columns.
         For i = 0 To lvwErrorItems.Columns.Count - 1
@@ -423,7 +425,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         AdjustTabSize()
     End Sub
 
-    Private Sub SugarloafConfigurationChecker_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SugarloafConfigurationChecker_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
 
         ' Height growth is split evenly between the error and warning boxes while width growth
         ' goes whole to each: a form 100 px taller and 40 px wider adds 50 to each box height and

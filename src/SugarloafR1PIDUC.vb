@@ -78,11 +78,6 @@ Partial Public Class SugarloafR1PIDUC
     Private bodeCrossoverFreq As Single
     Private bodePhaseMargin As Single
     Private bodeGainMargin As Single
-    ''' <summary>
-    ''' Const fixes this value at compile time, so it cannot be changed at run time. The F suffix
-    ''' makes the literal a Single, the same type as loadline.
-    ''' </summary>
-    Private Const MAXLOADLINEVALUE As Single = 2.1F
     Private L As Single
     Private DCR As Single
     Private ZoutOLMax As Single

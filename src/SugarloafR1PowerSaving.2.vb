@@ -5,7 +5,7 @@ Partial Public Class SugarloafR1PowerSaving
     ''' Load handler: fills both loops' controls from register values of the device at
     ''' SelectedDeviceIndex, then shows phase shedding, thresholds and loop voltages.
     ''' </summary>
-    Private Sub PowerSavingForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PowerSavingForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Disable Driver Type label
         lblDriverType.Visible = False
         ' Both loops use the same tri-state diode-emulation background image.

@@ -5,7 +5,7 @@ Partial Public Class SugarloafR1Protection
     ''' Settings must be restored before the summary is built. If the order were swapped, the
     ''' summary would show the designer defaults instead of the saved values.
     ''' </summary>
-    Private Sub ProtectionForm_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub ProtectionForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         RestoreSettings()
         UpdateSummary()
     End Sub

@@ -80,7 +80,7 @@ Public Class TileMenuUC
     End Sub
 
     ''' <summary>Opens tile index's form as a dialog, as a click on the tile does.</summary>
-    Public Sub OpenTile(ByVal index As Integer)
+    Private Sub OpenTile(ByVal index As Integer)
         Dim t As Tile = tiles(index)
         If t.NeedsI2c Then
             If Device(SelectedDeviceIndex).i2cOK <> 2 Then
@@ -101,12 +101,5 @@ Public Class TileMenuUC
         subForm.ShowDialog()
         subForm.Dispose()
     End Sub
-
-    ''' <summary>Header texts of the tiles, in order.</summary>
-    Public ReadOnly Property TileNames As String()
-        Get
-            Return tiles.Select(Function(t) t.Header.Text).ToArray
-        End Get
-    End Property
 
 End Class

@@ -27,6 +27,7 @@ Public Class BrotherManhattanTests
         Device.Add(New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2})
         TotalDevice = 1
         SelectedDeviceIndex = 0
+        Xscale = 1 : Yscale = 1   ' as MainForm sets them for a 96-dpi screen
     End Sub
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean))

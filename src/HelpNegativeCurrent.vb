@@ -1,0 +1,3 @@
+Public Class HelpNegativeCurrent
+
+End Class
