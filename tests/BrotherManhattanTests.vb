@@ -27,7 +27,9 @@ Public Class BrotherManhattanTests
         Device.Add(New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2})
         TotalDevice = 1
         SelectedDeviceIndex = 0
-        Xscale = 1 : Yscale = 1   ' as MainForm sets them for a 96-dpi screen
+        ' MainForm sets these when it loads.
+        Xscale = 1 : Yscale = 1
+        InitManhattanAddressDict()
     End Sub
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
@@ -39,10 +41,16 @@ Public Class BrotherManhattanTests
         Assert.True(condition())
     End Sub
 
-    ''' <summary>The tab control the device control puts on tabName.</summary>
+    ''' <summary>Clicks the tab tabName of a device control and returns the control on it.</summary>
     Private Shared Function TabControlOf(Of T As Control)(deviceControl As Control, tabName As String) As T
         Dim tabs As TabControl = deviceControl.Controls.OfType(Of TabControl).First
+        tabs.SelectedTab = tabs.TabPages(tabName)
+        Application.DoEvents()
         Return tabs.TabPages(tabName).Controls.OfType(Of T).First
+    End Function
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return {c}.Concat(c.Controls.Cast(Of Control).SelectMany(Function(x) Descendants(x)))
     End Function
 
     ''' <summary>Shows control on a form, as MainForm shows it in its device panel.</summary>
@@ -62,9 +70,44 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
+    Public Sub MainFormShowsTheDeviceControlsForTheirNodes()
+        ' Offline: the devices are added from the menu; Brother's item needs the designer login.
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Nothing)
+        UsbCommandModule.InitializeUsbTimer()
+        WaitFor(Function() Not UsbOk)
+        Device.Clear() : TotalDevice = 0 : SelectedDeviceIndex = 0
+        Board = New BoardClass()
+        Dim frm As New MainForm
+        frm.Show()
+        Try
+            frm.tsmIR38064.PerformClick()
+            Dim login As New Timer With {.Interval = 50}
+            AddHandler login.Tick, Sub()
+                                       For Each f In Application.OpenForms.OfType(Of UserLevelForm).Where(Function(x) x.Visible).ToList
+                                           login.Stop()
+                                           f.txtPassword.Text = "MOUNTAIN"
+                                           f.btnOK.PerformClick()
+                                       Next
+                                   End Sub
+            login.Start()
+            frm.tsbIRLogo.PerformClick()
+            frm.tsmIR35220.PerformClick()
+            Dim controls = Function() frm.Controls.Cast(Of Control).SelectMany(Function(c) Descendants(c))
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes("Board").Nodes(0)
+            Application.DoEvents()
+            Assert.Single(controls().OfType(Of ManhattanDeviceUC))
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes("Board").Nodes(1)
+            Application.DoEvents()
+            Assert.Single(controls().OfType(Of BrotherDeviceUC))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ManhattanRegisterMapWritesAFieldThatReadsBack()
         Connect("IR38064", &H11)
-        Dim map = Shown(New ManhattanRegisterMapUC())
+        Dim map = TabControlOf(Of ManhattanRegisterMapUC)(Shown(New ManhattanDeviceUC()), "tabRegisterMap")
         ApplyField(map, "vout_trim_low", &H5A)
         Assert.Equal(&H5A, CInt(Chip(&H11).Memory(&H27)))
         Device(0).Buffer(&H27) = "00"
@@ -87,7 +130,7 @@ Public Class BrotherManhattanTests
     <Fact>
     Public Sub BrotherRegisterMapWritesAWordFieldThatReadsBack()
         Connect("IR35220", &H10)
-        Dim map = Shown(New BrotherRegisterMapUC())
+        Dim map = TabControlOf(Of BrotherRegisterMapUC)(Shown(New BrotherDeviceUC()), "tabRegisterMap")
         ApplyField(map, "isenin_deglitch", 5)
         Dim word As String = Device(0).Buffer(&H23) & Device(0).Buffer(&H22)
         Assert.NotEqual("0000", word)
@@ -129,6 +172,45 @@ Public Class BrotherManhattanTests
             Dim item = decoder.lvwCommonRegDecode.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "ISENIN Deglitch")
             Assert.Equal("400 ns", item.SubItems(2).Text)
         End Using
+    End Sub
+
+    ''' <summary>Clicks every tile of a tab and returns the dialogs that opened, closing each as a user would.</summary>
+    Private Shared Function OpenEveryTile(tab As Control) As List(Of String)
+        Dim opened As New List(Of String)
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                      opened.Add(f.GetType().Name)
+                                      f.Close()
+                                  Next
+                              End Sub
+        user.Start()
+        Dim onClick = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each tile In tab.Controls.OfType(Of PictureBox).ToList
+            onClick.Invoke(tile, {EventArgs.Empty})
+        Next
+        user.Stop()
+        Return opened
+    End Function
+
+    <Fact>
+    Public Sub BrotherDeviceControlOpensEveryBrotherScreen()
+        Connect("IR35220", &H10)
+        Dim control = Shown(New BrotherDeviceUC())
+        Assert.Equal({"BrotherDeviceSettings", "BrotherDeviceOperatingMode", "BrotherI2CAddressing", "BrotherISENINSettings", "BrotherOffsetAdjustment",
+                      "BrotherSOAProtectionSettings", "BrotherRegMapDecoder", "BrotherComparator"},
+                     OpenEveryTile(TabControlOf(Of BrotherDesignToolsUC)(control, "tabDesignTools")))
+        Assert.Equal({"BrotherProgrammer", "BrotherMultipleConfigFileGenerator", "ListViewConfigComparator", "BrotherConfigurationChecker"},
+                     OpenEveryTile(TabControlOf(Of BrotherUtilitiesUC)(control, "tabUtilities")))
+    End Sub
+
+    <Fact>
+    Public Sub ManhattanDeviceControlOpensEveryManhattanScreen()
+        Connect("IR38064", &H11)
+        Dim control = Shown(New ManhattanDeviceUC())
+        Assert.Equal({"ManhattanDesignWizardOld", "ManhattanPMBusWizard"}, OpenEveryTile(TabControlOf(Of ManhattanDesignToolsUC)(control, "tabDesignTools")))
+        Assert.Equal({"ManhattanProgrammer", "ListViewConfigComparator", "ManhattanChecker", "manhattanDataLogger"},
+                     OpenEveryTile(TabControlOf(Of ManhattanUtilitiesUC)(control, "tabUtilities")))
     End Sub
 
     <Fact>
