@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Brother (IR35220 at 0x10) and Manhattan (IR38064 at 0x11) screens as their device controls open
-''' them, against the adapter stand-in (stubs/adapter.ini).
+''' them, against the adapter stand-in (a settings file written per test).
 ''' </summary>
 Public Class BrotherManhattanTests
 
@@ -211,6 +211,23 @@ Public Class BrotherManhattanTests
         Assert.Equal({"ManhattanDesignWizardOld", "ManhattanPMBusWizard"}, OpenEveryTile(TabControlOf(Of ManhattanDesignToolsUC)(control, "tabDesignTools")))
         Assert.Equal({"ManhattanProgrammer", "ListViewConfigComparator", "ManhattanChecker", "manhattanDataLogger"},
                      OpenEveryTile(TabControlOf(Of ManhattanUtilitiesUC)(control, "tabUtilities")))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherComparatorPaintsTheWordThatDiffers()
+        Connect("IR35220", &H10)
+        Using form As New BrotherComparator
+            form.Show()
+            Application.DoEvents()
+            Dim sides = form.Controls.OfType(Of BrotherComparatorUC).ToList
+            sides(0).btnReadDevice.PerformClick()
+            Device(0).Buffer(&H2C) = "5A"
+            sides(1).btnReadDevice.PerformClick()
+            form.btnCompare.PerformClick()
+            ' 0x2C is word 6 of row 0x20.
+            Assert.Equal(Color.Tomato, sides(1).dgvRegisterMap.Item(7, 2).Style.BackColor)
+            Assert.Equal(Color.White, sides(1).dgvRegisterMap.Item(6, 2).Style.BackColor)
+        End Using
     End Sub
 
     <Fact>

@@ -237,6 +237,17 @@ Public Class RangeleyTests
         Assert.Equal(5, ChipField(R.LOOP_1_PHASE1_THRESH))
     End Sub
 
+    <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in RangeleyPIDUC's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
+    Public Sub PidWritesTheLoopGains()
+        Connect()
+        OpenDesignTool(Of RangeleyPID)(DeviceControl(), "PID",
+            Sub(f)
+                f.Controls.OfType(Of RangeleyPIDUC).First(Function(u) u.LoopNumber = 0).nudKp.Value = 12
+                f.btnOK.PerformClick()
+            End Sub)
+        Assert.Equal(12, ChipField(R.L0_KP))
+    End Sub
+
     <Fact>
     Public Sub SystemSettingsWritesTheSwitchingFrequency()
         Connect()
