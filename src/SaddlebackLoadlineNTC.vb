@@ -116,7 +116,4 @@ Public Class SaddlebackLoadlineNTC
         Me.Close()
     End Sub
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        SaddlebackLoadlineNTCHelp.Show()
-    End Sub
 End Class

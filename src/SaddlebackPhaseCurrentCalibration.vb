@@ -86,7 +86,7 @@ Public Class SaddlebackPhaseCurrentCalibration
 
         If TargetLoopNumber = 0 Then
             'Find the usable number of Phases
-            Dim Phase_Active_Max_Bits As Integer = 2 ^ (LOOP_1_PHASE_ACTIVE_MAX.Length())
+            Dim Phase_Active_Max_Bits As Integer = 2 ^ (LOOP_1_PHASE_ACTIVE_MAX.Length)
 
             'Read ICCMaxTrim
             ReadRegister(deviceIndex, LOOP_1_PHASE_ACTIVE_MAX_TRIM)
@@ -115,7 +115,7 @@ Public Class SaddlebackPhaseCurrentCalibration
 
         Else
             'Find the usable number of Phases
-            Dim Phase_Active_Max_Bits As Integer = 2 ^ (LOOP_2_PHASE_ACTIVE_MAX.Length())
+            Dim Phase_Active_Max_Bits As Integer = 2 ^ (LOOP_2_PHASE_ACTIVE_MAX.Length)
 
             'Read ICCMaxTrim
             ReadRegister(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX_TRIM)

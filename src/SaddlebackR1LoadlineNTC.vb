@@ -121,8 +121,4 @@ Public Class SaddlebackR1LoadlineNTC
         Me.Close()
     End Sub
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.Forms.SaddlebackR1LoadlineNTCHelp.Show()
-    End Sub
-
 End Class

@@ -7,10 +7,12 @@ Public Class AdapterTests
 
     Private ReadOnly previousSettings As String = Environment.GetEnvironmentVariable("BELBETIA_ADAPTER")
     Private ReadOnly previousOnlineMode As Boolean = GlobalVariables.OnlineMode
+    Private ReadOnly previousShowScanOption As Boolean = GlobalVariables.DoNotShowScanOptionAgain
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", previousSettings)
         GlobalVariables.OnlineMode = previousOnlineMode
+        GlobalVariables.DoNotShowScanOptionAgain = previousShowScanOption
     End Sub
 
     Private Const OneChip As String = "[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
@@ -58,17 +60,19 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
-    Public Sub ScanFindsExactlyTheChipsOfTheSettingsFile()
+    Public Sub AutoPopulateFindsExactlyTheChipsOfTheSettingsFile()
         Connect(OneChip &
-                "[chip]" & vbLf & "i2c = 0x31" & vbLf & "pmbus = 0x61" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf &
-                "[chip]" & vbLf & "i2c = 0x18" & vbLf & "pmbus = 0x5E, 0x5F" & vbLf & "product_id = 0x8D" & vbLf)
+                "[chip]" & vbLf & "i2c = 0x13" & vbLf & "pmbus = 0x54" & vbLf & "product_id = 'j'" & vbLf & "silicon = 1" & vbLf &
+                "[chip]" & vbLf & "i2c = 0x31" & vbLf & "pmbus = 0x61" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf)
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        Dim main As New MainForm
+        main.Show()
 
-        Assert.Equal(0, UsbCommandModule.I2cScanAddress(False))
+        main.tsbPopulateDevice.PerformClick()
 
-        Dim found = Enumerable.Range(0, 128).
-            Where(Function(a) UsbCommandModule.ScanBuffer(a) = 1 AndAlso UtilityModule.ValidPartNumber(a)).
-            Select(Function(a) Hex(a) & " " & IDtoPN(UsbCommandModule.ScanBuffer(128 + a), UsbCommandModule.ScanBuffer(512 + a)))
-        Assert.Equal({"12 IR35221", "18 XDPE162C5", "31 IR38064"}, found.ToArray())
+        Dim found = GlobalVariables.Device.Select(Function(d) d.PartNumber & " " & Hex(d.i2cAddress))
+        Assert.Equal({"IR38064 31", "IR35221R1 13", "IR35221 12"}, found.ToArray())
+        main.Close()
     End Sub
 
     <Fact>

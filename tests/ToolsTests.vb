@@ -2,17 +2,26 @@ Imports System.Diagnostics
 Imports System.Threading
 
 ''' <summary>
-''' The tools MainForm opens (issue 7), opened as MainForm's toolbar handlers open them, against the
-''' adapter stand-in with one IR38064 (Manhattan) chip: I2C 0x11, PMBus 0x51, OTP command at 0xB0.
+''' The tools MainForm opens (issue 7), each reached from MainForm against the adapter stand-in
+''' with one IR38064 (Manhattan) chip: I2C 0x11, PMBus 0x51.
 ''' </summary>
 Public Class ToolsTests
     Implements IDisposable
 
+    Private Shared ReadOnly AdapterFile As String = WriteAdapterFile()
     Private ReadOnly previousSettings As String = Environment.GetEnvironmentVariable("BELBETIA_ADAPTER")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", previousSettings)
     End Sub
+
+    Private Shared Function WriteAdapterFile() As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "tools-" & Guid.NewGuid().ToString("N") & ".ini")
+        IO.File.WriteAllLines(path, {
+            "[adapter]", "serial = usb4bl1", "part = 3", "revision = 1", "version = 59.0",
+            "[chip]", "name = IR38064", "i2c = 0x11", "pmbus = 0x51", "product_id = '4'", "silicon = 0", "registers = 256", "command_register = 0xB0"})
+        Return path
+    End Function
 
     Private Shared Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -23,37 +32,38 @@ Public Class ToolsTests
     End Sub
 
     ''' <summary>
-    ''' The board as Auto Populate leaves it: the stand-in's IR38064 with its loop answering.
+    ''' The program's window with the stand-in's chip populated (Auto Populate, scan option not
+    ''' asked: the user's "don't show again").
     ''' </summary>
-    Private Shared Sub StartBoard()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "tools-" & Guid.NewGuid().ToString("N") & ".ini")
-        IO.File.WriteAllLines(file, {
-            "[adapter]", "serial = usb4bl1", "part = 3", "revision = 1", "version = 59.0",
-            "[chip]", "name = IR38064", "i2c = 0x11", "pmbus = 0x51", "product_id = '4'", "silicon = 0",
-            "registers = 256", "command_register = 0xB0"})
-        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", file)
-        Xscale = 1
-        Yscale = 1
-        UsbCommandModule.InitializeUsbTimer()
+    Private Shared Function StartBoard() As MainForm
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", AdapterFile)
+        DoNotShowScanOptionAgain = True
+        SkipReservedAddresses = False
+        Dim main As New MainForm()
+        main.Show()
         Pump(Function() UsbOk)
-        Assert.True(UsbOk)
-        OnlineMode = True
-        Device.Clear()
-        Device.Add(New DeviceClass("IR38064"))
-        Device(0).i2cAddress = &H11
-        Device(0).DeviceText = "IR38064"
-        Device(0).LoopNumber(0).PMBusAddress = &H51
-        Device(0).LoopNumber(0).PMBusOK = 2
-        TotalDevice = 1
-        SelectedDeviceIndex = 0
-    End Sub
+        main.tsbPopulateDevice.PerformClick()
+        Pump(Function() TotalDevice = 1 AndAlso Device(0).LoopNumber(0).PMBusOK = 2)
+        Return main
+    End Function
 
     Private Shared Function Chip() As EmulatedChip
         Return EmulatedAdapter.Current.ChipAt(&H11)
     End Function
 
     ''' <summary>
-    ''' Runs open (which shows T, modal or not), then body on the shown form, then closes it.
+    ''' Logs in at the IC designer level through the login dialog, as a user would.
+    ''' </summary>
+    Private Shared Sub Login(ByVal main As MainForm)
+        WithForm(Of UserLevelForm)(Sub() main.tsbIRLogo.PerformClick(),
+                                   Sub(f)
+                                       f.txtPassword.Text = "mountain"
+                                       f.btnOK.PerformClick()
+                                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs open (a click that shows T, modal or not), then body on the shown form, then closes it.
     ''' </summary>
     Private Shared Sub WithForm(Of T As Form)(ByVal open As Action, ByVal body As Action(Of T))
         Dim done As Boolean = False
@@ -69,28 +79,25 @@ Public Class ToolsTests
                 Catch ex As Exception
                     failure = ex
                 End Try
-                f.Close()
+                If Not f.IsDisposed AndAlso f.Visible Then f.Close()
                 done = True
             End Sub
         timer.Start()
-        Try
-            open()
-            Pump(Function() done, 60000)
-        Finally
-            timer.Dispose()
-        End Try
+        open()
+        Pump(Function() done, 60000)
+        timer.Dispose()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         Assert.True(done, GetType(T).Name & " did not open")
     End Sub
 
     <Fact>
     Public Sub ProgrammerProgramsAndVerifiesTheUserSection()
-        StartBoard()
+        Dim main As MainForm = StartBoard()
         WithForm(Of MultiDeviceProgrammer)(
-            Sub() Call New MultiDeviceProgrammer().ShowDialog(),
+            Sub() main.btnProgrammer.PerformClick(),
             Sub(f)
                 Dim row As ProgrammingListUC = f.SplitContainer1.Panel1.Controls.OfType(Of ProgrammingListUC)().Single()
-                ' The configuration file as the row loads it: one value per user register
+                ' The configuration file as the row loads it: "addr value" pairs
                 With ManhattanRegisterList.Manhattan
                     For a As Integer = .MtpUserStart To .MtpUserEnd
                         ConfigFile(0).Buffer(a) = Hex(a Xor &H5A).PadLeft(2, "0"c)
@@ -104,13 +111,15 @@ Public Class ToolsTests
                 Assert.Equal(Color.LightGreen, row.lblUserVerify.BackColor)
                 Assert.Equal(CByte(&H72 Xor &H5A), Chip().Memory(&H72))
             End Sub)
+        main.Close()
     End Sub
 
     <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in the form's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
     Public Sub SequencingWritesTheLoopTimesToTheChip()
-        StartBoard()
+        Dim main As MainForm = StartBoard()
+        Login(main)
         WithForm(Of SequencingForm)(
-            Sub() Call New SequencingForm().Show(),
+            Sub() main.tsbSequencing.PerformClick(),
             Sub(f)
                 Dim row As LoopSeqUC = f.SplitContainer1.Panel1.Controls.OfType(Of DeviceSeqUC)().Single().LoopSeq(0)
                 row.nudTonDelay.Value = 7
@@ -121,52 +130,59 @@ Public Class ToolsTests
                 Assert.Equal(7, Chip().Peek(Chip().Slot(0, &H60)))
                 Assert.Equal(3, Chip().Peek(Chip().Slot(0, &H61)))
             End Sub)
+        main.Close()
     End Sub
 
     <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in the form's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
     Public Sub VoutSetsVoutCommandOnTheChip()
-        StartBoard()
+        Dim main As MainForm = StartBoard()
+        Login(main)
         WithForm(Of VoutForm)(
-            Sub() Call New VoutForm().Show(),
+            Sub() main.tsbVout.PerformClick(),
             Sub(f)
                 Dim row As LoopVoutUC = f.SplitContainer1.Panel1.Controls.OfType(Of DeviceVoutUC)().Single().LoopVout(0)
                 row.nudVout.Value = 1.2D
                 row.chkShow.Checked = True
                 f.btnSetVout.PerformClick()
 
-                ' 1.2 V at exponent -8 is 307 = &H133
+                ' 1.2 V at exponent -8: 307 = &H133
                 Assert.Equal(&H33, Chip().Peek(Chip().Slot(0, &H21)))
                 Assert.Equal(&H1, Chip().Peek(Chip().Slot(0, &H21) + 1))
             End Sub)
+        main.Close()
     End Sub
 
     <Fact>
     Public Sub BusScanListsTheStandInsAddresses()
-        StartBoard()
+        Dim main As MainForm = StartBoard()
         WithForm(Of i2cBusForm)(
-            Sub() Call New i2cBusForm().Show(),
+            Sub() main.tsbI2CBus.PerformClick(),
             Sub(f)
                 f.chkSkipReserved.Checked = False
                 f.btnScan.PerformClick()
                 Assert.Equal({"0x11", "0x51"}, f.lstAddress.Items.Cast(Of String)().ToArray())
             End Sub)
+        main.Close()
     End Sub
 
     <Fact>
     Public Sub Crc8CalculatorGivesThePecOfAFrame()
+        Dim main As MainForm = StartBoard()
         WithForm(Of CRC8Check)(
-            Sub() Call New CRC8Check().Show(),
+            Sub() main.tsbCRC8Calculator.PerformClick(),
             Sub(f)
                 ' Write byte to 0x5A: address B4, OPERATION 01, data 80
                 f.txtData.Text = "B4 01 80"
                 f.btnCalculate.PerformClick()
                 Assert.Equal("0xDD", f.lblCRC.Text)
             End Sub)
+        main.Close()
     End Sub
 
     <Fact>
     Public Sub ComparatorShowsTheOneRegisterThatDiffers()
-        StartBoard()
+        Dim main As MainForm = StartBoard()
+        SelectedDeviceIndex = 0
         WithForm(Of ListViewConfigComparator)(
             Sub() Call New ListViewConfigComparator().Show(),
             Sub(f)
@@ -182,6 +198,7 @@ Public Class ToolsTests
                 Assert.Single(rows)
                 Assert.StartsWith("0x0030", rows(0).Text)
             End Sub)
+        main.Close()
     End Sub
 
     Private Shared Function ListViews(ByVal parent As Control) As List(Of ListView)
