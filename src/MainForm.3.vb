@@ -100,9 +100,9 @@ Partial Public Class MainForm
                                 Case "SugarloafR1"
                                     ErrCode = i2cWriteSugarloafR1Device()
                                 Case "Saddleback"
-                                    ErrCode = i2cWriteSugarloafR1Device()
+                                    ErrCode = i2cWriteSaddlebackDevice()
                                 Case "SaddlebackR1"
-                                    ErrCode = i2cWriteSugarloafR1Device()
+                                    ErrCode = i2cWriteSaddlebackDevice()
                                 Case "Rangeley"
                                     ErrCode = i2cWriteRangeleyDevice()
                             End Select

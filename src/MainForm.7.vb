@@ -283,12 +283,9 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tsmSVIDSniffer_Click(sender As Object, e As EventArgs) Handles tsmSvidSniffer.Click
-        If UsbCommandModule.DonglePN = "SVID002" Then
-            Dim frm As New SVIDSniffer
-            frm.Show()
-        Else
-            MsgBox("You need an SVID002 dongle to use this feature.")
-        End If
+        ' The sniffer dongle reports the type "sniffer" and no part number; the form's Start checks it.
+        Dim frm As New SVIDSniffer
+        frm.Show()
     End Sub
 
     Private Sub tsbfrmLanletraSvi2_Click(sender As System.Object, e As System.EventArgs) Handles tsmLanletraSvi2Emulator.Click

@@ -10,6 +10,7 @@ Public Class SaddlebackDesignToolsUC
         AddTile("Loadline / NTC", "Loadline, current sense and thermal compensation", My.Resources.Resources.Loadline_NTC, Color.FromArgb(0, 100, 50), Function() New SaddlebackLoadlineNTC)
         AddTile("Offset", "Vout, current and temperature offsets", My.Resources.Resources.Offset, Color.FromArgb(59, 123, 147), Function() New SaddlebackOffset)
         AddTile("Device Mode", "PMBus or AVS control per loop", My.Resources.Resources.Mode, Color.FromArgb(177, 35, 48), Function() New SaddlebackDeviceMode)
+        AddTile("Protection", "Fault thresholds and responses", My.Resources.Resources.Protection, Color.FromArgb(88, 23, 109), Function() New SaddlebackProtection)
         AddTile("Power Saving", "Phase shedding and diode emulation", My.Resources.Resources.PowerSaving, Color.FromArgb(43, 56, 143), Function() New SaddlebackPowerSaving, True)
         AddTile("Phase Current Calibration", "Calibrate phase and loop current sense with a load tester", My.Resources.Resources.UTcheck, Color.FromArgb(43, 56, 143), Function() New SaddlebackPhaseCurrentCalibration, True)
     End Sub

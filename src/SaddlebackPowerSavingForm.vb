@@ -65,7 +65,7 @@ Partial Public Class SaddlebackPowerSaving
         tssMessage.BackColor = Color.White
     End Sub
 
-    Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         UpdateRegister()
     End Sub
 
@@ -73,16 +73,16 @@ Partial Public Class SaddlebackPowerSaving
     ''' OK writes and then closes. Cancel closes without writing, so changes made since the last
     ''' Apply are never sent.
     ''' </summary>
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         UpdateRegister()
         Me.Close()
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         HelpNegativeCurrent.Show()
     End Sub
 
@@ -157,13 +157,13 @@ Partial Public Class SaddlebackPowerSaving
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
-    Private Sub tkbLoop2Phase2Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase2Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase2Delta.Scroll
         lblLoop2Phase2Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value) * 2).ToString & " A"
         lblLoop2Phase3Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value) * 2).ToString & " A"
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
-    Private Sub tkbLoop2Phase3Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase3Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase3Delta.Scroll
         lblLoop2Phase3Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value) * 2).ToString & " A"
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
         ' This copies the phase-3 delta into the phase-4 bar. Assigning Value raises no Scroll
@@ -171,7 +171,7 @@ Partial Public Class SaddlebackPowerSaving
         tkbLoop2Phase4Delta.Value = tkbLoop2Phase3Delta.Value
     End Sub
 
-    Private Sub tkbLoop2Phase4Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase4Delta_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase4Delta.Scroll
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
@@ -213,7 +213,7 @@ Partial Public Class SaddlebackPowerSaving
         lblLoop1DeThresh.Text = (nudLoop1DeThresh.Value * 4).ToString & " mV"
     End Sub
 
-    Private Sub nudLoop1LeTh_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub nudLoop1LeTh_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLoop1LeTh.ValueChanged
         ' Code 15 is treated as off. Other codes are offset by two before scaling, so 0 shows 8 mV
         ' and 14 shows 64 mV.
         If nudLoop1LeTh.Value = 15 Then
@@ -273,7 +273,7 @@ Partial Public Class SaddlebackPowerSaving
     ''' space, the substring is empty and CSng throws. Parsing and Format both follow the current
     ''' culture, so the decimal separator round-trips.
     ''' </summary>
-    Private Sub chkLoop1DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkLoop1DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLoop1DoubleDEPulseWidth.CheckedChanged
         Dim tmp As Single
         If chkLoop1DoubleDEPulseWidth.Checked Then
             tmp = CSng(lblLoop1DePw.Text.Substring(0, lblLoop1DePw.Text.IndexOf(" ") + 1)) * 2
@@ -287,7 +287,7 @@ Partial Public Class SaddlebackPowerSaving
     ''' <summary>
     ''' This works the same way as the loop 1 toggle, with the same requirement on the label text.
     ''' </summary>
-    Private Sub chkLoop2DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkLoop2DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLoop2DoubleDEPulseWidth.CheckedChanged
         Dim tmp As Single
         If chkLoop2DoubleDEPulseWidth.Checked Then
             tmp = CSng(lblLoop2DePw.Text.Substring(0, lblLoop2DePw.Text.IndexOf(" ") + 1)) * 2

@@ -88,7 +88,7 @@ Partial Public Class SaddlebackProtection
             returnVal = 128 'Vin OV Response
         End If
 
-        UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L0_CMD_VIN_OV_FAULT_LIMIT, returnVal)
+        UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L0_CMD_VIN_OV_FAULT_RESPONSE, returnVal)
 
         If cboVin2OVResponse.SelectedIndex = 0 Then
             returnVal = 0
@@ -96,7 +96,7 @@ Partial Public Class SaddlebackProtection
             returnVal = 128 'Vin OV Response
         End If
 
-        UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L1_CMD_VIN_OV_FAULT_LIMIT, returnVal)
+        UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L1_CMD_VIN_OV_FAULT_RESPONSE, returnVal)
 
         ' The OV trackbars count in 1/16 V steps, so the count itself becomes the mantissa.
         encodePmbValue(85, CSng(trkVin1OVFaultLimit.Value / 16), lowByte, highByte)

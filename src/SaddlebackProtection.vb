@@ -5,7 +5,7 @@ Partial Public Class SaddlebackProtection
 	''' Restore must finish before the summary is read. Any step added here that depends on the
 	''' protection combo boxes belongs after RestoreSettings.
 	''' </summary>
-	Private Sub ProtectionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub ProtectionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' Settings are restored before the summary is built, so the summary shows the saved
 		' thresholds and enables rather than the controls' initial values.
 		RestoreSettings()

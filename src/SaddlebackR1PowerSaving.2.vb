@@ -73,7 +73,7 @@ Partial Public Class SaddlebackR1PowerSaving
         End If
     End Sub
 
-    Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         UpdateRegister()
     End Sub
 
@@ -81,16 +81,16 @@ Partial Public Class SaddlebackR1PowerSaving
     ''' OK writes the registers and then closes. Cancel closes without writing, so edits not already
     ''' applied never reach the device.
     ''' </summary>
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         UpdateRegister()
         Me.Close()
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         HelpNegativeCurrent.Show()
     End Sub
 
@@ -164,20 +164,20 @@ Partial Public Class SaddlebackR1PowerSaving
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
-    Private Sub tkbLoop2Phase2Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase2Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase2Delta.Scroll
         lblLoop2Phase2Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value) * 2).ToString & " A"
         lblLoop2Phase3Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value) * 2).ToString & " A"
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
-    Private Sub tkbLoop2Phase3Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase3Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase3Delta.Scroll
         lblLoop2Phase3Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value) * 2).ToString & " A"
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
         ' The phase 4 bar follows the phase 3 step. Setting Value from code does not raise Scroll.
         tkbLoop2Phase4Delta.Value = tkbLoop2Phase3Delta.Value
     End Sub
 
-    Private Sub tkbLoop2Phase4Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tkbLoop2Phase4Delta_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tkbLoop2Phase4Delta.Scroll
         lblLoop2Phase4Delta.Text = ((tkbLoop2Phase1Thresh.Value + tkbLoop2Phase2Delta.Value + tkbLoop2Phase3Delta.Value + tkbLoop2Phase4Delta.Value) * 2).ToString & " A"
     End Sub
 
@@ -220,7 +220,7 @@ Partial Public Class SaddlebackR1PowerSaving
         lblLoop1DeThresh.Text = (nudLoop1DeThresh.Value * 4).ToString & " mV"
     End Sub
 
-    Private Sub nudLoop1LeTh_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub nudLoop1LeTh_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLoop1LeTh.ValueChanged
         ' A code of 15 turns the function off. Any other code shows (code + 2) * 4 mV, so 0 shows
         ' 8 mV and 14 shows 64 mV.
         If nudLoop1LeTh.Value = 15 Then
@@ -284,7 +284,7 @@ Partial Public Class SaddlebackR1PowerSaving
         lblLoop2NiThresh.Text = (nudLoop2NiThresh.Value * 0.25).ToString & " A"
     End Sub
 
-    Private Sub chkLoop1DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkLoop1DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLoop1DoubleDEPulseWidth.CheckedChanged
         If (chkLoop1DoubleDEPulseWidth.Checked) Then
             ' This scales the value already shown instead of recomputing it from the pulse-width
             ' code. The label text must begin with the number followed by a space, as the
@@ -298,7 +298,7 @@ Partial Public Class SaddlebackR1PowerSaving
         End If
     End Sub
 
-    Private Sub chkLoop2DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkLoop2DoubleDEPulseWidth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLoop2DoubleDEPulseWidth.CheckedChanged
         If (chkLoop2DoubleDEPulseWidth.Checked) Then
             ' Loop 2 reads its label back in the same way. The text must start with the number and
             ' a space, and the shown value is doubled or halved to match the box.

@@ -1,7 +1,7 @@
 Partial Public Class SaddlebackR1Protection
     Inherits System.Windows.Forms.Form
 
-    Private Sub ProtectionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ProtectionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Settings must be restored before the summary is built, or the summary would show the
         ' controls' initial values instead of the saved ones.
         RestoreSettings()

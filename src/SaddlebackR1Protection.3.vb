@@ -75,13 +75,13 @@ Partial Public Class SaddlebackR1Protection
         Else
             tmpReg = 128
         End If
-        UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_VIN_OV_FAULT_LIMIT, tmpReg)
+        UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_VIN_OV_FAULT_RESPONSE, tmpReg)
         If cboVin2OVResponse.SelectedIndex = 0 Then
             tmpReg = 0
         Else
             tmpReg = 128
         End If
-        UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_VIN_OV_FAULT_LIMIT, tmpReg)
+        UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_VIN_OV_FAULT_RESPONSE, tmpReg)
         ' Same round trip in 1/16 V steps: a trackbar value of 200 is 12.5 V, sent as low byte 200
         ' and high byte 0xE0.
         encodePmbValue(85, trkVin1OVFaultLimit.Value / 16, tmpReg, tmpWordReg)

@@ -1,27 +1,28 @@
 ''' <summary>
-''' Loadline settings of one SugarloafR0 loop (0 or 1): VOUT_DROOP and the loadline bandwidth code
-''' from the registers, and the current sense inputs kept in LoopNumber(loop).
+''' Loadline settings of one SugarloafR0 loop (0 or 1), on EvsanorLoadlineNtcUC's controls:
+''' VOUT_DROOP and loadline_bw from the registers, the current sense inputs kept in LoopNumber(loop).
+''' SugarloafR0LoadlineNTC writes no temperature offset, so that box is hidden.
 ''' </summary>
 Public Class SugarloafR0LoadlineNtcUC
+    Inherits EvsanorLoadlineNtcUC
 
     Public Sub New(ByVal loopNo As Integer)
-        ' This call is required by the designer.
-        InitializeComponent()
-
-        Dim r As SugarloafR0RegisterClass = SugarloafR0RegisterList.SugarloafR0
-        With Device(SelectedDeviceIndex)
-            If loopNo = 0 Then
-                ShowField(nudLoadline, r.L0_CMD_VOUT_DROOP)
-                ShowField(nudLoadlineBW, r.L0_LOADLINE_BW)
-            Else
-                ShowField(nudLoadline, r.L1_CMD_VOUT_DROOP)
-                ShowField(nudLoadlineBW, r.L1_LOADLINE_BW)
-            End If
-            If .LoopNumber(loopNo).cboCsen < cboCsen.Items.Count Then cboCsen.SelectedIndex = .LoopNumber(loopNo).cboCsen
-            SetValue(nudInductor, .LoopNumber(loopNo).nudInductor)
-            SetValue(nudDCR, .LoopNumber(loopNo).nudDCR)
-            radDcr.Checked = .LoopNumber(loopNo).radDcr
-            radRdsOn.Checked = Not .LoopNumber(loopNo).radDcr
+        MyBase.New()
+        lblTcOffset.Visible = False
+        nudTcOffset.Visible = False
+        If loopNo = 0 Then
+            ShowField(nudLoadline, SugarloafR0.L0_CMD_VOUT_DROOP)
+            ShowField(nudLoadlineBW, SugarloafR0.L0_LOADLINE_BW)
+        Else
+            ShowField(nudLoadline, SugarloafR0.L1_CMD_VOUT_DROOP)
+            ShowField(nudLoadlineBW, SugarloafR0.L1_LOADLINE_BW)
+        End If
+        With Device(SelectedDeviceIndex).LoopNumber(loopNo)
+            If .cboCsen < cboCsen.Items.Count Then cboCsen.SelectedIndex = .cboCsen
+            SetValue(nudInductor, .nudInductor)
+            SetValue(nudDCR, .nudDCR)
+            radDcr.Checked = .radDcr
+            radRdsOn.Checked = Not .radDcr
         End With
     End Sub
 

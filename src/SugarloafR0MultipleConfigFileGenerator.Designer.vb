@@ -84,7 +84,7 @@ Partial Class SugarloafR0MultipleConfigFileGenerator
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "SugarloafR0 Multiple Config File Generator"
+        Me.Text = "Multiple Config File Generator"
         Me.Controls.Add(Me.lblHeader)
         Me.Controls.Add(Me.pnlConfigFiles)
         Me.Controls.Add(Me.btnGenerate)

@@ -199,7 +199,7 @@ Partial Module UtilityModule
         Dim RegIdx As Integer
         Dim Family As String
 
-        Dim EvsanorSelector As New EvsanorMicFileSelector
+        Dim EvsanorSelector As New SugarloafR1MicFileSelector
         Dim MapFileMultiContent(15, 3071) As String
         Dim MultiImageIndex As Integer
         Dim MultiImageCRC32 As String

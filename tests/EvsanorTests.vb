@@ -64,9 +64,47 @@ Public Class EvsanorTests
         Return user
     End Function
 
+    ''' <summary>The header texts of a tile tab's tiles.</summary>
+    Private Shared Function Tiles(menu As TileMenuUC) As String()
+        Return menu.Controls.OfType(Of PictureBox).Select(Function(p) p.Controls.OfType(Of Label).First.Text).ToArray
+    End Function
+
+    Private Shared Function DevicePanel(frm As MainForm) As Panel
+        Return CType(GetType(MainForm).GetField("pnlDevice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), Panel)
+    End Function
+
     Private Shared Function TabControlOf(Of T As Control)(deviceControl As Control, tabName As String) As T
         Return deviceControl.Controls.OfType(Of TabControl).First.TabPages(tabName).Controls.OfType(Of T).First
     End Function
+
+    <Fact>
+    Public Sub MainFormShowsTheDeviceControlOfEachFamilyWithEveryScreen()
+        Connect("IR35221", &H12)
+        Device.Clear() : TotalDevice = 0 : Board = New BoardClass()
+        DoNotShowScanOptionAgain = True
+        CheckBoardStatus = True
+        Dim frm As New MainForm
+        frm.Show()
+        frm.tsbPopulateDevice.PerformClick()
+        ' The board status poll marks the chips ready.
+        Dim until As Date = Now.AddSeconds(10)
+        While Device.Any(Function(d) d.i2cOK <> 2) AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Dim nodes = frm.trvDeviceMgr.Nodes(0).Nodes.Cast(Of TreeNode).ToList
+        For Each part In {"IR35221", "IR35221R1"}
+            frm.trvDeviceMgr.SelectedNode = nodes(Device.FindIndex(Function(d) d.PartNumber = part))
+            Application.DoEvents()
+            Dim deviceControl As Control = DevicePanel(frm).Controls(0)
+            Assert.IsType(If(part = "IR35221", GetType(EvsanorDeviceUC), GetType(EvsanorR1DeviceUC)), deviceControl)
+            Assert.IsAssignableFrom(Of EvsanorRegisterMapUC)(TabControlOf(Of RegisterMapGridUC)(deviceControl, "tabRegisterMap"))
+            Assert.Contains("Protection", Tiles(TabControlOf(Of TileMenuUC)(deviceControl, "tabDesignTools")))
+            Assert.Contains("Security", Tiles(TabControlOf(Of TileMenuUC)(deviceControl, "tabUtilities")))
+        Next
+        Assert.Contains("System Settings", Tiles(TabControlOf(Of TileMenuUC)(DevicePanel(frm).Controls(0), "tabDesignTools")))
+        frm.Close()
+    End Sub
 
     <Fact>
     Public Sub RegisterMapWritesAFieldToTheChip()
@@ -171,6 +209,15 @@ Public Class EvsanorTests
     End Sub
 
     <Fact>
+    Public Sub OffsetFormWritesTheIoutOffsetAsLinear11()
+        Dim chip = Connect("IR35221R1", &H13)
+        Dim form = Shown(New EvsanorR1Offset)
+        form.nudLoop1IoutOffset.Value = 1.5D
+        form.btnOK.PerformClick()
+        Assert.Equal(&HF006, chip.Memory(chip.Slot(0, &H39) + 1) * 256 + chip.Memory(chip.Slot(0, &H39)))
+    End Sub
+
+    <Fact>
     Public Sub ProtectionFormOpensWithTheDeviceValuesAndKeepsTheVinOvResponse()
         Dim chip = Connect("IR35221R1", &H13)
         Poke(chip, EvsanorR1.L0_CMD_OT_FAULT_LIMIT, 110)
@@ -196,6 +243,22 @@ Public Class EvsanorTests
         SetValue(pid.nudKp, 10)
         pid.btnLoadPID.PerformClick()
         Assert.Equal(40D, pid.nudKp.Value)
+    End Sub
+
+    <Fact>
+    Public Sub PhaseCurrentCalibrationOfAnR1DeviceDrivesTheLoad()
+        Dim chip = Connect("IR35221R1", &H13)
+        Dim polling As Boolean = CheckBoardStatus
+        Dim form = Shown(New EvsanorR1PhaseCurrentCalibration)
+        Dim no = Answer("No")
+        form.btnCalibratePhaseCurrent.PerformClick()
+        no.Stop()
+        CheckBoardStatus = polling
+        Assert.Contains("Connection successful!", form.txtCalibratePhaseCurrentsOutput.Text)
+        Assert.Contains("User cancelled", form.txtCalibratePhaseCurrentsOutput.Text)
+        Dim response As String = ""
+        Assert.Equal(0UL, GeneralAccess("0 Read Load", response, 127))
+        Assert.Equal("Off", response)
     End Sub
 
     <Fact>

@@ -237,7 +237,7 @@ Public Class RangeleyTests
         Assert.Equal(5, ChipField(R.LOOP_1_PHASE1_THRESH))
     End Sub
 
-    <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in RangeleyPIDUC's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
+    <Fact>
     Public Sub PidWritesTheLoopGains()
         Connect()
         OpenDesignTool(Of RangeleyPID)(DeviceControl(), "PID",

@@ -225,4 +225,21 @@ Public Class SvidTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub RegisterToolWritesAnSvidRegisterInSixFrames()
+        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        Dim frm As New SvidRegMapControls
+        frm.Show()
+        frm.txtByteAddress.Text = "12"
+        frm.txtByteData.Text = "5A"
+        frm.btnSvidWrite.PerformClick()
+
+        ' Frames 1, 3 and 5 carry the register address high byte, low byte, then the data.
+        Dim data = Function(frame As Integer) ((adapter.FpgaFrames(frame * 9 + 1) And &HF) << 4) Or (adapter.FpgaFrames(frame * 9) >> 4)
+        Assert.Equal({&H0, &H12, &H5A}, {data(1), data(3), data(5)})
+        Assert.Equal(5, CInt(adapter.FpgaRegisters(&HE)))
+        Assert.Equal(1, CInt(adapter.FpgaRegisters(&HA)))
+        frm.Close()
+    End Sub
+
 End Class

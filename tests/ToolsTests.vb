@@ -114,7 +114,7 @@ Public Class ToolsTests
         main.Close()
     End Sub
 
-    <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in the form's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
+    <Fact>
     Public Sub SequencingWritesTheLoopTimesToTheChip()
         Dim main As MainForm = StartBoard()
         Login(main)
@@ -133,7 +133,7 @@ Public Class ToolsTests
         main.Close()
     End Sub
 
-    <Fact(Skip:="Mono's DataVisualization throws NotImplementedException in the form's Chart (InitializeComponent); un-skip once Charting has a working stand-in")>
+    <Fact>
     Public Sub VoutSetsVoutCommandOnTheChip()
         Dim main As MainForm = StartBoard()
         Login(main)

@@ -1,0 +1,262 @@
+Imports System.IO
+Imports System.Runtime.CompilerServices
+Imports Xunit
+
+''' <summary>
+''' Saddleback (IR35223 at 0x14) and SaddlebackR1 (IR35219 at 0x15) screens as their device controls
+''' open them, against the adapter stand-in's chips (stubs/adapter.ini); then the rules those jobs rest on.
+''' </summary>
+Public Class SaddlebackTests
+
+    ''' <summary>Connects the stand-in adapter, makes partNumber the only, selected device and reads it.</summary>
+    Private Shared Function Connect(partNumber As String, address As Byte, <CallerFilePath> Optional source As String = "") As EmulatedChip
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Path.Combine(Path.GetDirectoryName(source), "..", "stubs", "adapter.ini"))
+        UsbCommandModule.InitializeUsbTimer()
+        WaitFor(Function() UsbOk)
+        Dim chip As EmulatedChip = EmulatedAdapter.Current.ChipAt(address)
+        Array.Clear(chip.Memory, 0, chip.Memory.Length)
+        OnlineMode = True
+        Xscale = 1 : Yscale = 1
+        Device.Clear()
+        Dim dev As New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2}
+        dev.LoopNumber(0).PMBusAddress = address + &H42
+        dev.LoopNumber(1).PMBusAddress = address + &H43
+        Device.Add(dev)
+        TotalDevice = 1
+        SelectedDeviceIndex = 0
+        Return chip
+    End Function
+
+    Private Shared Function Word(chip As EmulatedChip, register As stRegisterList) As Integer
+        Dim value As Integer = chip.Memory(register.Address + 1) * 256 + chip.Memory(register.Address)
+        Return (value >> (16 - register.Offset - register.Length)) And (2 ^ register.Length - 1)
+    End Function
+
+    Private Shared Sub Poke(chip As EmulatedChip, register As stRegisterList, value As Integer)
+        Dim shift As Integer = 16 - register.Offset - register.Length
+        Dim mask As Integer = (2 ^ register.Length - 1) << shift
+        Dim w As Integer = (chip.Memory(register.Address + 1) * 256 + chip.Memory(register.Address) And Not mask) Or (value << shift)
+        chip.Memory(register.Address) = CByte(w And &HFF)
+        chip.Memory(register.Address + 1) = CByte(w >> 8)
+    End Sub
+
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(10)
+        While Not condition() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(condition())
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    ''' <summary>The device control MainForm shows for the selected node, on a shown form.</summary>
+    Private Shared Function Shown(Of T As Control)(uc As T) As T
+        Dim host As New Form With {.Size = New Size(900, 700)}
+        host.Controls.Add(uc)
+        host.Show()
+        Application.DoEvents()
+        Return uc
+    End Function
+
+    ''' <summary>Clicks the tab tabName of the device control and the tile whose header reads tile.</summary>
+    Private Shared Sub ClickTile(deviceControl As Control, tabName As String, tile As String)
+        Dim tabs = Descendants(deviceControl).OfType(Of TabControl).First
+        tabs.SelectedTab = tabs.TabPages(tabName)
+        Application.DoEvents()
+        Dim label = Descendants(tabs.TabPages(tabName)).OfType(Of Label).First(Function(l) l.Text = tile)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(label, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Clicks a tile; user acts on the dialog of type T it opens, as a user would, and closes it.</summary>
+    Private Shared Sub Open(Of T As Form)(deviceControl As Control, tabName As String, tile As String, user As Action(Of T))
+        Dim seen As Boolean = False
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim frm = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                   If frm Is Nothing Then Exit Sub
+                                   timer.Stop()
+                                   seen = True
+                                   Try
+                                       user(frm)
+                                   Finally
+                                       If frm.Visible Then frm.Close()
+                                   End Try
+                               End Sub
+        timer.Start()
+        ClickTile(deviceControl, tabName, tile)
+        timer.Stop()
+        Assert.True(seen)
+    End Sub
+
+    ''' <summary>Answers the next message box with the button of the given text.</summary>
+    Private Shared Function Answer(buttonText As String) As Timer
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
+                                      Dim b = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
+                                      If b IsNot Nothing Then b.PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        Return user
+    End Function
+
+    ' ---- jobs ----
+
+    <Fact>
+    Public Sub MainFormShowsTheDeviceControlOfEachFamily()
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Nothing)
+        UsbCommandModule.InitializeUsbTimer()
+        WaitFor(Function() Not UsbOk)
+        Device.Clear() : TotalDevice = 0 : SelectedDeviceIndex = 0
+        Board = New BoardClass()
+        Dim frm As New MainForm
+        frm.Show()
+        Try
+            Dim login As New Timer With {.Interval = 50}
+            AddHandler login.Tick, Sub()
+                                       For Each f In Application.OpenForms.OfType(Of UserLevelForm).ToList
+                                           login.Stop()
+                                           f.txtPassword.Text = "MOUNTAIN"
+                                           f.btnOK.PerformClick()
+                                       Next
+                                   End Sub
+            login.Start()
+            frm.tsbIRLogo.PerformClick()
+            frm.tsmIR35223.PerformClick()
+            frm.tsmIR35219.PerformClick()
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes("Board").Nodes(0)
+            Application.DoEvents()
+            Assert.Single(Descendants(frm).OfType(Of SaddlebackDeviceUC))
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes("Board").Nodes(1)
+            Application.DoEvents()
+            Assert.Equal({"Saddleback", "SaddlebackR1"}, Device.Select(Function(d) d.Family).ToArray)
+            Assert.Single(Descendants(frm).OfType(Of SaddlebackR1DeviceUC))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AtaShowsAndWritesTheLoopSettings()
+        Dim chip = Connect("IR35223", &H14)
+        Poke(chip, Saddleback.L0_FC_HTH, 5)
+        i2cReadSaddlebackDevice()
+        Open(Of SaddlebackATA)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "ATA",
+            Sub(f)
+                Dim loop1 = f.Controls.OfType(Of SaddlebackATAUC).First
+                Assert.Equal(5D, loop1.nudFcHth.Value)
+                loop1.nudFcP.Value = 3
+                f.btnOK.PerformClick()
+            End Sub)
+        Assert.Equal(3, Word(chip, Saddleback.L0_P_BOOST))
+        Assert.Equal(5, Word(chip, Saddleback.L0_FC_HTH))
+    End Sub
+
+    <Fact>
+    Public Sub LoadlineShowsAndWritesTheLoopSettings()
+        Dim chip = Connect("IR35219", &H15)
+        Poke(chip, SaddlebackR1.L1_TC_OFFSET, 6)
+        i2cReadSaddlebackR1Device()
+        Open(Of SaddlebackR1LoadlineNTC)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Loadline / NTC",
+            Sub(f)
+                Dim loops = f.Controls.OfType(Of SaddlebackR1LoadlineNtcUC).ToArray
+                Assert.Equal(6D, loops(1).nudTcOffset.Value)
+                loops(0).nudLoadlineBW.Value = 9
+                f.btnApply.PerformClick()
+            End Sub)
+        Assert.Equal(9, Word(chip, SaddlebackR1.L0_LOADLINE_BW))
+        Assert.Equal(6, Word(chip, SaddlebackR1.L1_TC_OFFSET))
+    End Sub
+
+    <Fact>
+    Public Sub ProtectionOpensWithTheDeviceValuesAndKeepsTheVinOvResponse()
+        Dim chip = Connect("IR35223", &H14)
+        Poke(chip, Saddleback.L0_CMD_OT_FAULT_LIMIT, 110)
+        chip.Memory(&H600 + 2 * &H55) = &HC0 : chip.Memory(&H600 + 2 * &H55 + 1) = &HE0
+        i2cReadSaddlebackDevice()
+        Open(Of SaddlebackProtection)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "Protection",
+            Sub(f)
+                Assert.Equal(110, f.trkLoop1MaxTemp.Value)
+                Assert.Equal("110 C", f.lblL1OTP.Text)
+                f.cboVin1OVResponse.SelectedIndex = 1
+                f.btnApply.PerformClick()
+            End Sub)
+        Assert.Equal(&H80, Word(chip, Saddleback.L0_CMD_VIN_OV_FAULT_RESPONSE))
+        Assert.Equal(&HE0C0, chip.Memory(&H600 + 2 * &H55 + 1) * 256 + chip.Memory(&H600 + 2 * &H55))
+        Assert.Equal(110, Word(chip, Saddleback.L0_CMD_OT_FAULT_LIMIT))
+    End Sub
+
+    <Fact>
+    Public Sub PowerSavingOpensWithTheDeviceValuesAndWritesThem()
+        Dim chip = Connect("IR35219", &H15)
+        Poke(chip, SaddlebackR1.L0_LE_TH, 3)
+        Poke(chip, SaddlebackR1.LOOP_1_PHASE1_THRESH, 4)
+        i2cReadSaddlebackR1Device()
+        Open(Of SaddlebackR1PowerSaving)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Power Saving",
+            Sub(f)
+                Assert.Equal(3D, f.nudLoop1LeTh.Value)
+                Assert.Equal("8 A", f.lblLoop1Phase1Thresh.Text)
+                f.chkLoop2AutoPsMode.Checked = True
+                f.btnApply.PerformClick()
+            End Sub)
+        Assert.Equal(1, Word(chip, SaddlebackR1.L1_AUTO_PS_MODE))
+        Assert.Equal(3, Word(chip, SaddlebackR1.L0_LE_TH))
+    End Sub
+
+    <Fact>
+    Public Sub SecurityWritesTheProtectionAndRefusesLockForeverWithoutOverride()
+        Dim chip = Connect("IR35219", &H15)
+        Open(Of SaddlebackR1Security)(Shown(New SaddlebackR1DeviceUC), "tabUtilities", "Security",
+            Sub(f)
+                f.radReadConfiguration.Checked = True
+                f.btnApply.PerformClick()
+                f.radWriteLockForever.Checked = True
+                Dim ok = Answer("OK")
+                f.btnApply.PerformClick()
+                ok.Stop()
+            End Sub)
+        Assert.Equal(1, Word(chip, SaddlebackR1.READ_PROTECT_SECTION))
+        Assert.Equal(0, Word(chip, SaddlebackR1.WRITE_PROTECT_MODE))
+    End Sub
+
+    <Fact>
+    Public Sub ComparatorMarksTheDifferingWords()
+        Connect("IR35223", &H14)
+        Open(Of SaddlebackComparator)(Shown(New SaddlebackDeviceUC), "tabUtilities", "Comparator",
+            Sub(f)
+                Dim sides = f.Controls.OfType(Of SaddlebackComparatorUC).ToArray
+                Dim regs = Enumerable.Repeat("00", 3072).ToArray
+                sides(0).ShowMap(regs)
+                regs(&H22) = "01"
+                sides(1).ShowMap(regs)
+                f.btnCompare.PerformClick()
+                Assert.Equal(Color.Tomato, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
+                Assert.Equal(Color.White, sides(0).dgvRegisterMap(1, 2).Style.BackColor)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DecoderListsTheRegistersAndHidesPMBusFromOtherUsers()
+        Connect("IR35219", &H15)
+        Dim level As String = Board.UserLevel
+        Try
+            For Each user In {"FAE", "BASIC"}
+                Board.UserLevel = user
+                Open(Of SaddlebackR1RegMapDecoder)(Shown(New SaddlebackR1DeviceUC), "tabUtilities", "Register Map Decoder",
+                    Sub(f)
+                        Dim rows = f.lvwLoop1RegDecode.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
+                        Assert.NotEmpty(rows)
+                        Assert.Equal(user = "FAE", rows.Contains("PMBus"))
+                    End Sub)
+            Next
+        Finally
+            Board.UserLevel = level
+        End Try
+    End Sub
+
+End Class
