@@ -13,7 +13,7 @@ Partial Public Class SaddlebackPIDUC
     ''' surface first, so it must run before DrawZoutPhaseGainCurve and DrawZoutLCCurve, or it wipes
     ''' out their curves.
     ''' </summary>
-    Private Sub DrawZoutGridLines(ByVal gZout As System.Drawing.Graphics)
+    Friend Shared Sub DrawZoutGridLines(ByVal gZout As System.Drawing.Graphics, ByVal picZoutPlot As Control, ByVal ZoutGain() As Single, ByVal ZoutOL() As Single, ByVal ZoutMax As Single, ByVal ZoutOLMax As Single)
 
         Dim i As Integer, j As Integer
         Dim marginLeft As Single = 45, marginRight As Single = 45, marginBottom As Single = 40, marginTop As Single = 30
@@ -92,7 +92,7 @@ Partial Public Class SaddlebackPIDUC
         gZout.ResetTransform()
 
         gZout.RotateTransform(90)
-        gZout.TranslateTransform(Me.picZoutPlot.Width - 10, marginTop + CInt(plotHeight / 2), MatrixOrder.Append)
+        gZout.TranslateTransform(picZoutPlot.Width - 10, marginTop + CInt(plotHeight / 2), MatrixOrder.Append)
         gZout.DrawString("", fontBold, Brushes.Blue, 0, 3, stringFormat)
         gZout.ResetTransform()
 
@@ -193,7 +193,7 @@ Partial Public Class SaddlebackPIDUC
     ''' Plots ZoutGain as the closed-loop curve, on the same scale as the right-hand axis drawn by
     ''' DrawZoutGridLines.
     ''' </summary>
-    Public Sub DrawZoutPhaseGainCurve(ByVal gZout As System.Drawing.Graphics)
+    Friend Shared Sub DrawZoutPhaseGainCurve(ByVal gZout As System.Drawing.Graphics, ByVal picZoutPlot As Control, ByVal ZoutGain() As Single, ByVal ZoutOL() As Single, ByVal ZoutMax As Single, ByVal ZoutOLMax As Single)
 
         Dim marginLeft As Single = 45, marginRight As Single = 45, marginBottom As Single = 40, marginTop As Single = 30
         Dim plotHeight As Single, plotWidth As Single
@@ -214,8 +214,8 @@ Partial Public Class SaddlebackPIDUC
 
         ' simple closed loop phase gain.
 
-        plotHeight = Me.picZoutPlot.Height - (marginTop + marginBottom)
-        plotWidth = Me.picZoutPlot.Width - (marginLeft + marginRight)
+        plotHeight = picZoutPlot.Height - (marginTop + marginBottom)
+        plotWidth = picZoutPlot.Width - (marginLeft + marginRight)
 
         unitX = plotWidth / 270
 
@@ -291,7 +291,7 @@ Partial Public Class SaddlebackPIDUC
     ''' <summary>
     ''' Plots ZoutOL as the open-loop curve, on the same scale as the left-hand axis.
     ''' </summary>
-    Public Sub DrawZoutLCCurve(ByVal gZout As System.Drawing.Graphics)
+    Friend Shared Sub DrawZoutLCCurve(ByVal gZout As System.Drawing.Graphics, ByVal picZoutPlot As Control, ByVal ZoutGain() As Single, ByVal ZoutOL() As Single, ByVal ZoutMax As Single, ByVal ZoutOLMax As Single)
 
         Dim marginLeft As Single = 45, marginRight As Single = 45, marginBottom As Single = 40, marginTop As Single = 30
         Dim plotHeight As Single, plotWidth As Single
@@ -313,8 +313,8 @@ Partial Public Class SaddlebackPIDUC
 
         Dim drawing As Boolean = False
 
-        plotHeight = Me.picZoutPlot.Height - (marginTop + marginBottom)
-        plotWidth = Me.picZoutPlot.Width - (marginLeft + marginRight)
+        plotHeight = picZoutPlot.Height - (marginTop + marginBottom)
+        plotWidth = picZoutPlot.Width - (marginLeft + marginRight)
 
         unitX = plotWidth / 270
 

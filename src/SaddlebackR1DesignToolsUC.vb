@@ -6,6 +6,7 @@ Public Class SaddlebackR1DesignToolsUC
 
     Public Sub New()
         MyBase.New()
+        AddTile("PID Tuning", "Compensator design with Bode and Zout plots", My.Resources.Resources.Tuning, Color.FromArgb(251, 176, 65), Function() New SaddlebackR1PID, True)
         AddTile("ATA", "Adaptive transient algorithm settings", My.Resources.Resources.ATA, Color.FromArgb(23, 93, 116), Function() New SaddlebackR1ATA)
         AddTile("Loadline / NTC", "Loadline, current sense and thermal compensation", My.Resources.Resources.Loadline_NTC, Color.FromArgb(0, 100, 50), Function() New SaddlebackR1LoadlineNTC)
         AddTile("System Settings", "Phases, addresses, Vboot and TSEN mode", My.Resources.Resources.System, Color.FromArgb(196, 96, 1), Function() New SaddlebackR1SystemSettings, True)

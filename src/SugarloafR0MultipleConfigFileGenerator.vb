@@ -34,10 +34,10 @@ Public Class SugarloafR0MultipleConfigFileGenerator
     Private Sub MultipleConfigFileGenerator_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = Device(SelectedDeviceIndex).PartNumber & " Multiple Config File Generator"
         For i As Integer = 0 To 15
-            Dim row As Object = NewRow()
-            row.lbConfigNo.Text = (i + 1).ToString
-            row.lblConfigFile.Tag = i
-            row.lblProg.Visible = False
+            Dim row As UserControl = NewRow()
+            Part(row, "lbConfigNo").Text = (i + 1).ToString
+            Part(row, "lblConfigFile").Tag = i
+            Part(row, "lblProg").Visible = False
             row.Location = New Point(3, 3 + i * 22)
             pnlConfigFiles.Controls.Add(row)
             configList.Add(row)
@@ -78,7 +78,7 @@ Public Class SugarloafR0MultipleConfigFileGenerator
             Next
             textOut.WriteLine("// image config")
             For n As Integer = 0 To rows.Count - 1
-                Dim slot As Integer = CInt(CType(rows(n), Object).lblConfigFile.Tag)
+                Dim slot As Integer = CInt(Part(rows(n), "lblConfigFile").Tag)
                 textOut.WriteLine("[Image " & n.ToString.PadLeft(2, "0"c) & "]")
                 textOut.WriteLine("//Description:" & Path.GetFileName(CType(rows(n), Object).FileName))
                 For j As Integer = 0 To 191
@@ -94,6 +94,11 @@ Public Class SugarloafR0MultipleConfigFileGenerator
             textOut.WriteLine("[End]")
         End Using
     End Sub
+
+    ''' <summary>The row's label of that name (the rows' labels are Friend).</summary>
+    Private Shared Function Part(ByVal row As Control, ByVal name As String) As Control
+        Return row.Controls.Find(name, True)(0)
+    End Function
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Me.Close()

@@ -39,7 +39,7 @@ Public Class SugarloafR1UtilitiesUC
         Dim IconHeaderStr() As String = {"Device Status", "Device Programmer", "Register Map", _
                                          "Mic File Generator", "Configuration Comparator", "Register Map Decoder", _
                                          "Configuration Checker"}
-        Dim IconSubheaderStr() As String = {"Telemetry Data and Phase Current", "Read/Write Register", "Program registers to MTPs", _
+        Dim IconSubheaderStr() As String = {"Telemetry Data and Phase Current", "Program registers to MTPs", "Read/Write Register", _
                                            "Multiple Configuration File", "Compare config files", _
                                             "Register data and information", "Check configuration values"}
         For i = 0 To 6

@@ -95,7 +95,7 @@ Partial Module UsbCommandModule
                     Device(SelectedDeviceIndex).Family = "EvsanorR1" Or _
                     Device(SelectedDeviceIndex).Family = "SugarloafR0" Or _
                     Device(SelectedDeviceIndex).Family = "SugarloafR1" Or _
-                    Device(SelectedDeviceIndex).Family = "Rangeley" Then 'padding write sequence for intellimon
+                    Device(SelectedDeviceIndex).Family = "Rangeley" Or Device(SelectedDeviceIndex).Family = "Saddleback" Or Device(SelectedDeviceIndex).Family = "SaddlebackR1" Then 'padding write sequence for intellimon
 
                 Dim bAddr As Byte       'placeholders for register address 
                 Dim baseAddr As Integer '256 byte boundary

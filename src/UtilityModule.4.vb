@@ -53,7 +53,7 @@ Module UtilityModule
     ''' effect. It reads the phase count from Device(SelectedDeviceIndex), so a device must be
     ''' selected and LoopSelect must be a valid loop index for it. A family not listed returns 0.
     ''' </summary>
-    Private Function ModifyKp(ByVal family As String, ByVal nudKpValue As Integer, ByVal LoopSelect As Integer) As Integer
+    Public Function ModifyKp(ByVal family As String, ByVal nudKpValue As Integer, ByVal LoopSelect As Integer) As Integer
 
         Select Case family
             ' Example: 4 phases and a Kp of 10 gives 10 - 4 = 6.
@@ -254,7 +254,7 @@ Module UtilityModule
     ''' Same scheme as ModifyKp, but with the Kd offsets, which are roughly double the Kp offsets
     ''' for the same phase count. The same preconditions apply, and a family not listed returns 0.
     ''' </summary>
-    Private Function ModifyKd(ByVal family As String, ByVal nudKdValue As Integer, ByVal LoopSelect As Integer) As Integer
+    Public Function ModifyKd(ByVal family As String, ByVal nudKdValue As Integer, ByVal LoopSelect As Integer) As Integer
 
         Select Case family
 
@@ -451,7 +451,7 @@ Module UtilityModule
     ''' Unlike Kp and Kd, the pole offset is added rather than subtracted, so the result is never
     ''' floored and can exceed the input. A family not listed returns 0.
     ''' </summary>
-    Private Function ModifyKpoles(ByVal family As String, ByVal nudKpolesValue As Integer, ByVal LoopSelect As Integer) As Integer
+    Public Function ModifyKpoles(ByVal family As String, ByVal nudKpolesValue As Integer, ByVal LoopSelect As Integer) As Integer
 
         Select Case family
 

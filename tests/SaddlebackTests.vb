@@ -72,12 +72,12 @@ Public Class SaddlebackTests
     End Sub
 
     ''' <summary>Clicks a tile; user acts on the dialog of type T it opens, as a user would, and closes it.</summary>
-    Private Shared Sub Open(Of T As Form)(deviceControl As Control, tabName As String, tile As String, user As Action(Of T))
+    Private Shared Sub Open(Of T As Form)(deviceControl As Control, tabName As String, tile As String, user As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing)
         Dim seen As Boolean = False
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    Dim frm = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
-                                   If frm Is Nothing Then Exit Sub
+                                   If frm Is Nothing OrElse (ready IsNot Nothing AndAlso Not ready(frm)) Then Exit Sub
                                    timer.Stop()
                                    seen = True
                                    Try
@@ -222,6 +222,38 @@ Public Class SaddlebackTests
             End Sub)
         Assert.Equal(1, Word(chip, SaddlebackR1.READ_PROTECT_SECTION))
         Assert.Equal(0, Word(chip, SaddlebackR1.WRITE_PROTECT_MODE))
+    End Sub
+
+    <Fact>
+    Public Sub PidTuningWritesKpole2()
+        Dim chip = Connect("IR35223", &H14)
+        i2cReadSaddlebackDevice()
+        Open(Of SaddlebackPID)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "PID Tuning",
+            Sub(f)
+                Dim uc = f.Controls.OfType(Of SaddlebackPIDUC).First(Function(u) u.LoopNumber = 0)
+                uc.chkTuningOn.Checked = True
+                uc.nudKpole2.Value = 5
+                Assert.EndsWith("KHz", uc.lblKpole2.Text)
+            End Sub, Function(f) f.Controls.OfType(Of SaddlebackPIDUC).Count = 2)
+        Assert.Equal(5, Word(chip, Saddleback.L0_KPOLE2))
+    End Sub
+
+    <Fact>
+    Public Sub R1PidPresetsTuningAndBodePlot()
+        Dim chip = Connect("IR35219", &H15)
+        i2cReadSaddlebackR1Device()
+        Open(Of SaddlebackR1PID)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "PID Tuning",
+            Sub(f)
+                Dim uc = f.Controls.OfType(Of SaddlebackR1PIDUC).First(Function(u) u.LoopNumber = 0)
+                uc.nudKp.Value = 20 : uc.btnSavePID.PerformClick()
+                uc.nudKp.Value = 30 : uc.btnLoadPID.PerformClick()
+                Assert.Equal(20D, uc.nudKp.Value)
+                uc.chkTuningOn.Checked = True
+                uc.nudKpole1.Value = 6
+                uc.btnBodePlot.PerformClick()
+                Assert.NotEqual("", uc.txtPhaseMargin.Text)
+            End Sub, Function(f) f.Controls.OfType(Of SaddlebackR1PIDUC).Count = 2)
+        Assert.Equal(6, Word(chip, SaddlebackR1.L0_KPOLE1))
     End Sub
 
     <Fact>

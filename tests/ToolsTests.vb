@@ -37,6 +37,9 @@ Public Class ToolsTests
     ''' </summary>
     Private Shared Function StartBoard() As MainForm
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", AdapterFile)
+        GlobalVariables.Device.Clear()
+        GlobalVariables.DeviceStatus.Clear()
+        GlobalVariables.TotalDevice = 0
         DoNotShowScanOptionAgain = True
         SkipReservedAddresses = False
         Dim main As New MainForm()
