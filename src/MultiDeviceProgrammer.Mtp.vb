@@ -4,7 +4,7 @@ Imports System.Threading.Thread
 ''' MTP helpers of the Multi Device Programmer: register access by device index, MTP left,
 ''' programming of the checked sections and the read-back verification of each family.
 ''' The NVM families (Evsanor, Saddleback, Sugarloaf) take their commands through NVM_COMMAND
-''' (low byte command, high byte image; bit 7 of the low byte = done, bit 6 = failed), Manhattan
+''' (low byte command, high byte image; bit 7 of the high byte = done, bit 6 = failed), Manhattan
 ''' through OTP_COMMAND (top three bits 000 = done), as the family programmers do.
 ''' </summary>
 Partial Public Class MultiDeviceProgrammer
@@ -452,13 +452,13 @@ Partial Public Class MultiDeviceProgrammer
         Device(index).Buffer(address) = code
         If DevicePmbWriteWord(index, address) = MTP_ERRORCODE.NO_ERROR Then
             Sleep(10)
-            ' Bit 7 of the low byte tells the command is done, bit 6 that it failed
+            ' Bit 7 of the high byte tells the command is done, bit 6 that it failed
             For wait As Integer = 0 To 30
                 If DevicePmbReadWord(index, address) <> MTP_ERRORCODE.NO_ERROR Then
                     txtLog.AppendText("   Error : check USB/i2c connection" & vbCrLf)
                     Exit For
                 End If
-                status = Byte2Bin(CByte("&H" & Device(index).Buffer(address)))
+                status = Byte2Bin(CByte("&H" & Device(index).Buffer(address + 1)))
                 If status.Substring(0, 1) = "1" Then
                     result = (status.Substring(1, 1) = "0")
                     If Not result Then txtLog.AppendText("   Error : programming command failed" & vbCrLf)

@@ -465,7 +465,7 @@ Partial Public Class SaddlebackDesignWizard
         DeviceInDesign.Buffer(address) = Hex(tempLowVal).PadLeft(2, "0")
     End Sub
 
-    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
         Select Case tabDesignWizard.SelectedIndex
             Case TabIndex_GetStart
                 'since if-statement for end of design wizard are identical, so they are all combined together [under the one in TabIndex_DeviceSummary case]
@@ -508,7 +508,7 @@ Partial Public Class SaddlebackDesignWizard
         tabDesignWizard.SelectedIndex += 1
     End Sub
 
-    Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.Click
 
         If (tabDesignWizard.SelectedIndex - 1) = -1 Then Exit Sub 'means the current page is the very first page of wizard;
         'jump back to start page is not sensible (after making big changes to pages)
@@ -554,7 +554,7 @@ Partial Public Class SaddlebackDesignWizard
     ''' <summary>
     ''' This runs on every page change, so check-all is cleared each time.
     ''' </summary>
-    Private Sub tabDesignProgress_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tabDesignProgress_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabDesignWizard.SelectedIndexChanged
         'after going to another page, automatically check the first warning item and set the first to be check as the 1st row 
         'so that the check all button would not be lighten if unselect the first warning item and jump to last page on the wizard
         'to.check the list of warning items need to be fixed
@@ -678,7 +678,7 @@ Partial Public Class SaddlebackDesignWizard
 
     End Sub
 
-    Private Sub btnNext_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNext_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.MouseEnter
         If btnNext.Text = "Save Design" Then
             tooltipSaveDesignButton.Visible = True
             ' A control added to Controls goes to the end of the collection and draws beneath
@@ -687,7 +687,7 @@ Partial Public Class SaddlebackDesignWizard
         End If
     End Sub
 
-    Private Sub btnNext_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNext_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.MouseLeave
         tooltipSaveDesignButton.Visible = False
     End Sub
 

@@ -5,7 +5,7 @@ Imports BelbeTia.UtilityModule
 Partial Public Class SaddlebackDesignWizard
     Inherits System.Windows.Forms.Form
 
-    Private Sub nudLoop1Phases_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudLoop1Phases_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop1Phases.ValueChanged
         ' The two loops share at most 10 phases, and loop 2 always gives way. Raising loop 1 to 7
         ' with loop 2 at 5 sets loop 2 to 3.
         If (nudLoop1Phases.Value + nudLoop2Phases.Value) > 10 Then
@@ -14,7 +14,7 @@ Partial Public Class SaddlebackDesignWizard
         DisableInactiveLoopControls()
     End Sub
 
-    Private Sub nudLoop2Phases_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudLoop2Phases_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop2Phases.ValueChanged
         ' Loop 2 is cut back here as well, so raising loop 2 past the shared total is undone to 10
         ' minus loop 1's count.
         If (nudLoop1Phases.Value + nudLoop2Phases.Value) > 10 Then
@@ -46,7 +46,7 @@ Partial Public Class SaddlebackDesignWizard
         Next
     End Sub
 
-    Private Sub nudVinMax_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudVinMax_ValueChanged(sender As Object, e As EventArgs) Handles nudVinMax.ValueChanged
         ' Keeps min at or below max by dragging the other limit along instead of rejecting the
         ' edit. Lowering max to 8 with min at 12 sets min to 8.
         If nudVinMax.Value < nudVinMin.Value Then
@@ -54,13 +54,13 @@ Partial Public Class SaddlebackDesignWizard
         End If
     End Sub
 
-    Private Sub nudVinMin_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudVinMin_ValueChanged(sender As Object, e As EventArgs) Handles nudVinMin.ValueChanged
         If nudVinMin.Value > nudVinMax.Value Then
             SetValue(nudVinMax, CSng(nudVinMin.Value))
         End If
     End Sub
 
-    Private Sub btnWriteToGUI_Click(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_Click(sender As Object, e As EventArgs) Handles btnWriteToGUI.Click
 
         Dim errorCode As Integer = 0
         ' Clear the previous status icon and tooltip so a stale result is not shown for this
@@ -70,6 +70,7 @@ Partial Public Class SaddlebackDesignWizard
 
         ' The device write runs only if this write to the application succeeded.
         errorCode = SaveSettings()
+        KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
         Device(SelectedDeviceIndex) = DeviceInDesign
         If errorCode = 0 Then
             picWriteToGUIorDevice.BackgroundImage = My.Resources.Ok
@@ -113,7 +114,7 @@ Partial Public Class SaddlebackDesignWizard
         End If
     End Sub
 
-    Private Sub btnWriteToGUI_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_MouseEnter(sender As Object, e As EventArgs) Handles btnWriteToGUI.MouseEnter
         ' The custom tooltip is shown only while the button is visible.
         If btnWriteToGUI.Visible = True Then
             tooltipWriteToGUIButton.Visible = True
@@ -121,15 +122,15 @@ Partial Public Class SaddlebackDesignWizard
         End If
     End Sub
 
-    Private Sub btnWriteToGUI_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_MouseLeave(sender As Object, e As EventArgs) Handles btnWriteToGUI.MouseLeave
         tooltipWriteToGUIButton.Visible = False
     End Sub
 
-    Private Sub btnQuit_Click(sender As Object, e As EventArgs)
+    Private Sub btnQuit_Click(sender As Object, e As EventArgs) Handles btnQuit.Click
         Me.Close()
     End Sub
 
-    Private Sub tmrQuitButtonVisibility_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrQuitButtonVisibility_Tick(sender As Object, e As EventArgs) Handles tmrQuitButtonVisibility.Tick
         ' Quit stays hidden until a save to files or a write has succeeded. A later failed write
         ' hides it again unless files were saved.
         If savedToFiles = True Or writtenToGUIOrDevice = True Then

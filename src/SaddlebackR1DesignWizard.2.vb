@@ -10,7 +10,7 @@ Partial Public Class SaddlebackR1DesignWizard
     Public WithEvents nudL2Bank1Cap As System.Windows.Forms.NumericUpDown
 
 #Region "Standard Designs"
-    Private Sub btnLoadStandardDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnLoadStandardDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadStandardDesign.Click
         Dim wndSaddlebackR1StandardDesignFiles As SaddlebackR1StandardDesignFiles
         Dim StdFileIndex As Integer = -1
         ' The local is Nothing on every call, so a fresh dialog is created and shown each time the

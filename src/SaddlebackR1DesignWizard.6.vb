@@ -395,7 +395,7 @@ Partial Public Class SaddlebackR1DesignWizard
         DeviceInDesign.Buffer(address) = Hex(lowByte).PadLeft(2, "0"c)
     End Sub
 
-    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
         Dim saveResult As Integer
 
         Select Case tabDesignWizard.SelectedIndex
@@ -453,7 +453,7 @@ Partial Public Class SaddlebackR1DesignWizard
 
     End Sub
 
-    Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.Click
         Dim MsgBoxResult As MsgBoxResult
 
         If tabDesignWizard.SelectedIndex - 1 = -1 Then
@@ -486,7 +486,7 @@ Partial Public Class SaddlebackR1DesignWizard
 
     End Sub
 
-    Private Sub tabDesignProgress_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tabDesignProgress_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabDesignWizard.SelectedIndexChanged
         'clear the warning item check all box
         chkWarningItemCheckAll.Checked = False
         ' The Get Start page shows no Previous or Next button.
@@ -578,14 +578,14 @@ Partial Public Class SaddlebackR1DesignWizard
         tooltipWriteToGUIButton.Visible = False
     End Sub
 
-    Private Sub btnNext_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnNext_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.MouseEnter
         If btnNext.Text = "Save Design" Then
             tooltipSaveDesignButton.Visible = True
             tooltipSaveDesignButton.BringToFront()
         End If
     End Sub
 
-    Private Sub btnNext_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnNext_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.MouseLeave
         tooltipSaveDesignButton.Visible = False
     End Sub
 End Class

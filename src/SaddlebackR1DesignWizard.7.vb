@@ -1,14 +1,14 @@
 Partial Public Class SaddlebackR1DesignWizard
     Inherits System.Windows.Forms.Form
 
-    Private Sub nudLoop1Phases_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudLoop1Phases_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop1Phases.ValueChanged
         ' The two loops share at most 10 phases, and loop 2 is always the one trimmed. For
         ' example, loop 1 set to 7 while loop 2 is 5 makes loop 2 equal 3.
         If nudLoop1Phases.Value + nudLoop2Phases.Value > 10 Then SetValue(nudLoop2Phases, 10 - nudLoop1Phases.Value)
         DisableInactiveLoopControls()
     End Sub
 
-    Private Sub nudLoop2Phases_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudLoop2Phases_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop2Phases.ValueChanged
         ' Raising loop 2 past the cap sets it back to 10 minus the loop 1 phase count, so loop 1's
         ' value always takes priority.
         If nudLoop1Phases.Value + nudLoop2Phases.Value > 10 Then SetValue(nudLoop2Phases, 10 - nudLoop1Phases.Value)
@@ -39,14 +39,14 @@ Partial Public Class SaddlebackR1DesignWizard
         Next
     End Sub
 
-    Private Sub nudVinMax_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudVinMax_ValueChanged(sender As Object, e As EventArgs) Handles nudVinMax.ValueChanged
         ' For example, with a minimum of 8, setting the maximum to 6 pulls the minimum down to 6.
         If nudVinMax.Value < nudVinMin.Value Then
             SetValue(nudVinMin, nudVinMax.Value)
         End If
     End Sub
 
-    Private Sub nudVinMin_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub nudVinMin_ValueChanged(sender As Object, e As EventArgs) Handles nudVinMin.ValueChanged
         If nudVinMin.Value > nudVinMax.Value Then
             SetValue(nudVinMax, nudVinMin.Value)
         End If
@@ -55,6 +55,7 @@ Partial Public Class SaddlebackR1DesignWizard
     Private Sub btnSaveToGUI_Click(sender As Object, e As EventArgs)
         SaveSettings()
         'replace the selected device with DeviceInDesign
+        KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
         Device(SelectedDeviceIndex) = DeviceInDesign
         If btnWriteToGUI.Text = "Write to Device" Then i2cWriteSaddlebackDevice()
     End Sub
@@ -73,21 +74,21 @@ Partial Public Class SaddlebackR1DesignWizard
         End If
     End Sub
 
-    Private Sub btnWriteToGUI_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_MouseEnter(sender As Object, e As EventArgs) Handles btnWriteToGUI.MouseEnter
         If btnWriteToGUI.Visible = True Then
             tooltipWriteToGUIButton.Visible = True
             tooltipWriteToGUIButton.BringToFront()
         End If
     End Sub
-    Private Sub btnWriteToGUI_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_MouseLeave(sender As Object, e As EventArgs) Handles btnWriteToGUI.MouseLeave
         tooltipWriteToGUIButton.Visible = False
     End Sub
 
-    Private Sub btnQuit_Click(sender As Object, e As EventArgs)
+    Private Sub btnQuit_Click(sender As Object, e As EventArgs) Handles btnQuit.Click
         Me.Close()
     End Sub
 
-    Private Sub tmrQuitButtonVisibility_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrQuitButtonVisibility_Tick(sender As Object, e As EventArgs) Handles tmrQuitButtonVisibility.Tick
         ' Quit is shown only after a successful write or a save to files.
         If savedToFiles = True Or writtenToGUIOrDevice = True Then
             btnQuit.Visible = True
@@ -96,7 +97,7 @@ Partial Public Class SaddlebackR1DesignWizard
         End If
     End Sub
 
-    Private Sub btnWriteToGUI_Click(sender As Object, e As EventArgs)
+    Private Sub btnWriteToGUI_Click(sender As Object, e As EventArgs) Handles btnWriteToGUI.Click
         Dim result As Integer = 0
         ' The old status is cleared first so it never shows beside a new attempt.
         picWriteToGUIorDevice.BackgroundImage = Nothing
@@ -104,6 +105,7 @@ Partial Public Class SaddlebackR1DesignWizard
 
         result = SaveSettings()
         'replace the selected device with DeviceInDesign
+        KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
         Device(SelectedDeviceIndex) = DeviceInDesign
         If result = 0 Then
             picWriteToGUIorDevice.BackgroundImage = My.Resources.Ok

@@ -41,11 +41,12 @@ Public Class EmulatedChip
     End Sub
 
     ''' <summary>A command written to the command register is done: 256-register chips clear its top 3
-    ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its low byte.</summary>
+    ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its high byte (the byte after the
+    ''' command code, which carries the image index in bits 5:0), where the programmers read them.</summary>
     Public Sub Written(index As Integer)
         If index <> CommandRegister Then Exit Sub
         If Paged Then
-            Memory(index) = CByte((Memory(index) Or &H80) And &HBF)
+            Memory(index + 1) = CByte((Memory(index + 1) Or &H80) And &HBF)
         Else
             Memory(index) = CByte(Memory(index) And &H1F)
         End If
@@ -186,15 +187,17 @@ Public Class EmulatedAdapter
         If IsPMBus(chip, address7) AndAlso readFollows Then chip.LastWrite = data : Return 0
         If IsPMBus(chip, address7) Then Return PMBusWrite(chip, data)
         Dim register = data(0)
+        Dim written As New List(Of Integer)
         For i = 1 To data.Length - 1
             If chip.Paged AndAlso register = &HFF Then
                 chip.Page = data(i) Mod (chip.Memory.Length \ 256)
             Else
                 chip.Memory(chip.RegisterIndex(register)) = data(i)
-                chip.Written(chip.RegisterIndex(register))
+                written.Add(chip.RegisterIndex(register))
             End If
             register = CByte((register + 1) And &HFF)
         Next
+        written.ForEach(AddressOf chip.Written)
         chip.Pointer = If(data.Length = 1, data(0), register)
         Return 0
     End Function

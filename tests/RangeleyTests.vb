@@ -364,6 +364,22 @@ Public Class RangeleyTests
     ' ---- rules ----
 
     <Fact>
+    Public Sub ProgrammerProgramsAUserImage()
+        Connect()
+        Dim log As String = Nothing
+        WhenOpen(Of RangeleyProgrammer)(Sub(f)
+                                            f.btnCheckMtpLeft.PerformClick()
+                                            f.chkUser.Checked = True
+                                            f.btnProgram.PerformClick()
+                                            log = f.txtLog.Text
+                                            f.Close()
+                                        End Sub)
+        OpenUtility(DeviceControl(), "Device Programmer")
+        Assert.Contains("programming succeeded", log)
+        Assert.Equal(&H41, CInt(Chip().Memory(R.NVM_COMMAND.Address)))
+    End Sub
+
+    <Fact>
     Public Sub AtaRestoreDefaultReturnsToTheValuesAtOpening()
         Connect()
         PokeField(R.L0_V_LIFT, 6)

@@ -257,6 +257,43 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
+    Public Sub DesignWizardWritesANewDesignToTheDevice()
+        Dim chip = Connect("IR35219", &H15)
+        i2cReadSaddlebackR1Device()
+        Dim level As String = Board.UserLevel
+        Board.UserLevel = "ICDESIGN"
+        Try
+            Dim uc = Shown(New SaddlebackR1DeviceUC)
+            Descendants(uc).OfType(Of TabControl).First.SelectedTab = uc.tabDesignWindow
+            Application.DoEvents()
+            Dim w = uc.ucDesignWindow.Wizard
+            w.btnStartNewDesign.PerformClick()
+            w.nudLoop2Phases.Value = 0 : w.nudLoop1Phases.Value = 4 : w.nudLoop1Vout.Value = 1.2D : w.nudLoop1Fsw.Value = 600
+            w.btnNext.PerformClick()
+            Assert.Contains(w.lvwWarningItems.Items.Cast(Of ListViewItem), Function(i) i.SubItems(1).Text = SaddlebackR1.CNFG_TSEN_SEL_MODE_TSEN1.Name)
+            w.chkWarningItemCheckAll.Checked = True
+            w.btnNext.PerformClick()
+            Assert.Equal("Write to Device", w.btnWriteToGUI.Text)
+            w.btnWriteToGUI.PerformClick()
+        Finally
+            Board.UserLevel = level
+        End Try
+        Assert.Equal(3, Word(chip, SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX))
+        Assert.Equal(1, Word(chip, SaddlebackR1.CNFG_TSEN_SEL_MODE_TSEN1))
+        Assert.Equal(1, Word(chip, SaddlebackR1.VCC_UV_EN))
+        Assert.Equal(CInt(1.2 * 256), chip.Memory(&H600 + 2 * &H21 + 1) * 256 + chip.Memory(&H600 + 2 * &H21))
+        Assert.Equal(600, chip.Memory(&H600 + 2 * &H33 + 1) * 256 + chip.Memory(&H600 + 2 * &H33))
+    End Sub
+
+    <Fact>
+    Public Sub StandardDesignsComeFromTheirInputsThroughTheWizard()
+        Dim image = SaddlebackR1DesignWindowConfigFiles.SaddlebackIR3521910Plus0
+        Assert.Equal("01", image(&H600 + 2 * &H21 + 1))
+        Assert.Equal("00", image(&H600 + 2 * &H21))
+        Assert.Equal(9, Convert.ToInt32(image(SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Address + 1) & image(SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Address), 16) >> (16 - SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Offset - SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Length) And 15)
+    End Sub
+
+    <Fact>
     Public Sub ComparatorMarksTheDifferingWords()
         Connect("IR35223", &H14)
         Open(Of SaddlebackComparator)(Shown(New SaddlebackDeviceUC), "tabUtilities", "Comparator",

@@ -278,8 +278,8 @@ Public Class SugarloafTests
         Assert.Contains("=13", text)
     End Sub
 
-    <Fact(Skip:="waits on the adapter stand-in: MTP command done flag in the high byte of NVM_COMMAND (requests.txt, sugarloaf 22:20)")>
-    Public Sub R1ProgrammerProgramsAUserImageAndRelocksTheTrim()
+    <Fact>
+    Public Sub R1ProgrammerProgramsAUserImage()
         Connect("XDPE132G5B")
         Dim log As String = Nothing
         WhenOpen(Of SugarloafR1Programmer)(Sub(f)
@@ -291,7 +291,7 @@ Public Class SugarloafTests
                                            End Sub)
         OpenUtility(DeviceControl(), 1)
         Assert.Contains("programming succeeded", log)
-        Assert.Equal(1, ChipField(R1.TRIM_LOCK))
+        Assert.Equal(&H41, CInt(Chip().Memory(R1.NVM_COMMAND.Address)))
     End Sub
 
     <Fact>

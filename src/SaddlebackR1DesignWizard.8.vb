@@ -1,0 +1,149 @@
+Partial Public Class SaddlebackR1DesignWizard
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The design inputs into the register image: phase count, VOUT_COMMAND, VOUT_SCALE_LOOP, VOUT_DROOP,
+    ''' FREQUENCY_SWITCH, IOUT_OC_FAULT_LIMIT (Iout max) and IOUT_OC_FAULT_RESPONSE of each loop in use.
+    ''' </summary>
+    Private Sub CalculateRegisterValues()
+        UpdateBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX, CInt(nudLoop1Phases.Value) - 1)
+        CalculateLoopRegisters(LOOP_1, nudLoop1Vout.Value, nudLoop1VoutDroop.Value, nudLoop1Fsw.Value, nudLoop1IoutMax.Value, cboLoop1IoutOCFaultResponse.SelectedIndex)
+        If nudLoop2Phases.Value <> 0 Then
+            UpdateBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX, CInt(nudLoop2Phases.Value) - 1)
+            CalculateLoopRegisters(LOOP_2, nudLoop2Vout.Value, nudLoop2VoutDroop.Value, nudLoop2Fsw.Value, nudLoop2IoutMax.Value, cboLoop2IoutOCFaultResponse.SelectedIndex)
+        End If
+    End Sub
+
+    Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, ocResponse As Integer)
+        EncodeLinear16Value(loopIndex, &H21, vout)
+        EncodeLinear11Value(loopIndex, &H29)
+        EncodeLinear11Value(loopIndex, &H28, droop)
+        EncodeLinear11Value(loopIndex, &H33, fsw)
+        EncodeLinear11Value(loopIndex, &H46, ioutMax)
+        If ocResponse >= 0 Then EncodeLinear11Value(loopIndex, &H47, ocResponse)
+    End Sub
+
+    ''' <summary>Runs the checks of the design's loop configuration and lists the errors and warnings.</summary>
+    Private Sub GenerateConfigCheckerReport()
+        BeginChecks(AddressOf GetBufferValue)
+        If nudLoop2Phases.Value = 0 Then
+            CheckXPlus0LoopConfigurationWithVDRVMonitoring()
+        Else
+            CheckXPlusYLoopConfigurationWithVDRVMonitoring()
+        End If
+        noErrorItem = CheckErrors.Count : noWarningItem = CheckWarnings.Count
+        ReDim ErrorItemCheckList(Math.Max(200, noErrorItem)) : CheckErrors.CopyTo(ErrorItemCheckList)
+        ReDim WarningItemCheckList(Math.Max(200, noWarningItem)) : CheckWarnings.CopyTo(WarningItemCheckList)
+        ShowCheckerReport(CheckErrors, CheckWarnings, lvwErrorItems, lvwWarningItems, chkWarningItemCheckAll)
+    End Sub
+
+    Private Sub RunConfigCorrection()
+        SaddlebackDesignWizardShared.RunConfigCorrection(ErrorItemCheckList.Take(noErrorItem).ToList, WarningItemCheckList.Take(noWarningItem).ToList, lvwWarningItems, AddressOf UpdateBufferValue)
+    End Sub
+
+    Private Sub chkWarningItemCheckAll_CheckedChanged(sender As Object, e As EventArgs) Handles chkWarningItemCheckAll.CheckedChanged
+        For Each item As ListViewItem In lvwWarningItems.Items
+            item.Checked = chkWarningItemCheckAll.Checked
+        Next
+    End Sub
+
+    Private Sub GenerateDesignSummaryList()
+        SaddlebackDesignWizardShared.GenerateDesignSummaryList(SaddlebackR1RegDesigner, AddressOf GetBufferValue, AddressOf DecodeDeviceInDesignRegister, AddressOf DecodePMBusValue, PMBusCommandListForConfigChecker,
+                                                             lvwCommonRegDecode, lvwLoop1RegDecode, lvwLoop2RegDecode, nudLoop2Phases, tabRegList, lblDesignSummaryLoop2Note)
+    End Sub
+
+    ''' <summary>Stores the design inputs with the loops of the design (loop 2 only when it has phases). 0 on success, -1 on failure.</summary>
+    Private Function SaveSettings() As Integer
+        Try
+            StoreLoopInputs(DeviceInDesign.LoopNumber(LOOP_1), nudLoop1Phases, nudLoop1Vout, nudLoop1Rpcb1, nudLoop1LoutInd, nudLoop1LoutDCR, nudLoop1LoutIsat,
+                            {nudL1Bank1Cap, nudL1Bank1ESR, nudL1Bank1Quantity, nudL1Bank2Cap, nudL1Bank2ESR, nudl1Bank2Quantity, nudL1Bank3Cap, nudl1Bank3ESR, nudL1Bank3Quantity, nudL1Bank4Cap, nudL1Bank4ESR, nudL1Bank4Quantity})
+            If nudLoop2Phases.Value <> 0 Then
+                StoreLoopInputs(DeviceInDesign.LoopNumber(LOOP_2), nudLoop2Phases, nudLoop2Vout, nudLoop2Rpcb1, nudLoop2LoutInd, nudLoop2LoutDCR, nudLoop2LoutIsat,
+                                {nudL2Bank1Cap, nudL2Bank1ESR, nudL2Bank1Quantity, nudL2Bank2Cap, nudL2Bank2ESR, nudL2Bank2Quantity, nudL2Bank3Cap, nudL2Bank3ESR, nudL2Bank3Quantity, nudL2Bank4Cap, nudL2Bank4ESR, nudL2Bank4Quantity})
+            End If
+            Return 0
+        Catch ex As Exception
+            Return -1
+        End Try
+    End Function
+
+    Private Sub StoreLoopInputs(lp As DeviceClass.LoopClass, phases As NumericUpDown, vout As NumericUpDown, rpcb As NumericUpDown, ind As NumericUpDown, dcr As NumericUpDown, isat As NumericUpDown, banks() As NumericUpDown)
+        lp.nudVinMax = nudVinMax.Value : lp.nudVinMin = nudVinMin.Value
+        lp.NumberOfPhases = phases.Value : lp.nudVout = vout.Value : lp.nudRpcb = rpcb.Value
+        lp.nudInductor = ind.Value : lp.nudDCR = dcr.Value : lp.nudIsat = isat.Value
+        lp.nudBank1Cap = banks(0).Value : lp.nudBank1ESR = banks(1).Value : lp.nudBank1Quantity = banks(2).Value
+        lp.nudBank2Cap = banks(3).Value : lp.nudBank2ESR = banks(4).Value : lp.nudBank2Quantity = banks(5).Value
+        lp.nudBank3Cap = banks(6).Value : lp.nudBank3ESR = banks(7).Value : lp.nudBank3Quantity = banks(8).Value
+        lp.nudBank4Cap = banks(9).Value : lp.nudBank4ESR = banks(10).Value : lp.nudBank4Quantity = banks(11).Value
+    End Sub
+
+    Private Sub radVoutScale_CheckedChanged(sender As Object, e As EventArgs) Handles radLoop1VoutScale1.CheckedChanged, radLoop1VoutScale0p5.CheckedChanged, radLoop2VoutScale1.CheckedChanged, radLoop2VoutScale0p5.CheckedChanged
+        ChangeDesignInputWindowSchematics()
+    End Sub
+
+    ''' <summary>A new design starts from the selected device's register image and the default inputs.</summary>
+    Private Sub btnStartNewDesign_Click(sender As Object, e As EventArgs) Handles btnStartNewDesign.Click
+        If SelectedDeviceIndex < Device.Count Then DeviceInDesign.Buffer = CType(Device(SelectedDeviceIndex).Buffer.Clone, String())
+        tabDesignWizard.SelectedIndex = TabIndex_DesignInput
+    End Sub
+
+    ''' <summary>An existing design is a saved .txt/.mic file: its image, and the inputs read back from it.</summary>
+    Private Sub btnStartFromExistingDesign_Click(sender As Object, e As EventArgs) Handles btnStartFromExistingDesign.Click
+        Dim dlg As New OpenFileDialog With {.Filter = "Design Files (*.txt;*.mic)|*.txt;*.mic"}
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim image As String() = LoadSaddlebackR1RegisterMap(SelectedDeviceIndex, dlg)
+        If image Is Nothing Then Exit Sub
+        DeviceInDesign.Buffer = image
+        SetValue(nudLoop1Phases, GetBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX) + 1)
+        SetValue(nudLoop1Vout, DecodeLinear16Value(LOOP_1, &H21))
+        SetValue(nudLoop1Fsw, DecodeLinear11Value(LOOP_1, &H33))
+        SetValue(nudLoop1IoutMax, DecodeLinear11Value(LOOP_1, &H46))
+        tabDesignWizard.SelectedIndex = TabIndex_DesignInput
+    End Sub
+
+    ''' <summary>
+    ''' The image of standard design index (0 = 3+0, 1 = 8+2, 2 = 10+0): the design's inputs through this
+    ''' wizard's calculation, with every checker error and warning corrected, on an IR35219 image.
+    ''' </summary>
+    Friend Shared Function StandardDesignImage(index As Integer) As String()
+        Using w As New SaddlebackR1DesignWizard
+            Select Case index
+                Case 0 : w.LoadSaddlebackR1IR352193Plus0Design()
+                Case 1 : w.LoadSaddlebackR1IR352198Plus2Design()
+                Case 2 : w.LoadSaddlebackR1IR3521910Plus0Design()
+            End Select
+            w.CalculateRegisterValues()
+            w.chkWarningItemCheckAll.Checked = True
+            w.GenerateConfigCheckerReport()
+            w.RunConfigCorrection()
+            Return w.DeviceInDesign.Buffer
+        End Using
+    End Function
+
+End Class
+
+''' <summary>The three standard IR35219 designs the wizard's Load Standard Design offers (see StandardDesignImage), made once.</summary>
+Public Module SaddlebackR1DesignWindowConfigFiles
+    Private images As String()() = New String(2)() {}
+
+    Private Function Image(index As Integer) As String()
+        If images(index) Is Nothing Then images(index) = SaddlebackR1DesignWizard.StandardDesignImage(index)
+        Return images(index)
+    End Function
+
+    Public ReadOnly Property SaddlebackIR352193Plus0 As String()
+        Get
+            Return Image(0)
+        End Get
+    End Property
+    Public ReadOnly Property SaddlebackIR352198Plus2 As String()
+        Get
+            Return Image(1)
+        End Get
+    End Property
+    Public ReadOnly Property SaddlebackIR3521910Plus0 As String()
+        Get
+            Return Image(2)
+        End Get
+    End Property
+End Module
