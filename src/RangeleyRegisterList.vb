@@ -892,7 +892,7 @@ Public Class RangeleyRegisterClass
             {&HB60, &HB63}, _
             {&HB88, &HB99}, _
             {&HB9C, &HBA1}, _
-            {&HBAC, &HBAD}}
+            {&HBAC, &HBFF}} ' through 0x0BFF, the last byte the register-map save writes and the loader reads
         isOTP = New Collections.Generic.List(Of Integer)
         For r As Integer = 0 To ranges.GetUpperBound(0)
             For i As Integer = ranges(r, 0) To ranges(r, 1)

@@ -335,7 +335,7 @@ Public Class SugarloafTests
         status.Close()
     End Sub
 
-    <Fact(Skip:="waits on reglists: isOTP must reach 0x0BFF, where the loader ends the CRC span (requests.txt, sugarloaf 22:31)")>
+    <Fact>
     Public Sub R1SavedConfigFileCarriesThePasswordAndLoadsBack()
         Connect("XDPE132G5B")
         Dim file As String = Path.GetTempFileName()
