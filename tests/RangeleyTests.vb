@@ -97,8 +97,8 @@ Public Class RangeleyTests
     ''' Clicks a tile of the Design Tools tab; user acts on the dialog of type T it opens, as a user
     ''' would, and closes it.
     ''' </summary>
-    Private Shared Sub OpenDesignTool(Of T As Form)(uc As RangeleyDeviceUC, tile As String, user As Action(Of T))
-        WhenOpen(user)
+    Private Shared Sub OpenDesignTool(Of T As Form)(uc As RangeleyDeviceUC, tile As String, user As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing)
+        WhenOpen(user, ready)
         ClickTile(TabContent(Of RangeleyDesignToolsUC)(uc, "tabDesignTools"), tile)
     End Sub
 
@@ -108,11 +108,11 @@ Public Class RangeleyTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(label, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs user on the first shown form of type T, once.</summary>
-    Private Shared Sub WhenOpen(Of T As Form)(user As Action(Of T))
+    ''' <summary>Runs user on the first shown form of type T (once ready says so, where given), once.</summary>
+    Private Shared Sub WhenOpen(Of T As Form)(user As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim frm = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                   Dim frm = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (ready Is Nothing OrElse ready(f)))
                                    If frm Is Nothing Then Exit Sub
                                    timer.Stop()
                                    user(frm)
@@ -237,14 +237,15 @@ Public Class RangeleyTests
         Assert.Equal(5, ChipField(R.LOOP_1_PHASE1_THRESH))
     End Sub
 
-    <Fact(Skip:="The chart works now (Charting stand-in); the form is picked while its Load still reads the chip (DoEvents), before the loop controls exist: Sequence contains no matching element")>
+    <Fact>
     Public Sub PidWritesTheLoopGains()
         Connect()
+        ' The form is shown while its Load still reads the chip: wait for the loop controls.
         OpenDesignTool(Of RangeleyPID)(DeviceControl(), "PID",
             Sub(f)
                 f.Controls.OfType(Of RangeleyPIDUC).First(Function(u) u.LoopNumber = 0).nudKp.Value = 12
                 f.btnOK.PerformClick()
-            End Sub)
+            End Sub, Function(f) f.Controls.OfType(Of RangeleyPIDUC).Any())
         Assert.Equal(12, ChipField(R.L0_KP))
     End Sub
 
