@@ -7,6 +7,8 @@ Public Class SaddlebackDesignToolsUC
     Public Sub New()
         MyBase.New()
         AddTile("PID Tuning", "Compensator design with Bode and Zout plots", My.Resources.Resources.Tuning, Color.FromArgb(251, 176, 65), Function() New SaddlebackPID, True)
+        ' The design wizard is for the ICDESIGN level only, as SaddlebackR1DeviceUC keeps its Design Window tab.
+        If Board.UserLevel = "ICDESIGN" Then AddTile("Design Wizard", "New, existing or checked designs", My.Resources.Resources.NewDesign, Color.FromArgb(43, 56, 143), Function() New SaddlebackDesignWizard)
         AddTile("ATA", "Adaptive transient algorithm settings", My.Resources.Resources.ATA, Color.FromArgb(23, 93, 116), Function() New SaddlebackATA)
         AddTile("Loadline / NTC", "Loadline, current sense and thermal compensation", My.Resources.Resources.Loadline_NTC, Color.FromArgb(0, 100, 50), Function() New SaddlebackLoadlineNTC)
         AddTile("Offset", "Vout, current and temperature offsets", My.Resources.Resources.Offset, Color.FromArgb(59, 123, 147), Function() New SaddlebackOffset)
