@@ -123,9 +123,6 @@ Partial Public Class frmLanletraSvi3Emulator
     Dim InitializationState As String
     Dim recentlyLoadedRegMap As String
 
-    ''' <summary>
-    ''' The license time is held as three separate integers, each starting at 0.
-    ''' </summary>
 #End Region
 
 End Class
