@@ -129,7 +129,7 @@ Public Class BrotherDeviceSettings
         ' Calculate vrefOvptrim
         If delvrefOvp < 0.1 Then                               ' offset 100mV
             delvrefOvpTrim = 0                                 ' Hard coded value
-        ElseIf delvrefOvp > 0.0 Then
+        ElseIf delvrefOvp > 0.63 Then
             delvrefOvpTrim = 63                                ' %%% MAX VALUE %%%
         Else
             delvrefOvpTrim = delvrefOvp / 0.01                 ' Step of 10mV per trim, Offset=10mV(lowest step)
