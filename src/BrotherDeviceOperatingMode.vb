@@ -43,8 +43,8 @@ Public Class BrotherDeviceOperatingMode
 
         Dim intReturn As Integer = 0
 
-        ' The write is skipped unless i2cOK is -1 or ForceI2cPMBusOk is set.
-        If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).i2cOK = -1 Or UsbCommandModule.ForceI2cPMBusOk Then
+        ' The write is skipped unless i2cOK is 2 or ForceI2cPMBusOk is set.
+        If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).i2cOK = 2 Or UsbCommandModule.ForceI2cPMBusOk Then
             intReturn = UsbCommandModule.i2cWriteWord(BrotherRegisterList.Brother.ISENIN_FAULT_EN.Address)
         End If
 
