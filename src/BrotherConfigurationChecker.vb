@@ -108,7 +108,7 @@ Public Class BrotherConfigurationChecker
         ' The chip write happens here in one call after the loop, and only when i2cOK is 2.
         ' Otherwise only the status text is reset.
         If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).i2cOK = 2 Then
-            ret = i2cWriteAcadiaDevice()
+            ret = i2cWriteBrotherDevice()
             ' A return of 0 means success and -1 points to the USB link. Any other value points to
             ' the device supply or the I2C side.
             If ret = 0 Then
@@ -147,7 +147,7 @@ Public Class BrotherConfigurationChecker
         Next
 
         If (GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).i2cOK = 2) Then
-            ret = i2cWriteAcadiaDevice()
+            ret = i2cWriteBrotherDevice()
             If ret = 0 Then
                 tssMessage.Text = "Ready"
                 tssMessage.ForeColor = Color.Black
