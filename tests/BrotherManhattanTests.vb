@@ -32,6 +32,11 @@ Public Class BrotherManhattanTests
         InitManhattanAddressDict()
     End Sub
 
+    ''' <summary>A Brother field's value in the chip's memory.</summary>
+    Private Shared Function ChipField(reg As stRegisterList) As Integer
+        Return GetWordRegisterValue(Chip(&H10).Memory.Select(Function(b) Hex(b).PadLeft(2, "0"c)).ToArray, reg)
+    End Function
+
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim until As Date = Now.AddSeconds(10)
         While Not condition() AndAlso Now < until
@@ -147,8 +152,10 @@ Public Class BrotherManhattanTests
         Device(0).Buffer(&H2C) = "A7"
         ' The save asks for the user password; the user types one and clicks OK.
         Dim user As New Timer With {.Interval = 50}
+        Dim shown As String = Nothing
         AddHandler user.Tick, Sub()
                                   For Each f In Application.OpenForms.OfType(Of BrotherRegMapPassword).ToList
+                                      shown = f.Label1.Text
                                       f.txtPassword.Text = "1234"
                                       f.btnOK.PerformClick()
                                   Next
@@ -160,6 +167,7 @@ Public Class BrotherManhattanTests
         Dim regs() As String = BrotherRegisterMapUC.LoadBrotherRegisterMap(0, New OpenFileDialog With {.FileName = file})
         Assert.Equal("A7", regs(&H2C))
         Assert.Equal("12", regs(BrotherRegisterList.Brother.USER_PASSWORD.Address + 1))
+        Assert.Contains("0x36 [15:0] - user_password", shown)
     End Sub
 
     <Fact>
@@ -198,7 +206,7 @@ Public Class BrotherManhattanTests
         Connect("IR35220", &H10)
         Dim control = Shown(New BrotherDeviceUC())
         Assert.Equal({"BrotherDeviceSettings", "BrotherDeviceOperatingMode", "BrotherI2CAddressing", "BrotherISENINSettings", "BrotherOffsetAdjustment",
-                      "BrotherSOAProtectionSettings", "BrotherRegMapDecoder", "BrotherComparator"},
+                      "BrotherRegMapDecoder", "BrotherComparator"},
                      OpenEveryTile(TabControlOf(Of BrotherDesignToolsUC)(control, "tabDesignTools")))
         Assert.Equal({"BrotherProgrammer", "BrotherMultipleConfigFileGenerator", "ListViewConfigComparator", "BrotherConfigurationChecker"},
                      OpenEveryTile(TabControlOf(Of BrotherUtilitiesUC)(control, "tabUtilities")))
@@ -250,6 +258,40 @@ Public Class BrotherManhattanTests
             form.btnApply.PerformClick()
         End Using
         Assert.Equal(2, GetWordRegisterValue(0, BrotherRegisterList.Brother.RSENSE_MOHMS))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherDeviceSettingsTrimsTheOvpOffsetIn10mVSteps()
+        Connect("IR35220", &H10)
+        Using form As New BrotherDeviceSettings
+            form.Show()
+            form.nudVoutMax.Value = 1.2D
+            form.btnApply.PerformClick()
+        End Using
+        ' 1.2 margin × 1.2 V is 0.24 V above the output: 24 steps of 10 mV.
+        Assert.Equal(24, ChipField(BrotherRegisterList.Brother.VOUT_OV_THRESH))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherDeviceOperatingModeWritesTheChip()
+        Connect("IR35220", &H10)
+        Using form As New BrotherDeviceOperatingMode
+            form.Show()
+            form.radCoupledwithOther.Checked = True
+            form.btnApply.PerformClick()
+        End Using
+        Assert.Equal(1, ChipField(BrotherRegisterList.Brother.ISENIN_FAULT_EN))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherConfigurationCheckerFixAllWritesTheChip()
+        Connect("IR35220", &H10)
+        Using form As New BrotherConfigurationChecker
+            form.Show()
+            form.btnCheck.PerformClick()
+            form.btnFixAll.PerformClick()
+        End Using
+        Assert.Equal(1, ChipField(BrotherRegisterList.Brother.NVM_PROGRAM_NEEDS_VDRV))
     End Sub
 
     <Fact>
