@@ -366,7 +366,7 @@ Public Class RangeleyDeviceStatus
         ' Add correct current information
         For iPhaseCount As Integer = 0 To currentMaxNumOfActivePhases - 1
             ' Update the device current status if device is ON
-            If bIsLoop1PhaseColumnExists Then
+            If bIsLoop1PhaseColumnExists And iPhaseCount < iCurrentActivePhasesLoop1 Then
                 ''16-R1D Active phases LOOP 1
                 ' Update loop 1 values
 
@@ -396,7 +396,7 @@ Public Class RangeleyDeviceStatus
 
             End If
 
-            If bIsLoop2PhaseColumnExists Then
+            If bIsLoop2PhaseColumnExists And iPhaseCount < iCurrentActivePhasesLoop2 Then
                 '16-R1D Active phases loop2
                 ' Update Loop 2 values if there is no fault
 
