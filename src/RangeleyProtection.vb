@@ -110,10 +110,10 @@ Partial Public Class RangeleyProtection
         lblL1VinOVThr.Text = Format(trkVin1OVFaultLimit.Value / 16, "#0.000") & " V"
         lblL2VinOVThr.Text = Format(trkVin2OVFaultLimit.Value / 16, "#0.000") & " V"
         lblEnVinUVP.Text = If(chkVinEnableUVP.Checked, "Enabled", "Disabled")
-        lblL1UVHighThr.Text = Format(trkVin1On.Value / 4, "#0.000") & " V"
-        lblL1UVLowThr.Text = Format(trkVin1Off.Value / 4, "#0.000") & " V"
-        lblL2UVHighThr.Text = Format(trkVin2On.Value / 4, "#0.000") & " V"
-        lblL2UVLowThr.Text = Format(trkVin2Off.Value / 4, "#0.000") & " V"
+        lblL1UVHighThr.Text = Format(trkVin1Off.Value / 4, "#0.000") & " V"
+        lblL1UVLowThr.Text = Format(trkVin1On.Value / 4, "#0.000") & " V"
+        lblL2UVHighThr.Text = Format(trkVin2Off.Value / 4, "#0.000") & " V"
+        lblL2UVLowThr.Text = Format(trkVin2On.Value / 4, "#0.000") & " V"
 
         lblForceFixedOVP.Text = If(chkEnFocedFixedOVP.Checked, "Enabled", "Disabled")
         lblFixedOVPThr.Text = cboFixedOVPThreshold.Text
