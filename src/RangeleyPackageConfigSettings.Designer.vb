@@ -89,7 +89,7 @@ Partial Class RangeleyPackageConfigSettings
         Me.cboPin20or18.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPin20or18.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cboPin20or18.FormattingEnabled = True
-        Me.cboPin20or18.Items.AddRange(New Object() {"OCP_L", "VRHOT"})
+        Me.cboPin20or18.Items.AddRange(New Object() {"VRHOT", "OCP_L"})
         Me.cboPin20or18.Location = New System.Drawing.Point(0, 0)
         Me.cboPin20or18.Name = "cboPin20or18"
         Me.cboPin20or18.Size = New System.Drawing.Size(128, 21)
@@ -101,7 +101,7 @@ Partial Class RangeleyPackageConfigSettings
         Me.cboPin26or24.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPin26or24.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cboPin26or24.FormattingEnabled = True
-        Me.cboPin26or24.Items.AddRange(New Object() {"IMON", "EN_L2", "SVTI"})
+        Me.cboPin26or24.Items.AddRange(New Object() {"SVTI", "EN_L2", "IMON"})
         Me.cboPin26or24.Location = New System.Drawing.Point(0, 0)
         Me.cboPin26or24.Name = "cboPin26or24"
         Me.cboPin26or24.Size = New System.Drawing.Size(128, 21)
@@ -113,7 +113,7 @@ Partial Class RangeleyPackageConfigSettings
         Me.cboPin47or41.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPin47or41.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cboPin47or41.FormattingEnabled = True
-        Me.cboPin47or41.Items.AddRange(New Object() {"CATFAULT#", "EN_L2"})
+        Me.cboPin47or41.Items.AddRange(New Object() {"EN_L2", "CATFAULT#"})
         Me.cboPin47or41.Location = New System.Drawing.Point(0, 0)
         Me.cboPin47or41.Name = "cboPin47or41"
         Me.cboPin47or41.Size = New System.Drawing.Size(128, 21)
@@ -125,7 +125,7 @@ Partial Class RangeleyPackageConfigSettings
         Me.cboPin50or44.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPin50or44.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cboPin50or44.FormattingEnabled = True
-        Me.cboPin50or44.Items.AddRange(New Object() {"VAUXSEN", "TSEN2"})
+        Me.cboPin50or44.Items.AddRange(New Object() {"TSEN2", "VAUXSEN"})
         Me.cboPin50or44.Location = New System.Drawing.Point(0, 0)
         Me.cboPin50or44.Name = "cboPin50or44"
         Me.cboPin50or44.Size = New System.Drawing.Size(128, 21)

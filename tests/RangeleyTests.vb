@@ -362,6 +362,61 @@ Public Class RangeleyTests
         status.Close()
     End Sub
 
+    <Fact>
+    Public Sub DeviceStatusKeepsPollingLoopsOfUnequalPhases()
+        ' Connect gives loop 1 four phases and loop 2 two.
+        Connect()
+        WaitFor(Function() Device(0).LoopNumber(0).PMBusOK = 2 AndAlso Device(0).LoopNumber(1).PMBusOK = 2)
+        OpenUtility(DeviceControl(), "Device Status")
+        Dim status = Application.OpenForms.OfType(Of RangeleyDeviceStatus).First
+        Dim until As Date = Now.AddSeconds(1.2)
+        While Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        ' A tick that fails leaves its timer stopped.
+        Assert.True(status.Timer1.Enabled)
+        status.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProtectionSummaryShowsVinOffAsUvloAndVinOnAsStart()
+        Connect()
+        PokeField(R.L0_CMD_VIN_ON, &HF028)
+        PokeField(R.L0_CMD_VIN_OFF, &HF020)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        Dim uvlo As String = Nothing, start As String = Nothing
+        OpenDesignTool(Of RangeleyProtection)(DeviceControl(), "Protection",
+            Sub(f)
+                Dim labels = f.grpVinUVP.Controls.OfType(Of Label).ToList
+                Dim beside = Function(caption As String) labels.First(Function(l) l.Top = labels.First(Function(c) c.Text = caption).Top AndAlso l.Text <> caption).Text
+                uvlo = beside("L1 UVLO Threshold :")
+                start = beside("L1 Start Threshold :")
+                f.btnCancel.PerformClick()
+            End Sub)
+        Assert.Equal("8.000 V|10.000 V", uvlo & "|" & start)
+    End Sub
+
+    <Fact>
+    Public Sub PackageConfigVauxsenShowsVauxInProtection()
+        Connect()
+        PokeField(R.PACKAGE_CONFIG, 0)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        Dim uc = DeviceControl()
+        OpenDesignTool(Of RangeleyPackageConfigSettings)(uc, "Package Config Settings",
+            Sub(f)
+                f.cboPin50or44.SelectedItem = "VAUXSEN"
+                f.btnSaveSettings.PerformClick()
+            End Sub)
+        Dim vaux As String = Nothing
+        OpenDesignTool(Of RangeleyProtection)(uc, "Protection",
+            Sub(f)
+                vaux = f.lblEnVaux.Text
+                f.btnCancel.PerformClick()
+            End Sub)
+        Assert.Equal("Enabled", vaux)
+    End Sub
+
     ' ---- rules ----
 
     <Fact>
