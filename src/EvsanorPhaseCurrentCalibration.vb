@@ -132,10 +132,10 @@ Public Class EvsanorPhaseCurrentCalibration
             Else
                 Dim PhaseActiveMaxLimit As Integer = 2 ^ EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX.Length
                 ReadRegister(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
-                Dim TrimPhaseMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                Dim TrimPhaseMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM) + 1
                 Log("Trim Max: " & TrimPhaseMax)
                 ReadRegister(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX)
-                Dim UserPhaseMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim UserPhaseMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX) + 1
                 Log("User Max: " & UserPhaseMax)
                 If UserPhaseMax < TrimPhaseMax Then
                     PhaseCount = UserPhaseMax

@@ -128,11 +128,11 @@ Public Class EvsanorR1PhaseCurrentCalibration
             Dim LOOP_2_PHASE_ACTIVE_MAX_HighestPossibleValue As Integer = 2 ^ EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX.Length
 
             ReadRegister(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
-            Dim TrimMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+            Dim TrimMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) + 1
             Log("Trim Max: " & TrimMax)
 
             ReadRegister(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX)
-            Dim UserMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX)
+            Dim UserMax As Integer = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX) + 1
             Log("User Max: " & UserMax)
 
             If UserMax < TrimMax Then

@@ -120,12 +120,12 @@ Public Class SaddlebackPhaseCurrentCalibration
             'Read ICCMaxTrim
             ReadRegister(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX_TRIM)
             Dim PhaseMaxTrim As Integer
-            PhaseMaxTrim = GetWordRegisterValue(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+            PhaseMaxTrim = GetWordRegisterValue(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX_TRIM) + 1
             Log("Trim Max: " & PhaseMaxTrim)
 
             'Read ICCMaxUser
             ReadRegister(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX)
-            Dim PhaseActiveMaxUser As Integer = GetWordRegisterValue(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX)
+            Dim PhaseActiveMaxUser As Integer = GetWordRegisterValue(deviceIndex, LOOP_2_PHASE_ACTIVE_MAX) + 1
             Log("User Max: " & PhaseActiveMaxUser)
 
             'Calculate usable Phase max value

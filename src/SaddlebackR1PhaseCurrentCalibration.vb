@@ -67,7 +67,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
         Dim VRTTConnectorIndex As Integer = -1
 
         ' Check that the device is a Saddleback device.
-        If Not Device(deviceIndex).Family = "Saddleback" Then
+        If Not Device(deviceIndex).Family = "SaddlebackR1" Then
             MsgBox("This functionality is only available on SaddlebackR1 devices.")
             Exit Sub
         End If
@@ -159,13 +159,13 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                 ' Read phase_active_max that we trimmed at the factory
                 ReadRegister(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
 
-                Dim intTrimPhaseMax As Integer = GetWordRegisterValue(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                Dim intTrimPhaseMax As Integer = GetWordRegisterValue(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) + 1
                 Log("Trim Max: " & intTrimPhaseMax)
 
                 ' Read the user defined phase_active_max value
                 ReadRegister(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX)
 
-                Dim intUserPhaseMax As Integer = GetWordRegisterValue(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim intUserPhaseMax As Integer = GetWordRegisterValue(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX) + 1
                 Log("User Max: " & intUserPhaseMax)
 
                 ' The max number of Phases that we need to tune is the lower of the two register values.
