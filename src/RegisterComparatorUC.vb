@@ -16,8 +16,10 @@ Public Class RegisterComparatorUC
         ShowMap(Nothing)
     End Sub
 
-    ''' <summary>Shows regs (hex bytes, low byte first) or "----" where it holds none.</summary>
+    ''' <summary>Shows regs (hex bytes, low byte first) or "----" where it holds none, and clears the last
+    ''' compare's colours on both sides of the form.</summary>
     Public Sub ShowMap(ByVal regs() As String)
+        Dim sides As RegisterComparatorUC() = If(Parent Is Nothing, {Me}, Parent.Controls.OfType(Of RegisterComparatorUC).ToArray)
         For r As Integer = 0 To 191
             For i As Integer = 0 To 7
                 Dim address As Integer = r * 16 + i * 2
@@ -27,7 +29,9 @@ Public Class RegisterComparatorUC
                 Else
                     cell.Value = "----"
                 End If
-                cell.Style.BackColor = Color.White
+                For Each side As RegisterComparatorUC In sides
+                    side.dgvRegisterMap.Item(i + 1, r).Style.BackColor = Color.White
+                Next
             Next
         Next
     End Sub
