@@ -19,8 +19,8 @@ Public Class EvsanorTests
         Yscale = 1
         Device.Clear()
         Dim dev As New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2}
-        dev.LoopNumber(0).PMBusAddress = address + &H42
-        dev.LoopNumber(1).PMBusAddress = address + &H43
+        dev.LoopNumber(0).PMBusAddress = chip.PMBusAddresses(0)
+        dev.LoopNumber(1).PMBusAddress = chip.PMBusAddresses(1)
         Device.Add(dev)
         TotalDevice = 1
         SelectedDeviceIndex = 0
@@ -259,6 +259,40 @@ Public Class EvsanorTests
         Dim response As String = ""
         Assert.Equal(0UL, GeneralAccess("0 Read Load", response, 127))
         Assert.Equal("Off", response)
+    End Sub
+
+    <Fact>
+    Public Sub PhaseCurrentCalibrationOfLoop2WritesThePhaseGainItComputed()
+        Dim chip = Connect("IR35221", &H12)
+        Poke(chip, Evsanor.L0_ICC_MAX, 40)
+        ' Loop 2's first phase (channel 8) reads 7/8 of its current: gain code -16.
+        Poke(chip, Evsanor.ISNS_USER_GAIN_PHASE_8, 48)
+        Dim polling As Boolean = CheckBoardStatus
+        Dim form = Shown(New EvsanorPhaseCurrentCalibration)
+        form.mnuTuneTargetLoop2.PerformClick()
+        Dim yes = Answer("Yes")
+        form.btnCalibratePhaseCurrent.PerformClick()
+        yes.Stop()
+        CheckBoardStatus = polling
+        Assert.Contains("Phase Max: 1", form.txtCalibratePhaseCurrentsOutput.Text)
+        Assert.Contains("completed successfully", form.txtCalibratePhaseCurrentsOutput.Text)
+        Assert.Equal(0, Word(chip, Evsanor.ISNS_USER_GAIN_PHASE_8))
+    End Sub
+
+    <Fact>
+    Public Sub ComparatorSecondCompareMarksOnlyTheDifferences()
+        Connect("IR35221", &H12)
+        Dim form = Shown(New EvsanorComparator)
+        Dim sides = form.Controls.OfType(Of EvsanorComparatorUC).ToArray
+        Dim regs = Enumerable.Repeat("00", 3072).ToArray
+        sides(0).ShowMap(regs)
+        regs(&H22) = "01"
+        sides(1).ShowMap(regs)
+        form.btnCompare.PerformClick()
+        regs(&H22) = "00"
+        sides(1).ShowMap(regs)
+        form.btnCompare.PerformClick()
+        Assert.Equal(Color.White, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
     End Sub
 
     <Fact>
