@@ -19,8 +19,8 @@ Public Class SaddlebackTests
         Xscale = 1 : Yscale = 1
         Device.Clear()
         Dim dev As New DeviceClass(partNumber) With {.i2cAddress = address, .i2cOK = 2}
-        dev.LoopNumber(0).PMBusAddress = address + &H42
-        dev.LoopNumber(1).PMBusAddress = address + &H43
+        dev.LoopNumber(0).PMBusAddress = chip.PMBusAddresses(0)
+        dev.LoopNumber(1).PMBusAddress = chip.PMBusAddresses(1)
         Device.Add(dev)
         TotalDevice = 1
         SelectedDeviceIndex = 0
@@ -307,6 +307,44 @@ Public Class SaddlebackTests
                 Assert.Equal(Color.Tomato, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
                 Assert.Equal(Color.White, sides(0).dgvRegisterMap(1, 2).Style.BackColor)
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ComparatorSecondCompareMarksOnlyTheDifferences()
+        Connect("IR35219", &H15)
+        Open(Of SaddlebackR1Comparator)(Shown(New SaddlebackR1DeviceUC), "tabUtilities", "Comparator",
+            Sub(f)
+                Dim sides = f.Controls.OfType(Of SaddlebackR1ComparatorUC).ToArray
+                Dim regs = Enumerable.Repeat("00", 3072).ToArray
+                sides(0).ShowMap(regs)
+                regs(&H22) = "01"
+                sides(1).ShowMap(regs)
+                f.btnCompare.PerformClick()
+                regs(&H22) = "00"
+                sides(1).ShowMap(regs)
+                f.btnCompare.PerformClick()
+                Assert.Equal(Color.White, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub R1PhaseCurrentCalibrationOfLoop2WritesThePhaseGainItComputed()
+        Dim chip = Connect("IR35219", &H15)
+        Poke(chip, SaddlebackR1.L0_ICC_MAX, 40)
+        ' Loop 2's first phase (channel 8) reads 7/8 of its current: gain code -16.
+        Poke(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_8, 48)
+        Dim polling As Boolean = CheckBoardStatus
+        Open(Of SaddlebackR1PhaseCurrentCalibration)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Phase Current Calibration",
+            Sub(f)
+                f.mnuTuneTargetLoop2.PerformClick()
+                Dim yes = Answer("Yes"), ok = Answer("OK")
+                f.btnCalibratePhaseCurrent.PerformClick()
+                yes.Stop() : ok.Stop()
+                Assert.Contains("Phase Max: 1", f.txtCalibratePhaseCurrentsOutput.Text)
+                Assert.Contains("completed successfully", f.txtCalibratePhaseCurrentsOutput.Text)
+            End Sub)
+        CheckBoardStatus = polling
+        Assert.Equal(0, Word(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_8))
     End Sub
 
     <Fact>
