@@ -78,14 +78,16 @@ Partial Public Class SaddlebackR1PIDUC
     Private Sub btnPoleZero2Pid_Click(sender As Object, e As EventArgs) Handles btnPoleZero2Pid.Click
         Try
             ' Codes are found for the device value, then the per-phase offset is taken back out.
+            ' Each code set recomputes the boxes, so all are read first.
+            Dim z1 = CSng(nudZero1.Value * 1000), z2 = CSng(nudZero2.Value * 1000), p1 = nudPole1.Value * 1000, p2 = nudPole2.Value * 1000
             SetValue(nudKp, NearestGainCode(10 ^ (nudPoleZeroGain.Value / 20), 7, Vo_SF) + (63 - ModifyKp(63, numberOfPhases)))
             CalculateKp()
             Dim kiNew, kdNew As Single
-            ZerosToPid(CSng(nudZero1.Value * 1000), CSng(nudZero2.Value * 1000), Kp, kiNew, kdNew)
+            ZerosToPid(z1, z2, Kp, kiNew, kdNew)
             SetValue(nudKi, NearestGainCode(kiNew, 18, Vo_SF))
             SetValue(nudKd, NearestGainCode(kdNew, 3, Vo_SF) + (63 - ModifyKd(63, numberOfPhases)))
-            SetValue(nudKpole1, NearestKpoleCode(nudPole1.Value * 1000, 1) - ModifyKpoles(0))
-            SetValue(nudKpole2, NearestKpoleCode(nudPole2.Value * 1000, 2) - ModifyKpoles(0))
+            SetValue(nudKpole1, NearestKpoleCode(p1, 1) - ModifyKpoles(0))
+            SetValue(nudKpole2, NearestKpoleCode(p2, 2) - ModifyKpoles(0))
             bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
             CalculateBodePhaseGain()
         Catch ex As Exception

@@ -239,6 +239,23 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
+    Public Sub PidPoleZeroGivesBackTheCodes()
+        Connect("IR35223", &H14)
+        i2cReadSaddlebackDevice()
+        Open(Of SaddlebackPID)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "PID Tuning",
+            Sub(f)
+                Dim uc = f.Controls.OfType(Of SaddlebackPIDUC).First(Function(u) u.LoopNumber = 0)
+                Dim codes = {uc.nudKp, uc.nudKi, uc.nudKd, uc.nudKpole1, uc.nudKpole2}, boxes = {uc.nudPoleZeroGain, uc.nudZero1, uc.nudZero2, uc.nudPole1, uc.nudPole2}
+                uc.nudKp.Value = 20 : uc.nudKi.Value = 30 : uc.nudKd.Value = 20 : uc.nudKpole1.Value = 6 : uc.nudKpole2.Value = 6
+                Dim typed = boxes.Select(Function(b) b.Value).ToArray
+                uc.nudKp.Value = 10 : uc.nudKi.Value = 10 : uc.nudKd.Value = 10 : uc.nudKpole1.Value = 2 : uc.nudKpole2.Value = 2
+                For i = 0 To 4 : boxes(i).Value = typed(i) : Next
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(uc.btnPoleZero2Pid, {EventArgs.Empty})
+                Assert.Equal({20D, 30D, 20D, 6D, 6D}, codes.Select(Function(c) c.Value))
+            End Sub, Function(f) f.Controls.OfType(Of SaddlebackPIDUC).Count = 2)
+    End Sub
+
+    <Fact>
     Public Sub R1PidPresetsTuningAndBodePlot()
         Dim chip = Connect("IR35219", &H15)
         i2cReadSaddlebackR1Device()
