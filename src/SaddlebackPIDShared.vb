@@ -21,7 +21,7 @@ Public Module SaddlebackPIDShared
         Return best
     End Function
 
-    ''' <summary>Low-pass frequency (Hz) of a 4-bit Kpole code: pole 1 on the 48 MHz clock, pole 2 on 24 MHz.</summary>
+    ''' <summary>Low-pass frequency (Hz) of a 4-bit Kpole code: pole 1 on the 48 MHz clock, pole 2 on 24 MHz (R0; R1 passes 1 for both).</summary>
     Public Function KpoleFrequency(ByVal code As Integer, ByVal pole As Integer) As Single
         If code > 15 Then code = 15
         Dim z As Double = (4 + (code Mod 4)) * 2 ^ ((code \ 4) - If(pole = 1, 9, 8))

@@ -30,8 +30,9 @@ Partial Public Class SaddlebackR1PIDUC
         lpf1 = KpoleFrequency(ModifyKpoles(CInt(nudKpole1.Value)), 1)
     End Sub
 
+    ' R1's pole 2 has pole 1's formula (exponent -9, 48 MHz), as its register designer's help gives.
     Private Sub CalculateKpole2()
-        lpf2 = KpoleFrequency(ModifyKpoles(CInt(nudKpole2.Value)), 2)
+        lpf2 = KpoleFrequency(ModifyKpoles(CInt(nudKpole2.Value)), 1)
     End Sub
 
     Private Sub nudKpole1_ValueChanged(sender As Object, e As EventArgs) Handles nudKpole1.ValueChanged
@@ -87,7 +88,7 @@ Partial Public Class SaddlebackR1PIDUC
             SetValue(nudKi, NearestGainCode(kiNew, 18, Vo_SF))
             SetValue(nudKd, NearestGainCode(kdNew, 3, Vo_SF) + (63 - ModifyKd(63, numberOfPhases)))
             SetValue(nudKpole1, NearestKpoleCode(p1, 1) - ModifyKpoles(0))
-            SetValue(nudKpole2, NearestKpoleCode(p2, 2) - ModifyKpoles(0))
+            SetValue(nudKpole2, NearestKpoleCode(p2, 1) - ModifyKpoles(0))
             bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
             CalculateBodePhaseGain()
         Catch ex As Exception

@@ -256,6 +256,18 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
+    Public Sub R1PidShowsPole2ByItsFormula()
+        Connect("IR35219", &H15)
+        i2cReadSaddlebackR1Device()
+        Open(Of SaddlebackR1PID)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "PID Tuning",
+            Sub(f)
+                Dim uc = f.Controls.OfType(Of SaddlebackR1PIDUC).First(Function(u) u.LoopNumber = 0)
+                uc.nudKpole2.Value = 10
+                Assert.Equal("366.9 KHz", uc.lblKpole2.Text)
+            End Sub, Function(f) f.Controls.OfType(Of SaddlebackR1PIDUC).Count = 2)
+    End Sub
+
+    <Fact>
     Public Sub R1PidPresetsTuningAndBodePlot()
         Dim chip = Connect("IR35219", &H15)
         i2cReadSaddlebackR1Device()
