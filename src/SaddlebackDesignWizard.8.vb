@@ -2,24 +2,33 @@ Partial Public Class SaddlebackDesignWizard
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The design inputs into the register image: phase count, VOUT_COMMAND, VOUT_SCALE_LOOP, VOUT_DROOP,
-    ''' FREQUENCY_SWITCH and IOUT_OC_FAULT_LIMIT (Iout max) of each loop in use.
+    ''' The design inputs into the register image: phase count (loop 2 without phases is held off through
+    ''' DISABLE_OUTPUT, as the X+0 check wants), VOUT_COMMAND, VOUT_SCALE_LOOP, VOUT_DROOP, FREQUENCY_SWITCH,
+    ''' IOUT_OC_FAULT_LIMIT (Iout max), the inductance reciprocal and the DVID load capacitance (Cout) of each
+    ''' loop in use. DCR, Isat, Rpcb and Vin have no register of their own.
     ''' </summary>
     Private Sub CalculateRegisterValues()
         UpdateBufferValue(SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX, CInt(nudLoop1Phases.Value) - 1)
-        CalculateLoopRegisters(LOOP_1, nudLoop1Vout.Value, nudLoop1VoutDroop.Value, nudLoop1Fsw.Value, nudLoop1IoutMax.Value)
+        CalculateLoopRegisters(LOOP_1, nudLoop1Vout.Value, nudLoop1VoutDroop.Value, nudLoop1Fsw.Value, nudLoop1IoutMax.Value, nudLoop1LoutInd.Value,
+                               nudL1Bank1Cap.Value * nudL1Bank1Quantity.Value + nudL1Bank2Cap.Value * nudl1Bank2Quantity.Value + nudL1Bank3Cap.Value * nudL1Bank3Quantity.Value + nudL1Bank4Cap.Value * nudL1Bank4Quantity.Value)
+        UpdateBufferValue(SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT, If(nudLoop2Phases.Value = 0, 2, 0))
         If nudLoop2Phases.Value <> 0 Then
             UpdateBufferValue(SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX, CInt(nudLoop2Phases.Value) - 1)
-            CalculateLoopRegisters(LOOP_2, nudLoop2Vout.Value, nudLoop2VoutDroop.Value, nudLoop2Fsw.Value, nudLoop2IoutMax.Value)
+            CalculateLoopRegisters(LOOP_2, nudLoop2Vout.Value, nudLoop2VoutDroop.Value, nudLoop2Fsw.Value, nudLoop2IoutMax.Value, nudLoop2LoutInd.Value,
+                                   nudL2Bank1Cap.Value * nudL2Bank1Quantity.Value + nudL2Bank2Cap.Value * nudL2Bank2Quantity.Value + nudL2Bank3Cap.Value * nudL2Bank3Quantity.Value + nudL2Bank4Cap.Value * nudL2Bank4Quantity.Value)
         End If
     End Sub
 
-    Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single)
+    ''' <summary>L (nH) and Cout (uF) go in as the register designer's help gives: 1024 * 20.833 / L in 8 bits, Cout in 50 uF units.</summary>
+    Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, inductance As Single, cout As Single)
         EncodeLinear16Value(loopIndex, &H21, vout)
         EncodeLinear11Value(loopIndex, &H29)
         EncodeLinear11Value(loopIndex, &H28, droop)
         EncodeLinear11Value(loopIndex, &H33, fsw)
         EncodeLinear11Value(loopIndex, &H46, ioutMax)
+        UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_INDUCTANCE_RECIPROCAL, Saddleback.L1_INDUCTANCE_RECIPROCAL), Math.Min(255, Math.Round(1024 * 20.833 / inductance)))
+        UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_DVID_CAP_UP, Saddleback.L1_DVID_CAP_UP), Math.Round(cout / 50))
+        UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_DVID_CAP_DOWN, Saddleback.L1_DVID_CAP_DOWN), Math.Round(cout / 50))
     End Sub
 
     ''' <summary>Runs the checks of the design's loop configuration and lists the errors and warnings.</summary>
@@ -59,10 +68,21 @@ Partial Public Class SaddlebackDesignWizard
         If image Is Nothing Then Exit Sub
         DeviceInDesign.Buffer = image
         SetValue(nudLoop1Phases, GetBufferValue(SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX) + 1)
-        SetValue(nudLoop1Vout, DecodeLinear16Value(LOOP_1, &H21))
-        SetValue(nudLoop1Fsw, DecodeLinear11Value(LOOP_1, &H33))
-        SetValue(nudLoop1IoutMax, DecodeLinear11Value(LOOP_1, &H46))
+        SetValue(nudLoop2Phases, If((GetBufferValue(SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT) And 2) = 2, 0, GetBufferValue(SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX) + 1))
+        LoadLoopInputs(LOOP_1, nudLoop1Vout, radLoop1VoutScale1, radLoop1VoutScale0p5, nudLoop1VoutDroop, nudLoop1Fsw, nudLoop1IoutMax, nudLoop1LoutInd)
+        If nudLoop2Phases.Value <> 0 Then LoadLoopInputs(LOOP_2, nudLoop2Vout, radLoop2VoutScale1, radLoop2VoutScale0p5, nudLoop2VoutDroop, nudLoop2Fsw, nudLoop2IoutMax, nudLoop2LoutInd)
         tabDesignWizard.SelectedIndex = TabIndex_DesignInput
+    End Sub
+
+    ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills (Cout's banks are not told apart in their sum).</summary>
+    Private Sub LoadLoopInputs(loopIndex As Integer, vout As NumericUpDown, scale1 As RadioButton, scale0p5 As RadioButton, droop As NumericUpDown, fsw As NumericUpDown, ioutMax As NumericUpDown, inductance As NumericUpDown)
+        SetValue(vout, DecodeLinear16Value(loopIndex, &H21))
+        If DecodeLinear11Value(loopIndex, &H29) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
+        SetValue(droop, DecodeLinear11Value(loopIndex, &H28))
+        SetValue(fsw, DecodeLinear11Value(loopIndex, &H33))
+        SetValue(ioutMax, DecodeLinear11Value(loopIndex, &H46))
+        Dim reciprocal As Integer = GetBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_INDUCTANCE_RECIPROCAL, Saddleback.L1_INDUCTANCE_RECIPROCAL))
+        If reciprocal <> 0 Then SetValue(inductance, 1024 * 20.833 / reciprocal)
     End Sub
 
 End Class

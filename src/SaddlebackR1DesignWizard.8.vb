@@ -2,25 +2,36 @@ Partial Public Class SaddlebackR1DesignWizard
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The design inputs into the register image: phase count, VOUT_COMMAND, VOUT_SCALE_LOOP, VOUT_DROOP,
-    ''' FREQUENCY_SWITCH, IOUT_OC_FAULT_LIMIT (Iout max) and IOUT_OC_FAULT_RESPONSE of each loop in use.
+    ''' The design inputs into the register image: phase count (loop 2 without phases is held off through
+    ''' DISABLE_OUTPUT, as System Settings does), VOUT_COMMAND, VOUT_SCALE_LOOP, VOUT_DROOP, FREQUENCY_SWITCH,
+    ''' IOUT_OC_FAULT_LIMIT (Iout max), IOUT_OC_FAULT_RESPONSE, the inductance reciprocal and the DVID load
+    ''' capacitance (Cout) of each loop in use. DCR, Isat, Rpcb and Vin have no register of their own.
     ''' </summary>
     Private Sub CalculateRegisterValues()
         UpdateBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX, CInt(nudLoop1Phases.Value) - 1)
-        CalculateLoopRegisters(LOOP_1, nudLoop1Vout.Value, nudLoop1VoutDroop.Value, nudLoop1Fsw.Value, nudLoop1IoutMax.Value, cboLoop1IoutOCFaultResponse.SelectedIndex)
+        CalculateLoopRegisters(LOOP_1, nudLoop1Vout.Value, nudLoop1VoutDroop.Value, nudLoop1Fsw.Value, nudLoop1IoutMax.Value, cboLoop1IoutOCFaultResponse.SelectedIndex, nudLoop1LoutInd.Value,
+                               nudL1Bank1Cap.Value * nudL1Bank1Quantity.Value + nudL1Bank2Cap.Value * nudl1Bank2Quantity.Value + nudL1Bank3Cap.Value * nudL1Bank3Quantity.Value + nudL1Bank4Cap.Value * nudL1Bank4Quantity.Value)
+        UpdateBufferValue(SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT, If(nudLoop2Phases.Value = 0, 2, 0))
         If nudLoop2Phases.Value <> 0 Then
             UpdateBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX, CInt(nudLoop2Phases.Value) - 1)
-            CalculateLoopRegisters(LOOP_2, nudLoop2Vout.Value, nudLoop2VoutDroop.Value, nudLoop2Fsw.Value, nudLoop2IoutMax.Value, cboLoop2IoutOCFaultResponse.SelectedIndex)
+            CalculateLoopRegisters(LOOP_2, nudLoop2Vout.Value, nudLoop2VoutDroop.Value, nudLoop2Fsw.Value, nudLoop2IoutMax.Value, cboLoop2IoutOCFaultResponse.SelectedIndex, nudLoop2LoutInd.Value,
+                                   nudL2Bank1Cap.Value * nudL2Bank1Quantity.Value + nudL2Bank2Cap.Value * nudL2Bank2Quantity.Value + nudL2Bank3Cap.Value * nudL2Bank3Quantity.Value + nudL2Bank4Cap.Value * nudL2Bank4Quantity.Value)
         End If
     End Sub
 
-    Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, ocResponse As Integer)
+    ''' <summary>L (nH) and Cout (uF) go in as the register designer's help gives: 1024 * 20.833 / L in 8 bits, Cout in 50 uF units.</summary>
+    Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, ocResponse As Integer, inductance As Single, cout As Single)
         EncodeLinear16Value(loopIndex, &H21, vout)
         EncodeLinear11Value(loopIndex, &H29)
         EncodeLinear11Value(loopIndex, &H28, droop)
         EncodeLinear11Value(loopIndex, &H33, fsw)
         EncodeLinear11Value(loopIndex, &H46, ioutMax)
         If ocResponse >= 0 Then EncodeLinear11Value(loopIndex, &H47, ocResponse)
+        With SaddlebackR1RegisterList.SaddlebackR1
+            UpdateBufferValue(If(loopIndex = LOOP_1, .L0_INDUCTANCE_RECIPROCAL, .L1_INDUCTANCE_RECIPROCAL), Math.Min(255, Math.Round(1024 * 20.833 / inductance)))
+            UpdateBufferValue(If(loopIndex = LOOP_1, .L0_DVID_CAP_UP, .L1_DVID_CAP_UP), Math.Round(cout / 50))
+            UpdateBufferValue(If(loopIndex = LOOP_1, .L0_DVID_CAP_DOWN, .L1_DVID_CAP_DOWN), Math.Round(cout / 50))
+        End With
     End Sub
 
     ''' <summary>Runs the checks of the design's loop configuration and lists the errors and warnings.</summary>
@@ -95,10 +106,24 @@ Partial Public Class SaddlebackR1DesignWizard
         If image Is Nothing Then Exit Sub
         DeviceInDesign.Buffer = image
         SetValue(nudLoop1Phases, GetBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX) + 1)
-        SetValue(nudLoop1Vout, DecodeLinear16Value(LOOP_1, &H21))
-        SetValue(nudLoop1Fsw, DecodeLinear11Value(LOOP_1, &H33))
-        SetValue(nudLoop1IoutMax, DecodeLinear11Value(LOOP_1, &H46))
+        SetValue(nudLoop2Phases, If((GetBufferValue(SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT) And 2) = 2, 0, GetBufferValue(SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX) + 1))
+        LoadLoopInputs(LOOP_1, nudLoop1Vout, radLoop1VoutScale1, radLoop1VoutScale0p5, nudLoop1VoutDroop, nudLoop1Fsw, nudLoop1IoutMax, cboLoop1IoutOCFaultResponse, nudLoop1LoutInd)
+        If nudLoop2Phases.Value <> 0 Then LoadLoopInputs(LOOP_2, nudLoop2Vout, radLoop2VoutScale1, radLoop2VoutScale0p5, nudLoop2VoutDroop, nudLoop2Fsw, nudLoop2IoutMax, cboLoop2IoutOCFaultResponse, nudLoop2LoutInd)
         tabDesignWizard.SelectedIndex = TabIndex_DesignInput
+    End Sub
+
+    ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills (Cout's banks are not told apart in their sum).</summary>
+    Private Sub LoadLoopInputs(loopIndex As Integer, vout As NumericUpDown, scale1 As RadioButton, scale0p5 As RadioButton, droop As NumericUpDown, fsw As NumericUpDown, ioutMax As NumericUpDown, ocResponse As ComboBox, inductance As NumericUpDown)
+        SetValue(vout, DecodeLinear16Value(loopIndex, &H21))
+        If DecodeLinear11Value(loopIndex, &H29) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
+        SetValue(droop, DecodeLinear11Value(loopIndex, &H28) * 5 / 256)
+        SetValue(fsw, DecodeLinear11Value(loopIndex, &H33))
+        SetValue(ioutMax, DecodeLinear11Value(loopIndex, &H46))
+        With SaddlebackR1RegisterList.SaddlebackR1
+            ocResponse.SelectedIndex = Array.IndexOf({&HC0, &HF0, &HF8}, GetBufferValue(If(loopIndex = LOOP_1, .L0_CMD_IOUT_OC_FAULT_RESPONSE, .L1_CMD_IOUT_OC_FAULT_RESPONSE)))
+            Dim reciprocal As Integer = GetBufferValue(If(loopIndex = LOOP_1, .L0_INDUCTANCE_RECIPROCAL, .L1_INDUCTANCE_RECIPROCAL))
+            If reciprocal <> 0 Then SetValue(inductance, 1024 * 20.833 / reciprocal)
+        End With
     End Sub
 
     ''' <summary>

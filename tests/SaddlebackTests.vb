@@ -105,6 +105,19 @@ Public Class SaddlebackTests
         Return user
     End Function
 
+    ''' <summary>Picks file in the next file dialog, as a user types its name and clicks Open.</summary>
+    Private Shared Function AnswerFile(file As String) As Timer
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Text = "Open").ToList
+                                      Descendants(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                      Descendants(f).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        Return user
+    End Function
+
     ' ---- jobs ----
 
     <Fact>
@@ -312,6 +325,39 @@ Public Class SaddlebackTests
         Assert.Equal(1, Word(chip, SaddlebackR1.VCC_UV_EN))
         Assert.Equal(CInt(1.2 * 256), chip.Memory(&H600 + 2 * &H21 + 1) * 256 + chip.Memory(&H600 + 2 * &H21))
         Assert.Equal(600, chip.Memory(&H600 + 2 * &H33 + 1) * 256 + chip.Memory(&H600 + 2 * &H33))
+    End Sub
+
+    <Fact>
+    Public Sub DesignWizardLoadsBothLoopsOfAnExistingDesign()
+        Dim chip = Connect("IR35219", &H15)
+        i2cReadSaddlebackR1Device()
+        Dim level As String = Board.UserLevel
+        Board.UserLevel = "ICDESIGN"
+        Dim file As String = Path.Combine(Path.GetTempPath(), "saddleback-existing-design.txt")
+        Dim wizard = Function()
+                         Dim uc = Shown(New SaddlebackR1DeviceUC)
+                         Descendants(uc).OfType(Of TabControl).First.SelectedTab = uc.tabDesignWindow
+                         Application.DoEvents()
+                         Return uc.ucDesignWindow.Wizard
+                     End Function
+        Try
+            Dim w = wizard()
+            w.btnStartNewDesign.PerformClick()
+            w.nudLoop1Phases.Value = 6 : w.nudLoop1VoutDroop.Value = 2 : w.nudLoop2Phases.Value = 2 : w.nudLoop2Vout.Value = 0.9D : w.radLoop2VoutScale0p5.Checked = True
+            w.nudLoop2VoutDroop.Value = 1 : w.nudLoop2Fsw.Value = 500 : w.nudLoop2IoutMax.Value = 60 : w.nudLoop2LoutInd.Value = 150
+            w.btnNext.PerformClick() : w.btnNext.PerformClick() : w.btnWriteToGUI.PerformClick()
+            Assert.Equal(11, Word(chip, SaddlebackR1.L0_DVID_CAP_UP))
+            IO.File.WriteAllLines(file, Device(0).Buffer.Select(Function(b, i) Hex(i).PadLeft(4, "0"c) & " " & b))
+            w = wizard()
+            Dim pick = AnswerFile(file)
+            w.btnStartFromExistingDesign.PerformClick()
+            pick.Stop()
+            Assert.Equal({6D, 2D, 2D, 0.9D, 1D, 500D, 60D, 150D}, {w.nudLoop1Phases.Value, Math.Round(w.nudLoop1VoutDroop.Value, 1), w.nudLoop2Phases.Value, Math.Round(w.nudLoop2Vout.Value, 1),
+                                                               Math.Round(w.nudLoop2VoutDroop.Value, 1), w.nudLoop2Fsw.Value, w.nudLoop2IoutMax.Value, Math.Round(w.nudLoop2LoutInd.Value)})
+            Assert.True(w.radLoop2VoutScale0p5.Checked)
+        Finally
+            Board.UserLevel = level
+        End Try
     End Sub
 
     <Fact>
