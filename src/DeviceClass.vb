@@ -283,7 +283,8 @@ Public Class DeviceClass
         End Property
 
         ''' <summary>
-        ''' Telemetry by index LOOPSTATUS_VIN (0), IIN, VOUT, IOUT, TEMP, VCC (5).
+        ''' Telemetry by index LOOPSTATUS_VIN (0), IIN, VOUT, IOUT, TEMP, VCC (5), as the status polls
+        ''' decode it; Vin, Vout, Iout and OnState follow the VIN, VOUT and IOUT values.
         ''' </summary>
         Default Public Property LoopStatus(ByVal index As Integer) As Single
             Get
@@ -291,6 +292,9 @@ Public Class DeviceClass
             End Get
             Set(value As Single)
                 _loopStatus(index) = value
+                If index = LOOPSTATUS_VIN Then Vin = value : OnState.Vin = value
+                If index = LOOPSTATUS_VOUT Then Vout = value : OnState.Vout = value
+                If index = LOOPSTATUS_IOUT Then Iout = value : OnState.Iout = value
             End Set
         End Property
 
