@@ -12,6 +12,7 @@ Public Class TileMenuUC
         Public HeaderColor As Color
         Public Opener As Func(Of Form)
         Public NeedsI2c As Boolean
+        Public HoldsPoll As Boolean
     End Class
 
     Private ReadOnly tiles As New List(Of Tile)
@@ -24,11 +25,12 @@ Public Class TileMenuUC
     ''' <summary>
     ''' Tiles 0 to 4 stack in the left column and later ones go in a right column at x 370, as in
     ''' BrotherUtilitiesUC. A tile with needsI2c opens only when the chip connection is ready
-    ''' (i2cOK = 2), with CheckBoardStatus held False while its dialog is open.
+    ''' (i2cOK = 2); a tile with holdsPoll (a programmer) holds CheckBoardStatus False while its
+    ''' dialog is open.
     ''' </summary>
-    Protected Sub AddTile(ByVal description As String, ByVal subHeader As String, ByVal image As Image, ByVal headerColor As Color, ByVal opener As Func(Of Form), Optional ByVal needsI2c As Boolean = False)
+    Protected Sub AddTile(ByVal description As String, ByVal subHeader As String, ByVal image As Image, ByVal headerColor As Color, ByVal opener As Func(Of Form), Optional ByVal needsI2c As Boolean = False, Optional ByVal holdsPoll As Boolean = False)
         Dim i As Integer = tiles.Count
-        Dim t As New Tile With {.HeaderColor = headerColor, .Opener = opener, .NeedsI2c = needsI2c}
+        Dim t As New Tile With {.HeaderColor = headerColor, .Opener = opener, .NeedsI2c = needsI2c, .HoldsPoll = holdsPoll}
 
         t.Box = New PictureBox With {.BorderStyle = BorderStyle.None, .Tag = i, .Image = image, .Name = "picBox" & i.ToString}
         If i < 5 Then
@@ -82,11 +84,9 @@ Public Class TileMenuUC
     ''' <summary>Opens tile index's form as a dialog, as a click on the tile does.</summary>
     Private Sub OpenTile(ByVal index As Integer)
         Dim t As Tile = tiles(index)
-        If t.NeedsI2c Then
-            If Device(SelectedDeviceIndex).i2cOK <> 2 Then
-                MsgBox("i2c connecton is not ready.")
-                Exit Sub
-            End If
+        If t.NeedsI2c AndAlso Device(SelectedDeviceIndex).i2cOK <> 2 Then
+            MsgBox("i2c connecton is not ready.")
+        ElseIf t.HoldsPoll Then
             Dim CheckBoard As Boolean = CheckBoardStatus
             CheckBoardStatus = False
             ShowTileForm(t)
