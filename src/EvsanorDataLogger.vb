@@ -109,7 +109,7 @@ Public Class EvsanorDataLogger
         tssMessage.Text = "Reading data..."
 
         'Read Iout Peak for loop A
-        i2cAddress = CByte(Device(0).LoopNumber(0).PMBusAddress * 2)
+        i2cAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2)
         DataBytes = pmbPageReadWord(i2cAddress, 0, &HF8)
         Dim Mantissa, Exponent, TempString As String
 
@@ -121,7 +121,7 @@ Public Class EvsanorDataLogger
         IoutPeakA = CSng(Sbin2Sng(Mantissa) * 2 ^ Sbin2Sng(Exponent))
 
         'Read Iout Peak for loop B
-        i2cAddress = CByte(Device(0).LoopNumber(1).PMBusAddress * 2)
+        i2cAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2)
         DataBytes = pmbPageReadWord(i2cAddress, 1, &HF8)
         TempString = Byte2Bin(DataBytes(1)) + Byte2Bin(DataBytes(0))
         Mantissa = TempString.Substring(5)

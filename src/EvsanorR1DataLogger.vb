@@ -145,7 +145,7 @@ Public Class EvsanorR1DataLogger
         tssMessage.Text = "Reading data..."
 
         'i2C address of loop A
-        i2cAddress = Device(0).LoopNumber(0).PMBusAddress * 2
+        i2cAddress = Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2
 
         'get Iout peak of loop A
         myDataBytes = pmbPageReadWord(i2cAddress, 0, &HF8)
@@ -157,7 +157,7 @@ Public Class EvsanorR1DataLogger
         IoutPeakA = Sbin2Sng(Payload) * 2 ^ Sbin2Sng(Parity)
 
         'i2C address of loop B
-        i2cAddress = Device(0).LoopNumber(1).PMBusAddress * 2
+        i2cAddress = Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2
 
         'get Iout peak of loop B
         myDataBytes = pmbPageReadWord(i2cAddress, 1, &HF8)

@@ -110,7 +110,7 @@ Public Class RangeleyDataLogger
             tssMessage.Text = "Reading data..."
             ' The 7-bit PMBus address is shifted left into the 8-bit write form. For example, 0x40
             ' becomes 0x80.
-            DeviceAddress = CByte(Device(0).LoopNumber(0).PMBusAddress * 2)
+            DeviceAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2)
 
             RxData = pmbPageReadWord(DeviceAddress, 0, CByte(&HF8))  'Iout1
             ' The high byte comes first, giving 16 bits in PMBus Linear11 layout: the top 5 bits
@@ -122,7 +122,7 @@ Public Class RangeleyDataLogger
             s1m = s1.Substring(0, 5)
             IoutPeakA = CSng(Sbin2Sng(s1e) * 2 ^ Sbin2Sng(s1m))
 
-            DeviceAddress = CByte(Device(0).LoopNumber(1).PMBusAddress * 2)
+            DeviceAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2)
             RxData = pmbPageReadWord(DeviceAddress, 1, CByte(&HF8))  'Iout2
             s1 = Byte2Bin(RxData(1)) & Byte2Bin(RxData(0))
             s1e = s1.Substring(5)
