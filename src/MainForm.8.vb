@@ -317,13 +317,13 @@ Partial Public Class MainForm
 
                 'Finish the Populate the board
                 tssMessage.ForeColor = Color.Black
+                ReadBoard()
+                ' Report Status
+                tssMessage.Text = "Ready"
             End If
 
             Timer1.Enabled = True
 
-            ReadBoard()
-            ' Report Status
-            tssMessage.Text = "Ready"
             tssMessage.BackColor = Color.White
         End If
 
