@@ -23,23 +23,20 @@ Partial Public Class MainForm
             .Title = "Save File"
 
             If recentlyLoadedRegMap <> "" Then
-                ' recentlyLoadedRegMap must contain at least one backslash. With none, LastIndexOf
-                ' returns -1 and Substring(0, -1) throws.
-                .InitialDirectory = recentlyLoadedRegMap.Substring(0, recentlyLoadedRegMap.LastIndexOf("\"))
-                .FileName = recentlyLoadedRegMap.Substring(recentlyLoadedRegMap.LastIndexOf("\") + 1)
+                .InitialDirectory = Path.GetDirectoryName(recentlyLoadedRegMap)
+                .FileName = Path.GetFileName(recentlyLoadedRegMap)
             End If
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 SaveDesign(sd.FileName)
+                If BetaVersion Then
+                    Me.Text = "#### Beta Still in Development #### BelbeTia Build " & My.Application.Info.Version.Build & " - " & sd.FileName
+                Else
+                    Me.Text = "BelbeTia Build " & My.Application.Info.Version.Build & " - " & sd.FileName
+                End If
             End If
         End With
-
-        If BetaVersion Then
-            Me.Text = "#### Beta Still in Development #### BelbeTia Build " & My.Application.Info.Version.Build & " - " & sd.FileName
-        Else
-            Me.Text = "BelbeTia Build " & My.Application.Info.Version.Build & " - " & sd.FileName
-        End If
 
         sd.Dispose()
         sd = Nothing

@@ -19,10 +19,10 @@ Partial Public Class MainForm
             .OverwritePrompt = True
             .Title = "Save File"
             If recentlyLoadedRegMap <> "" Then
-                ' Splits the last loaded path at its final backslash, so the dialog reopens in
-                ' that folder with that file name preselected.
-                .InitialDirectory = recentlyLoadedRegMap.Substring(0, recentlyLoadedRegMap.LastIndexOf("\"))
-                .FileName = recentlyLoadedRegMap.Substring(recentlyLoadedRegMap.LastIndexOf("\") + 1)
+                ' Splits the last loaded path into its folder and file name, so the dialog reopens
+                ' in that folder with that file name preselected.
+                .InitialDirectory = Path.GetDirectoryName(recentlyLoadedRegMap)
+                .FileName = Path.GetFileName(recentlyLoadedRegMap)
             End If
         End With
 
