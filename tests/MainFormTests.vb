@@ -67,6 +67,32 @@ Public Class MainFormTests
         Return frm.trvDeviceMgr.Nodes("Board").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
     End Function
 
+    ''' <summary>
+    ''' Answers the next file dialog the program opens with fileName, or presses Cancel when fileName
+    ''' is Nothing. Dispose the timer it returns once the dialog is done.
+    ''' </summary>
+    Friend Shared Function AnswerFileDialog(fileName As String) As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType.FullName.Contains("DialogForm"))
+                               If dialog Is Nothing Then Exit Sub
+                               t.Stop()
+                               Dim all = Descendants(dialog)
+                               If fileName Is Nothing Then
+                                   all.OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
+                               Else
+                                   all.OfType(Of ComboBox).First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                                   all.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
+                               End If
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
     <Fact>
     Public Sub MenusStayHiddenUntilARightPasscode()
         Dim frm = OpenMainForm()
@@ -171,6 +197,65 @@ Public Class MainFormTests
         Finally
             frm.Close()
             If IO.File.Exists(file) Then IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SaveDesignCancelledLeavesTheDesignUnsaved()
+        Dim frm = OpenMainForm()
+        Dim cancel = AnswerFileDialog(Nothing)
+        Try
+            frm.tsmIR38060.PerformClick()
+            frm.tsbSaveDesign.PerformClick()
+            Assert.EndsWith("*", frm.Text)
+        Finally
+            cancel.Dispose()
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DesignOpenedTwiceThenSavedTwice()
+        Dim frm = OpenMainForm()
+        Dim files = Enumerable.Range(1, 4).Select(Function(i) Path.Combine(Path.GetTempPath(), "MainFormTests" & i & ".pcd")).ToArray()
+        Dim user As Timer = Nothing
+        Try
+            Array.ForEach(files, AddressOf IO.File.Delete)
+            frm.tsmIR38060.PerformClick()
+            For i = 0 To 1
+                frm.trvDeviceMgr.Nodes("Board").Text = "Board " & i
+                GetType(MainForm).GetMethod("SaveDesign", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {files(i)})
+            Next
+            frm.Text = frm.Text.Replace("*", "")
+
+            For i = 0 To 1
+                user = AnswerFileDialog(files(i))
+                frm.tsbOpenDesign.PerformClick()
+                user.Dispose()
+                Assert.Equal("Board " & i, frm.trvDeviceMgr.Nodes("Board").Text)
+            Next
+            For i = 2 To 3
+                user = AnswerFileDialog(files(i))
+                frm.tsbSaveDesign.PerformClick()
+                user.Dispose()
+                Assert.True(IO.File.Exists(files(i)), files(i))
+            Next
+        Finally
+            If user IsNot Nothing Then user.Dispose()
+            frm.Close()
+            Array.ForEach(files, AddressOf IO.File.Delete)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AutoPopulateWithNoAdapterShowsTheError()
+        Dim frm = OpenMainForm()
+        Try
+            GlobalVariables.DoNotShowScanOptionAgain = True
+            frm.tsbPopulateDevice.PerformClick()
+            Assert.Equal("Error: check USB connections", frm.tssMessage.Text)
+        Finally
+            frm.Close()
         End Try
     End Sub
 
