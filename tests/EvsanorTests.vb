@@ -69,6 +69,32 @@ Public Class EvsanorTests
         Return menu.Controls.OfType(Of PictureBox).Select(Function(p) p.Controls.OfType(Of Label).First.Text).ToArray
     End Function
 
+    ''' <summary>Clicks the tile whose header reads header.</summary>
+    Private Shared Sub ClickTile(menu As TileMenuUC, header As String)
+        Dim label = menu.Controls.OfType(Of PictureBox).Select(Function(p) p.Controls.OfType(Of Label).First).First(Function(l) l.Text = header)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(label, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Both loops' READ_VIN and READ_IOUT (LINEAR11, exponent 0) and READ_VOUT (VOUT_MODE exponent -8).</summary>
+    Private Shared Sub Telemetry(chip As EmulatedChip, vin As Integer, vout As Double, iout As Integer)
+        For l = 0 To 1
+            chip.Poke(chip.Slot(l, &H88), CByte(vin))
+            chip.Poke(chip.Slot(l, &H20), &H18)
+            chip.Poke(chip.Slot(l, &H8B), CByte(CInt(vout * 256) And &HFF))
+            chip.Poke(chip.Slot(l, &H8B) + 1, CByte(CInt(vout * 256) >> 8))
+            chip.Poke(chip.Slot(l, &H8C), CByte(iout))
+        Next
+    End Sub
+
+    ''' <summary>Lets the program run until condition holds, for at most 10 s.</summary>
+    Private Shared Sub Until(condition As Func(Of Boolean))
+        Dim limit As Date = Now.AddSeconds(10)
+        While Not condition() AndAlso Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     Private Shared Function DevicePanel(frm As MainForm) As Panel
         Return CType(GetType(MainForm).GetField("pnlDevice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), Panel)
     End Function
@@ -273,6 +299,42 @@ Public Class EvsanorTests
         form.btnApply.PerformClick()
         ok.Stop()
         Assert.Equal(0, Word(chip, Evsanor.WRITE_PROTECT_MODE))
+    End Sub
+
+    <Fact>
+    Public Sub DataLoggerWritesTheTelemetryAsTheChipChangesIt()
+        Dim chip = Connect("IR35221", &H12)
+        Telemetry(chip, 12, 1, 25)
+        CheckBoardStatus = True
+        Dim csv = Path.Combine(Path.GetTempPath(), "evsanor-logger.csv")
+        IO.File.Delete(csv)
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  Dim logger = Application.OpenForms.OfType(Of EvsanorDataLogger).FirstOrDefault(Function(f) f.Visible)
+                                  If logger Is Nothing Then Exit Sub
+                                  user.Stop()
+                                  Dim secondsLeft = Function() logger.nudDataLogM.Value * 60 + logger.nudDataLogS.Value
+                                  logger.nudLogInterval.Value = 3
+                                  logger.nudDataLogM.Value = 1
+                                  Dim save = MainFormTests.AnswerFileDialog(csv)
+                                  logger.btnDataLog.PerformClick()
+                                  save.Dispose()
+                                  For Each vin In {12, 11}
+                                      If vin = 11 Then Telemetry(chip, 11, 1.5, 30)
+                                      Until(Function() Device(0).LoopNumber(1)(LOOPSTATUS_VIN) = vin)
+                                      Dim left = secondsLeft()
+                                      Until(Function() secondsLeft() <= left - 4)
+                                  Next
+                                  logger.btnDataLog.PerformClick()
+                                  logger.Close()
+                              End Sub
+        user.Start()
+        ClickTile(Shown(New EvsanorUtilitiesUC), "Data Logger")
+        user.Dispose()
+        Dim rows = IO.File.ReadAllLines(csv)
+        IO.File.Delete(csv)
+        Assert.Contains("12.0,1.000,25.00,1.000,25.00", rows)
+        Assert.Contains("11.0,1.500,30.00,1.500,30.00", rows)
     End Sub
 
     <Fact>
