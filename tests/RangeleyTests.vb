@@ -56,6 +56,16 @@ Public Class RangeleyTests
         Device(0).Buffer = save
     End Sub
 
+    ''' <summary>Both loops' READ_VIN 12 V, READ_VOUT 1 V (VOUT_MODE exponent -8) and READ_IOUT 25 A in the chip.</summary>
+    Private Shared Sub Telemetry()
+        For l = 0 To 1
+            Chip().Poke(Chip().Slot(l, &H88), 12)
+            Chip().Poke(Chip().Slot(l, &H20), &H18)
+            Chip().Poke(Chip().Slot(l, &H8B) + 1, 1)
+            Chip().Poke(Chip().Slot(l, &H8C), 25)
+        Next
+    End Sub
+
     ''' <summary>A field's value in the chip's memory.</summary>
     Private Shared Function ChipField(reg As stRegisterList) As Integer
         Dim image(3071) As String
@@ -360,6 +370,61 @@ Public Class RangeleyTests
         Assert.NotNull(status)
         Assert.True(status.Visible)
         status.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeviceStatusShowsTheChipTelemetry()
+        Connect()
+        PokeField(R.LOOP_2_PHASE_ACTIVE_MAX, 4)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        Telemetry()
+        CheckBoardStatus = True
+        OpenUtility(DeviceControl(), "Device Status")
+        Dim status = Application.OpenForms.OfType(Of RangeleyDeviceStatus).First
+        Try
+            WaitFor(Function() "12.00 V".Equals(status.DataGridView2.Rows(2).Cells(1).Value))
+            Assert.Equal("1.000 V", status.DataGridView2.Rows(0).Cells(1).Value)
+            Assert.Equal("25.0 A", status.DataGridView1.Rows(0).Cells(1).Value)
+        Finally
+            status.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DataLoggerOfTheSecondDeviceLogsItsOwnChip()
+        Connect()
+        ' A first device on the board, at addresses no chip answers.
+        Device.Insert(0, New DeviceClass("XDPE162C5") With {.i2cAddress = &H19})
+        Device(0).LoopNumber(0).PMBusAddress = &H60
+        Device(0).LoopNumber(1).PMBusAddress = &H61
+        TotalDevice = 2
+        SelectedDeviceIndex = 1
+        Telemetry()
+        Chip().Poke(Chip().Slot(0, &HF8), 40)   ' Iout peaks: 40 A and 20 A
+        Chip().Poke(Chip().Slot(1, &HF8), 20)
+        CheckBoardStatus = True
+        Dim csv = Path.Combine(Path.GetTempPath(), "rangeley-logger.csv")
+        IO.File.Delete(csv)
+        Dim peaks As Single() = Nothing
+        OpenDesignTool(Of RangeleyDataLogger)(DeviceControl(), "Data Logger",
+            Sub(logger)
+                logger.nudLogInterval.Value = 3
+                Dim save = MainFormTests.AnswerFileDialog(csv)
+                logger.btnDataLog.PerformClick()
+                save.Dispose()
+                ' The 10 s run ends by itself and closes the file.
+                Dim limit = Now.AddSeconds(20)
+                While logger.btnDataLog.Text <> "Start" AndAlso Now < limit
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(10)
+                End While
+                peaks = {"IoutPeakA", "IoutPeakB"}.Select(Function(f) CSng(GetType(RangeleyDataLogger).GetField(f, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(logger))).ToArray
+                logger.Close()
+            End Sub)
+        Dim rows = IO.File.ReadAllLines(csv)
+        IO.File.Delete(csv)
+        Assert.Contains("12.0,1.000,25.00,1.000,25.00", rows)
+        Assert.Equal({40.0F, 20.0F}, peaks)
     End Sub
 
     ' ---- rules ----
