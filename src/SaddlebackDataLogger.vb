@@ -109,7 +109,7 @@ Public Class SaddlebackDataLogger
             tssMessage.Text = "Reading data..."
 
             'Read Iout PK A
-            address = Device(0).LoopNumber(0).PMBusAddress * 2
+            address = Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2
             pmDataIin = pmbPageReadWord(address, 0, &HF8)
             Dim intOut, intIn As String
             ' The high byte goes first so the string reads from the most significant bit down;
@@ -122,7 +122,7 @@ Public Class SaddlebackDataLogger
             IoutPeakA = Sbin2Sng(intIn) * 2 ^ Sbin2Sng(intOut)
 
             'Read Iout PK B
-            address = Device(0).LoopNumber(1).PMBusAddress * 2
+            address = Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2
             pmDataIin = pmbPageReadWord(address, 1, &HF8)
             binWord = Byte2Bin(pmDataIin(1)) + Byte2Bin(pmDataIin(0))
             intIn = binWord.Substring(5)

@@ -123,7 +123,7 @@ Public Class SaddlebackR1DataLogger
             tssMessage.Text = "Reading data..."
 
             ' New method, read Peak output currents
-            PMBusAddress = CByte(Device(0).LoopNumber(0).PMBusAddress * 2)
+            PMBusAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2)
             readBytes = pmbPageReadWord(PMBusAddress, 0, &HF8)
             ' The high byte goes first, so index 0 of the string is bit 15 of the word.
             tmpString = Byte2Bin(readBytes(1)) & Byte2Bin(readBytes(0))
@@ -132,7 +132,7 @@ Public Class SaddlebackR1DataLogger
             ' The word splits into a 5-bit exponent over an 11-bit mantissa, and value = mantissa
             ' × 2^exponent. For example, exponent 00001 and mantissa 00000001010 give 10 × 2 = 20.
             IoutPeakA = CSng(Sbin2Sng(tmpMant) * (2 ^ Sbin2Sng(tmpExp)))
-            PMBusAddress = CByte(Device(0).LoopNumber(1).PMBusAddress * 2)
+            PMBusAddress = CByte(Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2)
             readBytes = pmbPageReadWord(PMBusAddress, 1, &HF8)
             tmpString = Byte2Bin(readBytes(1)) & Byte2Bin(readBytes(0))
             tmpMant = tmpString.Substring(5)

@@ -114,7 +114,7 @@ Public Class SugarloafR0DataLogger
         If Device(SelectedDeviceIndex).i2cOK <> 2 Then Exit Sub
         tssMessage.Text = "Reading data..."
         ' Read Peak Iout through PMBus method
-        I2cAddress = Device(0).LoopNumber(0).PMBusAddress * 2
+        I2cAddress = Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2
         FpgaData = pmbPageReadWord(I2cAddress, 0, &HF8S)
         ' The high byte comes first, so the 16 characters are 5 exponent bits then 11 mantissa
         ' bits (PMBus linear format). Read as signed, exponent 11110 (-2) with mantissa 40 gives
@@ -124,7 +124,7 @@ Public Class SugarloafR0DataLogger
         IoutHeXLSig = tmpFpgaDataBin.Substring(0, 5)
         IoutPeakA = Sbin2Sng(S3ExnSig) * 2 ^ Sbin2Sng(IoutHeXLSig)
 
-        I2cAddress = Device(0).LoopNumber(1).PMBusAddress * 2
+        I2cAddress = Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2
         FpgaData = pmbPageReadWord(I2cAddress, 1, &HF8S)
         tmpFpgaDataBin = Byte2Bin(FpgaData(1)) & Byte2Bin(FpgaData(0))
         S3ExnSig = tmpFpgaDataBin.Substring(5)

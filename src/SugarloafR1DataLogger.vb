@@ -102,7 +102,7 @@ Public Class SugarloafR1DataLogger
             ' Unless i2cOK is 2, the tick writes no row and no status.
             If Device(SelectedDeviceIndex).i2cOK <> 2 Then GoTo Exit_Sub
             tssMessage.Text = "Reading data..."
-            b = pmbPageReadWord(Device(0).LoopNumber(0).PMBusAddress * 2, 0, &HF8) ' peak Iout A
+            b = pmbPageReadWord(Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress * 2, 0, &HF8) ' peak Iout A
             ' The 16-bit word is split with the top 5 bits as exponent and the low 11 as mantissa,
             ' value = mantissa * 2^exponent; exponent -2 and mantissa 40 give 10.
             tempString = Byte2Bin(b(1)) & Byte2Bin(b(0))
@@ -110,7 +110,7 @@ Public Class SugarloafR1DataLogger
             tempString = tempString.Substring(0, 5)
             IoutPeakA = Sbin2Sng(tempString2) * (2 ^ Sbin2Sng(tempString))
 
-            b = pmbPageReadWord(Device(0).LoopNumber(1).PMBusAddress * 2, 1, &HF8) ' Peak Iout B
+            b = pmbPageReadWord(Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress * 2, 1, &HF8) ' Peak Iout B
             tempString = Byte2Bin(b(1)) & Byte2Bin(b(0))
             tempString2 = tempString.Substring(5)
             tempString = tempString.Substring(0, 5)
