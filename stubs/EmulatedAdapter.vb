@@ -14,6 +14,8 @@ Public Class EmulatedChip
     ''' <summary>3072 bytes reached in pages of 256 through register 0xFF; False: 256 flat registers.</summary>
     Public Paged As Boolean = True
     Public Memory(3071) As Byte
+    ''' <summary>256-register chips: their PMBus command values that no register holds, by Slot.</summary>
+    Public Commands(3071) As Byte
     Public Page As Integer
     Public Pointer As Integer
     Public PMBusPage As Integer
@@ -33,12 +35,28 @@ Public Class EmulatedChip
     End Function
 
     Public Function Peek(index As Integer) As Byte
+        If Not Paged AndAlso index > &HFF Then Return Commands(index Mod Commands.Length)
         Return Memory(index Mod Memory.Length)
     End Function
 
     Public Sub Poke(index As Integer, value As Byte)
-        Memory(index Mod Memory.Length) = value
+        If Not Paged AndAlso index > &HFF Then Commands(index Mod Commands.Length) = value Else Memory(index Mod Memory.Length) = value
     End Sub
+
+    ''' <summary>True when the chip keeps command at a register: on 256-register chips, the commands the
+    ''' program's ManhattanAddressDict maps.</summary>
+    Public Function Mapped(command As Integer) As Boolean
+        If Paged Then Return False
+        If ManhattanAddressDict Is Nothing Then InitManhattanAddressDict()
+        Return ManhattanAddressDict.ContainsKey(CByte(command))
+    End Function
+
+    ''' <summary>Where byte i of the size-byte value of command c of loop n lives: its slot, or the register a
+    ''' 256-register chip keeps it at, high byte first.</summary>
+    Public Function CommandIndex(loopIndex As Integer, command As Integer, i As Integer, size As Integer) As Integer
+        If Mapped(command) Then Return ManhattanAddressDict(CByte(command)) + size - 1 - i
+        Return Slot(loopIndex, command) + i
+    End Function
 
     ''' <summary>A command written to the command register is done: 256-register chips clear its top 3
     ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its high byte (the byte after the
@@ -191,7 +209,7 @@ Public Class EmulatedAdapter
         For i = 1 To data.Length - 1
             If chip.Paged AndAlso register = &HFF Then
                 chip.Page = data(i) Mod (chip.Memory.Length \ 256)
-            Else
+            ElseIf Not IsTelemetrySlot(chip, chip.RegisterIndex(register)) Then
                 chip.Memory(chip.RegisterIndex(register)) = data(i)
                 written.Add(chip.RegisterIndex(register))
             End If
@@ -231,7 +249,14 @@ Public Class EmulatedAdapter
             Case &H0
                 If data.Length > 1 Then chip.PMBusPage = data(1)
             Case &H3
-                ForEachLoop(chip, chip.PMBusPage, Sub(l) Array.Clear(chip.Memory, chip.Slot(l, &H78), 2 * (&H80 - &H78 + 1)))
+                ' the status commands; a 256-register chip's mapped ones sit in its mask registers, which stay
+                ForEachLoop(chip, chip.PMBusPage, Sub(l)
+                                                      For code = &H78 To &H80
+                                                          If chip.Mapped(code) Then Continue For
+                                                          chip.Poke(chip.Slot(l, code), 0)
+                                                          chip.Poke(chip.Slot(l, code) + 1, 0)
+                                                      Next
+                                                  End Sub)
             Case &H5
                 ' block: count, page, command, data
                 If data.Length >= 4 Then
@@ -247,7 +272,7 @@ Public Class EmulatedAdapter
             Case &H1B
                 If data.Length >= 3 Then ForEachLoop(chip, chip.PMBusPage, Sub(l) chip.Masks(l * 256 + data(1)) = data(2))
             Case &HD0
-                If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 Then
+                If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 AndAlso Not IsTelemetrySlot(chip, data(2) + data(3) * 256) Then
                     Dim index = data(2) + data(3) * 256
                     chip.Poke(index, data(4))
                     chip.Poke(index + 1, data(5))
@@ -283,27 +308,42 @@ Public Class EmulatedAdapter
         Return False
     End Function
 
-    ''' <summary>Stores the bytes after the command at its slot; OPERATION and the VOUT settings set READ_VOUT.</summary>
+    ''' <summary>Stores the bytes after the command (a mapped block's after its count) where the chip keeps
+    ''' the command; OPERATION and the VOUT settings set READ_VOUT. The read-only telemetry (READ_VIN 0x88
+    ''' to READ_PIN 0x97) keeps its values.</summary>
     Private Shared Sub Store(chip As EmulatedChip, loopIndex As Integer, data As Byte())
-        Dim slot = chip.Slot(loopIndex, data(0))
-        For i = 1 To data.Length - 1
-            chip.Poke(slot + i - 1, data(i))
+        If IsTelemetry(data(0)) Then Exit Sub
+        Dim first = If(IsMappedBlock(chip, data(0)), 2, 1)
+        For i = first To data.Length - 1
+            Dim index = chip.CommandIndex(loopIndex, data(0), i - first, data.Length - first)
+            chip.Poke(index, data(i))
+            If chip.Mapped(data(0)) Then chip.Written(index)
         Next
         Select Case data(0)
             Case &H1, &H21, &H25, &H26
-                Dim operation = chip.Peek(chip.Slot(loopIndex, &H1))
+                Dim operation = chip.Peek(chip.CommandIndex(loopIndex, &H1, 0, 1))
                 Dim source = &H21
                 If (operation And &H30) = &H10 Then source = &H26
                 If (operation And &H30) = &H20 Then source = &H25
-                Dim readVout = chip.Slot(loopIndex, &H8B)
-                If (operation And &H80) = 0 Then
-                    chip.Poke(readVout, 0) : chip.Poke(readVout + 1, 0)
-                Else
-                    chip.Poke(readVout, chip.Peek(chip.Slot(loopIndex, source)))
-                    chip.Poke(readVout + 1, chip.Peek(chip.Slot(loopIndex, source) + 1))
-                End If
+                For i = 0 To 1
+                    chip.Poke(chip.CommandIndex(loopIndex, &H8B, i, 2), If((operation And &H80) = 0, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, source, i, 2))))
+                Next
         End Select
     End Sub
+
+    Private Shared Function IsTelemetry(command As Integer) As Boolean
+        Return command >= &H88 AndAlso command <= &H97
+    End Function
+
+    ''' <summary>A byte of a read-only telemetry command in a paged chip's register memory.</summary>
+    Private Shared Function IsTelemetrySlot(chip As EmulatedChip, index As Integer) As Boolean
+        Return chip.Paged AndAlso (index >= chip.Slot(0, &H88) AndAlso index < chip.Slot(0, &H98) OrElse index >= chip.Slot(1, &H88) AndAlso index < chip.Slot(1, &H98))
+    End Function
+
+    ''' <summary>A block command (the program's Manhattan command table) that a 256-register chip keeps at a register.</summary>
+    Private Shared Function IsMappedBlock(chip As EmulatedChip, command As Byte) As Boolean
+        Return chip.Mapped(command) AndAlso PMBusCommandList.ManhattanPMBusCommand.Any(Function(c) c.Code = command AndAlso c.Type = "B")
+    End Function
 
     Private Function PMBusRead(chip As EmulatedChip, written As Byte(), count As Integer) As Byte()
         Dim result(count - 1) As Byte
@@ -327,7 +367,9 @@ Public Class EmulatedAdapter
                 Dim status = written(written.Length - 1)
                 Dim mask As Byte = 0
                 chip.Masks.TryGetValue(loopIndex * 256 + status, mask)
-                result(0) = mask
+                ' a block: its count, then the mask
+                result(0) = 1
+                If count > 1 Then result(1) = mask
             Case &HD0
                 If chip.Paged AndAlso written.Length >= 3 Then
                     Dim index = written(1) + written(2) * 256
@@ -340,9 +382,10 @@ Public Class EmulatedAdapter
                     Next
                 End If
             Case Else
-                Dim slot = chip.Slot(loopIndex, command)
-                For i = 0 To count - 1
-                    result(i) = chip.Peek(slot + i)
+                Dim first = If(IsMappedBlock(chip, command), 1, 0)
+                If first = 1 Then result(0) = CByte(count - 1)
+                For i = first To count - 1
+                    result(i) = chip.Peek(chip.CommandIndex(loopIndex, command, i - first, count - first))
                 Next
         End Select
         Return result
@@ -540,7 +583,7 @@ Public Class EmulatedAdapter
             Dim command = item And &HFF
             Dim size = item >> 8
             For i = 0 To size - 1
-                result.Add(If(chip Is Nothing, CByte(0), chip.Peek(chip.Slot(loopIndex, command) + i)))
+                result.Add(If(chip Is Nothing, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, command, i, size))))
             Next
         Next
         Return result
@@ -636,7 +679,7 @@ Public Class EmulatedAdapter
                 If entry.Command = "SMBALERT_MASK" Then
                     Dim statuses As Byte() = If(family = 0, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E}, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E, &H80})
                     For Each status In statuses
-                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 1)(0)
+                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 2)(1)
                         If newLayout Then
                             dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
                         Else

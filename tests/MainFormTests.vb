@@ -224,4 +224,24 @@ Public Class MainFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ClearFaultsClearsTheFaultOfA256RegisterChip()
+        Dim frm = OpenMainForm(AdapterFile())
+        Try
+            frm.tsmIR38064.PerformClick()
+            GlobalVariables.Device(0).i2cAddress = &H11
+            GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H51
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H51)
+            chip.Poke(chip.Slot(0, &H79), &H4)
+
+            frm.tsbClearFault.PerformClick()
+
+            Assert.Equal("Ready", frm.tssMessage.Text)
+            Assert.Equal(0, CInt(chip.Peek(chip.Slot(0, &H79))))
+        Finally
+            frm.Close()
+            Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Nothing)
+        End Try
+    End Sub
+
 End Class

@@ -143,4 +143,23 @@ Public Class PMBusTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub SmbalertMaskPanelReadsTheMasksWritten()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Try
+            Dim panel = Pick(Of C1BUC)(loopPanel, "SMBALERT_MASK")
+            For Each box In {panel.txtVoutMask, panel.txtIoutMask, panel.txtInputMask, panel.txtTemperatureMask, panel.txtCmlMask, panel.txtMfrMask}
+                box.Text = "00"
+            Next
+            panel.txtVoutMask.Text = "C0"
+            panel.btnWrite.PerformClick()
+            panel.txtVoutMask.Text = ""
+            panel.btnRead.PerformClick()
+            Assert.Equal("C0", panel.txtVoutMask.Text)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class

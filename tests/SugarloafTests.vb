@@ -387,4 +387,14 @@ Public Class SugarloafTests
         Assert.Equal(0, ChipField(R1.ALLOW_MERGE))
     End Sub
 
+    <Fact>
+    Public Sub DeviceWriteKeepsTheChipsTelemetry()
+        Connect("XDPE132G5A")
+        Dim readVin = Chip().Slot(0, &H88)
+        Chip().Memory(readVin) = &H60 : Chip().Memory(readVin + 1) = &HD0
+        Device(0).Buffer(readVin) = "00" : Device(0).Buffer(readVin + 1) = "00"
+        Assert.Equal(0, i2cWriteSugarloafR0Device())
+        Assert.Equal(&HD060, Chip().Memory(readVin + 1) * 256 + Chip().Memory(readVin))
+    End Sub
+
 End Class
