@@ -23,6 +23,40 @@ Public Class EmulatedChip
     ''' <summary>The MTP/OTP command register; a command written there completes at once.</summary>
     Public CommandRegister As Integer = -1
     Public Masks As New Dictionary(Of Integer, Byte)
+    ''' <summary>The family the program gives the chip's product ID.</summary>
+    Public Family As String = ""
+    ''' <summary>16-bit registers (field offsets count from bit 15, the word low byte first); False: 8-bit.</summary>
+    Public WordRegisters As Boolean = True
+    ''' <summary>The fields of the family's register list that hold the chip's own 7-bit I2C and PMBus
+    ''' addresses and its loops' chip enables (Name Nothing: the family has none).</summary>
+    Public I2cField, PMBusField, EnablesField As stRegisterList
+    ''' <summary>The MTP/OTP image pointers of the family's register list: CNFG (Manhattan: MFR), trim, user
+    ''' (NVM families: its low 16 images; the high ones in UserHighPointer).</summary>
+    Public CnfgPointer, TrimPointer, UserPointer, UserHighPointer As stRegisterList
+    ''' <summary>The programmed MTP/OTP images, by section * 64 + image (sections 0 user, 1 CNFG/MFR,
+    ''' 2 trim): the register memory as it was programmed.</summary>
+    Public Images As New Dictionary(Of Integer, Byte())
+
+    ''' <summary>The byte of register memory that holds field f (of at most 8 bits).</summary>
+    Public Function FieldIndex(f As stRegisterList) As Integer
+        Return f.Address + If(WordRegisters AndAlso f.Offset < 8, 1, 0)
+    End Function
+
+    Private Function RegisterValue(address As Integer) As Integer
+        Return If(WordRegisters, Memory(address) + Memory(address + 1) * 256, CInt(Memory(address)))
+    End Function
+
+    Public Function Field(f As stRegisterList) As Integer
+        Return (RegisterValue(f.Address) >> (If(WordRegisters, 16, 8) - f.Offset - f.Length)) And ((1 << f.Length) - 1)
+    End Function
+
+    Public Sub SetField(f As stRegisterList, value As Integer)
+        Dim shift = If(WordRegisters, 16, 8) - f.Offset - f.Length
+        Dim mask = ((1 << f.Length) - 1) << shift
+        Dim word = (RegisterValue(f.Address) And Not mask) Or ((value << shift) And mask)
+        Memory(f.Address) = CByte(word And &HFF)
+        If WordRegisters Then Memory(f.Address + 1) = CByte(word >> 8)
+    End Sub
 
     Public Function RegisterIndex(register As Integer) As Integer
         If Paged Then Return (Page * 256 + register) Mod Memory.Length
@@ -58,16 +92,58 @@ Public Class EmulatedChip
         Return Slot(loopIndex, command) + i
     End Function
 
-    ''' <summary>A command written to the command register is done: 256-register chips clear its top 3
-    ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its high byte (the byte after the
-    ''' command code, which carries the image index in bits 5:0), where the programmers read them.</summary>
+    ''' <summary>A command written to the command register is done: 8-bit-register chips (OTP_COMMAND: 010 and
+    ''' the image: program, 3E: load) clear its top 3 bits; the others (NVM_COMMAND: code 12, 22, 42 program
+    ''' CNFG, trim, user, 41 loads a user image; image index in bits 5:0 of its high byte) set bit 7 (done)
+    ''' and clear bit 6 (failed) of the high byte, where the programmers read them. A program command
+    ''' stores the image and marks it in its pointer, a load puts the image back.</summary>
     Public Sub Written(index As Integer)
+        ' an address written to the chip's address field is where it answers from then on (0, the
+        ' general-call address, moves it nowhere)
+        If I2cField.Name IsNot Nothing AndAlso index = FieldIndex(I2cField) AndAlso Field(I2cField) <> 0 Then I2cAddress = Field(I2cField)
+        If PMBusField.Name IsNot Nothing AndAlso index = FieldIndex(PMBusField) AndAlso Field(PMBusField) <> 0 Then PMBusAddresses = New List(Of Integer) From {Field(PMBusField)}
         If index <> CommandRegister Then Exit Sub
-        If Paged Then
+        Dim command = Memory(index)
+        If WordRegisters Then
+            Dim image = Memory(index + 1) And &H3F
+            Select Case command
+                Case &H12 : Program(1, image, CnfgPointer, Field(CnfgPointer) Or (1 << image))
+                Case &H22 : Program(2, image, TrimPointer, Field(TrimPointer) Or (1 << image))
+                Case &H42
+                    If image < 16 Then Program(0, image, UserPointer, Field(UserPointer) Or (1 << image))
+                    If image >= 16 Then Program(0, image, UserHighPointer, Field(UserHighPointer) Or (1 << (image - 16)))
+                Case &H41 : Load(image)
+            End Select
             Memory(index + 1) = CByte((Memory(index + 1) Or &H80) And &HBF)
         Else
+            If command >> 4 = &H4 Then Program(0, command And &HF, UserPointer, command And &HF)
+            If command >> 3 = &HB Then Program(1, command And 7, CnfgPointer, command And 7)
+            If command >> 3 = &HA Then Program(2, command And 7, TrimPointer, command And 7)
+            If command = &H3E Then Load(&H3F)
             Memory(index) = CByte(Memory(index) And &H1F)
         End If
+    End Sub
+
+    Private Sub Program(section As Integer, image As Integer, pointer As stRegisterList, value As Integer)
+        If pointer.Name Is Nothing Then Exit Sub
+        SetField(pointer, value)
+        Images(section * 64 + image) = CType(Memory.Clone(), Byte())
+    End Sub
+
+    ''' <summary>Puts user image back into the registers (0x3F: the last one programmed), all but the command
+    ''' register and the pointers, which keep telling the images programmed.</summary>
+    Private Sub Load(image As Integer)
+        If image = &H3F Then image = Images.Keys.Where(Function(k) k < 64).DefaultIfEmpty(-1).Max()
+        Dim stored As Byte() = Nothing
+        If Not Images.TryGetValue(image, stored) Then Exit Sub
+        Dim pointers = {CnfgPointer, TrimPointer, UserPointer, UserHighPointer}.Where(Function(p) p.Name IsNot Nothing).ToList()
+        Dim values = pointers.Select(Function(p) Field(p)).ToList()
+        For i = 0 To Memory.Length - 1
+            If i <> CommandRegister AndAlso i <> CommandRegister + 1 Then Memory(i) = stored(i)
+        Next
+        For k = 0 To pointers.Count - 1
+            SetField(pointers(k), values(k))
+        Next
     End Sub
 End Class
 
@@ -156,7 +232,43 @@ Public Class EmulatedAdapter
                 End Select
             End If
         Next
+        adapter.Chips.ForEach(AddressOf Seed)
         Return adapter
+    End Function
+
+    ''' <summary>Takes the chip's family from its product ID as the program does, and writes the addresses
+    ''' of the settings file into the family's address fields.</summary>
+    Private Shared Sub Seed(chip As EmulatedChip)
+        Dim part = IDtoPN(chip.ProductId, chip.Silicon)
+        ' the silicon version refines the part as the program's scan does
+        If part = "IR35221" AndAlso chip.Silicon = 1 Then part = "IR35221R1"
+        If part = "IR35219" AndAlso chip.Silicon = 0 Then part = "IR35219R0"
+        If part = "XDPE132G5A" AndAlso chip.Silicon >= 1 Then part = "XDPE132G5B"
+        chip.Family = New DeviceClass(part).Family
+        chip.WordRegisters = chip.Family <> "Manhattan"
+        ' the list is a field of its module, or (Evsanor, Saddleback) a class of shared fields in it
+        Dim listModule = GetType(EmulatedAdapter).Assembly.GetType("BelbeTia." & chip.Family & "RegisterList")
+        Dim list As Object = listModule?.GetField(chip.Family)?.GetValue(Nothing)
+        If list Is Nothing Then list = listModule?.GetNestedType(chip.Family)
+        chip.I2cField = ListField(list, "I2C_DEVICE_ADDR", "I2C_DEVICE_ADDRESS", "I2C_ADDRESS")
+        chip.PMBusField = ListField(list, "PMB_DEVICE_ADDR", "PMBUS_ADDRESS")
+        chip.EnablesField = ListField(list, "CHIP_ENABLES_EFF")
+        chip.CnfgPointer = ListField(list, "NVM_PTR_CNFG", "OTP_MFR_PTR")
+        chip.TrimPointer = ListField(list, "NVM_PTR_TRIM", "OTP_TRIM_PTR")
+        chip.UserPointer = ListField(list, "NVM_PTR_USER_LSB", "OTP_USR_PTR")
+        chip.UserHighPointer = ListField(list, "NVM_PTR_USER_MSB")
+        If chip.I2cField.Name IsNot Nothing AndAlso chip.I2cAddress >= 0 Then chip.SetField(chip.I2cField, chip.I2cAddress)
+        If chip.PMBusField.Name IsNot Nothing AndAlso chip.PMBusAddresses.Count > 0 Then chip.SetField(chip.PMBusField, chip.PMBusAddresses(0))
+    End Sub
+
+    ''' <summary>The first of the named fields that the register list has.</summary>
+    Private Shared Function ListField(list As Object, ParamArray names As String()) As stRegisterList
+        Dim type As Type = If(TryCast(list, Type), list?.GetType())
+        For Each name In names
+            Dim member = type?.GetField(name)
+            If member IsNot Nothing Then Return CType(member.GetValue(If(TypeOf list Is Type, Nothing, list)), stRegisterList)
+        Next
+        Return Nothing
     End Function
 
     Private Shared Function Number(text As String) As Integer
@@ -595,7 +707,9 @@ Public Class EmulatedAdapter
     Private Shared ReadOnly ManhattanLoop As Integer() = {&H288, &H28B, &H28C, &H28D, &H279, &H101, &H102, &H180}
     Private Shared ReadOnly StatusLoop As Integer() = {&H288, &H289, &H120, &H28B, &H28C, &H28D, &H279, &H101, &H180}
 
-    ''' <summary>0x07: [nDev, {sub, productID, a8, [pmb8]}...]; one record per device in the layout its family parses.</summary>
+    ''' <summary>0x07: [nDev, {sub, productID, a8, [pmb8]}...]; one record per device in the layout its family parses.
+    ''' Lucas (07), which no product ID names, is answered as Brother; the paged families' delay (Vcc) byte
+    ''' reads 0, as no register of theirs holds it.</summary>
     Private Sub BoardStatus(f As Byte())
         Dim p = 4
         For d = 1 To f(3)
@@ -608,21 +722,35 @@ Public Class EmulatedAdapter
                 Case &H0
                     Reply({Alive(a8), Alive(pmb8)})
                     Reply(LoopBytes(chip, 0, ManhattanLoop))
-                Case &HB
+                Case &HB, &H7
                     Reply({Alive(a8)})
-                    Reply(New Byte(7) {})
-                Case &H7
-                    Reply({Alive(a8)})
-                    Reply(New Byte(14) {})
+                    Reply(BrotherBoardBytes(chip))
                 Case Else
-                    Reply({Alive(a8), Alive(pmb8), CByte(0), CByte(0)})
+                    Reply({Alive(a8), Alive(pmb8), CByte(0), Enables(chip)})
                     Reply(LoopBytes(chip, 0, BoardLoop))
                     Reply(LoopBytes(chip, 1, BoardLoop))
             End Select
         Next
     End Sub
 
-    ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]; chip-level sensors the chips here do not model read 0.</summary>
+    ''' <summary>The byte of the chip's CHIP_ENABLES_EFF field (its loops' enables in the field's bits).</summary>
+    Private Shared Function Enables(chip As EmulatedChip) As Byte
+        If chip Is Nothing OrElse chip.EnablesField.Name Is Nothing Then Return 0
+        Return chip.Memory(chip.FieldIndex(chip.EnablesField))
+    End Function
+
+    ''' <summary>Board status of a Brother chip, in the order the program parses it (Vin, Iin, Vin P, Vdrv,
+    ''' Vcc, temperature, the fault word low byte first), from the *_VALUE and FAULTS_STATUS registers.</summary>
+    Private Shared Function BrotherBoardBytes(chip As EmulatedChip) As Byte()
+        If chip Is Nothing Then Return New Byte(7) {}
+        Dim b = BrotherRegisterList.Brother
+        Return {CByte(chip.Field(b.VIN_VALUE)), CByte(chip.Field(b.IIN_VALUE)), CByte(chip.Field(b.VINP_VALUE)), CByte(chip.Field(b.VDRV_VALUE)),
+                CByte(chip.Field(b.VCC_VALUE)), CByte(chip.Field(b.TEMP_VALUE)), chip.Memory(b.FAULTS_STATUS.Address), chip.Memory(b.FAULTS_STATUS.Address + 1)}
+    End Function
+
+    ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]. Brother: Vin, Iin and Vin P from its *_VALUE registers
+    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF. The
+    ''' bytes no register of the family holds read 0.</summary>
     Private Sub DeviceStatus(f As Byte())
         Dim subCommand = f(4)
         Dim a8 = f(6)
@@ -632,18 +760,19 @@ Public Class EmulatedAdapter
             Case &H0
                 Reply({Alive(a8), Alive(pmb8)})
                 Reply(LoopBytes(chip, 0, ManhattanLoop).Take(12))
-            Case &HB
+            Case &HB, &H7
+                ' flags, Vin, Vaux (2), Iin of loop 0 and 1, the Vout word's high byte
+                Dim b = BrotherRegisterList.Brother
                 Reply({Alive(a8)})
-                Reply(New Byte(6) {})
-            Case &H7
-                Reply({Alive(a8)})
-                Reply(New Byte(26) {})
+                Reply(If(chip Is Nothing, New Byte(6) {}, {CByte(0), CByte(chip.Field(b.VIN_VALUE)), CByte(0), CByte(0), CByte(chip.Field(b.IIN_VALUE)), CByte(0), CByte(chip.Field(b.VINP_VALUE))}))
             Case Else
                 ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
                 ' and currents (and Vaux on the 0x10/0x14 families), then the two loops
                 Dim chipBytes = If(subCommand = &H9, 15, If(subCommand = &HC, 22, 42))
+                Dim chipStatus(chipBytes - 1) As Byte
+                chipStatus(2) = Enables(chip)
                 Reply({Alive(a8), Alive(pmb8)})
-                Reply(New Byte(chipBytes - 1) {})
+                Reply(chipStatus)
                 For l = 0 To 1
                     Reply(LoopBytes(chip, l, StatusLoop))
                     If subCommand = &H10 OrElse subCommand = &H14 Then Reply(New Byte(1) {})

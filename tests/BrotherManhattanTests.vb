@@ -12,7 +12,7 @@ Public Class BrotherManhattanTests
     End Function
 
     Private Const Chips As String = "[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
-        "[chip]" & vbLf & "i2c = 0x10" & vbLf & "product_id = 'k'" & vbLf & "registers = 256" & vbLf &
+        "[chip]" & vbLf & "i2c = 0x10" & vbLf & "product_id = 'k'" & vbLf & "registers = 256" & vbLf & "command_register = 0x94" & vbLf &
         "[chip]" & vbLf & "i2c = 0x11" & vbLf & "pmbus = 0x51" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf
 
     ''' <summary>Connects the stand-in adapter and makes partNumber the only, selected device.</summary>
@@ -273,6 +273,55 @@ Public Class BrotherManhattanTests
         Assert.Equal(&H12, CInt(Chip(&H11).Memory(48)))
         Assert.Equal(&H34, CInt(Chip(&H11).Memory(49)))
         Assert.Equal(New Byte() {&H34, &H12}, pmbReadBlock(&HA2, 0, &H29, 2))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherStatusCardShowsTheChipsValues()
+        Connect("IR35220", &H10)
+        With BrotherRegisterList.Brother
+            Chip(&H10).SetField(.VCC_VALUE, 160)
+            Chip(&H10).SetField(.TEMP_VALUE, 45)
+        End With
+        WaitFor(Function() Device(0).LoopNumber(0)(LOOPSTATUS_VCC) = 5.0F)
+        Assert.Equal(45.0F, Device(0).LoopNumber(0)(LOOPSTATUS_TEMP))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherI2CAddressingMovesTheChipToTheAddressApplied()
+        Connect("IR35220", &H10)
+        Assert.Equal(0, i2cReadBrotherDevice())
+        Using form As New BrotherI2CAddressing
+            form.Show()
+            Assert.Equal(16D, form.nudI2CAddress.Value)
+            form.nudI2CAddress.Value = &H1C
+            form.btnApply.PerformClick()
+        End Using
+        Assert.Same(Chip(&H1C), EmulatedAdapter.Current.Chips(0))
+        Assert.Equal(&H1C, Device(0).i2cAddress)
+        Assert.Equal(0, I2cReadRegister(&H21))
+    End Sub
+
+    <Fact>
+    Public Sub BrotherProgrammerProgramsTheNextUserImage()
+        Connect("IR35220", &H10)
+        ' a failure's question (try the next image?) is answered No
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                      f.Close()
+                                  Next
+                              End Sub
+        user.Start()
+        Using form As New BrotherProgrammer
+            form.Show()
+            form.btnCheckMtpLeft.PerformClick()
+            Assert.Equal("32", form.lblUserLeft.Text)
+            form.chkUser.Checked = True
+            form.btnProgram.PerformClick()
+            Assert.Contains("programming succeeded", form.txtLog.Text)
+            Assert.Equal("31", form.lblUserLeft.Text)
+        End Using
+        user.Stop()
     End Sub
 
 End Class

@@ -397,4 +397,35 @@ Public Class SugarloafTests
         Assert.Equal(&HD060, Chip().Memory(readVin + 1) * 256 + Chip().Memory(readVin))
     End Sub
 
+    <Fact>
+    Public Sub BoardStatusShowsTheLoopsChipEnables()
+        Connect("XDPE132G5A")
+        Chip().SetField(R0.CHIP_ENABLES_EFF, 2)
+        ' the board status gives "1"/"0", the device status "True"/"False"
+        WaitFor(Function() {"1", "True"}.Contains(Device(0).LoopNumber(1).ChipEnable))
+        Assert.Contains(Device(0).LoopNumber(0).ChipEnable, {"0", "False"})
+    End Sub
+
+    <Fact>
+    Public Sub ProgrammerProgramsTheNextUserImage()
+        Connect("XDPE132G5A")
+        ' a failure's question (try the next image?) is answered No
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                      f.Close()
+                                  Next
+                              End Sub
+        user.Start()
+        Using form As New SugarloafR0Programmer
+            form.Show()
+            form.btnCheckMtpLeft.PerformClick()
+            Dim left As Integer = CInt(form.lblUserLeft.Text)
+            form.chkUser.Checked = True
+            form.btnProgram.PerformClick()
+            Assert.Equal(left - 1, CInt(form.lblUserLeft.Text))
+        End Using
+        user.Stop()
+    End Sub
+
 End Class

@@ -105,6 +105,9 @@ Public Class ToolsTests
                     For a As Integer = .MtpUserStart To .MtpUserEnd
                         ConfigFile(0).Buffer(a) = Hex(a Xor &H5A).PadLeft(2, "0"c)
                     Next
+                    ' the chip's own addresses stay, so it still answers where the board has it
+                    ConfigFile(0).Buffer(.PMBUS_ADDRESS.Address) = "51"
+                    ConfigFile(0).Buffer(.I2C_ADDRESS.Address) = "11"
                 End With
                 row.lblConfigFile.Text = "user.txt"
                 row.chkUser.Checked = True
@@ -130,8 +133,8 @@ Public Class ToolsTests
                 row.chkShow.Checked = True
                 f.btnWrite.PerformClick()
 
-                Assert.Equal(7, Chip().Peek(Chip().Slot(0, &H60)))
-                Assert.Equal(3, Chip().Peek(Chip().Slot(0, &H61)))
+                Assert.Equal(7, Chip().Peek(Chip().CommandIndex(0, &H60, 0, 2)))
+                Assert.Equal(3, Chip().Peek(Chip().CommandIndex(0, &H61, 0, 2)))
             End Sub)
         main.Close()
     End Sub
@@ -149,8 +152,8 @@ Public Class ToolsTests
                 f.btnSetVout.PerformClick()
 
                 ' 1.2 V at exponent -8: 307 = &H133
-                Assert.Equal(&H33, Chip().Peek(Chip().Slot(0, &H21)))
-                Assert.Equal(&H1, Chip().Peek(Chip().Slot(0, &H21) + 1))
+                Assert.Equal(&H33, Chip().Peek(Chip().CommandIndex(0, &H21, 0, 2)))
+                Assert.Equal(&H1, Chip().Peek(Chip().CommandIndex(0, &H21, 1, 2)))
             End Sub)
         main.Close()
     End Sub
