@@ -1,7 +1,7 @@
-' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends) and
-' the chips on its I2C bus. Which chips sit on the bus comes from a plain settings file whose path is in
-' the environment variable BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the
-' frame and the chips' register memory.
+' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends), the
+' chips on its I2C bus and, on an SVID002, the voltage regulators on its SVID and AVS buses. Which chips and
+' regulators there are comes from a plain settings file whose path is in the environment variable
+' BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the frame and that state.
 Option Strict Off
 Imports System.IO
 
@@ -147,6 +147,15 @@ Public Class EmulatedChip
     End Sub
 End Class
 
+''' <summary>A voltage regulator on the SVID002 dongle's SVID or AVS bus: its address (AVS: its rail select)
+''' and its registers (SVID: by register index, bytes; AVS: by data type, 16-bit values).</summary>
+Public Class EmulatedRegulator
+    Public Address As Integer
+    Public Registers(255) As Integer
+    ''' <summary>SVID: the register SetRegADR points SetRegDAT at.</summary>
+    Public Pointer As Integer
+End Class
+
 Public Class EmulatedAdapter
 
     Public Const EnvironmentVariable As String = "BELBETIA_ADAPTER"
@@ -163,6 +172,13 @@ Public Class EmulatedAdapter
     Public FpgaRegisters(255) As Byte
     Public FpgaFrames(255 * 9 + 8) As Byte
     Public AvsFrames(255 * 8 + 7) As Byte
+    Public SvidDevices As New List(Of EmulatedRegulator)
+    Public AvsRails As New List(Of EmulatedRegulator)
+    ''' <summary>The regulators' replies to the last frames sent: SVID 2 bytes a frame, AVS 4.</summary>
+    Public SvidReplies(511) As Byte
+    Public AvsReplies(1023) As Byte
+    Private svidRead As Integer
+    Private avsLoaded As Boolean
 
     Private ReadOnly replies As New Queue(Of Byte)
     Private Shared loadedPath As String
@@ -183,19 +199,27 @@ Public Class EmulatedAdapter
         End Get
     End Property
 
-    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip.</summary>
+    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
+    ''' an SVID regulator (address = 0..15) and each [avs] an AVS rail (rail = its select), their registers
+    ''' as "0xNN = value" lines.</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
+        Dim regulator As EmulatedRegulator = Nothing
         Dim section = ""
         For Each raw In File.ReadAllLines(path)
             Dim line = raw.Split("#"c, ";"c)(0).Trim()
             If line = "" Then Continue For
             If line.StartsWith("[") Then
                 section = line.Trim("["c, "]"c).Trim().ToLowerInvariant()
+                chip = Nothing
+                regulator = Nothing
                 If section = "chip" Then
                     chip = New EmulatedChip
                     adapter.Chips.Add(chip)
+                ElseIf section = "svid" OrElse section = "avs" Then
+                    regulator = New EmulatedRegulator
+                    If section = "svid" Then adapter.SvidDevices.Add(regulator) Else adapter.AvsRails.Add(regulator)
                 End If
                 Continue For
             End If
@@ -215,6 +239,9 @@ Public Class EmulatedAdapter
                     Case "bus_millivolts" : adapter.BusMillivolts = Number(value)
                     Case "enable" : adapter.EnableHigh = Number(value) <> 0
                 End Select
+            ElseIf regulator IsNot Nothing Then
+                If key = "address" OrElse key = "rail" Then regulator.Address = Number(value)
+                If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
             ElseIf chip IsNot Nothing Then
                 Select Case key
                     Case "name" : chip.Name = value
@@ -516,6 +543,8 @@ Public Class EmulatedAdapter
         Dim command = frame(2)
         If frame.Length = 3 AndAlso length <> 1 Then Exit Sub       ' the old adapters' set-flag frame
         Dim f = frame
+        ' the FPGA that drives the SVID and AVS buses sits on the SVID002 only
+        If PartCode <> 2 AndAlso ((command >= &HF AndAlso command <= &H15) OrElse command = &H1B OrElse command = &H1C) Then Exit Sub
         Select Case command
             Case &H1
                 Reply({CByte(MajorVersion And &HFF), CByte(MajorVersion \ 256), PartCode, RevisionCode, CByte(MinorVersion And &HFF), CByte(MinorVersion \ 256)})
@@ -557,10 +586,16 @@ Public Class EmulatedAdapter
                 PMBusDump(f)
             Case &HF
                 Array.Copy(f, 4, FpgaFrames, f(13) * 9, 9)
+                avsLoaded = False
             Case &H10
-                Reply(Slice(FpgaFrames, 0, 64))
+                ' 32 frames' replies a read, the next 32 with the next read
+                Reply(Slice(SvidReplies, svidRead, 64))
+                svidRead = (svidRead + 64) Mod SvidReplies.Length
             Case &H11
                 FpgaRegisters(f(4)) = f(5)
+                ' load = 1 sends the frames; in the SVI2 modes (register 15 bits 1-3) no regulator answers
+                If f(4) = 10 AndAlso f(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
+                If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
             Case &H12
                 Reply({FpgaRegisters(f(4))})
             Case &H13
@@ -570,11 +605,108 @@ Public Class EmulatedAdapter
             Case &H15
                 FpgaRegisters(&H15) = f(3)
             Case &H1B
-                Reply(Slice(AvsFrames, 0, 4 * f(4)))
+                Reply(Slice(AvsReplies, 0, 4 * f(4)))
             Case &H1C
                 Array.Copy(f, 4, AvsFrames, f(12) * 8, 8)
+                avsLoaded = True
         End Select
     End Sub
+
+    ''' <summary>Sends the frames (register 14 + 1 of them) on the SVID bus: "010", address (4), command (5),
+    ''' data (8), even parity, "011". The regulator at the address answers a frame of good parity with ACK
+    ''' 10 (SetVID 1-3 sets register 31h, SetPS 4 register 32h, SetRegADR 5 the pointer, SetRegDAT 6 the
+    ''' register it points at, GetReg 7 answers that register), other commands with 11 (reject); a frame
+    ''' no regulator takes is NAKed (01). Reply: ACK (2), data (8), the data's parity, the alert pin (low
+    ''' while the regulator's status register 10h is not 0). A frame that does not start with 010 is an SVI3
+    ''' frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8 of the row; the
+    ''' regulator answers a read (3) or write (4, which stores the data) with the register and its CRC-8,
+    ''' other commands with 0; no answer reads FF FF.</summary>
+    Private Sub RunSvidFrames()
+        svidRead = 0
+        For i = 0 To Math.Min(FpgaRegisters(14), 255)
+            Dim word = FpgaFrames(i * 9) Or (CInt(FpgaFrames(i * 9 + 1)) << 8) Or (CInt(FpgaFrames(i * 9 + 2)) << 16)
+            If word >> 21 <> 2 Then
+                Svi3Reply(i, word)
+                Continue For
+            End If
+            Dim data = (word >> 4) And &HFF
+            Dim vr = SvidDevices.FirstOrDefault(Function(d) d.Address = ((word >> 17) And &HF))
+            Dim ack = 1, answer = 0, alert = 1
+            If vr IsNot Nothing AndAlso Ones((word >> 4) And &H1FFFF) Mod 2 = ((word >> 3) And 1) Then
+                ack = 2
+                Select Case (word >> 12) And &H1F
+                    Case 1, 2, 3 : vr.Registers(&H31) = data
+                    Case 4 : vr.Registers(&H32) = data
+                    Case 5 : vr.Pointer = data
+                    Case 6 : vr.Registers(vr.Pointer) = data
+                    Case 7 : answer = vr.Registers(data) And &HFF
+                    Case Else : ack = 3
+                End Select
+            End If
+            If vr IsNot Nothing AndAlso vr.Registers(&H10) <> 0 Then alert = 0
+            SvidReplies(i * 2) = CByte((ack << 6) Or (answer >> 2))
+            SvidReplies(i * 2 + 1) = CByte(((answer And 3) << 6) Or ((Ones(answer) Mod 2) << 5) Or alert)
+        Next
+    End Sub
+
+    Private Sub Svi3Reply(i As Integer, word As Integer)
+        Dim vr = SvidDevices.FirstOrDefault(Function(d) d.Address = ((word >> 19) And &HF))
+        Dim value = &HFF, check = &HFF
+        If vr IsNot Nothing AndAlso Pec({FpgaFrames(i * 9 + 2), FpgaFrames(i * 9 + 1), FpgaFrames(i * 9)}) = FpgaFrames(i * 9 + 8) Then
+            Dim register = (word >> 8) And &HFF
+            value = 0
+            If ((word >> 16) And 7) = 4 Then vr.Registers(register) = word And &HFF
+            If ((word >> 16) And 7) = 3 OrElse ((word >> 16) And 7) = 4 Then value = vr.Registers(register) And &HFF
+            check = Pec({CByte(value)})
+        End If
+        SvidReplies(i * 2) = CByte(value)
+        SvidReplies(i * 2 + 1) = CByte(check)
+    End Sub
+
+    Private Shared Function Ones(value As Integer) As Integer
+        Dim count = 0
+        While value <> 0
+            count += value And 1
+            value >>= 1
+        End While
+        Return count
+    End Function
+
+    ''' <summary>Sends the frames (register 14 + 1 of them) on the AVS bus, bit 31 first: "01", command (2: 00
+    ''' write and commit, 01 write and hold, 11 read), group (1), data type (4), select (4), data (16),
+    ''' CRC-3. The rail of that select answers: ACK (2: 00 done, 10 bad CRC, 11 no such rail or command),
+    ''' "0", status (5: the top bits of its Status, type 14), data (16: the value of the data type, after a
+    ''' write the one written), reserved (5), CRC-3.</summary>
+    Private Sub RunAvsFrames()
+        For i = 0 To Math.Min(FpgaRegisters(14), 255)
+            Dim word = BitConverter.ToUInt32(AvsFrames, i * 8)
+            Dim command = CInt((word >> 28) And 3), type = CInt((word >> 23) And &HF)
+            Dim rail = AvsRails.FirstOrDefault(Function(r) r.Address = CInt((word >> 19) And &HF))
+            Dim ack As UInteger = 3, status As UInteger = 0, data As UInteger = 0
+            If AvsCrc(word >> 3) <> (word And 7) Then
+                ack = 2
+            ElseIf rail IsNot Nothing AndAlso command <> 2 Then
+                ack = 0
+                If command <> 3 Then rail.Registers(type) = CInt((word >> 3) And &HFFFF)
+                data = CUInt(rail.Registers(type) And &HFFFF)
+                status = CUInt((rail.Registers(14) >> 11) And &H1F)
+            End If
+            Dim answer = (ack << 30) Or (status << 24) Or (data << 8)
+            answer = answer Or AvsCrc(answer >> 3)
+            Array.Copy(BitConverter.GetBytes(answer), 0, AvsReplies, i * 4, 4)
+        Next
+    End Sub
+
+    ''' <summary>AVSBus CRC-3 (x^3 + x + 1, from 000) of the 29 bits of a frame before its CRC.</summary>
+    Private Shared Function AvsCrc(bits As UInteger) As UInteger
+        Dim crc As UInteger = 0
+        For b = 28 To 0 Step -1
+            Dim msb = ((crc >> 2) And 1UI) Xor ((bits >> b) And 1UI)
+            crc = (crc << 1) And 7UI
+            If msb = 1 Then crc = crc Xor 3UI
+        Next
+        Return crc
+    End Function
 
     Private Shared Function Slice(source As Byte(), start As Integer, count As Integer) As Byte()
         Dim result(Math.Max(count, 0) - 1) As Byte

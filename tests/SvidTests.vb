@@ -6,12 +6,15 @@ Imports System.Reflection
 ''' </summary>
 Public Class SvidTests
 
-    ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial and waits until the program's USB timer has found it.</summary>
+    ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial, with SVID regulators at 3, 5 and
+    ''' 0xA and an AVS rail 1, and waits until the program's USB timer has found it.</summary>
     Private Shared Function Connect(ByVal serial As String) As EmulatedAdapter
         Dim ini As String = Path.Combine(Path.GetTempPath(), "svidtests_" & serial & ".ini")
         File.WriteAllText(ini, "[adapter]" & vbLf & "serial = " & serial & vbLf & "part = 2" & vbLf & _
                           "[chip]" & vbLf & "name = XDPE162C5" & vbLf & "i2c = 0x18" & vbLf & "pmbus = 0x5E, 0x5F" & vbLf & _
-                          "product_id = 0x8D" & vbLf & "silicon = 0" & vbLf)
+                          "product_id = 0x8D" & vbLf & "silicon = 0" & vbLf & _
+                          "[svid]" & vbLf & "address = 3" & vbLf & "[svid]" & vbLf & "address = 5" & vbLf & "0x00 = 0x12" & vbLf & _
+                          "[svid]" & vbLf & "address = 0xA" & vbLf & "[avs]" & vbLf & "rail = 1" & vbLf & "0x0 = 0x0384" & vbLf)
         Environment.SetEnvironmentVariable(EmulatedAdapter.EnvironmentVariable, ini)
         UsbCommandModule.InitializeUsbTimer()
         Dim until As Date = Now.AddSeconds(15)
@@ -89,17 +92,19 @@ Public Class SvidTests
         Dim frm As New SvidMFEmulator
         frm.Show()
         AddMfFrame(frm, 5, 1, "3A")
+        AddMfFrame(frm, 6, 7, "00")
         frm.btnStRun.PerformClick()
 
         ' "010" 0101 00001 00111010, parity 1, "011": sent as 4A 13 AB
         Assert.Equal(New Byte() {&HAB, &H13, &H4A}, adapter.FpgaFrames.Take(3).ToArray)
-        Assert.Equal(0, CInt(adapter.FpgaRegisters(14)))
+        Assert.Equal(1, CInt(adapter.FpgaRegisters(14)))
         Assert.Equal(1, CInt(adapter.FpgaRegisters(10)))
-        ' The stand-in answers with its frame memory: AB 13 -> ack "10", data AC, alert high.
+        ' The regulator at 5 takes SetVID (ACK 10, no data, alert high); no regulator is at 6 (NAK 01).
         Dim item As ListViewItem = frm.lvwSvidTool.Items(0)
         Assert.Equal("10", item.SubItems(13).Text)
-        Assert.Equal("0xAC", item.SubItems(14).Text)
+        Assert.Equal("0x00", item.SubItems(14).Text)
         Assert.Equal("H", item.SubItems(15).Text)
+        Assert.Equal("01", frm.lvwSvidTool.Items(1).SubItems(13).Text)
         ' The DVID timer is registers 12 and 13 read back: 272 x 41.67 ns
         Assert.Equal("11.33 μs", frm.lblStDvidTime.Text)
         frm.Close()
@@ -207,21 +212,52 @@ Public Class SvidTests
     End Sub
 
     <Fact>
-    Public Sub AvsFrameIsSentAndTheReplyRead()
+    Public Sub AvsEmulatorReadsBackWhatItWrote()
         Dim adapter As EmulatedAdapter = Connect("svidbl1")
         Dim frm As New AVSEmulator
         frm.Show()
-        frm.cboAvsCmd.SelectedIndex = 2            ' Read
+        frm.cboAvsCmd.SelectedIndex = 0            ' Write and Commit
         frm.nudSelect.Value = 1
         frm.txtData.Text = "1234"
         frm.btnSend.PerformClick()
-
-        ' 01 11 0 0000 0001 0001001000110100 + CRC-3: 70 08 91 A.
-        Assert.StartsWith("700891A", frm.txtTxFrame.Text)
+        ' 01 00 0 0000 0001 0001001000110100 + CRC-3
         Assert.Equal(frm.txtTxFrame.Text, Hex(BitConverter.ToUInt32(adapter.AvsFrames, 0)).PadLeft(8, "0"c))
-        ' The stand-in returns the frame it holds, so the reply is the frame itself with a good CRC.
-        Assert.Equal(frm.txtTxFrame.Text, frm.txtRxFrame.Text)
+        Assert.Equal("00", frm.lblAck.Text)
+
+        frm.cboAvsCmd.SelectedIndex = 2            ' Read
+        frm.txtData.Text = "0000"
+        frm.btnSend.PerformClick()
+        Assert.Equal("0x1234", frm.lblRxData.Text)
         Assert.Equal("Good", frm.lblRxCrc.Text)
+
+        frm.nudSelect.Value = 2                    ' no such rail
+        frm.btnSend.PerformClick()
+        Assert.Equal("11", frm.lblAck.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MfEmulatorScanListsTheRegulatorsAndGetRegReadsTheRegisterSet()
+        Connect("svidbl1")
+        Dim frm As New SvidMFEmulator
+        frm.Show()
+        frm.btnScanSvidBus.PerformClick()
+        Assert.Equal("0x3" & vbCrLf & "0x5" & vbCrLf & "0xA" & vbCrLf, frm.txtScanSvidBus.Text)
+
+        ' SetRegADR 21h, SetRegDAT 5Ah, then GetReg 21h
+        frm.nudStQkAddress.Value = 5
+        frm.nudStQkCmd.Value = 5
+        frm.txtStQkData.Text = "21"
+        frm.btnStSetCmd.PerformClick()
+        frm.nudStQkCmd.Value = 6
+        frm.txtStQkData.Text = "5A"
+        frm.btnStSetCmd.PerformClick()
+        frm.txtStQkReg.Text = "21"
+        frm.btnStGetReg.PerformClick()
+        Assert.Equal("5A", frm.txtStQkRxData.Text)
+        frm.txtStQkReg.Text = "00"
+        frm.btnStGetReg.PerformClick()
+        Assert.Equal("12", frm.txtStQkRxData.Text)
         frm.Close()
     End Sub
 
