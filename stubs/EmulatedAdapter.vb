@@ -179,6 +179,25 @@ Public Class EmulatedAdapter
     Public AvsReplies(1023) As Byte
     Private svidRead As Integer
     Private avsLoaded As Boolean
+    ''' <summary>Bootloader mode (after the switch frame; the serial then ends in ~): the frames are
+    ''' bootloader commands on its flash, 126 pages of 512 bytes, the application in pages 10 to 124 and its
+    ''' signature (3DC2h, low byte first) in the last word of page 124.</summary>
+    Public Bootloader As Boolean
+    Public BootloaderVersion As Integer = &H100
+    Public LibraryVersion As Integer = &H304
+    Public Flash(512 * 126 - 1) As Byte
+    Private Const SignatureIndex As Integer = 124 * 512 + 510
+    Private flashPage As Integer
+    Private flashKeys As Boolean
+
+    ''' <summary>The adapter as it comes: its flash erased but for the application's signature.</summary>
+    Public Sub New()
+        For i = 0 To Flash.Length - 1
+            Flash(i) = &HFF
+        Next
+        Flash(SignatureIndex) = &HC2
+        Flash(SignatureIndex + 1) = &H3D
+    End Sub
 
     Private ReadOnly replies As New Queue(Of Byte)
     Private Shared loadedPath As String
@@ -534,6 +553,10 @@ Public Class EmulatedAdapter
 #Region "Frames"
     ''' <summary>Takes one frame [lenLo, lenHi, command, arguments] and queues its reply.</summary>
     Public Sub Receive(frame As Byte())
+        If Bootloader Then
+            BootloaderCommand(frame)
+            Exit Sub
+        End If
         If frame.Length = 1 AndAlso frame(0) = 1 Then
             Reply({CByte((MajorVersion \ 256) And &HFF), CByte(MajorVersion And &HFF)})     ' old adapters' version
             Exit Sub
@@ -548,6 +571,10 @@ Public Class EmulatedAdapter
         Select Case command
             Case &H1
                 Reply({CByte(MajorVersion And &HFF), CByte(MajorVersion \ 256), PartCode, RevisionCode, CByte(MinorVersion And &HFF), CByte(MinorVersion \ 256)})
+            Case &HA
+                ' switch to the bootloader, which comes back with its own serial
+                Bootloader = True
+                Serial &= "~"c
             Case &H21
                 Dim word = BusMillivolts \ 8
                 Reply({CByte(word And &HFF), CByte(word \ 256), 0, 0})
@@ -706,6 +733,68 @@ Public Class EmulatedAdapter
             If msb = 1 Then crc = crc Xor 3UI
         Next
         Return crc
+    End Function
+
+    ''' <summary>A bootloader command [code, arguments]: 00 device info (9 bytes), 01 set page, 02 erase it,
+    ''' 03 write half [part, 256 bytes] of it (two status bytes; after part 1 the page's CRC, high byte
+    ''' first), 04 its CRC, 05 reset to normal mode (no reply), 06 flash keys (A5 F1 allow writing), 07 write
+    ''' the signature. Status 0 done, 1 failed (a page outside the application), 2 unknown command, 3 the
+    ''' signature not erased, 4 no flash keys. Flash takes a write as NOR flash does (bits only clear).</summary>
+    Private Sub BootloaderCommand(f As Byte())
+        Dim inApplication = flashPage >= 10 AndAlso flashPage <= 124
+        Dim status As Byte = If(Not flashKeys, CByte(4), If(inApplication, CByte(0), CByte(1)))
+        Select Case f(0)
+            Case &H0
+                Reply({CByte(BootloaderVersion >> 8), CByte(BootloaderVersion And &HFF), CByte(LibraryVersion >> 8), CByte(LibraryVersion And &HFF),
+                       CByte(MajorVersion And &HFF), CByte(MinorVersion And &HFF), Flash(SignatureIndex + 1), Flash(SignatureIndex), PartCode})
+            Case &H1
+                flashPage = f(1)
+                Reply({CByte(If(flashPage >= 10 AndAlso flashPage <= 124, 0, 1))})
+            Case &H2
+                For i = 0 To If(status = 0, 511, -1)
+                    Flash(flashPage * 512 + i) = &HFF
+                Next
+                Reply({status})
+            Case &H3
+                If status = 0 Then
+                    For i = 0 To 255
+                        Flash(flashPage * 512 + f(1) * 256 + i) = Flash(flashPage * 512 + f(1) * 256 + i) And f(2 + i)
+                    Next
+                End If
+                Reply({status, status})
+                If status = 0 AndAlso f(1) = 1 Then Reply(PageCrc())
+            Case &H4
+                Reply(PageCrc())
+            Case &H5
+                Bootloader = False
+                Serial = Serial.TrimEnd("~"c)
+            Case &H6
+                flashKeys = f(1) = &HA5 AndAlso f(2) = &HF1
+                Reply({CByte(0)})
+            Case &H7
+                If Flash(SignatureIndex) <> &HFF OrElse Flash(SignatureIndex + 1) <> &HFF Then
+                    status = 3
+                ElseIf flashKeys Then
+                    Flash(SignatureIndex) = f(1)
+                    Flash(SignatureIndex + 1) = f(2)
+                    status = 0
+                End If
+                Reply({status})
+            Case Else
+                Reply({CByte(2)})
+        End Select
+    End Sub
+
+    ''' <summary>The CRC of the current flash page, high byte first (CRC-16, polynomial 8408h reflected, from 0).</summary>
+    Private Function PageCrc() As Byte()
+        Dim crc = 0
+        For i = 0 To 511
+            crc = crc Xor Flash(flashPage * 512 + i)
+            For b = 1 To 8
+                crc = If((crc And 1) <> 0, (crc >> 1) Xor &H8408, crc >> 1)
+            Next
+        Next
+        Return {CByte(crc >> 8), CByte(crc And &HFF)}
     End Function
 
     Private Shared Function Slice(source As Byte(), start As Integer, count As Integer) As Byte()

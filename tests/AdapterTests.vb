@@ -37,6 +37,7 @@ Public Class AdapterTests
         GlobalVariables.Device.Clear()
         GlobalVariables.Device.Add(New DeviceClass(partNumber))
         GlobalVariables.Device(0).i2cAddress = i2cAddress
+        GlobalVariables.TotalDevice = 1
         GlobalVariables.SelectedDeviceIndex = 0
     End Sub
 
@@ -101,6 +102,57 @@ Public Class AdapterTests
 
         Assert.Equal(-2, UsbCommandModule.I2cReadRegister(&H421))
         Assert.Equal(-2, UsbCommandModule.UsbError)
+    End Sub
+
+    ''' <summary>An Intel HEX data record of bytes at address.</summary>
+    Private Shared Function HexRecord(address As Integer, ParamArray bytes As Byte()) As String
+        Dim record = New Byte() {CByte(bytes.Length), CByte(address >> 8), CByte(address And &HFF), 0}.Concat(bytes).ToList()
+        record.Add(CByte((256 - record.Sum(Function(b) CInt(b)) Mod 256) Mod 256))
+        Return ":" & String.Concat(record.Select(Function(b) b.ToString("X2")))
+    End Function
+
+    ''' <summary>Runs the firmware download of hexFile as the toolbar's Update Firmware does and returns its progress text.</summary>
+    Private Shared Function Download(hexFile As String) As String
+        Dim until = Now.AddSeconds(10)
+        While (UsbCommandModule.BootloaderMode OrElse Not UsbCommandModule.UsbOk) AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Using form As New DownloadForm With {.SetHexFile = hexFile}
+            form.Show()
+            until = Now.AddSeconds(30)
+            While Not form.btnExit.Enabled AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+            Return form.lblProgress.Text
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub FirmwareDownloadWritesTheImageAndRefusesOneOverTheSignature()
+        Connect(OneChip)
+        Dim adapter = EmulatedAdapter.Current
+        ' the failure's message box is closed as a user would
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                      f.Close()
+                                  Next
+                              End Sub
+        user.Start()
+        Dim hexFile = Path.Combine(Path.GetTempPath(), "firmware-" & Guid.NewGuid().ToString("N") & ".hex")
+        ' page 10 (1400h) onwards, then the end record
+        IO.File.WriteAllLines(hexFile, {HexRecord(&H1400, &H12, &H34, &H56, &H78), HexRecord(&H1600, &H9A), ":00000001FF"})
+        Assert.Equal("Firmware update completed. Click Exit to quit.", Download(hexFile))
+        Assert.Equal({&H12, &H34, &H56, &H78}, adapter.Flash.Skip(&H1400).Take(4).Select(Function(b) CInt(b)).ToArray())
+        Assert.Equal("usb4bl1", adapter.Serial)
+
+        ' an image over the signature word at the end of page 124
+        IO.File.WriteAllLines(hexFile, {HexRecord(&HF9FE, 1, 2), ":00000001FF"})
+        Assert.Equal("Updating the dongle firmware...", Download(hexFile))
+        Assert.Equal("usb4bl1", adapter.Serial)
+        user.Stop()
     End Sub
 
 End Class
