@@ -1,7 +1,7 @@
-' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends) and
-' the chips on its I2C bus. Which chips sit on the bus comes from a plain settings file whose path is in
-' the environment variable BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the
-' frame and the chips' register memory.
+' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends), the
+' chips on its I2C bus and, on an SVID002, the voltage regulators on its SVID and AVS buses. Which chips and
+' regulators there are comes from a plain settings file whose path is in the environment variable
+' BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the frame and that state.
 Option Strict Off
 Imports System.IO
 
@@ -14,6 +14,8 @@ Public Class EmulatedChip
     ''' <summary>3072 bytes reached in pages of 256 through register 0xFF; False: 256 flat registers.</summary>
     Public Paged As Boolean = True
     Public Memory(3071) As Byte
+    ''' <summary>256-register chips: their PMBus command values that no register holds, by Slot.</summary>
+    Public Commands(3071) As Byte
     Public Page As Integer
     Public Pointer As Integer
     Public PMBusPage As Integer
@@ -21,6 +23,40 @@ Public Class EmulatedChip
     ''' <summary>The MTP/OTP command register; a command written there completes at once.</summary>
     Public CommandRegister As Integer = -1
     Public Masks As New Dictionary(Of Integer, Byte)
+    ''' <summary>The family the program gives the chip's product ID.</summary>
+    Public Family As String = ""
+    ''' <summary>16-bit registers (field offsets count from bit 15, the word low byte first); False: 8-bit.</summary>
+    Public WordRegisters As Boolean = True
+    ''' <summary>The fields of the family's register list that hold the chip's own 7-bit I2C and PMBus
+    ''' addresses and its loops' chip enables (Name Nothing: the family has none).</summary>
+    Public I2cField, PMBusField, EnablesField As stRegisterList
+    ''' <summary>The MTP/OTP image pointers of the family's register list: CNFG (Manhattan: MFR), trim, user
+    ''' (NVM families: its low 16 images; the high ones in UserHighPointer).</summary>
+    Public CnfgPointer, TrimPointer, UserPointer, UserHighPointer As stRegisterList
+    ''' <summary>The programmed MTP/OTP images, by section * 64 + image (sections 0 user, 1 CNFG/MFR,
+    ''' 2 trim): the register memory as it was programmed.</summary>
+    Public Images As New Dictionary(Of Integer, Byte())
+
+    ''' <summary>The byte of register memory that holds field f (of at most 8 bits).</summary>
+    Public Function FieldIndex(f As stRegisterList) As Integer
+        Return f.Address + If(WordRegisters AndAlso f.Offset < 8, 1, 0)
+    End Function
+
+    Private Function RegisterValue(address As Integer) As Integer
+        Return If(WordRegisters, Memory(address) + Memory(address + 1) * 256, CInt(Memory(address)))
+    End Function
+
+    Public Function Field(f As stRegisterList) As Integer
+        Return (RegisterValue(f.Address) >> (If(WordRegisters, 16, 8) - f.Offset - f.Length)) And ((1 << f.Length) - 1)
+    End Function
+
+    Public Sub SetField(f As stRegisterList, value As Integer)
+        Dim shift = If(WordRegisters, 16, 8) - f.Offset - f.Length
+        Dim mask = ((1 << f.Length) - 1) << shift
+        Dim word = (RegisterValue(f.Address) And Not mask) Or ((value << shift) And mask)
+        Memory(f.Address) = CByte(word And &HFF)
+        If WordRegisters Then Memory(f.Address + 1) = CByte(word >> 8)
+    End Sub
 
     Public Function RegisterIndex(register As Integer) As Integer
         If Paged Then Return (Page * 256 + register) Mod Memory.Length
@@ -33,24 +69,91 @@ Public Class EmulatedChip
     End Function
 
     Public Function Peek(index As Integer) As Byte
+        If Not Paged AndAlso index > &HFF Then Return Commands(index Mod Commands.Length)
         Return Memory(index Mod Memory.Length)
     End Function
 
     Public Sub Poke(index As Integer, value As Byte)
-        Memory(index Mod Memory.Length) = value
+        If Not Paged AndAlso index > &HFF Then Commands(index Mod Commands.Length) = value Else Memory(index Mod Memory.Length) = value
     End Sub
 
-    ''' <summary>A command written to the command register is done: 256-register chips clear its top 3
-    ''' bits; the others set bit 7 (done) and clear bit 6 (failed) of its high byte (the byte after the
-    ''' command code, which carries the image index in bits 5:0), where the programmers read them.</summary>
+    ''' <summary>True when the chip keeps command at a register: on 256-register chips, the commands the
+    ''' program's ManhattanAddressDict maps.</summary>
+    Public Function Mapped(command As Integer) As Boolean
+        If Paged Then Return False
+        If ManhattanAddressDict Is Nothing Then InitManhattanAddressDict()
+        Return ManhattanAddressDict.ContainsKey(CByte(command))
+    End Function
+
+    ''' <summary>Where byte i of the size-byte value of command c of loop n lives: its slot, or the register a
+    ''' 256-register chip keeps it at, high byte first.</summary>
+    Public Function CommandIndex(loopIndex As Integer, command As Integer, i As Integer, size As Integer) As Integer
+        If Mapped(command) Then Return ManhattanAddressDict(CByte(command)) + size - 1 - i
+        Return Slot(loopIndex, command) + i
+    End Function
+
+    ''' <summary>A command written to the command register is done: 8-bit-register chips (OTP_COMMAND: 010 and
+    ''' the image: program, 3E: load) clear its top 3 bits; the others (NVM_COMMAND: code 12, 22, 42 program
+    ''' CNFG, trim, user, 41 loads a user image; image index in bits 5:0 of its high byte) set bit 7 (done)
+    ''' and clear bit 6 (failed) of the high byte, where the programmers read them. A program command
+    ''' stores the image and marks it in its pointer, a load puts the image back.</summary>
     Public Sub Written(index As Integer)
+        ' an address written to the chip's address field is where it answers from then on (0, the
+        ' general-call address, moves it nowhere)
+        If I2cField.Name IsNot Nothing AndAlso index = FieldIndex(I2cField) AndAlso Field(I2cField) <> 0 Then I2cAddress = Field(I2cField)
+        If PMBusField.Name IsNot Nothing AndAlso index = FieldIndex(PMBusField) AndAlso Field(PMBusField) <> 0 Then PMBusAddresses = New List(Of Integer) From {Field(PMBusField)}
         If index <> CommandRegister Then Exit Sub
-        If Paged Then
+        Dim command = Memory(index)
+        If WordRegisters Then
+            Dim image = Memory(index + 1) And &H3F
+            Select Case command
+                Case &H12 : Program(1, image, CnfgPointer, Field(CnfgPointer) Or (1 << image))
+                Case &H22 : Program(2, image, TrimPointer, Field(TrimPointer) Or (1 << image))
+                Case &H42
+                    If image < 16 Then Program(0, image, UserPointer, Field(UserPointer) Or (1 << image))
+                    If image >= 16 Then Program(0, image, UserHighPointer, Field(UserHighPointer) Or (1 << (image - 16)))
+                Case &H41 : Load(image)
+            End Select
             Memory(index + 1) = CByte((Memory(index + 1) Or &H80) And &HBF)
         Else
+            If command >> 4 = &H4 Then Program(0, command And &HF, UserPointer, command And &HF)
+            If command >> 3 = &HB Then Program(1, command And 7, CnfgPointer, command And 7)
+            If command >> 3 = &HA Then Program(2, command And 7, TrimPointer, command And 7)
+            If command = &H3E Then Load(&H3F)
             Memory(index) = CByte(Memory(index) And &H1F)
         End If
     End Sub
+
+    Private Sub Program(section As Integer, image As Integer, pointer As stRegisterList, value As Integer)
+        If pointer.Name Is Nothing Then Exit Sub
+        SetField(pointer, value)
+        Images(section * 64 + image) = CType(Memory.Clone(), Byte())
+    End Sub
+
+    ''' <summary>Puts user image back into the registers (0x3F: the last one programmed), all but the command
+    ''' register and the pointers, which keep telling the images programmed.</summary>
+    Private Sub Load(image As Integer)
+        If image = &H3F Then image = Images.Keys.Where(Function(k) k < 64).DefaultIfEmpty(-1).Max()
+        Dim stored As Byte() = Nothing
+        If Not Images.TryGetValue(image, stored) Then Exit Sub
+        Dim pointers = {CnfgPointer, TrimPointer, UserPointer, UserHighPointer}.Where(Function(p) p.Name IsNot Nothing).ToList()
+        Dim values = pointers.Select(Function(p) Field(p)).ToList()
+        For i = 0 To Memory.Length - 1
+            If i <> CommandRegister AndAlso i <> CommandRegister + 1 Then Memory(i) = stored(i)
+        Next
+        For k = 0 To pointers.Count - 1
+            SetField(pointers(k), values(k))
+        Next
+    End Sub
+End Class
+
+''' <summary>A voltage regulator on the SVID002 dongle's SVID or AVS bus: its address (AVS: its rail select)
+''' and its registers (SVID: by register index, bytes; AVS: by data type, 16-bit values).</summary>
+Public Class EmulatedRegulator
+    Public Address As Integer
+    Public Registers(255) As Integer
+    ''' <summary>SVID: the register SetRegADR points SetRegDAT at.</summary>
+    Public Pointer As Integer
 End Class
 
 Public Class EmulatedAdapter
@@ -69,6 +172,32 @@ Public Class EmulatedAdapter
     Public FpgaRegisters(255) As Byte
     Public FpgaFrames(255 * 9 + 8) As Byte
     Public AvsFrames(255 * 8 + 7) As Byte
+    Public SvidDevices As New List(Of EmulatedRegulator)
+    Public AvsRails As New List(Of EmulatedRegulator)
+    ''' <summary>The regulators' replies to the last frames sent: SVID 2 bytes a frame, AVS 4.</summary>
+    Public SvidReplies(511) As Byte
+    Public AvsReplies(1023) As Byte
+    Private svidRead As Integer
+    Private avsLoaded As Boolean
+    ''' <summary>Bootloader mode (after the switch frame; the serial then ends in ~): the frames are
+    ''' bootloader commands on its flash, 126 pages of 512 bytes, the application in pages 10 to 124 and its
+    ''' signature (3DC2h, low byte first) in the last word of page 124.</summary>
+    Public Bootloader As Boolean
+    Public BootloaderVersion As Integer = &H100
+    Public LibraryVersion As Integer = &H304
+    Public Flash(512 * 126 - 1) As Byte
+    Private Const SignatureIndex As Integer = 124 * 512 + 510
+    Private flashPage As Integer
+    Private flashKeys As Boolean
+
+    ''' <summary>The adapter as it comes: its flash erased but for the application's signature.</summary>
+    Public Sub New()
+        For i = 0 To Flash.Length - 1
+            Flash(i) = &HFF
+        Next
+        Flash(SignatureIndex) = &HC2
+        Flash(SignatureIndex + 1) = &H3D
+    End Sub
 
     Private ReadOnly replies As New Queue(Of Byte)
     Private Shared loadedPath As String
@@ -89,19 +218,27 @@ Public Class EmulatedAdapter
         End Get
     End Property
 
-    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip.</summary>
+    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
+    ''' an SVID regulator (address = 0..15) and each [avs] an AVS rail (rail = its select), their registers
+    ''' as "0xNN = value" lines.</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
+        Dim regulator As EmulatedRegulator = Nothing
         Dim section = ""
         For Each raw In File.ReadAllLines(path)
             Dim line = raw.Split("#"c, ";"c)(0).Trim()
             If line = "" Then Continue For
             If line.StartsWith("[") Then
                 section = line.Trim("["c, "]"c).Trim().ToLowerInvariant()
+                chip = Nothing
+                regulator = Nothing
                 If section = "chip" Then
                     chip = New EmulatedChip
                     adapter.Chips.Add(chip)
+                ElseIf section = "svid" OrElse section = "avs" Then
+                    regulator = New EmulatedRegulator
+                    If section = "svid" Then adapter.SvidDevices.Add(regulator) Else adapter.AvsRails.Add(regulator)
                 End If
                 Continue For
             End If
@@ -121,6 +258,9 @@ Public Class EmulatedAdapter
                     Case "bus_millivolts" : adapter.BusMillivolts = Number(value)
                     Case "enable" : adapter.EnableHigh = Number(value) <> 0
                 End Select
+            ElseIf regulator IsNot Nothing Then
+                If key = "address" OrElse key = "rail" Then regulator.Address = Number(value)
+                If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
             ElseIf chip IsNot Nothing Then
                 Select Case key
                     Case "name" : chip.Name = value
@@ -138,7 +278,43 @@ Public Class EmulatedAdapter
                 End Select
             End If
         Next
+        adapter.Chips.ForEach(AddressOf Seed)
         Return adapter
+    End Function
+
+    ''' <summary>Takes the chip's family from its product ID as the program does, and writes the addresses
+    ''' of the settings file into the family's address fields.</summary>
+    Private Shared Sub Seed(chip As EmulatedChip)
+        Dim part = IDtoPN(chip.ProductId, chip.Silicon)
+        ' the silicon version refines the part as the program's scan does
+        If part = "IR35221" AndAlso chip.Silicon = 1 Then part = "IR35221R1"
+        If part = "IR35219" AndAlso chip.Silicon = 0 Then part = "IR35219R0"
+        If part = "XDPE132G5A" AndAlso chip.Silicon >= 1 Then part = "XDPE132G5B"
+        chip.Family = New DeviceClass(part).Family
+        chip.WordRegisters = chip.Family <> "Manhattan"
+        ' the list is a field of its module, or (Evsanor, Saddleback) a class of shared fields in it
+        Dim listModule = GetType(EmulatedAdapter).Assembly.GetType("BelbeTia." & chip.Family & "RegisterList")
+        Dim list As Object = listModule?.GetField(chip.Family)?.GetValue(Nothing)
+        If list Is Nothing Then list = listModule?.GetNestedType(chip.Family)
+        chip.I2cField = ListField(list, "I2C_DEVICE_ADDR", "I2C_DEVICE_ADDRESS", "I2C_ADDRESS")
+        chip.PMBusField = ListField(list, "PMB_DEVICE_ADDR", "PMBUS_ADDRESS")
+        chip.EnablesField = ListField(list, "CHIP_ENABLES_EFF")
+        chip.CnfgPointer = ListField(list, "NVM_PTR_CNFG", "OTP_MFR_PTR")
+        chip.TrimPointer = ListField(list, "NVM_PTR_TRIM", "OTP_TRIM_PTR")
+        chip.UserPointer = ListField(list, "NVM_PTR_USER_LSB", "OTP_USR_PTR")
+        chip.UserHighPointer = ListField(list, "NVM_PTR_USER_MSB")
+        If chip.I2cField.Name IsNot Nothing AndAlso chip.I2cAddress >= 0 Then chip.SetField(chip.I2cField, chip.I2cAddress)
+        If chip.PMBusField.Name IsNot Nothing AndAlso chip.PMBusAddresses.Count > 0 Then chip.SetField(chip.PMBusField, chip.PMBusAddresses(0))
+    End Sub
+
+    ''' <summary>The first of the named fields that the register list has.</summary>
+    Private Shared Function ListField(list As Object, ParamArray names As String()) As stRegisterList
+        Dim type As Type = If(TryCast(list, Type), list?.GetType())
+        For Each name In names
+            Dim member = type?.GetField(name)
+            If member IsNot Nothing Then Return CType(member.GetValue(If(TypeOf list Is Type, Nothing, list)), stRegisterList)
+        Next
+        Return Nothing
     End Function
 
     Private Shared Function Number(text As String) As Integer
@@ -191,7 +367,7 @@ Public Class EmulatedAdapter
         For i = 1 To data.Length - 1
             If chip.Paged AndAlso register = &HFF Then
                 chip.Page = data(i) Mod (chip.Memory.Length \ 256)
-            Else
+            ElseIf Not IsTelemetrySlot(chip, chip.RegisterIndex(register)) Then
                 chip.Memory(chip.RegisterIndex(register)) = data(i)
                 written.Add(chip.RegisterIndex(register))
             End If
@@ -231,7 +407,14 @@ Public Class EmulatedAdapter
             Case &H0
                 If data.Length > 1 Then chip.PMBusPage = data(1)
             Case &H3
-                ForEachLoop(chip, chip.PMBusPage, Sub(l) Array.Clear(chip.Memory, chip.Slot(l, &H78), 2 * (&H80 - &H78 + 1)))
+                ' the status commands; a 256-register chip's mapped ones sit in its mask registers, which stay
+                ForEachLoop(chip, chip.PMBusPage, Sub(l)
+                                                      For code = &H78 To &H80
+                                                          If chip.Mapped(code) Then Continue For
+                                                          chip.Poke(chip.Slot(l, code), 0)
+                                                          chip.Poke(chip.Slot(l, code) + 1, 0)
+                                                      Next
+                                                  End Sub)
             Case &H5
                 ' block: count, page, command, data
                 If data.Length >= 4 Then
@@ -247,7 +430,7 @@ Public Class EmulatedAdapter
             Case &H1B
                 If data.Length >= 3 Then ForEachLoop(chip, chip.PMBusPage, Sub(l) chip.Masks(l * 256 + data(1)) = data(2))
             Case &HD0
-                If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 Then
+                If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 AndAlso Not IsTelemetrySlot(chip, data(2) + data(3) * 256) Then
                     Dim index = data(2) + data(3) * 256
                     chip.Poke(index, data(4))
                     chip.Poke(index + 1, data(5))
@@ -283,27 +466,42 @@ Public Class EmulatedAdapter
         Return False
     End Function
 
-    ''' <summary>Stores the bytes after the command at its slot; OPERATION and the VOUT settings set READ_VOUT.</summary>
+    ''' <summary>Stores the bytes after the command (a mapped block's after its count) where the chip keeps
+    ''' the command; OPERATION and the VOUT settings set READ_VOUT. The read-only telemetry (READ_VIN 0x88
+    ''' to READ_PIN 0x97) keeps its values.</summary>
     Private Shared Sub Store(chip As EmulatedChip, loopIndex As Integer, data As Byte())
-        Dim slot = chip.Slot(loopIndex, data(0))
-        For i = 1 To data.Length - 1
-            chip.Poke(slot + i - 1, data(i))
+        If IsTelemetry(data(0)) Then Exit Sub
+        Dim first = If(IsMappedBlock(chip, data(0)), 2, 1)
+        For i = first To data.Length - 1
+            Dim index = chip.CommandIndex(loopIndex, data(0), i - first, data.Length - first)
+            chip.Poke(index, data(i))
+            If chip.Mapped(data(0)) Then chip.Written(index)
         Next
         Select Case data(0)
             Case &H1, &H21, &H25, &H26
-                Dim operation = chip.Peek(chip.Slot(loopIndex, &H1))
+                Dim operation = chip.Peek(chip.CommandIndex(loopIndex, &H1, 0, 1))
                 Dim source = &H21
                 If (operation And &H30) = &H10 Then source = &H26
                 If (operation And &H30) = &H20 Then source = &H25
-                Dim readVout = chip.Slot(loopIndex, &H8B)
-                If (operation And &H80) = 0 Then
-                    chip.Poke(readVout, 0) : chip.Poke(readVout + 1, 0)
-                Else
-                    chip.Poke(readVout, chip.Peek(chip.Slot(loopIndex, source)))
-                    chip.Poke(readVout + 1, chip.Peek(chip.Slot(loopIndex, source) + 1))
-                End If
+                For i = 0 To 1
+                    chip.Poke(chip.CommandIndex(loopIndex, &H8B, i, 2), If((operation And &H80) = 0, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, source, i, 2))))
+                Next
         End Select
     End Sub
+
+    Private Shared Function IsTelemetry(command As Integer) As Boolean
+        Return command >= &H88 AndAlso command <= &H97
+    End Function
+
+    ''' <summary>A byte of a read-only telemetry command in a paged chip's register memory.</summary>
+    Private Shared Function IsTelemetrySlot(chip As EmulatedChip, index As Integer) As Boolean
+        Return chip.Paged AndAlso (index >= chip.Slot(0, &H88) AndAlso index < chip.Slot(0, &H98) OrElse index >= chip.Slot(1, &H88) AndAlso index < chip.Slot(1, &H98))
+    End Function
+
+    ''' <summary>A block command (the program's Manhattan command table) that a 256-register chip keeps at a register.</summary>
+    Private Shared Function IsMappedBlock(chip As EmulatedChip, command As Byte) As Boolean
+        Return chip.Mapped(command) AndAlso PMBusCommandList.ManhattanPMBusCommand.Any(Function(c) c.Code = command AndAlso c.Type = "B")
+    End Function
 
     Private Function PMBusRead(chip As EmulatedChip, written As Byte(), count As Integer) As Byte()
         Dim result(count - 1) As Byte
@@ -327,7 +525,9 @@ Public Class EmulatedAdapter
                 Dim status = written(written.Length - 1)
                 Dim mask As Byte = 0
                 chip.Masks.TryGetValue(loopIndex * 256 + status, mask)
-                result(0) = mask
+                ' a block: its count, then the mask
+                result(0) = 1
+                If count > 1 Then result(1) = mask
             Case &HD0
                 If chip.Paged AndAlso written.Length >= 3 Then
                     Dim index = written(1) + written(2) * 256
@@ -340,9 +540,10 @@ Public Class EmulatedAdapter
                     Next
                 End If
             Case Else
-                Dim slot = chip.Slot(loopIndex, command)
-                For i = 0 To count - 1
-                    result(i) = chip.Peek(slot + i)
+                Dim first = If(IsMappedBlock(chip, command), 1, 0)
+                If first = 1 Then result(0) = CByte(count - 1)
+                For i = first To count - 1
+                    result(i) = chip.Peek(chip.CommandIndex(loopIndex, command, i - first, count - first))
                 Next
         End Select
         Return result
@@ -352,6 +553,10 @@ Public Class EmulatedAdapter
 #Region "Frames"
     ''' <summary>Takes one frame [lenLo, lenHi, command, arguments] and queues its reply.</summary>
     Public Sub Receive(frame As Byte())
+        If Bootloader Then
+            BootloaderCommand(frame)
+            Exit Sub
+        End If
         If frame.Length = 1 AndAlso frame(0) = 1 Then
             Reply({CByte((MajorVersion \ 256) And &HFF), CByte(MajorVersion And &HFF)})     ' old adapters' version
             Exit Sub
@@ -361,9 +566,15 @@ Public Class EmulatedAdapter
         Dim command = frame(2)
         If frame.Length = 3 AndAlso length <> 1 Then Exit Sub       ' the old adapters' set-flag frame
         Dim f = frame
+        ' the FPGA that drives the SVID and AVS buses sits on the SVID002 only
+        If PartCode <> 2 AndAlso ((command >= &HF AndAlso command <= &H15) OrElse command = &H1B OrElse command = &H1C) Then Exit Sub
         Select Case command
             Case &H1
                 Reply({CByte(MajorVersion And &HFF), CByte(MajorVersion \ 256), PartCode, RevisionCode, CByte(MinorVersion And &HFF), CByte(MinorVersion \ 256)})
+            Case &HA
+                ' switch to the bootloader, which comes back with its own serial
+                Bootloader = True
+                Serial &= "~"c
             Case &H21
                 Dim word = BusMillivolts \ 8
                 Reply({CByte(word And &HFF), CByte(word \ 256), 0, 0})
@@ -402,10 +613,16 @@ Public Class EmulatedAdapter
                 PMBusDump(f)
             Case &HF
                 Array.Copy(f, 4, FpgaFrames, f(13) * 9, 9)
+                avsLoaded = False
             Case &H10
-                Reply(Slice(FpgaFrames, 0, 64))
+                ' 32 frames' replies a read, the next 32 with the next read
+                Reply(Slice(SvidReplies, svidRead, 64))
+                svidRead = (svidRead + 64) Mod SvidReplies.Length
             Case &H11
                 FpgaRegisters(f(4)) = f(5)
+                ' load = 1 sends the frames; in the SVI2 modes (register 15 bits 1-3) no regulator answers
+                If f(4) = 10 AndAlso f(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
+                If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
             Case &H12
                 Reply({FpgaRegisters(f(4))})
             Case &H13
@@ -415,11 +632,170 @@ Public Class EmulatedAdapter
             Case &H15
                 FpgaRegisters(&H15) = f(3)
             Case &H1B
-                Reply(Slice(AvsFrames, 0, 4 * f(4)))
+                Reply(Slice(AvsReplies, 0, 4 * f(4)))
             Case &H1C
                 Array.Copy(f, 4, AvsFrames, f(12) * 8, 8)
+                avsLoaded = True
         End Select
     End Sub
+
+    ''' <summary>Sends the frames (register 14 + 1 of them) on the SVID bus: "010", address (4), command (5),
+    ''' data (8), even parity, "011". The regulator at the address answers a frame of good parity with ACK
+    ''' 10 (SetVID 1-3 sets register 31h, SetPS 4 register 32h, SetRegADR 5 the pointer, SetRegDAT 6 the
+    ''' register it points at, GetReg 7 answers that register), other commands with 11 (reject); a frame
+    ''' no regulator takes is NAKed (01). Reply: ACK (2), data (8), the data's parity, the alert pin (low
+    ''' while the regulator's status register 10h is not 0). A frame that does not start with 010 is an SVI3
+    ''' frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8 of the row; the
+    ''' regulator answers a read (3) or write (4, which stores the data) with the register and its CRC-8,
+    ''' other commands with 0; no answer reads FF FF.</summary>
+    Private Sub RunSvidFrames()
+        svidRead = 0
+        For i = 0 To Math.Min(FpgaRegisters(14), 255)
+            Dim word = FpgaFrames(i * 9) Or (CInt(FpgaFrames(i * 9 + 1)) << 8) Or (CInt(FpgaFrames(i * 9 + 2)) << 16)
+            If word >> 21 <> 2 Then
+                Svi3Reply(i, word)
+                Continue For
+            End If
+            Dim data = (word >> 4) And &HFF
+            Dim vr = SvidDevices.FirstOrDefault(Function(d) d.Address = ((word >> 17) And &HF))
+            Dim ack = 1, answer = 0, alert = 1
+            If vr IsNot Nothing AndAlso Ones((word >> 4) And &H1FFFF) Mod 2 = ((word >> 3) And 1) Then
+                ack = 2
+                Select Case (word >> 12) And &H1F
+                    Case 1, 2, 3 : vr.Registers(&H31) = data
+                    Case 4 : vr.Registers(&H32) = data
+                    Case 5 : vr.Pointer = data
+                    Case 6 : vr.Registers(vr.Pointer) = data
+                    Case 7 : answer = vr.Registers(data) And &HFF
+                    Case Else : ack = 3
+                End Select
+            End If
+            If vr IsNot Nothing AndAlso vr.Registers(&H10) <> 0 Then alert = 0
+            SvidReplies(i * 2) = CByte((ack << 6) Or (answer >> 2))
+            SvidReplies(i * 2 + 1) = CByte(((answer And 3) << 6) Or ((Ones(answer) Mod 2) << 5) Or alert)
+        Next
+    End Sub
+
+    Private Sub Svi3Reply(i As Integer, word As Integer)
+        Dim vr = SvidDevices.FirstOrDefault(Function(d) d.Address = ((word >> 19) And &HF))
+        Dim value = &HFF, check = &HFF
+        If vr IsNot Nothing AndAlso Pec({FpgaFrames(i * 9 + 2), FpgaFrames(i * 9 + 1), FpgaFrames(i * 9)}) = FpgaFrames(i * 9 + 8) Then
+            Dim register = (word >> 8) And &HFF
+            value = 0
+            If ((word >> 16) And 7) = 4 Then vr.Registers(register) = word And &HFF
+            If ((word >> 16) And 7) = 3 OrElse ((word >> 16) And 7) = 4 Then value = vr.Registers(register) And &HFF
+            check = Pec({CByte(value)})
+        End If
+        SvidReplies(i * 2) = CByte(value)
+        SvidReplies(i * 2 + 1) = CByte(check)
+    End Sub
+
+    Private Shared Function Ones(value As Integer) As Integer
+        Dim count = 0
+        While value <> 0
+            count += value And 1
+            value >>= 1
+        End While
+        Return count
+    End Function
+
+    ''' <summary>Sends the frames (register 14 + 1 of them) on the AVS bus, bit 31 first: "01", command (2: 00
+    ''' write and commit, 01 write and hold, 11 read), group (1), data type (4), select (4), data (16),
+    ''' CRC-3. The rail of that select answers: ACK (2: 00 done, 10 bad CRC, 11 no such rail or command),
+    ''' "0", status (5: the top bits of its Status, type 14), data (16: the value of the data type, after a
+    ''' write the one written), reserved (5), CRC-3.</summary>
+    Private Sub RunAvsFrames()
+        For i = 0 To Math.Min(FpgaRegisters(14), 255)
+            Dim word = BitConverter.ToUInt32(AvsFrames, i * 8)
+            Dim command = CInt((word >> 28) And 3), type = CInt((word >> 23) And &HF)
+            Dim rail = AvsRails.FirstOrDefault(Function(r) r.Address = CInt((word >> 19) And &HF))
+            Dim ack As UInteger = 3, status As UInteger = 0, data As UInteger = 0
+            If AvsCrc(word >> 3) <> (word And 7) Then
+                ack = 2
+            ElseIf rail IsNot Nothing AndAlso command <> 2 Then
+                ack = 0
+                If command <> 3 Then rail.Registers(type) = CInt((word >> 3) And &HFFFF)
+                data = CUInt(rail.Registers(type) And &HFFFF)
+                status = CUInt((rail.Registers(14) >> 11) And &H1F)
+            End If
+            Dim answer = (ack << 30) Or (status << 24) Or (data << 8)
+            answer = answer Or AvsCrc(answer >> 3)
+            Array.Copy(BitConverter.GetBytes(answer), 0, AvsReplies, i * 4, 4)
+        Next
+    End Sub
+
+    ''' <summary>AVSBus CRC-3 (x^3 + x + 1, from 000) of the 29 bits of a frame before its CRC.</summary>
+    Private Shared Function AvsCrc(bits As UInteger) As UInteger
+        Dim crc As UInteger = 0
+        For b = 28 To 0 Step -1
+            Dim msb = ((crc >> 2) And 1UI) Xor ((bits >> b) And 1UI)
+            crc = (crc << 1) And 7UI
+            If msb = 1 Then crc = crc Xor 3UI
+        Next
+        Return crc
+    End Function
+
+    ''' <summary>A bootloader command [code, arguments]: 00 device info (9 bytes), 01 set page, 02 erase it,
+    ''' 03 write half [part, 256 bytes] of it (two status bytes; after part 1 the page's CRC, high byte
+    ''' first), 04 its CRC, 05 reset to normal mode (no reply), 06 flash keys (A5 F1 allow writing), 07 write
+    ''' the signature. Status 0 done, 1 failed (a page outside the application), 2 unknown command, 3 the
+    ''' signature not erased, 4 no flash keys. Flash takes a write as NOR flash does (bits only clear).</summary>
+    Private Sub BootloaderCommand(f As Byte())
+        Dim inApplication = flashPage >= 10 AndAlso flashPage <= 124
+        Dim status As Byte = If(Not flashKeys, CByte(4), If(inApplication, CByte(0), CByte(1)))
+        Select Case f(0)
+            Case &H0
+                Reply({CByte(BootloaderVersion >> 8), CByte(BootloaderVersion And &HFF), CByte(LibraryVersion >> 8), CByte(LibraryVersion And &HFF),
+                       CByte(MajorVersion And &HFF), CByte(MinorVersion And &HFF), Flash(SignatureIndex + 1), Flash(SignatureIndex), PartCode})
+            Case &H1
+                flashPage = f(1)
+                Reply({CByte(If(flashPage >= 10 AndAlso flashPage <= 124, 0, 1))})
+            Case &H2
+                For i = 0 To If(status = 0, 511, -1)
+                    Flash(flashPage * 512 + i) = &HFF
+                Next
+                Reply({status})
+            Case &H3
+                If status = 0 Then
+                    For i = 0 To 255
+                        Flash(flashPage * 512 + f(1) * 256 + i) = Flash(flashPage * 512 + f(1) * 256 + i) And f(2 + i)
+                    Next
+                End If
+                Reply({status, status})
+                If status = 0 AndAlso f(1) = 1 Then Reply(PageCrc())
+            Case &H4
+                Reply(PageCrc())
+            Case &H5
+                Bootloader = False
+                Serial = Serial.TrimEnd("~"c)
+            Case &H6
+                flashKeys = f(1) = &HA5 AndAlso f(2) = &HF1
+                Reply({CByte(0)})
+            Case &H7
+                If Flash(SignatureIndex) <> &HFF OrElse Flash(SignatureIndex + 1) <> &HFF Then
+                    status = 3
+                ElseIf flashKeys Then
+                    Flash(SignatureIndex) = f(1)
+                    Flash(SignatureIndex + 1) = f(2)
+                    status = 0
+                End If
+                Reply({status})
+            Case Else
+                Reply({CByte(2)})
+        End Select
+    End Sub
+
+    ''' <summary>The CRC of the current flash page, high byte first (CRC-16, polynomial 8408h reflected, from 0).</summary>
+    Private Function PageCrc() As Byte()
+        Dim crc = 0
+        For i = 0 To 511
+            crc = crc Xor Flash(flashPage * 512 + i)
+            For b = 1 To 8
+                crc = If((crc And 1) <> 0, (crc >> 1) Xor &H8408, crc >> 1)
+            Next
+        Next
+        Return {CByte(crc >> 8), CByte(crc And &HFF)}
+    End Function
 
     Private Shared Function Slice(source As Byte(), start As Integer, count As Integer) As Byte()
         Dim result(Math.Max(count, 0) - 1) As Byte
@@ -540,7 +916,7 @@ Public Class EmulatedAdapter
             Dim command = item And &HFF
             Dim size = item >> 8
             For i = 0 To size - 1
-                result.Add(If(chip Is Nothing, CByte(0), chip.Peek(chip.Slot(loopIndex, command) + i)))
+                result.Add(If(chip Is Nothing, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, command, i, size))))
             Next
         Next
         Return result
@@ -552,7 +928,9 @@ Public Class EmulatedAdapter
     Private Shared ReadOnly ManhattanLoop As Integer() = {&H288, &H28B, &H28C, &H28D, &H279, &H101, &H102, &H180}
     Private Shared ReadOnly StatusLoop As Integer() = {&H288, &H289, &H120, &H28B, &H28C, &H28D, &H279, &H101, &H180}
 
-    ''' <summary>0x07: [nDev, {sub, productID, a8, [pmb8]}...]; one record per device in the layout its family parses.</summary>
+    ''' <summary>0x07: [nDev, {sub, productID, a8, [pmb8]}...]; one record per device in the layout its family parses.
+    ''' Lucas (07), which no product ID names, is answered as Brother; the paged families' delay (Vcc) byte
+    ''' reads 0, as no register of theirs holds it.</summary>
     Private Sub BoardStatus(f As Byte())
         Dim p = 4
         For d = 1 To f(3)
@@ -565,21 +943,35 @@ Public Class EmulatedAdapter
                 Case &H0
                     Reply({Alive(a8), Alive(pmb8)})
                     Reply(LoopBytes(chip, 0, ManhattanLoop))
-                Case &HB
+                Case &HB, &H7
                     Reply({Alive(a8)})
-                    Reply(New Byte(7) {})
-                Case &H7
-                    Reply({Alive(a8)})
-                    Reply(New Byte(14) {})
+                    Reply(BrotherBoardBytes(chip))
                 Case Else
-                    Reply({Alive(a8), Alive(pmb8), CByte(0), CByte(0)})
+                    Reply({Alive(a8), Alive(pmb8), CByte(0), Enables(chip)})
                     Reply(LoopBytes(chip, 0, BoardLoop))
                     Reply(LoopBytes(chip, 1, BoardLoop))
             End Select
         Next
     End Sub
 
-    ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]; chip-level sensors the chips here do not model read 0.</summary>
+    ''' <summary>The byte of the chip's CHIP_ENABLES_EFF field (its loops' enables in the field's bits).</summary>
+    Private Shared Function Enables(chip As EmulatedChip) As Byte
+        If chip Is Nothing OrElse chip.EnablesField.Name Is Nothing Then Return 0
+        Return chip.Memory(chip.FieldIndex(chip.EnablesField))
+    End Function
+
+    ''' <summary>Board status of a Brother chip, in the order the program parses it (Vin, Iin, Vin P, Vdrv,
+    ''' Vcc, temperature, the fault word low byte first), from the *_VALUE and FAULTS_STATUS registers.</summary>
+    Private Shared Function BrotherBoardBytes(chip As EmulatedChip) As Byte()
+        If chip Is Nothing Then Return New Byte(7) {}
+        Dim b = BrotherRegisterList.Brother
+        Return {CByte(chip.Field(b.VIN_VALUE)), CByte(chip.Field(b.IIN_VALUE)), CByte(chip.Field(b.VINP_VALUE)), CByte(chip.Field(b.VDRV_VALUE)),
+                CByte(chip.Field(b.VCC_VALUE)), CByte(chip.Field(b.TEMP_VALUE)), chip.Memory(b.FAULTS_STATUS.Address), chip.Memory(b.FAULTS_STATUS.Address + 1)}
+    End Function
+
+    ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]. Brother: Vin, Iin and Vin P from its *_VALUE registers
+    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF. The
+    ''' bytes no register of the family holds read 0.</summary>
     Private Sub DeviceStatus(f As Byte())
         Dim subCommand = f(4)
         Dim a8 = f(6)
@@ -589,18 +981,19 @@ Public Class EmulatedAdapter
             Case &H0
                 Reply({Alive(a8), Alive(pmb8)})
                 Reply(LoopBytes(chip, 0, ManhattanLoop).Take(12))
-            Case &HB
+            Case &HB, &H7
+                ' flags, Vin, Vaux (2), Iin of loop 0 and 1, the Vout word's high byte
+                Dim b = BrotherRegisterList.Brother
                 Reply({Alive(a8)})
-                Reply(New Byte(6) {})
-            Case &H7
-                Reply({Alive(a8)})
-                Reply(New Byte(26) {})
+                Reply(If(chip Is Nothing, New Byte(6) {}, {CByte(0), CByte(chip.Field(b.VIN_VALUE)), CByte(0), CByte(0), CByte(chip.Field(b.IIN_VALUE)), CByte(0), CByte(chip.Field(b.VINP_VALUE))}))
             Case Else
                 ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
                 ' and currents (and Vaux on the 0x10/0x14 families), then the two loops
                 Dim chipBytes = If(subCommand = &H9, 15, If(subCommand = &HC, 22, 42))
+                Dim chipStatus(chipBytes - 1) As Byte
+                chipStatus(2) = Enables(chip)
                 Reply({Alive(a8), Alive(pmb8)})
-                Reply(New Byte(chipBytes - 1) {})
+                Reply(chipStatus)
                 For l = 0 To 1
                     Reply(LoopBytes(chip, l, StatusLoop))
                     If subCommand = &H10 OrElse subCommand = &H14 Then Reply(New Byte(1) {})
@@ -636,7 +1029,7 @@ Public Class EmulatedAdapter
                 If entry.Command = "SMBALERT_MASK" Then
                     Dim statuses As Byte() = If(family = 0, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E}, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E, &H80})
                     For Each status In statuses
-                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 1)(0)
+                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 2)(1)
                         If newLayout Then
                             dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
                         Else
