@@ -75,10 +75,10 @@ Partial Module UsbCommandModule
                     UsbIOBuffer(6) = byteLow
                     BytesWritten = UsbTxRequest(7, 1, 5)
             End Select
-            ' Byte 0 is read back after the transfer. A value below 1 is reported as -2, and any
-            ' other value returns UsbError as it stands.
+            ' Byte 0 is read back after the transfer: the NACK position, 0 when every byte was
+            ' acknowledged. A NACK is reported as -2; otherwise UsbError is returned as it stands.
             NackPosition = UsbIOBuffer(0)
-            If UsbIOBuffer(0) < 1 Then UsbError = -2
+            If UsbIOBuffer(0) >= 1 Then UsbError = -2
             Return UsbError
         End If
     End Function
@@ -143,7 +143,7 @@ Partial Module UsbCommandModule
                     BytesWritten = UsbTxRequest(7, 1, 5)
             End Select
             NackPosition = UsbIOBuffer(0)
-            If UsbIOBuffer(0) < 1 Then UsbError = -2
+            If UsbIOBuffer(0) >= 1 Then UsbError = -2
             Return UsbError
         End If
     End Function
@@ -244,7 +244,7 @@ Partial Module UsbCommandModule
                     BytesWritten = UsbTxRequest(8, 1, 5)
             End Select
             NackPosition = UsbIOBuffer(0)
-            If UsbIOBuffer(0) < 1 Then UsbError = -2
+            If UsbIOBuffer(0) >= 1 Then UsbError = -2
             Return UsbError
         End If
     End Function
@@ -332,7 +332,7 @@ Partial Module UsbCommandModule
                     BytesWritten = UsbTxRequest(8, 1, 5)
             End Select
             NackPosition = UsbIOBuffer(0)
-            If UsbIOBuffer(0) < 1 Then UsbError = -2
+            If UsbIOBuffer(0) >= 1 Then UsbError = -2
             Return UsbError
         End If
     End Function

@@ -53,6 +53,21 @@ Public Class PMBusTests
     End Function
 
     <Fact>
+    Public Sub ByteAndWordWritesReportTheNackPosition()
+        Dim host As Form = Nothing
+        OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Try
+            Assert.Equal(0, pmbWriteWord(CByte(&H5A * 2), &H44, &H34, &H12))
+            Assert.Equal(&H1234, Chip(&H5A).Peek(Chip(&H5A).Slot(0, &H44)) + 256 * Chip(&H5A).Peek(Chip(&H5A).Slot(0, &H44) + 1))
+            Assert.Equal(0, pmbWriteByte(CByte(&H5A * 2), &H50, &H80))
+            ' No chip answers at 0x70.
+            Assert.Equal(-2, pmbWriteWord(CByte(&H70 * 2), &H44, 1, 2))
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReadsAndWritesCommandsThroughTheirPanels()
         Dim host As Form = Nothing
         Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
