@@ -64,7 +64,7 @@ Public Class C80UC
         ' Cleared first so a failed read never leaves an earlier Ok icon showing.
         picRead.Image = Nothing
 
-        rData = pmbReadByte(pmbusAddr, &H7E)
+        rData = pmbReadByte(pmbusAddr, &H80)
 
         ' On error the bit colours keep their previous values.
         If UsbError = 0 Then

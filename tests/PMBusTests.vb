@@ -128,6 +128,21 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub StatusMfrSpecificReadsCommand80()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            Dim mfr = Pick(Of C80UC)(loopPanel, "STATUS_MFR_SPECIFIC")
+            rail.Poke(rail.Slot(0, &H80), &H1)
+            mfr.btnRead.PerformClick()
+            Assert.Equal(Color.Red, mfr.lblBit0.ForeColor)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FindsACommandInEachFamilyTable()
         Dim families = {"IR38064", "IR35221", "IR35223", "XDPE132G5A", "XDPE162C5"}
         GlobalVariables.Device.Clear()
