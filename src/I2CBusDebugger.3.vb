@@ -553,7 +553,7 @@ Partial Public Class I2CBusDebugger
                                 ' leading count byte.
                                 Dim No_Bytes As Integer = PMBusCmd.NumberOfBytes - 1
                                 'read block
-                                DataArray = pmbReadBlock(Device(SelectedDeviceIndex).LoopNumber(i).PMBusAddress * 2, i, PMBusCmd.Code, No_Bytes)
+                                DataArray = pmbReadBlock(CByte(Device(SelectedDeviceIndex).LoopNumber(i).PMBusAddress * 2), i, PMBusCmd.Code, No_Bytes)
 
                                 'read block using page plus read
 

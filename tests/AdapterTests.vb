@@ -95,6 +95,41 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerPagePlusReadTestReadsTheBlockCommands()
+        Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
+        ' The results file goes to the user's desktop; Mono takes it from XDG_DESKTOP_DIR.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Path.GetTempPath())
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        Dim main As New MainForm
+        main.Show()
+        main.tsbPopulateDevice.PerformClick()
+        GlobalVariables.SelectedDeviceIndex = 0
+        main.tsbI2cDebugger.PerformClick()
+        Dim debugger = Application.OpenForms.OfType(Of I2CBusDebugger)().Single()
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.GetType().Name = "MessageBoxForm" Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H52)
+            For i = 0 To 3
+                chip.Poke(chip.Slot(1, &H99) + i, &H4A)
+            Next
+            debugger.TabControl1.SelectedTab = debugger.TabPage2
+            debugger.btnPAGE_PLUS_READ_Test.PerformClick()
+            Dim results = IO.File.ReadAllLines(My.Computer.FileSystem.SpecialDirectories.Desktop & "\PAGE_PLUS_READ_Results.csv")
+            Assert.Contains("0x99,1,0x4A,0x4A,Pass", results)
+        Finally
+            closer.Dispose()
+            debugger.Close()
+            main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AbsentAddressTakesTheNackPath()
         Connect(OneChip)
         SelectDevice("IR35221", &H13)
