@@ -95,6 +95,30 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerGroupCommandSendsTheFirstAddedCommand()
+        Connect(OneChip)
+        Dim debugger As New I2CBusDebugger
+        debugger.Show()
+        Try
+            debugger.TabControl1.SelectedTab = debugger.tabGroupCommand
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.txtGroupCmdAddress.Text = "52"
+            debugger.txtGroupCmdCommand.Text = "21"
+            debugger.txtGroupCmdLowByte.Text = "34"
+            debugger.txtGroupCmdHighByte.Text = "12"
+            debugger.nudGroupCmdNoByte.Value = 2
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.btnGroupCmdSend.PerformClick()
+
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H52)
+            Assert.Equal(CByte(&H34), chip.Peek(chip.Slot(0, &H21)))
+            Assert.Equal(CByte(&H12), chip.Peek(chip.Slot(0, &H21) + 1))
+        Finally
+            debugger.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DebuggerPagePlusReadTestReadsTheBlockCommands()
         Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
         ' The results file goes to the user's desktop; Mono takes it from XDG_DESKTOP_DIR.
