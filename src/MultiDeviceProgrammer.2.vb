@@ -474,12 +474,9 @@ Partial Public Class MultiDeviceProgrammer
                     Case "Saddleback", "SaddlebackR1"
                         index = ReadSaddlebackDevice(i)
                     Case "Brother"
-                        ' The Brother and Sugarloaf readers take no device index.
-                        index = i2cReadBrotherDevice()
-                    Case "SugarloafR0"
-                        index = i2cReadSugarloafR0Device()
-                    Case "SugarloafR1"
-                        index = i2cReadsugarloafR1Device()
+                        index = ReadBrotherDevice(i)
+                    Case "SugarloafR0", "SugarloafR1"
+                        index = ReadSugarloafDevice(i)
                     Case Else
                         index = DeviceReadAllRegister(i)
                 End Select

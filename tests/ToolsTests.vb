@@ -15,11 +15,11 @@ Public Class ToolsTests
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", previousSettings)
     End Sub
 
-    Private Shared Function WriteAdapterFile() As String
+    Private Shared Function WriteAdapterFile(ParamArray moreChips() As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "tools-" & Guid.NewGuid().ToString("N") & ".ini")
         IO.File.WriteAllLines(path, {
             "[adapter]", "serial = usb4bl1", "part = 3", "revision = 1", "version = 59.0",
-            "[chip]", "name = IR38064", "i2c = 0x11", "pmbus = 0x51", "product_id = '4'", "silicon = 0", "registers = 256", "command_register = 0xB0"})
+            "[chip]", "name = IR38064", "i2c = 0x11", "pmbus = 0x51", "product_id = '4'", "silicon = 0", "registers = 256", "command_register = 0xB0"}.Concat(moreChips))
         Return path
     End Function
 
@@ -35,8 +35,8 @@ Public Class ToolsTests
     ''' The program's window with the stand-in's chip populated (Auto Populate, scan option not
     ''' asked: the user's "don't show again").
     ''' </summary>
-    Private Shared Function StartBoard() As MainForm
-        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", AdapterFile)
+    Private Shared Function StartBoard(Optional ByVal file As String = Nothing, Optional ByVal devices As Integer = 1) As MainForm
+        Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", If(file, AdapterFile))
         GlobalVariables.Device.Clear()
         GlobalVariables.DeviceStatus.Clear()
         GlobalVariables.TotalDevice = 0
@@ -46,7 +46,7 @@ Public Class ToolsTests
         main.Show()
         Pump(Function() UsbOk)
         main.tsbPopulateDevice.PerformClick()
-        Pump(Function() TotalDevice = 1 AndAlso Device(0).LoopNumber(0).PMBusOK = 2)
+        Pump(Function() TotalDevice = devices AndAlso Device(0).LoopNumber(0).PMBusOK = 2)
         Return main
     End Function
 
@@ -113,6 +113,23 @@ Public Class ToolsTests
                 Assert.Equal(Color.LightGreen, row.lblUserProgram.BackColor)
                 Assert.Equal(Color.LightGreen, row.lblUserVerify.BackColor)
                 Assert.Equal(CByte(&H72 Xor &H5A), Chip().Memory(&H72))
+            End Sub)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CheckMtpLeftReadsEachRowsChip()
+        Dim main As MainForm = StartBoard(WriteAdapterFile("[chip]", "i2c = 0x16", "pmbus = 0x5A, 0x5B", "product_id = '|'", "silicon = 0", "command_register = 0xD4"), 2)
+        Dim sugarloaf As Integer = Device.FindIndex(Function(d) d.Family = "SugarloafR0")
+        SelectedDeviceIndex = 1 - sugarloaf
+        ' NVM_PTR_CNFG (0x84, bits 14:10) = 00100b: two MFR images left above the used one
+        EmulatedAdapter.Current.ChipAt(&H16).Memory(&H85) = &H10
+        WithForm(Of MultiDeviceProgrammer)(
+            Sub() main.btnProgrammer.PerformClick(),
+            Sub(f)
+                f.btnCheckMtpLeft.PerformClick()
+                Dim row As ProgrammingListUC = f.SplitContainer1.Panel1.Controls.OfType(Of ProgrammingListUC)().Single(Function(r) r.lblAddress.Text = "16")
+                Assert.Equal("2", row.lblMfrMtpLeft.Text)
             End Sub)
         main.Close()
     End Sub
