@@ -517,10 +517,10 @@ Public Class VoutForm
         MrwBufferIndex = MrwBufferIndex + 1
         MrwNoCommand = MrwNoCommand + 1
 
-        ' Linear encoding works as mantissa = volts / 2^exponent. At exponent -8, 1.2 V gives
-        ' 307.2. Mod 256 gives 51.2, stored as 51, and 307.2 \ 256 gives 1. The bytes are
+        ' Linear encoding works as mantissa = volts / 2^exponent, rounded. At exponent -8, 1.2 V
+        ' gives 307.2, rounded to 307. Mod 256 gives 51 and 307 \ 256 gives 1. The bytes are
         ' therefore 51 then 1, low byte first, which reads back as 307/256 = 1.199 V.
-        mantissa = CSng(ucVout(deviceNo).LoopVout(loopNo).nudMarginHigh.Value / (2 ^ exponent))
+        mantissa = CSng(Math.Round(ucVout(deviceNo).LoopVout(loopNo).nudMarginHigh.Value / (2 ^ exponent)))
         Index = Command2Index(deviceNo, loopNo, "VOUT_MARGIN_HIGH")       'Set the V0used local at register
         ' The local copy is overwritten before the buffer is sent, so later reads of this buffer
         ' show the requested value whether or not the device accepted it.
@@ -635,7 +635,7 @@ Public Class VoutForm
         MrwBufferIndex = MrwBufferIndex + 1
         MrwNoCommand = MrwNoCommand + 1
 
-        Mantissa = CSng(ucVout(deviceNo).LoopVout(loopNo).nudMarginLow.Value / (2 ^ exponent))
+        Mantissa = CSng(Math.Round(ucVout(deviceNo).LoopVout(loopNo).nudMarginLow.Value / (2 ^ exponent)))
         Index = Command2Index(deviceNo, loopNo, "VOUT_MARGIN_LOW")       'Set the V0used local at register
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 1) = CByte((Mantissa Mod 256))
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 2) = CByte(Mantissa \ 256)
@@ -792,7 +792,7 @@ Public Class VoutForm
 
         ' This uses the same encoding as the margin writes: volts / 2^exponent, low byte first. It
         ' is sent as VOUT_COMMAND (33).
-        Mantissa = CSng(ucVout(deviceNo).LoopVout(loopNo).nudVout.Value / (2 ^ exponent))
+        Mantissa = CSng(Math.Round(ucVout(deviceNo).LoopVout(loopNo).nudVout.Value / (2 ^ exponent)))
         Index = Command2Index(deviceNo, loopNo, "VOUT_COMMAND")       'Set the Vout local at register
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 1) = CByte((Mantissa Mod 256))
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 2) = CByte(Mantissa \ 256)
@@ -875,7 +875,7 @@ Public Class VoutForm
         MrwBufferIndex = MrwBufferIndex + 1
         MrwNoCommand = MrwNoCommand + 1
 
-        Mantissa = CSng(ucVout(deviceNo).LoopVout(loopNo).nudMarginHigh.Value / (2 ^ exponent))
+        Mantissa = CSng(Math.Round(ucVout(deviceNo).LoopVout(loopNo).nudMarginHigh.Value / (2 ^ exponent)))
         Index = Command2Index(deviceNo, loopNo, "VOUT_COMMAND")       'Set the Vout local at register
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 1) = CByte((Mantissa Mod 256))
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 2) = CByte(Mantissa \ 256)
@@ -933,7 +933,7 @@ Public Class VoutForm
         MrwBufferIndex = MrwBufferIndex + 1
         MrwNoCommand = MrwNoCommand + 1
 
-        Mantissa = CSng(ucVout(deviceNo).LoopVout(loopNo).nudMarginLow.Value / (2 ^ exponent))
+        Mantissa = CSng(Math.Round(ucVout(deviceNo).LoopVout(loopNo).nudMarginLow.Value / (2 ^ exponent)))
         Index = Command2Index(deviceNo, loopNo, "VOUT_COMMAND")       'Set the Vout local at register
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 1) = CByte((Mantissa Mod 256))
         Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(Index, 2) = CByte(Mantissa \ 256)

@@ -161,13 +161,13 @@ Public Class ToolsTests
             Sub() main.tsbVout.PerformClick(),
             Sub(f)
                 Dim row As LoopVoutUC = f.SplitContainer1.Panel1.Controls.OfType(Of DeviceVoutUC)().Single().LoopVout(0)
-                row.nudVout.Value = 1.2D
+                row.nudVout.Value = 0.999D
                 row.chkShow.Checked = True
                 f.btnSetVout.PerformClick()
 
-                ' 1.2 V at exponent -8: 307 = &H133
-                Assert.Equal(&H33, Chip().Peek(Chip().Slot(0, &H21)))
-                Assert.Equal(&H1, Chip().Peek(Chip().Slot(0, &H21) + 1))
+                ' 0.999 V at exponent -8: 255.744, rounded to 256 = &H100
+                Assert.Equal(CByte(&H0), Chip().Peek(Chip().Slot(0, &H21)))
+                Assert.Equal(CByte(&H1), Chip().Peek(Chip().Slot(0, &H21) + 1))
             End Sub)
         main.Close()
     End Sub
