@@ -32,8 +32,8 @@ Module PMBusDataGenerator
     End Sub
 
     ''' <summary>
-    ''' Data the command accepts, each array NumberOfBytes long (low byte first): for PAGE each
-    ''' loop of the device; otherwise all bits clear and the value last read
+    ''' Data the command accepts, each array NumberOfBytes long (low byte first): for PAGE the
+    ''' all-call FFh, then each loop of the device; otherwise all bits clear and the value last read
     ''' into the loop's PMBusReadBuffer. The callers pass False and "STANDARD", the only set there is.
     ''' </summary>
     Public Function GenerateValidPMBusData(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal command As stPMBusCommand, ByVal allValues As Boolean, ByVal dataFormat As String) As List(Of Byte())
@@ -41,6 +41,7 @@ Module PMBusDataGenerator
         If command.NumberOfBytes = 0 Then Return data
 
         If command.Code = cmdPAGE Then
+            data.Add(New Byte() {&HFF})
             For i As Integer = 0 To Device(deviceIndex).NumberOfLoops - 1
                 data.Add(New Byte() {CByte(i)})
             Next

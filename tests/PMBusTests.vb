@@ -143,6 +143,41 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub SvpPageTestWritesTheAllCallToEveryLoop()
+        Dim host As Form = Nothing
+        OpenLoop("IR35221", &H12, &H52, host)
+        GlobalVariables.Device(0).LoopNumber(1).PMBusAddress = &H53
+        Dim svp As New SvpPMBus
+        Try
+            svp.Show()
+            svp.cboPMBusCommands.SelectedIndex = svp.cboPMBusCommands.Items.IndexOf("00 PAGE")
+            svp.chkValidData.Checked = True
+            svp.btnRunPMBusTest.PerformClick()
+            Assert.Contains("==== PAGE Loop 2", svp.txtTestResults.Text)
+            Assert.DoesNotContain("failed", svp.txtTestResults.Text)
+        Finally
+            svp.Close()
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SvpTestsDoNothingWithoutADevice()
+        GlobalVariables.Device.Clear()
+        GlobalVariables.SelectedDeviceIndex = 0
+        Dim svp As New SvpPMBus
+        Try
+            svp.Show()
+            svp.chkValidData.Checked = True
+            svp.btnRunPMBusTest.PerformClick()
+            svp.btnTestAllTests.PerformClick()
+            Assert.Equal("", svp.txtTestResults.Text)
+        Finally
+            svp.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FindsACommandInEachFamilyTable()
         Dim families = {"IR38064", "IR35221", "IR35223", "XDPE132G5A", "XDPE162C5"}
         GlobalVariables.Device.Clear()
