@@ -225,16 +225,16 @@ Public Class SugarloafR0SystemSettings
         'Switching Frequency
         Dim binS1, binS2 As String
 
-        ' Values above 1023 get exponent bits 00001. The 11-bit field holds the control value in
-        ' both branches, and 2000 still fits in 11 bits.
+        ' Values above 1023 are stored as value/2 with exponent bits 00001, so the lowest bit is
+        ' lost.
         If nudLoop1Fsw.Value > 1023 Then
-            binS1 = "00001" & Int2Bin(nudLoop1Fsw.Value, 11)
+            binS1 = "00001" & Int2Bin(nudLoop1Fsw.Value \ 2, 11)
         Else
             binS1 = "00000" & Int2Bin(nudLoop1Fsw.Value, 11)
         End If
 
         If nudLoop2Fsw.Value > 1023 Then
-            binS2 = "00001" & Int2Bin(nudLoop2Fsw.Value, 11)
+            binS2 = "00001" & Int2Bin(nudLoop2Fsw.Value \ 2, 11)
         Else
             binS2 = "00000" & Int2Bin(nudLoop2Fsw.Value, 11)
         End If

@@ -231,6 +231,18 @@ Public Class SugarloafTests
     End Sub
 
     <Fact>
+    Public Sub R0SystemSettingsHalvesAFrequencyAbove1023()
+        Connect("XDPE132G5A")
+        OpenDesignTool(Of SugarloafR0SystemSettings)(DeviceControl(), "System Settings",
+            Sub(f)
+                f.nudLoop1Fsw.Value = 1500
+                f.btnOK.PerformClick()
+            End Sub)
+        ' exponent 1, mantissa 750: 0x0AEE
+        Assert.Equal(&HAEE, ChipField(R0.L0_CMD_FREQUENCY_SWITCH))
+    End Sub
+
+    <Fact>
     Public Sub R0PackageConfigSettingsWritesThePinFunctions()
         Connect("XDPE132G5A")
         PokeField(R0.PACKAGE_CONFIG, 0)
