@@ -95,6 +95,22 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerCaptionsAreNoDesignerNames()
+        Dim debugger As New I2CBusDebugger
+        Dim pending As New Stack(Of Control)({debugger})
+        Dim captions As New List(Of String)
+        While pending.Count > 0
+            Dim c = pending.Pop()
+            captions.Add(c.Text)
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        Assert.DoesNotContain(captions, Function(t) Text.RegularExpressions.Regex.IsMatch(t, "^(Label|GroupBox|TabPage)\d+$"))
+        debugger.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub DebuggerGroupCommandSendsTheFirstAddedCommand()
         Connect(OneChip)
         Dim debugger As New I2CBusDebugger
