@@ -23,6 +23,10 @@ Public Class AdapterTests
         Dim file = Path.Combine(Path.GetTempPath(), "adapter-" & Guid.NewGuid().ToString("N") & ".ini")
         IO.File.WriteAllText(file, settings)
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", file)
+        ' A board left by another test class would be polled by the USB timer.
+        GlobalVariables.Device.Clear()
+        GlobalVariables.DeviceStatus.Clear()
+        GlobalVariables.TotalDevice = 0
         UsbCommandModule.InitializeUsbTimer()
         Dim until = Now.AddSeconds(10)
         While Not UsbCommandModule.UsbOk AndAlso Now < until
