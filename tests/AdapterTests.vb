@@ -23,6 +23,10 @@ Public Class AdapterTests
         Dim file = Path.Combine(Path.GetTempPath(), "adapter-" & Guid.NewGuid().ToString("N") & ".ini")
         IO.File.WriteAllText(file, settings)
         Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", file)
+        ' A board left by another test class would be polled by the USB timer.
+        GlobalVariables.Device.Clear()
+        GlobalVariables.DeviceStatus.Clear()
+        GlobalVariables.TotalDevice = 0
         UsbCommandModule.InitializeUsbTimer()
         Dim until = Now.AddSeconds(10)
         While Not UsbCommandModule.UsbOk AndAlso Now < until
@@ -66,7 +70,6 @@ Public Class AdapterTests
                 "[chip]" & vbLf & "i2c = 0x13" & vbLf & "pmbus = 0x54" & vbLf & "product_id = 'j'" & vbLf & "silicon = 1" & vbLf &
                 "[chip]" & vbLf & "i2c = 0x31" & vbLf & "pmbus = 0x61" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf)
         GlobalVariables.DoNotShowScanOptionAgain = True
-        GlobalVariables.Device.Clear() : GlobalVariables.TotalDevice = 0
         Dim main As New MainForm
         main.Show()
 
@@ -94,6 +97,81 @@ Public Class AdapterTests
 
         Assert.Equal("77", debugger.txtRxData1.Text)
         debugger.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DebuggerCaptionsAreNoDesignerNames()
+        Dim debugger As New I2CBusDebugger
+        Dim pending As New Stack(Of Control)({debugger})
+        Dim captions As New List(Of String)
+        While pending.Count > 0
+            Dim c = pending.Pop()
+            captions.Add(c.Text)
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        Assert.DoesNotContain(captions, Function(t) Text.RegularExpressions.Regex.IsMatch(t, "^(Label|GroupBox|TabPage)\d+$"))
+        debugger.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DebuggerGroupCommandSendsTheFirstAddedCommand()
+        Connect(OneChip)
+        Dim debugger As New I2CBusDebugger
+        debugger.Show()
+        Try
+            debugger.TabControl1.SelectedTab = debugger.tabGroupCommand
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.txtGroupCmdAddress.Text = "52"
+            debugger.txtGroupCmdCommand.Text = "21"
+            debugger.txtGroupCmdLowByte.Text = "34"
+            debugger.txtGroupCmdHighByte.Text = "12"
+            debugger.nudGroupCmdNoByte.Value = 2
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.btnGroupCmdSend.PerformClick()
+
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H52)
+            Assert.Equal(CByte(&H34), chip.Peek(chip.Slot(0, &H21)))
+            Assert.Equal(CByte(&H12), chip.Peek(chip.Slot(0, &H21) + 1))
+        Finally
+            debugger.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DebuggerPagePlusReadTestReadsTheBlockCommands()
+        Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
+        ' The results file goes to the user's desktop; Mono takes it from XDG_DESKTOP_DIR.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Path.GetTempPath())
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        Dim main As New MainForm
+        main.Show()
+        main.tsbPopulateDevice.PerformClick()
+        GlobalVariables.SelectedDeviceIndex = 0
+        main.tsbI2cDebugger.PerformClick()
+        Dim debugger = Application.OpenForms.OfType(Of I2CBusDebugger)().Single()
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.GetType().Name = "MessageBoxForm" Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H52)
+            For i = 0 To 3
+                chip.Poke(chip.Slot(1, &H99) + i, &H4A)
+            Next
+            debugger.TabControl1.SelectedTab = debugger.TabPage2
+            debugger.btnPAGE_PLUS_READ_Test.PerformClick()
+            Dim results = IO.File.ReadAllLines(My.Computer.FileSystem.SpecialDirectories.Desktop & "\PAGE_PLUS_READ_Results.csv")
+            Assert.Contains("0x99,1,0x4A,0x4A,Pass", results)
+        Finally
+            closer.Dispose()
+            debugger.Close()
+            main.Close()
+        End Try
     End Sub
 
     <Fact>
