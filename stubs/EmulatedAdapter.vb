@@ -154,6 +154,29 @@ Public Class EmulatedRegulator
     Public Registers(255) As Integer
     ''' <summary>SVID: the register SetRegADR points SetRegDAT at.</summary>
     Public Pointer As Integer
+    ''' <summary>SVID: the device's own register map, reached through the port registers 0Ch-0Fh: on an
+    ''' 8-bit port 0Fh holds the map address, 0Dh reads and 0Eh writes it; on a 16-bit port 0Fh and 0Eh hold
+    ''' the address (high, low byte), 0Ch reads and 0Dh writes it.</summary>
+    Public Map(65535) As Byte
+    Public Port As Integer = 16
+
+    Private ReadOnly Property MapAddress As Integer
+        Get
+            Return If(Port = 8, Registers(&HF) And &HFF, ((Registers(&HF) And &HFF) << 8) Or (Registers(&HE) And &HFF))
+        End Get
+    End Property
+
+    ''' <summary>GetReg: the register, or at the read port the map register it addresses.</summary>
+    Public Function GetReg(register As Integer) As Integer
+        If register = If(Port = 8, &HD, &HC) Then Return Map(MapAddress)
+        Return Registers(register) And &HFF
+    End Function
+
+    ''' <summary>SetRegDAT: stores the register; at the write port the data goes to the map register.</summary>
+    Public Sub SetReg(register As Integer, value As Integer)
+        Registers(register) = value
+        If register = If(Port = 8, &HE, &HD) Then Map(MapAddress) = CByte(value And &HFF)
+    End Sub
 End Class
 
 Public Class EmulatedAdapter
@@ -260,7 +283,9 @@ Public Class EmulatedAdapter
                 End Select
             ElseIf regulator IsNot Nothing Then
                 If key = "address" OrElse key = "rail" Then regulator.Address = Number(value)
+                If key = "port" Then regulator.Port = Number(value)
                 If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
+                If key.StartsWith("map ") Then regulator.Map(Number(key.Substring(4))) = CByte(Number(value))
             ElseIf chip IsNot Nothing Then
                 Select Case key
                     Case "name" : chip.Name = value
@@ -642,7 +667,8 @@ Public Class EmulatedAdapter
     ''' <summary>Sends the frames (register 14 + 1 of them) on the SVID bus: "010", address (4), command (5),
     ''' data (8), even parity, "011". The regulator at the address answers a frame of good parity with ACK
     ''' 10 (SetVID 1-3 sets register 31h, SetPS 4 register 32h, SetRegADR 5 the pointer, SetRegDAT 6 the
-    ''' register it points at, GetReg 7 answers that register), other commands with 11 (reject); a frame
+    ''' register it points at, GetReg 7 answers that register; at the port registers the device's register
+    ''' map), other commands with 11 (reject); a frame
     ''' no regulator takes is NAKed (01). Reply: ACK (2), data (8), the data's parity, the alert pin (low
     ''' while the regulator's status register 10h is not 0). A frame that does not start with 010 is an SVI3
     ''' frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8 of the row; the
@@ -665,8 +691,8 @@ Public Class EmulatedAdapter
                     Case 1, 2, 3 : vr.Registers(&H31) = data
                     Case 4 : vr.Registers(&H32) = data
                     Case 5 : vr.Pointer = data
-                    Case 6 : vr.Registers(vr.Pointer) = data
-                    Case 7 : answer = vr.Registers(data) And &HFF
+                    Case 6 : vr.SetReg(vr.Pointer, data)
+                    Case 7 : answer = vr.GetReg(data)
                     Case Else : ack = 3
                 End Select
             End If

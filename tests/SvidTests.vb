@@ -6,14 +6,15 @@ Imports System.Reflection
 ''' </summary>
 Public Class SvidTests
 
-    ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial, with SVID regulators at 3, 5 and
-    ''' 0xA and an AVS rail 1, and waits until the program's USB timer has found it.</summary>
+    ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial, with SVID regulators at 3 (an 8-bit
+    ''' port to its register map), 5 and 0xA and an AVS rail 1, and waits until the program's USB timer has found it.</summary>
     Private Shared Function Connect(ByVal serial As String) As EmulatedAdapter
         Dim ini As String = Path.Combine(Path.GetTempPath(), "svidtests_" & serial & ".ini")
         File.WriteAllText(ini, "[adapter]" & vbLf & "serial = " & serial & vbLf & "part = 2" & vbLf & _
                           "[chip]" & vbLf & "name = XDPE162C5" & vbLf & "i2c = 0x18" & vbLf & "pmbus = 0x5E, 0x5F" & vbLf & _
                           "product_id = 0x8D" & vbLf & "silicon = 0" & vbLf & _
-                          "[svid]" & vbLf & "address = 3" & vbLf & "[svid]" & vbLf & "address = 5" & vbLf & "0x00 = 0x12" & vbLf & _
+                          "[svid]" & vbLf & "address = 3" & vbLf & "port = 8" & vbLf & "map 0x42 = 0x66" & vbLf & _
+                          "[svid]" & vbLf & "address = 5" & vbLf & "0x00 = 0x12" & vbLf & "map 0x0123 = 0xA5" & vbLf & _
                           "[svid]" & vbLf & "address = 0xA" & vbLf & "[avs]" & vbLf & "rail = 1" & vbLf & "0x0 = 0x0384" & vbLf)
         Environment.SetEnvironmentVariable(EmulatedAdapter.EnvironmentVariable, ini)
         UsbCommandModule.InitializeUsbTimer()
@@ -275,6 +276,34 @@ Public Class SvidTests
         Assert.Equal({&H0, &H12, &H5A}, {data(1), data(3), data(5)})
         Assert.Equal(5, CInt(adapter.FpgaRegisters(&HE)))
         Assert.Equal(1, CInt(adapter.FpgaRegisters(&HA)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RegisterToolReadsAndWritesTheRegulatorsRegisterMap()
+        Connect("svidbl1")
+        GlobalVariables.Device.Clear()
+        GlobalVariables.Device.Add(New DeviceClass("XDPE162C5"))
+        GlobalVariables.TotalDevice = 1
+        GlobalVariables.SelectedDeviceIndex = 0
+        Dim frm As New SvidRegMapControls
+        frm.Show()
+        Dim readWrite = Sub(svidAddress As Integer, register As String, before As String)
+                            frm.nudSvidAddress.Value = svidAddress
+                            frm.txtByteAddress.Text = register
+                            frm.btnSvidRead.PerformClick()
+                            Assert.Equal(before, frm.txtByteData.Text)
+                            frm.txtByteData.Text = "3C"
+                            frm.btnSvidWrite.PerformClick()
+                            frm.txtByteData.Text = "00"
+                            frm.btnSvidRead.PerformClick()
+                            Assert.Equal("3C", frm.txtByteData.Text)
+                            Assert.Equal("3C", GlobalVariables.Device(0).Buffer(Convert.ToInt32(register, 16)))
+                        End Sub
+        ' Acadia (as the form opens): the 16-bit port of the regulator at 5; Comanche: the 8-bit one at 3
+        readWrite(5, "0123", "A5")
+        frm.cboDeviceFamily.SelectedIndex = 0
+        readWrite(3, "0042", "66")
         frm.Close()
     End Sub
 
