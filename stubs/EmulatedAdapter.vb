@@ -30,6 +30,9 @@ Public Class EmulatedChip
     ''' <summary>The fields of the family's register list that hold the chip's own 7-bit I2C and PMBus
     ''' addresses and its loops' chip enables (Name Nothing: the family has none).</summary>
     Public I2cField, PMBusField, EnablesField As stRegisterList
+    ''' <summary>The fields of the family's register list that the device status reply carries: loop 0's
+    ''' MFR_READ_VAUX and phase_active (Name Nothing: the family has none).</summary>
+    Public VauxField, PhaseActiveField As stRegisterList
     ''' <summary>The MTP/OTP image pointers of the family's register list: CNFG (Manhattan: MFR), trim, user
     ''' (NVM families: its low 16 images; the high ones in UserHighPointer).</summary>
     Public CnfgPointer, TrimPointer, UserPointer, UserHighPointer As stRegisterList
@@ -242,8 +245,8 @@ Public Class EmulatedAdapter
     End Property
 
     ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
-    ''' an SVID regulator (address = 0..15) and each [avs] an AVS rail (rail = its select), their registers
-    ''' as "0xNN = value" lines.</summary>
+    ''' an SVID regulator (address = 0..15, port = 8 or 16, its map registers as "map 0xNNNN = value") and
+    ''' each [avs] an AVS rail (rail = its select), their registers as "0xNN = value" lines.</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
@@ -324,6 +327,8 @@ Public Class EmulatedAdapter
         chip.I2cField = ListField(list, "I2C_DEVICE_ADDR", "I2C_DEVICE_ADDRESS", "I2C_ADDRESS")
         chip.PMBusField = ListField(list, "PMB_DEVICE_ADDR", "PMBUS_ADDRESS")
         chip.EnablesField = ListField(list, "CHIP_ENABLES_EFF")
+        chip.VauxField = ListField(list, "L0_CMD_MFR_READ_VAUX")
+        chip.PhaseActiveField = ListField(list, "L0_PHASE_ACTIVE")
         chip.CnfgPointer = ListField(list, "NVM_PTR_CNFG", "OTP_MFR_PTR")
         chip.TrimPointer = ListField(list, "NVM_PTR_TRIM", "OTP_TRIM_PTR")
         chip.UserPointer = ListField(list, "NVM_PTR_USER_LSB", "OTP_USR_PTR")
@@ -996,8 +1001,9 @@ Public Class EmulatedAdapter
     End Function
 
     ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]. Brother: Vin, Iin and Vin P from its *_VALUE registers
-    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF. The
-    ''' bytes no register of the family holds read 0.</summary>
+    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF, and on
+    ''' the 0x10/0x14 families Vaux from MFR_READ_VAUX and each loop's phase_active register. The bytes no
+    ''' register of the family holds read 0.</summary>
     Private Sub DeviceStatus(f As Byte())
         Dim subCommand = f(4)
         Dim a8 = f(6)
@@ -1014,15 +1020,25 @@ Public Class EmulatedAdapter
                 Reply(If(chip Is Nothing, New Byte(6) {}, {CByte(0), CByte(chip.Field(b.VIN_VALUE)), CByte(0), CByte(0), CByte(chip.Field(b.IIN_VALUE)), CByte(0), CByte(chip.Field(b.VINP_VALUE))}))
             Case Else
                 ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
-                ' and currents (and Vaux on the 0x10/0x14 families), then the two loops
+                ' and currents (and Vaux on the 0x10/0x14 families, low byte first), then the two
+                ' loops (on the 0x10/0x14 families each followed by its phase_active word, low byte first)
                 Dim chipBytes = If(subCommand = &H9, 15, If(subCommand = &HC, 22, 42))
+                Dim wide = subCommand = &H10 OrElse subCommand = &H14
                 Dim chipStatus(chipBytes - 1) As Byte
                 chipStatus(2) = Enables(chip)
+                If wide AndAlso chip IsNot Nothing AndAlso chip.VauxField.Name IsNot Nothing Then
+                    chipStatus(40) = chip.Memory(chip.VauxField.Address)
+                    chipStatus(41) = chip.Memory(chip.VauxField.Address + 1)
+                End If
                 Reply({Alive(a8), Alive(pmb8)})
                 Reply(chipStatus)
                 For l = 0 To 1
                     Reply(LoopBytes(chip, l, StatusLoop))
-                    If subCommand = &H10 OrElse subCommand = &H14 Then Reply(New Byte(1) {})
+                    If wide AndAlso (chip Is Nothing OrElse chip.PhaseActiveField.Name Is Nothing) Then Reply(New Byte(1) {})
+                    If wide AndAlso chip IsNot Nothing AndAlso chip.PhaseActiveField.Name IsNot Nothing Then
+                        Dim index = chip.PhaseActiveField.Address + l * &H400
+                        Reply({chip.Memory(index), chip.Memory(index + 1)})
+                    End If
                 Next
         End Select
     End Sub

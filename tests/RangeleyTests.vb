@@ -446,6 +446,25 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub DeviceStatusShowsVauxAndKeepsThePhaseActiveOfTheChip()
+        Connect()
+        PokeField(R.PACKAGE_CONFIG, 1)                      ' Vaux shown
+        Chip().Poke(Chip().Slot(0, &HC4), &H80)             ' MFR_READ_VAUX 0280h: 5 V
+        Chip().Poke(Chip().Slot(0, &HC4) + 1, 2)
+        Chip().Memory(R.L0_PHASE_ACTIVE.Address) = &HF
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        CheckBoardStatus = True
+        OpenUtility(DeviceControl(), "Device Status")
+        Dim status = Application.OpenForms.OfType(Of RangeleyDeviceStatus).First
+        Try
+            WaitFor(Function() "5.00 V".Equals(status.DataGridView2.Rows(9).Cells(1).Value))
+            Assert.Equal("0F", Device(0).Buffer(R.L0_PHASE_ACTIVE.Address))
+        Finally
+            status.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DataLoggerOfTheSecondDeviceLogsItsOwnChip()
         Connect()
         ' A first device on the board, at addresses no chip answers.
