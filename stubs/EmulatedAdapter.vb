@@ -673,10 +673,10 @@ Public Class EmulatedAdapter
     ''' data (8), even parity, "011". The regulator at the address answers a frame of good parity with ACK
     ''' 10 (SetVID 1-3 sets register 31h, SetPS 4 register 32h, SetRegADR 5 the pointer, SetRegDAT 6 the
     ''' register it points at, GetReg 7 answers that register; at the port registers the device's register
-    ''' map), other commands with 11 (reject); a frame
-    ''' no regulator takes is NAKed (01). Reply: ACK (2), data (8), the data's parity, the alert pin (low
-    ''' while the regulator's status register 10h is not 0). A frame that does not start with 010 is an SVI3
-    ''' frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8 of the row; the
+    ''' map), other commands with 11 (reject); a frame no regulator takes is NAKed (01). Reply: ACK (2),
+    ''' data (8), the data's parity, the alert pin (low while the regulator's status register 10h is not 0).
+    ''' A frame that does not start with 010 is an SVI3 frame: MFG (1), address (4), command (3), register
+    ''' (8), data (8), its CRC-8 in byte 8 of the row; the
     ''' regulator answers a read (3) or write (4, which stores the data) with the register and its CRC-8,
     ''' other commands with 0; no answer reads FF FF.</summary>
     Private Sub RunSvidFrames()
@@ -1034,11 +1034,8 @@ Public Class EmulatedAdapter
                 Reply(chipStatus)
                 For l = 0 To 1
                     Reply(LoopBytes(chip, l, StatusLoop))
-                    If wide AndAlso (chip Is Nothing OrElse chip.PhaseActiveField.Name Is Nothing) Then Reply(New Byte(1) {})
-                    If wide AndAlso chip IsNot Nothing AndAlso chip.PhaseActiveField.Name IsNot Nothing Then
-                        Dim index = chip.PhaseActiveField.Address + l * &H400
-                        Reply({chip.Memory(index), chip.Memory(index + 1)})
-                    End If
+                    Dim index = If(chip Is Nothing OrElse chip.PhaseActiveField.Name Is Nothing, -1, chip.PhaseActiveField.Address + l * &H400)
+                    If wide Then Reply(If(index < 0, New Byte(1) {}, {chip.Memory(index), chip.Memory(index + 1)}))
                 Next
         End Select
     End Sub
