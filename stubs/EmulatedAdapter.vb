@@ -30,6 +30,9 @@ Public Class EmulatedChip
     ''' <summary>The fields of the family's register list that hold the chip's own 7-bit I2C and PMBus
     ''' addresses and its loops' chip enables (Name Nothing: the family has none).</summary>
     Public I2cField, PMBusField, EnablesField As stRegisterList
+    ''' <summary>The fields of the family's register list that the device status reply carries: loop 0's
+    ''' MFR_READ_VAUX and phase_active (Name Nothing: the family has none).</summary>
+    Public VauxField, PhaseActiveField As stRegisterList
     ''' <summary>The MTP/OTP image pointers of the family's register list: CNFG (Manhattan: MFR), trim, user
     ''' (NVM families: its low 16 images; the high ones in UserHighPointer).</summary>
     Public CnfgPointer, TrimPointer, UserPointer, UserHighPointer As stRegisterList
@@ -154,6 +157,29 @@ Public Class EmulatedRegulator
     Public Registers(255) As Integer
     ''' <summary>SVID: the register SetRegADR points SetRegDAT at.</summary>
     Public Pointer As Integer
+    ''' <summary>SVID: the device's own register map, reached through the port registers 0Ch-0Fh: on an
+    ''' 8-bit port 0Fh holds the map address, 0Dh reads and 0Eh writes it; on a 16-bit port 0Fh and 0Eh hold
+    ''' the address (high, low byte), 0Ch reads and 0Dh writes it.</summary>
+    Public Map(65535) As Byte
+    Public Port As Integer = 16
+
+    Private ReadOnly Property MapAddress As Integer
+        Get
+            Return If(Port = 8, Registers(&HF) And &HFF, ((Registers(&HF) And &HFF) << 8) Or (Registers(&HE) And &HFF))
+        End Get
+    End Property
+
+    ''' <summary>GetReg: the register, or at the read port the map register it addresses.</summary>
+    Public Function GetReg(register As Integer) As Integer
+        If register = If(Port = 8, &HD, &HC) Then Return Map(MapAddress)
+        Return Registers(register) And &HFF
+    End Function
+
+    ''' <summary>SetRegDAT: stores the register; at the write port the data goes to the map register.</summary>
+    Public Sub SetReg(register As Integer, value As Integer)
+        Registers(register) = value
+        If register = If(Port = 8, &HE, &HD) Then Map(MapAddress) = CByte(value And &HFF)
+    End Sub
 End Class
 
 Public Class EmulatedAdapter
@@ -219,8 +245,8 @@ Public Class EmulatedAdapter
     End Property
 
     ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
-    ''' an SVID regulator (address = 0..15) and each [avs] an AVS rail (rail = its select), their registers
-    ''' as "0xNN = value" lines.</summary>
+    ''' an SVID regulator (address = 0..15, port = 8 or 16, its map registers as "map 0xNNNN = value") and
+    ''' each [avs] an AVS rail (rail = its select), their registers as "0xNN = value" lines.</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
@@ -260,7 +286,9 @@ Public Class EmulatedAdapter
                 End Select
             ElseIf regulator IsNot Nothing Then
                 If key = "address" OrElse key = "rail" Then regulator.Address = Number(value)
+                If key = "port" Then regulator.Port = Number(value)
                 If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
+                If key.StartsWith("map ") Then regulator.Map(Number(key.Substring(4))) = CByte(Number(value))
             ElseIf chip IsNot Nothing Then
                 Select Case key
                     Case "name" : chip.Name = value
@@ -299,6 +327,8 @@ Public Class EmulatedAdapter
         chip.I2cField = ListField(list, "I2C_DEVICE_ADDR", "I2C_DEVICE_ADDRESS", "I2C_ADDRESS")
         chip.PMBusField = ListField(list, "PMB_DEVICE_ADDR", "PMBUS_ADDRESS")
         chip.EnablesField = ListField(list, "CHIP_ENABLES_EFF")
+        chip.VauxField = ListField(list, "L0_CMD_MFR_READ_VAUX")
+        chip.PhaseActiveField = ListField(list, "L0_PHASE_ACTIVE")
         chip.CnfgPointer = ListField(list, "NVM_PTR_CNFG", "OTP_MFR_PTR")
         chip.TrimPointer = ListField(list, "NVM_PTR_TRIM", "OTP_TRIM_PTR")
         chip.UserPointer = ListField(list, "NVM_PTR_USER_LSB", "OTP_USR_PTR")
@@ -642,10 +672,11 @@ Public Class EmulatedAdapter
     ''' <summary>Sends the frames (register 14 + 1 of them) on the SVID bus: "010", address (4), command (5),
     ''' data (8), even parity, "011". The regulator at the address answers a frame of good parity with ACK
     ''' 10 (SetVID 1-3 sets register 31h, SetPS 4 register 32h, SetRegADR 5 the pointer, SetRegDAT 6 the
-    ''' register it points at, GetReg 7 answers that register), other commands with 11 (reject); a frame
-    ''' no regulator takes is NAKed (01). Reply: ACK (2), data (8), the data's parity, the alert pin (low
-    ''' while the regulator's status register 10h is not 0). A frame that does not start with 010 is an SVI3
-    ''' frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8 of the row; the
+    ''' register it points at, GetReg 7 answers that register; at the port registers the device's register
+    ''' map), other commands with 11 (reject); a frame no regulator takes is NAKed (01). Reply: ACK (2),
+    ''' data (8), the data's parity, the alert pin (low while the regulator's status register 10h is not 0).
+    ''' A frame that does not start with 010 is an SVI3 frame: MFG (1), address (4), command (3), register
+    ''' (8), data (8), its CRC-8 in byte 8 of the row; the
     ''' regulator answers a read (3) or write (4, which stores the data) with the register and its CRC-8,
     ''' other commands with 0; no answer reads FF FF.</summary>
     Private Sub RunSvidFrames()
@@ -665,8 +696,8 @@ Public Class EmulatedAdapter
                     Case 1, 2, 3 : vr.Registers(&H31) = data
                     Case 4 : vr.Registers(&H32) = data
                     Case 5 : vr.Pointer = data
-                    Case 6 : vr.Registers(vr.Pointer) = data
-                    Case 7 : answer = vr.Registers(data) And &HFF
+                    Case 6 : vr.SetReg(vr.Pointer, data)
+                    Case 7 : answer = vr.GetReg(data)
                     Case Else : ack = 3
                 End Select
             End If
@@ -970,8 +1001,9 @@ Public Class EmulatedAdapter
     End Function
 
     ''' <summary>0x0E: [1, sub, productID, a8, [pmb8]]. Brother: Vin, Iin and Vin P from its *_VALUE registers
-    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF. The
-    ''' bytes no register of the family holds read 0.</summary>
+    ''' where the program parses them; the other families: the chip-enable byte from CHIP_ENABLES_EFF, and on
+    ''' the 0x10/0x14 families Vaux from MFR_READ_VAUX and each loop's phase_active register. The bytes no
+    ''' register of the family holds read 0.</summary>
     Private Sub DeviceStatus(f As Byte())
         Dim subCommand = f(4)
         Dim a8 = f(6)
@@ -988,15 +1020,22 @@ Public Class EmulatedAdapter
                 Reply(If(chip Is Nothing, New Byte(6) {}, {CByte(0), CByte(chip.Field(b.VIN_VALUE)), CByte(0), CByte(0), CByte(chip.Field(b.IIN_VALUE)), CByte(0), CByte(chip.Field(b.VINP_VALUE))}))
             Case Else
                 ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
-                ' and currents (and Vaux on the 0x10/0x14 families), then the two loops
+                ' and currents (and Vaux on the 0x10/0x14 families, low byte first), then the two
+                ' loops (on the 0x10/0x14 families each followed by its phase_active word, low byte first)
                 Dim chipBytes = If(subCommand = &H9, 15, If(subCommand = &HC, 22, 42))
+                Dim wide = subCommand = &H10 OrElse subCommand = &H14
                 Dim chipStatus(chipBytes - 1) As Byte
                 chipStatus(2) = Enables(chip)
+                If wide AndAlso chip IsNot Nothing AndAlso chip.VauxField.Name IsNot Nothing Then
+                    chipStatus(40) = chip.Memory(chip.VauxField.Address)
+                    chipStatus(41) = chip.Memory(chip.VauxField.Address + 1)
+                End If
                 Reply({Alive(a8), Alive(pmb8)})
                 Reply(chipStatus)
                 For l = 0 To 1
                     Reply(LoopBytes(chip, l, StatusLoop))
-                    If subCommand = &H10 OrElse subCommand = &H14 Then Reply(New Byte(1) {})
+                    Dim index = If(chip Is Nothing OrElse chip.PhaseActiveField.Name Is Nothing, -1, chip.PhaseActiveField.Address + l * &H400)
+                    If wide Then Reply(If(index < 0, New Byte(1) {}, {chip.Memory(index), chip.Memory(index + 1)}))
                 Next
         End Select
     End Sub
