@@ -70,9 +70,6 @@ Public Class AdapterTests
                 "[chip]" & vbLf & "i2c = 0x13" & vbLf & "pmbus = 0x54" & vbLf & "product_id = 'j'" & vbLf & "silicon = 1" & vbLf &
                 "[chip]" & vbLf & "i2c = 0x31" & vbLf & "pmbus = 0x61" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf)
         GlobalVariables.DoNotShowScanOptionAgain = True
-        ' the program starts with an empty board
-        GlobalVariables.Device.Clear()
-        GlobalVariables.TotalDevice = 0
         Dim main As New MainForm
         main.Show()
 
