@@ -213,13 +213,7 @@ Public Class AdapterTests
         Connect(OneChip)
         Dim adapter = EmulatedAdapter.Current
         ' the failure's message box is closed as a user would
-        Dim user As New Timer With {.Interval = 100}
-        AddHandler user.Tick, Sub()
-                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                      f.Close()
-                                  Next
-                              End Sub
-        user.Start()
+        Dim user = ClosingModalWindows()
         Dim hexFile = Path.Combine(Path.GetTempPath(), "firmware-" & Guid.NewGuid().ToString("N") & ".hex")
         ' page 10 (1400h) onwards, then the end record
         IO.File.WriteAllLines(hexFile, {HexRecord(&H1400, &H12, &H34, &H56, &H78), HexRecord(&H1600, &H9A), ":00000001FF"})

@@ -347,13 +347,7 @@ Public Class BrotherManhattanTests
     Public Sub BrotherProgrammerProgramsTheNextUserImage()
         Connect("IR35220", &H10)
         ' a failure's question (try the next image?) is answered No
-        Dim user As New Timer With {.Interval = 100}
-        AddHandler user.Tick, Sub()
-                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                      f.Close()
-                                  Next
-                              End Sub
-        user.Start()
+        Dim user = ClosingModalWindows()
         Using form As New BrotherProgrammer
             form.Show()
             form.btnCheckMtpLeft.PerformClick()

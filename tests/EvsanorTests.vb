@@ -204,6 +204,11 @@ Public Class EvsanorTests
         form.btnCompare.PerformClick()
         Assert.Equal(Color.Tomato, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
         Assert.Equal(Color.White, sides(0).dgvRegisterMap(1, 2).Style.BackColor)
+        ' A second compare colours only what differs now.
+        regs(&H22) = "00"
+        sides(1).ShowMap(regs)
+        form.btnCompare.PerformClick()
+        Assert.Equal(Color.White, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
     End Sub
 
     <Fact>
@@ -303,22 +308,6 @@ Public Class EvsanorTests
         Assert.Contains("Phase Max: 1", form.txtCalibratePhaseCurrentsOutput.Text)
         Assert.Contains("completed successfully", form.txtCalibratePhaseCurrentsOutput.Text)
         Assert.Equal(0, Word(chip, Evsanor.ISNS_USER_GAIN_PHASE_8))
-    End Sub
-
-    <Fact>
-    Public Sub ComparatorSecondCompareMarksOnlyTheDifferences()
-        Connect("IR35221", &H12)
-        Dim form = Shown(New EvsanorComparator)
-        Dim sides = form.Controls.OfType(Of EvsanorComparatorUC).ToArray
-        Dim regs = Enumerable.Repeat("00", 3072).ToArray
-        sides(0).ShowMap(regs)
-        regs(&H22) = "01"
-        sides(1).ShowMap(regs)
-        form.btnCompare.PerformClick()
-        regs(&H22) = "00"
-        sides(1).ShowMap(regs)
-        form.btnCompare.PerformClick()
-        Assert.Equal(Color.White, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
     End Sub
 
     <Fact>

@@ -381,20 +381,7 @@ Public Class SaddlebackTests
                 f.btnCompare.PerformClick()
                 Assert.Equal(Color.Tomato, sides(0).dgvRegisterMap(2, 2).Style.BackColor)
                 Assert.Equal(Color.White, sides(0).dgvRegisterMap(1, 2).Style.BackColor)
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub ComparatorSecondCompareMarksOnlyTheDifferences()
-        Connect("IR35219", &H15)
-        Open(Of SaddlebackR1Comparator)(Shown(New SaddlebackR1DeviceUC), "tabUtilities", "Comparator",
-            Sub(f)
-                Dim sides = f.Controls.OfType(Of SaddlebackR1ComparatorUC).ToArray
-                Dim regs = Enumerable.Repeat("00", 3072).ToArray
-                sides(0).ShowMap(regs)
-                regs(&H22) = "01"
-                sides(1).ShowMap(regs)
-                f.btnCompare.PerformClick()
+                ' A second compare colours only what differs now.
                 regs(&H22) = "00"
                 sides(1).ShowMap(regs)
                 f.btnCompare.PerformClick()

@@ -422,13 +422,7 @@ Public Class SugarloafTests
     Public Sub ProgrammerProgramsTheNextUserImage()
         Connect("XDPE132G5A")
         ' a failure's question (try the next image?) is answered No
-        Dim user As New Timer With {.Interval = 100}
-        AddHandler user.Tick, Sub()
-                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                      f.Close()
-                                  Next
-                              End Sub
-        user.Start()
+        Dim user = ClosingModalWindows()
         Using form As New SugarloafR0Programmer
             form.Show()
             form.btnCheckMtpLeft.PerformClick()
