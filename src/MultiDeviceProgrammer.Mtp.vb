@@ -3,9 +3,9 @@ Imports System.Threading.Thread
 ''' <summary>
 ''' MTP helpers of the Multi Device Programmer: register access by device index, MTP left,
 ''' programming of the checked sections and the read-back verification of each family.
-''' The NVM families (Evsanor, Saddleback, Sugarloaf) take their commands through NVM_COMMAND
-''' (low byte command, high byte image; bit 7 of the high byte = done, bit 6 = failed), Manhattan
-''' through OTP_COMMAND (top three bits 000 = done), as the family programmers do.
+''' The NVM families (Evsanor, Saddleback, Sugarloaf, Brother) take their commands through
+''' NVM_COMMAND (low byte command, high byte image; bit 7 of the high byte = done, bit 6 = failed),
+''' Manhattan through OTP_COMMAND (top three bits 000 = done), as the family programmers do.
 ''' </summary>
 Partial Public Class MultiDeviceProgrammer
     Inherits System.Windows.Forms.Form
@@ -91,10 +91,12 @@ Partial Public Class MultiDeviceProgrammer
 
     ''' <summary>
     ''' Writes the register word at address (low byte first) through the PMBus address of loop 0,
-    ''' as pmbWriteRegister does for the selected device.
+    ''' as pmbWriteRegister does for the selected device; Brother, which has no PMBus address,
+    ''' through its I2C address.
     ''' </summary>
     Private Function DevicePmbWriteWord(ByVal index As Integer, ByVal address As Integer) As Integer
         address = address - address Mod 2
+        If Device(index).Family = "Brother" Then Return DeviceI2cWriteWord(index, address)
         UsbIOBuffer(0) = 9
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 3
@@ -112,10 +114,12 @@ Partial Public Class MultiDeviceProgrammer
     End Function
 
     ''' <summary>
-    ''' Reads the register word at address into Device(index).Buffer, as pmbReadRegister does.
+    ''' Reads the register word at address into Device(index).Buffer, as pmbReadRegister does;
+    ''' Brother through its I2C address.
     ''' </summary>
     Private Function DevicePmbReadWord(ByVal index As Integer, ByVal address As Integer) As Integer
         address = address - address Mod 2
+        If Device(index).Family = "Brother" Then Return DeviceI2cReadWord(index, address)
         UsbIOBuffer(0) = 7
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 5
@@ -126,6 +130,45 @@ Partial Public Class MultiDeviceProgrammer
         UsbIOBuffer(7) = address Mod 256
         UsbIOBuffer(8) = address \ 256
         UsbTxRequest(9, 3, 5)
+        If UsbIOBuffer(0) >= 1 Then UsbError = -2
+        If UsbError = 0 Then
+            Device(index).Buffer(address) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
+            Device(index).Buffer(address + 1) = Hex(UsbIOBuffer(2)).PadLeft(2, "0")
+        End If
+        Return UsbError
+    End Function
+
+    ''' <summary>
+    ''' Writes the register word at an even address of a 256-register chip (Brother) through its
+    ''' I2C address, low byte first, as i2cWriteWord does.
+    ''' </summary>
+    Private Function DeviceI2cWriteWord(ByVal index As Integer, ByVal address As Integer) As Integer
+        UsbIOBuffer(0) = 6
+        UsbIOBuffer(1) = 0
+        UsbIOBuffer(2) = 3
+        UsbIOBuffer(3) = Device(index).i2cAddress * 2
+        UsbIOBuffer(4) = 3
+        UsbIOBuffer(5) = address
+        UsbIOBuffer(6) = CByte("&H" & Device(index).Buffer(address))
+        UsbIOBuffer(7) = CByte("&H" & Device(index).Buffer(address + 1))
+        UsbTxRequest(8, 1, 5)
+        If UsbIOBuffer(0) >= 1 Then UsbError = -2
+        Return UsbError
+    End Function
+
+    ''' <summary>
+    ''' Reads the register word at an even address of a 256-register chip (Brother) into
+    ''' Device(index).Buffer through its I2C address, as i2cReadWord does.
+    ''' </summary>
+    Private Function DeviceI2cReadWord(ByVal index As Integer, ByVal address As Integer) As Integer
+        UsbIOBuffer(0) = 5
+        UsbIOBuffer(1) = 0
+        UsbIOBuffer(2) = 5
+        UsbIOBuffer(3) = Device(index).i2cAddress * 2
+        UsbIOBuffer(4) = 2
+        UsbIOBuffer(5) = 1
+        UsbIOBuffer(6) = address
+        UsbTxRequest(7, 3, 5)
         If UsbIOBuffer(0) >= 1 Then UsbError = -2
         If UsbError = 0 Then
             Device(index).Buffer(address) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
@@ -173,6 +216,7 @@ Partial Public Class MultiDeviceProgrammer
             Case "SaddlebackR1" : target = SaddlebackR1RegisterList.SaddlebackR1
             Case "SugarloafR0" : target = SugarloafR0RegisterList.SugarloafR0
             Case "SugarloafR1" : target = SugarloafR1RegisterList.SugarloafR1
+            Case "Brother" : target = BrotherRegisterList.Brother
             Case Else : Return Nothing
         End Select
         If target IsNot Nothing Then listType = target.GetType()
@@ -219,6 +263,8 @@ Partial Public Class MultiDeviceProgrammer
                 Return 26 + 3
             Case "SugarloafR1"
                 Return 22 + 3
+            Case "Brother"
+                Return 32
             Case Else
                 Return 24 + 3
         End Select
@@ -267,6 +313,16 @@ Partial Public Class MultiDeviceProgrammer
                     data = FieldValue(index, nvm(2))
                     If data <> &HF Then data = data + first
                     userLeft = userLeft + FreeTopBits(data, 16)
+                End If
+
+            Case "Brother"
+                ' As BrotherProgrammer.UpdateMtpLeft: the MSB word holds user images 31..16, the
+                ' LSB word 15..0; the LSB word counts only when the whole MSB word is free.
+                mfrLeft = FreeTopBits(FieldValue(index, BrotherRegisterList.Brother.NVM_PTR_CNFG), 5)
+                trimLeft = FreeTopBits(FieldValue(index, BrotherRegisterList.Brother.NVM_PTR_TRIM), 3)
+                userLeft = FreeTopBits(FieldValue(index, BrotherRegisterList.Brother.NVM_PTR_USER_MSB), 16)
+                If userLeft = 16 Then
+                    userLeft = userLeft + FreeTopBits(FieldValue(index, BrotherRegisterList.Brother.NVM_PTR_USER_LSB), 16)
                 End If
 
             Case Else
@@ -507,7 +563,7 @@ Partial Public Class MultiDeviceProgrammer
                 DeviceWriteRegister(index, ManhattanRegisterList.Manhattan.OTP_CLOCK_EN.Address)
                 Device(index).Buffer(ManhattanRegisterList.Manhattan.OTP_COMMAND.Address) = "3E"
                 DeviceWriteRegister(index, ManhattanRegisterList.Manhattan.OTP_COMMAND.Address)
-            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1"
+            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Brother"
                 Dim address As Integer = NvmRegisters(Device(index).Family)(0).Address
                 address = address - address Mod 2
                 Device(index).Buffer(address + 1) = "3F"
@@ -531,6 +587,7 @@ Partial Public Class MultiDeviceProgrammer
             Case "SaddlebackR1" : VerifySaddlebackR1(index)
             Case "SugarloafR0" : VerifySugarloafR0(index)
             Case "SugarloafR1" : VerifySugarloafR1(index)
+            Case "Brother" : VerifyBrother(index)
         End Select
     End Sub
 
@@ -567,6 +624,17 @@ Partial Public Class MultiDeviceProgrammer
 
     Private Sub VerifySugarloafR1(ByVal index As Integer)
         VerifyNvm(index)
+    End Sub
+
+    ''' <summary>
+    ''' Brother's one page: its CNFG and User blocks; the rest is trim, status and the NVM
+    ''' pointers that programming itself moves.
+    ''' </summary>
+    Private Sub VerifyBrother(ByVal index As Integer)
+        With BrotherRegisterList.Brother
+            ShowVerify(index, ucProgrammingList(index).lblUserVerify, "User", CompareRange(index, .ComUserStart, .ComUserEnd, Nothing))
+            ShowVerify(index, ucProgrammingList(index).lblMfrVerify, "MFR", CompareRange(index, .ComCnfgStart, .ComCnfgEnd, Nothing))
+        End With
     End Sub
 
     ''' <summary>

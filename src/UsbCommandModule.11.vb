@@ -301,7 +301,7 @@ Partial Module UsbCommandModule
                 Case Else
                     UsbIOBuffer(0) = &H5 : UsbIOBuffer(1) = 0
                     UsbIOBuffer(2) = &H5
-                    UsbIOBuffer(3) = Device(deviceIndex).LoopNumber(loopIndex).PMBusAddress
+                    UsbIOBuffer(3) = Device(deviceIndex).LoopNumber(loopIndex).PMBusAddress * 2
                     UsbIOBuffer(4) = numberOfReadBytes
                     UsbIOBuffer(5) = &H1
                     UsbIOBuffer(6) = command

@@ -138,7 +138,7 @@ Partial Module UsbCommandModule
                 InBytes(BytesWritten) = CByte(Device(Delay).LoopNumber(0).PMBusAddress * 2)
                 BytesWritten = BytesWritten + 1
                 DelayCount = DelayCount + 20
-                OutBytesCount = OutBytesCount + 74
+                OutBytesCount = OutBytesCount + 78
             Case "SugarloafR1"
                 InBytes(BytesWritten) = &H10
                 BytesWritten = BytesWritten + 1
@@ -149,7 +149,7 @@ Partial Module UsbCommandModule
                 InBytes(BytesWritten) = CByte(Device(Delay).LoopNumber(0).PMBusAddress * 2)
                 BytesWritten = BytesWritten + 1
                 DelayCount = DelayCount + 20
-                OutBytesCount = OutBytesCount + 74
+                OutBytesCount = OutBytesCount + 78
             Case "Rangeley"
                 InBytes(BytesWritten) = &H14
                 BytesWritten = BytesWritten + 1
@@ -160,7 +160,7 @@ Partial Module UsbCommandModule
                 InBytes(BytesWritten) = CByte(Device(Delay).LoopNumber(0).PMBusAddress * 2)
                 BytesWritten = BytesWritten + 1
                 DelayCount = DelayCount + 20
-                OutBytesCount = OutBytesCount + 74
+                OutBytesCount = OutBytesCount + 78
         End Select
 
         ' The length is stored little-endian and excludes its own two bytes. For example, an

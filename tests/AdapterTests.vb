@@ -175,6 +175,19 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub PMBusReadOfAManhattanChipGetsItsValue()
+        Connect("[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
+                "[chip]" & vbLf & "i2c = 0x11" & vbLf & "pmbus = 0x51" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf)
+        SelectDevice("IR38064", &H11)
+        GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H51
+        UsbCommandModule.InitManhattanAddressDict()
+        Dim chip = EmulatedAdapter.Current.ChipAt(&H51)
+        chip.Poke(chip.CommandIndex(0, &H1, 0, 1), &H80)     ' OPERATION: on
+
+        Assert.Equal(New Byte() {&H80}, UsbCommandModule.pmbRead(0, 0, &H1, 1))
+    End Sub
+
+    <Fact>
     Public Sub AbsentAddressTakesTheNackPath()
         Connect(OneChip)
         SelectDevice("IR35221", &H13)

@@ -465,6 +465,26 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub DeviceStatusKeepsLoop2PhaseActiveForTheRegisterMapWrite()
+        Connect()
+        Chip().Memory(R.L0_PHASE_ACTIVE.Address) = &H7
+        Chip().Memory(R.L0_PHASE_ACTIVE.Address + &H400) = &H1
+        Dim uc = DeviceControl()
+        CheckBoardStatus = True
+        OpenUtility(uc, "Device Status")
+        Dim status = Application.OpenForms.OfType(Of RangeleyDeviceStatus).First
+        Try
+            ' each poll brings both loops' phase_active into the map
+            WaitFor(Function() Device(0).Buffer(R.L0_PHASE_ACTIVE.Address) = "07")
+            Assert.Equal("01", Device(0).Buffer(R.L0_PHASE_ACTIVE.Address + &H400))
+        Finally
+            status.Close()
+        End Try
+        TabContent(Of RangeleyRegisterMapUC)(uc, "tabRegisterMap").btnWrite.PerformClick()
+        Assert.Equal(1, CInt(Chip().Memory(R.L0_PHASE_ACTIVE.Address + &H400)))
+    End Sub
+
+    <Fact>
     Public Sub DataLoggerOfTheSecondDeviceLogsItsOwnChip()
         Connect()
         ' A first device on the board, at addresses no chip answers.

@@ -138,6 +138,34 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub ProgrammerCountsAndProgramsABrotherRow()
+        Dim main As MainForm = StartBoard(WriteAdapterFile("[chip]", "i2c = 0x10", "product_id = 'k'", "silicon = 0", "registers = 256", "command_register = 0x94"), 2)
+        Dim brother As Integer = Device.FindIndex(Function(d) d.Family = "Brother")
+        WithForm(Of MultiDeviceProgrammer)(
+            Sub() main.btnProgrammer.PerformClick(),
+            Sub(f)
+                Dim row As ProgrammingListUC = f.SplitContainer1.Panel1.Controls.OfType(Of ProgrammingListUC)().Single(Function(r) r.lblAddress.Text = "10")
+                f.btnCheckMtpLeft.PerformClick()
+                Assert.Equal("32", row.lblUserMtpLeft.Text)
+
+                ' The configuration file: the chip's map as read, with another VOUT_OV/IIN_OC word
+                For a As Integer = 0 To 255
+                    ConfigFile(brother).Buffer(a) = Device(brother).Buffer(a)
+                Next
+                ConfigFile(brother).Buffer(&H24) = "5A"
+                row.lblConfigFile.Text = "brother.txt"
+                row.chkUser.Checked = True
+                f.btnProgram.PerformClick()
+
+                Assert.Equal("31", row.lblUserMtpLeft.Text)
+                Assert.Equal(Color.LightGreen, row.lblUserProgram.BackColor)
+                Assert.Equal(Color.LightGreen, row.lblUserVerify.BackColor)
+                Assert.Equal(CByte(&H5A), EmulatedAdapter.Current.ChipAt(&H10).Memory(&H24))
+            End Sub)
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub SequencingWritesTheLoopTimesToTheChip()
         Dim main As MainForm = StartBoard()
         Login(main)
