@@ -1,6 +1,6 @@
 ' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends), the
-' chips on its I2C bus and, on an SVID002, the voltage regulators on its SVID and AVS buses. Which chips and
-' regulators there are comes from a plain settings file whose path is in the environment variable
+' chips on its I2C bus and, on an SVID002, the voltage regulators on its SVID, SVI2 and AVS buses. Which chips
+' and regulators there are comes from a plain settings file whose path is in the environment variable
 ' BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the frame and that state.
 Option Strict Off
 Imports System.IO
@@ -150,8 +150,9 @@ Public Class EmulatedChip
     End Sub
 End Class
 
-''' <summary>A voltage regulator on the SVID002 dongle's SVID or AVS bus: its address (AVS: its rail select)
-''' and its registers (SVID: by register index, bytes; AVS: by data type, 16-bit values).</summary>
+''' <summary>A voltage regulator on the SVID002 dongle's SVID, AVS or SVI2 bus: its address (AVS: its rail select)
+''' and its registers (SVID: by register index, bytes; AVS: by data type, 16-bit values; SVI2: 0 and 1 the VID
+''' of VDD and VDDNB, 2 and 3 their currents in % of full scale).</summary>
 Public Class EmulatedRegulator
     Public Address As Integer
     Public Registers(255) As Integer
@@ -200,6 +201,7 @@ Public Class EmulatedAdapter
     Public AvsFrames(255 * 8 + 7) As Byte
     Public SvidDevices As New List(Of EmulatedRegulator)
     Public AvsRails As New List(Of EmulatedRegulator)
+    Public Svi2 As EmulatedRegulator
     ''' <summary>The regulators' replies to the last frames sent: SVID 2 bytes a frame, AVS 4.</summary>
     Public SvidReplies(511) As Byte
     Public AvsReplies(1023) As Byte
@@ -246,7 +248,8 @@ Public Class EmulatedAdapter
 
     ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
     ''' an SVID regulator (address = 0..15, port = 8 or 16, its map registers as "map 0xNNNN = value") and
-    ''' each [avs] an AVS rail (rail = its select), their registers as "0xNN = value" lines.</summary>
+    ''' each [avs] an AVS rail (rail = its select), their registers as "0xNN = value" lines; [svi2] the SVI2
+    ''' regulator (vdd_current, vddnb_current in %).</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
@@ -262,9 +265,9 @@ Public Class EmulatedAdapter
                 If section = "chip" Then
                     chip = New EmulatedChip
                     adapter.Chips.Add(chip)
-                ElseIf section = "svid" OrElse section = "avs" Then
+                ElseIf section = "svid" OrElse section = "avs" OrElse section = "svi2" Then
                     regulator = New EmulatedRegulator
-                    If section = "svid" Then adapter.SvidDevices.Add(regulator) Else adapter.AvsRails.Add(regulator)
+                    If section = "svid" Then adapter.SvidDevices.Add(regulator) Else If section = "avs" Then adapter.AvsRails.Add(regulator) Else adapter.Svi2 = regulator
                 End If
                 Continue For
             End If
@@ -287,6 +290,8 @@ Public Class EmulatedAdapter
             ElseIf regulator IsNot Nothing Then
                 If key = "address" OrElse key = "rail" Then regulator.Address = Number(value)
                 If key = "port" Then regulator.Port = Number(value)
+                If key = "vdd_current" Then regulator.Registers(2) = Number(value)
+                If key = "vddnb_current" Then regulator.Registers(3) = Number(value)
                 If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
                 If key.StartsWith("map ") Then regulator.Map(Number(key.Substring(4))) = CByte(Number(value))
             ElseIf chip IsNot Nothing Then
@@ -650,9 +655,12 @@ Public Class EmulatedAdapter
                 svidRead = (svidRead + 64) Mod SvidReplies.Length
             Case &H11
                 FpgaRegisters(f(4)) = f(5)
-                ' load = 1 sends the frames; in the SVI2 modes (register 15 bits 1-3) no regulator answers
+                ' load = 1 sends the frames; in the SVI2 modes (register 15 bits 1-3) no SVID regulator answers;
+                ' 2 captures the SVI2 telemetry
                 If f(4) = 10 AndAlso f(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
                 If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
+                If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded Then RunSvi2Frames()
+                If f(4) = 10 AndAlso f(5) = 2 AndAlso Svi2 IsNot Nothing Then Svi2Telemetry()
             Case &H12
                 Reply({FpgaRegisters(f(4))})
             Case &H13
@@ -675,22 +683,22 @@ Public Class EmulatedAdapter
     ''' register it points at, GetReg 7 answers that register; at the port registers the device's register
     ''' map), other commands with 11 (reject); a frame no regulator takes is NAKed (01). Reply: ACK (2),
     ''' data (8), the data's parity, the alert pin (low while the regulator's status register 10h is not 0).
-    ''' A frame that does not start with 010 is an SVI3 frame: MFG (1), address (4), command (3), register
-    ''' (8), data (8), its CRC-8 in byte 8 of the row; the
+    ''' A row with bytes 6 and 7 at 0 (where the SVID tools put 9Ch/9Dh or the DVID and trigger bits) is an
+    ''' SVI3 frame: MFG (1), address (4), command (3), register (8), data (8), its CRC-8 in byte 8; the
     ''' regulator answers a read (3) or write (4, which stores the data) with the register and its CRC-8,
     ''' other commands with 0; no answer reads FF FF.</summary>
     Private Sub RunSvidFrames()
         svidRead = 0
         For i = 0 To Math.Min(FpgaRegisters(14), 255)
-            Dim word = FpgaFrames(i * 9) Or (CInt(FpgaFrames(i * 9 + 1)) << 8) Or (CInt(FpgaFrames(i * 9 + 2)) << 16)
-            If word >> 21 <> 2 Then
+            Dim word = FrameWord(i)
+            If FpgaFrames(i * 9 + 6) = 0 AndAlso FpgaFrames(i * 9 + 7) = 0 Then
                 Svi3Reply(i, word)
                 Continue For
             End If
             Dim data = (word >> 4) And &HFF
             Dim vr = SvidDevices.FirstOrDefault(Function(d) d.Address = ((word >> 17) And &HF))
             Dim ack = 1, answer = 0, alert = 1
-            If vr IsNot Nothing AndAlso Ones((word >> 4) And &H1FFFF) Mod 2 = ((word >> 3) And 1) Then
+            If vr IsNot Nothing AndAlso word >> 21 = 2 AndAlso Ones((word >> 4) And &H1FFFF) Mod 2 = ((word >> 3) And 1) Then
                 ack = 2
                 Select Case (word >> 12) And &H1F
                     Case 1, 2, 3 : vr.Registers(&H31) = data
@@ -704,6 +712,35 @@ Public Class EmulatedAdapter
             If vr IsNot Nothing AndAlso vr.Registers(&H10) <> 0 Then alert = 0
             SvidReplies(i * 2) = CByte((ack << 6) Or (answer >> 2))
             SvidReplies(i * 2 + 1) = CByte(((answer And 3) << 6) Or ((Ones(answer) Mod 2) << 5) Or alert)
+        Next
+    End Sub
+
+    Private Function FrameWord(i As Integer) As Integer
+        Return FpgaFrames(i * 9) Or (CInt(FpgaFrames(i * 9 + 1)) << 8) Or (CInt(FpgaFrames(i * 9 + 2)) << 16)
+    End Function
+
+    ''' <summary>The SVI2 regulator takes the SVI2 frames (rows with bytes 7 and 8 at 0, as the SVI2 emulator
+    ''' sends them): start 11000, VDD, VDDNB, 0, PSI0_L, VID (8), PSI1_L, TFN, load line (3), offset (2). One
+    ''' with TFN 0 sets the VID of the rails it selects.</summary>
+    Private Sub RunSvi2Frames()
+        For i = 0 To If(Svi2 Is Nothing, -1, Math.Min(FpgaRegisters(14), 255))
+            Dim word = FrameWord(i)
+            If FpgaFrames(i * 9 + 7) <> 0 OrElse FpgaFrames(i * 9 + 8) <> 0 OrElse word >> 19 <> &H18 OrElse (word And &H20) <> 0 Then Continue For
+            If (word And &H40000) <> 0 Then Svi2.Registers(0) = (word >> 7) And &HFF
+            If (word And &H20000) <> 0 Then Svi2.Registers(1) = (word >> 7) And &HFF
+        Next
+    End Sub
+
+    ''' <summary>The SVI2 telemetry, read as the next Rx data: VDD in bytes 0-2, VDDNB in 3-5, each its current
+    ''' (in 256ths), then its voltage as 9 bits (1 and the VID; inverted, 6.25 mV steps plus 7) and the rail's
+    ''' code (VDD 00, VDDNB 01) in bits 3-2 of the third byte.</summary>
+    Private Sub Svi2Telemetry()
+        svidRead = 0
+        For r = 0 To 1
+            Dim level = 256 + Svi2.Registers(r)
+            SvidReplies(r * 3) = CByte(Math.Min(255, Svi2.Registers(2 + r) * 256 \ 100))
+            SvidReplies(r * 3 + 1) = CByte((level And &H7F) << 1)
+            SvidReplies(r * 3 + 2) = CByte((r << 2) Or (level >> 7))
         Next
     End Sub
 

@@ -7,7 +7,7 @@ Imports System.Reflection
 Public Class SvidTests
 
     ''' <summary>Points the stand-in at an SVID002 dongle reporting this serial, with SVID regulators at 3 (an 8-bit
-    ''' port to its register map), 5 and 0xA and an AVS rail 1, and waits until the program's USB timer has found it.</summary>
+    ''' port to its register map), 5 and 0xA, an AVS rail 1 and an SVI2 regulator (VDD 25 %, VDDNB 50 % current), and waits until the program's USB timer has found it.</summary>
     Private Shared Function Connect(ByVal serial As String) As EmulatedAdapter
         Dim ini As String = Path.Combine(Path.GetTempPath(), "svidtests_" & serial & ".ini")
         File.WriteAllText(ini, "[adapter]" & vbLf & "serial = " & serial & vbLf & "part = 2" & vbLf & _
@@ -15,7 +15,8 @@ Public Class SvidTests
                           "product_id = 0x8D" & vbLf & "silicon = 0" & vbLf & _
                           "[svid]" & vbLf & "address = 3" & vbLf & "port = 8" & vbLf & "map 0x42 = 0x66" & vbLf & _
                           "[svid]" & vbLf & "address = 5" & vbLf & "0x00 = 0x12" & vbLf & "map 0x0123 = 0xA5" & vbLf & _
-                          "[svid]" & vbLf & "address = 0xA" & vbLf & "[avs]" & vbLf & "rail = 1" & vbLf & "0x0 = 0x0384" & vbLf)
+                          "[svid]" & vbLf & "address = 0xA" & vbLf & "[avs]" & vbLf & "rail = 1" & vbLf & "0x0 = 0x0384" & vbLf & _
+                          "[svi2]" & vbLf & "vdd_current = 25" & vbLf & "vddnb_current = 50" & vbLf)
         Environment.SetEnvironmentVariable(EmulatedAdapter.EnvironmentVariable, ini)
         UsbCommandModule.InitializeUsbTimer()
         Dim until As Date = Now.AddSeconds(15)
@@ -173,6 +174,51 @@ Public Class SvidTests
         Dim reply As ListViewItem = frm.lvwReceive.Items(0)
         Assert.Equal("Write", reply.SubItems(1).Text)
         Assert.Equal("0x34", reply.SubItems(3).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Svi3FrameToAnAbsentAddressGetsNoAnswer()
+        Connect("svidbl1")
+        Dim frm As New frmLanletraSvi3Emulator
+        frm.Show()
+        frm.btnAdd.PerformClick()
+        frm.radCmdRead.Checked = True
+        frm.nudAddress.Value = 9
+        frm.nudRegister.Value = &H31
+        frm.btnAdd.PerformClick()   ' Save
+        frm.btnSend.PerformClick()
+
+        ' SVI3 0, address 1001, Read (011) begins as an SVID frame to the regulator at 5 would; no regulator
+        ' is at SVI3 address 9, so the frame has no answer (FF).
+        Assert.Equal("0xFF", frm.lvwReceive.Items(0).SubItems(3).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Svi2TelemetryShowsTheVoltagesOfTheVidsSent()
+        Connect("svidbl1")
+        Dim frm As New LanletraSvi2Emulator
+        frm.Show()
+        frm.chkS2QkVDD.Checked = True
+        frm.chkS2QkVDDNB.Checked = True
+        frm.txtS2QkVid.Text = "58"   ' 1.000 V to both
+        frm.btnLanletraSVI2.PerformClick()
+        frm.chkS2QkVDD.Checked = False
+        frm.txtS2QkVid.Text = "18"   ' 1.400 V to VDDNB
+        frm.btnLanletraSVI2.PerformClick()
+        frm.chkS2Tfn.Checked = True
+
+        ' the telemetry is read every 11th tick of its 500 ms timer
+        Dim until As Date = Now.AddSeconds(15)
+        While frm.lblS2VddnbI.Text <> "50.0 %" And Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.Equal("1.000 V", frm.lblS2VddV.Text)
+        Assert.Equal("25.0 %", frm.lblS2VddI.Text)
+        Assert.Equal("1.400 V", frm.lblS2VddnbV.Text)
+        Assert.Equal("50.0 %", frm.lblS2VddnbI.Text)
         frm.Close()
     End Sub
 
