@@ -233,8 +233,8 @@ Partial Public Class MainForm
             .CheckFileExists = False
 
             If recentlyLoadedHexFile <> "" Then
-                ' recentlyLoadedHexFile must contain at least one backslash, for the same
-                ' Substring reason as the design path.
+                ' recentlyLoadedHexFile must contain at least one backslash. With none, LastIndexOf
+                ' returns -1 and Substring(0, -1) throws.
                 .InitialDirectory = recentlyLoadedHexFile.Substring(0, recentlyLoadedHexFile.LastIndexOf("\"))
                 .FileName = recentlyLoadedHexFile.Substring(recentlyLoadedHexFile.LastIndexOf("\") + 1)
             End If

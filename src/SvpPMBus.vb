@@ -26,14 +26,12 @@ Public Class SvpPMBus
 
     Private Sub btnRunPMBusTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunPMBusTest.Click
         txtTestResults.Clear()
-        If cboPMBusCommands.SelectedIndex < 0 Then Exit Sub
         Dim family As String = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
         RunValidDataTest(UtilityModule.PMBusCommandTable(GlobalVariables.SelectedDeviceIndex)(cboPMBusCommands.SelectedIndex))
     End Sub
 
     Private Sub btnTestAllTests_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestAllTests.Click
         txtTestResults.Clear()
-        If cboPMBusCommands.Items.Count = 0 Then Exit Sub
         For Each command As GlobalVariables.stPMBusCommand In UtilityModule.PMBusCommandTable(GlobalVariables.SelectedDeviceIndex)
             RunValidDataTest(command)
         Next
@@ -99,12 +97,12 @@ Public Class SvpPMBus
                         Log("write successful : write data" & BitConverter.ToString(data) & " status = " & status.ToString())
                     End If
 
-                    ' The &HFF entry takes the all-call path. With PAGE at &HFF it writes the test
-                    ' VOUT_MODE value to every page and does no read-back of its own.
+                    ' The &HFF entry takes the all-call path. It writes the test VOUT_MODE value
+                    ' through page 0 and does no read-back of its own.
                     If data(0) = allCallAddress Then
                         'Failure is expected
                         allCallTestData(0) = CONST_VOUT_MODE_TEST
-                        status = UsbCommandModule.i2cWriteReg(GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(loopIndex).PMBusAddress, &H20, allCallTestData(0))
+                        status = UsbCommandModule.pmbWriteFast(GlobalVariables.SelectedDeviceIndex, 0, &H20, allCallTestData)
                     Else
                         'perform read test -- this is expected to pass
                         data_read = UsbCommandModule.pmbReadFast(GlobalVariables.SelectedDeviceIndex, CInt(data(0)), command.Code, 1)

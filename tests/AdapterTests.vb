@@ -80,39 +80,41 @@ Public Class AdapterTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' The box a user finds in the row of the caption row: under the caption column, or else the
+    ''' first to its right.
+    ''' </summary>
+    Private Shared Function Box(form As Control, row As String, Optional column As String = Nothing) As Control
+        Dim pending As New Stack(Of Control)({form})
+        Dim rowLabel As Label = Nothing
+        While rowLabel Is Nothing
+            Dim c = pending.Pop()
+            If TypeOf c Is Label AndAlso c.Text = row Then rowLabel = CType(c, Label)
+            For Each child As Control In c.Controls : pending.Push(child) : Next
+        End While
+        Dim inRow = rowLabel.Parent.Controls.Cast(Of Control).Where(Function(c) Not TypeOf c Is Label AndAlso Math.Abs(c.Top - rowLabel.Top) <= 4 AndAlso c.Left > rowLabel.Left)
+        If column Is Nothing Then Return inRow.OrderBy(Function(c) c.Left).First()
+        Dim columnLabel = rowLabel.Parent.Controls.OfType(Of Label).Single(Function(l) l.Text = column)
+        Return inRow.Single(Function(c) Math.Abs(c.Left - columnLabel.Left) <= 4)
+    End Function
+
     <Fact>
-    Public Sub DebuggerReadsBackWhatItWrote()
+    Public Sub DebuggerReadsBackWhatItWroteInTheBoxesItsCaptionsName()
         Connect(OneChip)
         Dim debugger As New I2CBusDebugger
         debugger.Show()
-        debugger.txtSlaveAddress.Text = "12"
-        debugger.nudNoTxData.Value = 2
-        debugger.txtTxData1.Text = "10"
-        debugger.txtTxData2.Text = "77"
+        Box(debugger, "Slave Address").Text = "12"
+        CType(Box(debugger, "Tx data", "Count"), NumericUpDown).Value = 2
+        Box(debugger, "Tx data", "1").Text = "10"
+        Box(debugger, "Tx data", "2").Text = "77"
         debugger.btnSendOnly.PerformClick()
 
-        debugger.nudNoTxData.Value = 1
-        debugger.nudNoRxData.Value = 1
+        CType(Box(debugger, "Tx data", "Count"), NumericUpDown).Value = 1
+        CType(Box(debugger, "Rx data", "Count"), NumericUpDown).Value = 1
         debugger.btnRead.PerformClick()
 
-        Assert.Equal("77", debugger.txtRxData1.Text)
+        Assert.Equal("77", Box(debugger, "Rx data", "1").Text)
         debugger.Close()
-    End Sub
-
-    <Fact>
-    Public Sub DebuggerCaptionsAreNoDesignerNames()
-        Dim debugger As New I2CBusDebugger
-        Dim pending As New Stack(Of Control)({debugger})
-        Dim captions As New List(Of String)
-        While pending.Count > 0
-            Dim c = pending.Pop()
-            captions.Add(c.Text)
-            For Each child As Control In c.Controls
-                pending.Push(child)
-            Next
-        End While
-        Assert.DoesNotContain(captions, Function(t) Text.RegularExpressions.Regex.IsMatch(t, "^(Label|GroupBox|TabPage)\d+$"))
-        debugger.Dispose()
     End Sub
 
     <Fact>

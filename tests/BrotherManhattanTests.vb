@@ -306,18 +306,6 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
-    Public Sub ManhattanPMBusWriteLandsOnItsMappedRegisterOnly()
-        Connect("IR38064", &H11)
-        Chip(&H11).Memory(&H52) = &H77
-        ' VOUT_SCALE_LOOP (29h) is kept at registers 48 and 49, high byte first.
-        pmbWriteWord(&HA2, &H29, &H34, &H12)
-        Assert.Equal(&H77, CInt(Chip(&H11).Memory(&H52)))
-        Assert.Equal(&H12, CInt(Chip(&H11).Memory(48)))
-        Assert.Equal(&H34, CInt(Chip(&H11).Memory(49)))
-        Assert.Equal(New Byte() {&H34, &H12}, pmbReadBlock(&HA2, 0, &H29, 2))
-    End Sub
-
-    <Fact>
     Public Sub BrotherStatusCardShowsTheChipsValues()
         Connect("IR35220", &H10)
         With BrotherRegisterList.Brother

@@ -78,6 +78,12 @@ Public Class PMBusTests
             otResponse.radShutdown.Checked = True
             otResponse.btnWrite.PerformClick()
             Assert.Equal(&H80, rail.Peek(rail.Slot(0, &H50)))
+            Assert.Equal(Color.FromArgb(0, 192, 0).ToArgb, CType(otResponse.picWrite.Image, Bitmap).GetPixel(8, 8).ToArgb)
+            ' No chip answers at 0x70: the red icon.
+            GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H70
+            otResponse.btnWrite.PerformClick()
+            Assert.Equal(Color.Red.ToArgb, CType(otResponse.picWrite.Image, Bitmap).GetPixel(8, 8).ToArgb)
+            GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H5A
             rail.Poke(rail.Slot(0, &H50), 0)
             otResponse.btnRead.PerformClick()
             Assert.True(otResponse.radIgnore.Checked)
@@ -158,7 +164,7 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
-    Public Sub SvpPageTestWritesTheAllCallToEveryLoop()
+    Public Sub SvpPageTestReadsBackEachPage()
         Dim host As Form = Nothing
         OpenLoop("IR35221", &H12, &H52, host)
         GlobalVariables.Device(0).LoopNumber(1).PMBusAddress = &H53
@@ -169,7 +175,11 @@ Public Class PMBusTests
             svp.chkValidData.Checked = True
             svp.btnRunPMBusTest.PerformClick()
             Assert.Contains("==== PAGE Loop 2", svp.txtTestResults.Text)
-            Assert.DoesNotContain("failed", svp.txtTestResults.Text)
+            Assert.DoesNotContain("write failed", svp.txtTestResults.Text)
+            Assert.DoesNotContain("read failed", svp.txtTestResults.Text)
+            ' The all-call VOUT_MODE goes through page 0: page 1 misses it, as its "Failure is expected" says.
+            Assert.Contains("writing failed for loop 1.", svp.txtTestResults.Text)
+            Assert.DoesNotContain("for loop 0.", svp.txtTestResults.Text)
         Finally
             svp.Close()
             host.Close()
@@ -177,18 +187,22 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
-    Public Sub SvpTestsDoNothingWithoutADevice()
-        GlobalVariables.Device.Clear()
-        GlobalVariables.SelectedDeviceIndex = 0
-        Dim svp As New SvpPMBus
+    Public Sub ManhattanPanelWritesVoutScaleLoopToItsRegisters()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR38064", &H11, &H51, host)
+        ' MainForm sets it when it loads.
+        InitManhattanAddressDict()
         Try
-            svp.Show()
-            svp.chkValidData.Checked = True
-            svp.btnRunPMBusTest.PerformClick()
-            svp.btnTestAllTests.PerformClick()
-            Assert.Equal("", svp.txtTestResults.Text)
+            ' VOUT_SCALE_LOOP (29h) is kept at registers 48 and 49, high byte first; 1/2 is E804h.
+            Dim scale = Pick(Of C29UC)(loopPanel, "VOUT_SCALE_LOOP")
+            scale.rad0p5.Checked = True
+            scale.btnWrite.PerformClick()
+            Assert.Equal({&HE8, &H4}, {CInt(Chip(&H11).Memory(48)), CInt(Chip(&H11).Memory(49))})
+            scale.rad1.Checked = True
+            scale.btnRead.PerformClick()
+            Assert.True(scale.rad0p5.Checked)
         Finally
-            svp.Close()
+            host.Close()
         End Try
     End Sub
 

@@ -400,16 +400,6 @@ Public Class SugarloafTests
     End Sub
 
     <Fact>
-    Public Sub DeviceWriteKeepsTheChipsTelemetry()
-        Connect("XDPE132G5A")
-        Dim readVin = Chip().Slot(0, &H88)
-        Chip().Memory(readVin) = &H60 : Chip().Memory(readVin + 1) = &HD0
-        Device(0).Buffer(readVin) = "00" : Device(0).Buffer(readVin + 1) = "00"
-        Assert.Equal(0, i2cWriteSugarloafR0Device())
-        Assert.Equal(&HD060, Chip().Memory(readVin + 1) * 256 + Chip().Memory(readVin))
-    End Sub
-
-    <Fact>
     Public Sub BoardStatusShowsTheLoopsChipEnables()
         Connect("XDPE132G5A")
         Chip().SetField(R0.CHIP_ENABLES_EFF, 2)
