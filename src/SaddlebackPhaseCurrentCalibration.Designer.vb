@@ -120,6 +120,7 @@ Partial Class SaddlebackPhaseCurrentCalibration
         '
         'mnuTuneTargetLoop2
         '
+        Me.mnuTuneTargetLoop2.Enabled = False
         Me.mnuTuneTargetLoop2.Name = "mnuTuneTargetLoop2"
         Me.mnuTuneTargetLoop2.Size = New System.Drawing.Size(110, 22)
         Me.mnuTuneTargetLoop2.Text = "Loop 2"

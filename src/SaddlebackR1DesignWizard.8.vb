@@ -112,7 +112,7 @@ Partial Public Class SaddlebackR1DesignWizard
         tabDesignWizard.SelectedIndex = TabIndex_DesignInput
     End Sub
 
-    ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills (Cout's banks are not told apart in their sum).</summary>
+    ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills; Cout (the banks' sum) comes back in the first bank, in 50 uF units.</summary>
     Private Sub LoadLoopInputs(loopIndex As Integer, vout As NumericUpDown, scale1 As RadioButton, scale0p5 As RadioButton, droop As NumericUpDown, fsw As NumericUpDown, ioutMax As NumericUpDown, ocResponse As ComboBox, inductance As NumericUpDown)
         SetValue(vout, DecodeLinear16Value(loopIndex, &H21))
         If DecodeLinear11Value(loopIndex, &H29) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
@@ -123,6 +123,9 @@ Partial Public Class SaddlebackR1DesignWizard
             ocResponse.SelectedIndex = Array.IndexOf({&HC0, &HF0, &HF8}, GetBufferValue(If(loopIndex = LOOP_1, .L0_CMD_IOUT_OC_FAULT_RESPONSE, .L1_CMD_IOUT_OC_FAULT_RESPONSE)))
             Dim reciprocal As Integer = GetBufferValue(If(loopIndex = LOOP_1, .L0_INDUCTANCE_RECIPROCAL, .L1_INDUCTANCE_RECIPROCAL))
             If reciprocal <> 0 Then SetValue(inductance, 1024 * 20.833 / reciprocal)
+            SetValue(If(loopIndex = LOOP_1, nudL1Bank1Cap, nudL2Bank1Cap), 50)
+            SetValue(If(loopIndex = LOOP_1, nudL1Bank1Quantity, nudL2Bank1Quantity), GetBufferValue(If(loopIndex = LOOP_1, .L0_DVID_CAP_UP, .L1_DVID_CAP_UP)))
+            For Each quantity In If(loopIndex = LOOP_1, {nudl1Bank2Quantity, nudL1Bank3Quantity, nudL1Bank4Quantity}, {nudL2Bank2Quantity, nudL2Bank3Quantity, nudL2Bank4Quantity}) : quantity.Value = 0 : Next
         End With
     End Sub
 

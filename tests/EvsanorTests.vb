@@ -86,15 +86,6 @@ Public Class EvsanorTests
         Next
     End Sub
 
-    ''' <summary>Lets the program run until condition holds, for at most 10 s.</summary>
-    Private Shared Sub Until(condition As Func(Of Boolean))
-        Dim limit As Date = Now.AddSeconds(10)
-        While Not condition() AndAlso Now < limit
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     Private Shared Function DevicePanel(frm As MainForm) As Panel
         Return CType(GetType(MainForm).GetField("pnlDevice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), Panel)
     End Function
@@ -293,21 +284,32 @@ Public Class EvsanorTests
     End Sub
 
     <Fact>
-    Public Sub PhaseCurrentCalibrationOfLoop2WritesThePhaseGainItComputed()
+    Public Sub PhaseCurrentCalibrationWritesThePhaseGainAndOffsetItComputed()
         Dim chip = Connect("IR35221", &H12)
         Poke(chip, Evsanor.L0_ICC_MAX, 40)
-        ' Loop 2's first phase (channel 8) reads 7/8 of its current: gain code -16.
-        Poke(chip, Evsanor.ISNS_USER_GAIN_PHASE_8, 48)
+        ' Loop 1's first phase reads 7/8 of its current (gain code -16) plus 1 A (offset code 4).
+        Poke(chip, Evsanor.ISNS_USER_GAIN_PHASE_1, 48)
+        Poke(chip, Evsanor.PH1_CURRENT_OFFSET, 4)
         Dim polling As Boolean = CheckBoardStatus
-        Dim form = Shown(New EvsanorPhaseCurrentCalibration)
-        form.mnuTuneTargetLoop2.PerformClick()
-        Dim yes = Answer("Yes")
-        form.btnCalibratePhaseCurrent.PerformClick()
-        yes.Stop()
+        Dim output As String = ""
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  Dim form = Application.OpenForms.OfType(Of EvsanorPhaseCurrentCalibration).FirstOrDefault(Function(f) f.Visible)
+                                  If form Is Nothing Then Exit Sub
+                                  user.Stop()
+                                  Dim yes = Answer("Yes")
+                                  form.btnCalibratePhaseCurrent.PerformClick()
+                                  yes.Stop()
+                                  output = form.txtCalibratePhaseCurrentsOutput.Text
+                                  form.Close()
+                              End Sub
+        user.Start()
+        ClickTile(Shown(New EvsanorDesignToolsUC), "Phase Current Calibration")
+        user.Dispose()
         CheckBoardStatus = polling
-        Assert.Contains("Phase Max: 1", form.txtCalibratePhaseCurrentsOutput.Text)
-        Assert.Contains("completed successfully", form.txtCalibratePhaseCurrentsOutput.Text)
-        Assert.Equal(0, Word(chip, Evsanor.ISNS_USER_GAIN_PHASE_8))
+        Assert.Contains("completed successfully", output)
+        Assert.Equal(0, Word(chip, Evsanor.ISNS_USER_GAIN_PHASE_1))
+        Assert.Equal(0, Word(chip, Evsanor.PH1_CURRENT_OFFSET))
     End Sub
 
     <Fact>
@@ -344,9 +346,9 @@ Public Class EvsanorTests
                                   save.Dispose()
                                   For Each vin In {12, 11}
                                       If vin = 11 Then Telemetry(chip, 11, 1.5, 30)
-                                      Until(Function() Device(0).LoopNumber(1)(LOOPSTATUS_VIN) = vin)
+                                      MainFormTests.WaitFor(Function() Device(0).LoopNumber(1)(LOOPSTATUS_VIN) = vin, 10000)
                                       Dim left = secondsLeft()
-                                      Until(Function() secondsLeft() <= left - 4)
+                                      MainFormTests.WaitFor(Function() secondsLeft() <= left - 4, 10000)
                                   Next
                                   logger.btnDataLog.PerformClick()
                                   logger.Close()

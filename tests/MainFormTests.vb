@@ -55,7 +55,7 @@ Public Class MainFormTests
         Return CType(GetType(MainForm).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm), ToolStripItem).Available
     End Function
 
-    Private Shared Sub WaitFor(condition As Func(Of Boolean), Optional milliseconds As Integer = 5000)
+    Friend Shared Sub WaitFor(condition As Func(Of Boolean), Optional milliseconds As Integer = 5000)
         Dim watch = Diagnostics.Stopwatch.StartNew()
         While Not condition() AndAlso watch.ElapsedMilliseconds < milliseconds
             Application.DoEvents()

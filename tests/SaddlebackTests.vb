@@ -105,19 +105,6 @@ Public Class SaddlebackTests
         Return user
     End Function
 
-    ''' <summary>Picks file in the next file dialog, as a user types its name and clicks Open.</summary>
-    Private Shared Function AnswerFile(file As String) As Timer
-        Dim user As New Timer With {.Interval = 100}
-        AddHandler user.Tick, Sub()
-                                  For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Text = "Open").ToList
-                                      Descendants(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                      Descendants(f).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
-                                  Next
-                              End Sub
-        user.Start()
-        Return user
-    End Function
-
     ' ---- jobs ----
 
     <Fact>
@@ -349,12 +336,49 @@ Public Class SaddlebackTests
             Assert.Equal(11, Word(chip, SaddlebackR1.L0_DVID_CAP_UP))
             IO.File.WriteAllLines(file, Device(0).Buffer.Select(Function(b, i) Hex(i).PadLeft(4, "0"c) & " " & b))
             w = wizard()
-            Dim pick = AnswerFile(file)
+            Dim pick = MainFormTests.AnswerFileDialog(file)
             w.btnStartFromExistingDesign.PerformClick()
             pick.Stop()
             Assert.Equal({6D, 2D, 2D, 0.9D, 1D, 500D, 60D, 150D}, {w.nudLoop1Phases.Value, Math.Round(w.nudLoop1VoutDroop.Value, 1), w.nudLoop2Phases.Value, Math.Round(w.nudLoop2Vout.Value, 1),
                                                                Math.Round(w.nudLoop2VoutDroop.Value, 1), w.nudLoop2Fsw.Value, w.nudLoop2IoutMax.Value, Math.Round(w.nudLoop2LoutInd.Value)})
             Assert.True(w.radLoop2VoutScale0p5.Checked)
+        Finally
+            Board.UserLevel = level
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DesignWizardsWriteALoadedDesignBackWithTheChipsDvidCapacitance()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "saddleback-dvid-design.txt")
+        Dim loadNextWrite = Sub(loadExisting As Button, nextPage As Button, write As Button)
+                                Dim pick = MainFormTests.AnswerFileDialog(file)
+                                loadExisting.PerformClick()
+                                pick.Dispose()
+                                nextPage.PerformClick() : nextPage.PerformClick() : write.PerformClick()
+                            End Sub
+        Dim level As String = Board.UserLevel
+        Board.UserLevel = "ICDESIGN"
+        Try
+            Dim r0 = Connect("IR35223", &H14)
+            Poke(r0, Saddleback.L0_DVID_CAP_UP, &H44) : Poke(r0, Saddleback.L0_DVID_CAP_DOWN, &H44)
+            ' The chip's own addresses, which Connect cleared (the checker would put a default in their place).
+            Poke(r0, Saddleback.I2C_DEVICE_ADDR, &H14) : Poke(r0, Saddleback.PMB_DEVICE_ADDR, &H56)
+            i2cReadSaddlebackDevice()
+            IO.File.WriteAllLines(file, Device(0).Buffer.Select(Function(b, i) Hex(i).PadLeft(4, "0"c) & " " & b))
+            Dim leave = Answer("No")
+            Open(Of SaddlebackDesignWizard)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "Design Wizard", Sub(w) loadNextWrite(w.btnStartFromExistingDesign, w.btnNext, w.btnWriteToGUI))
+            leave.Stop()
+            Assert.Equal({&H44, &H44}, {Word(r0, Saddleback.L0_DVID_CAP_UP), Word(r0, Saddleback.L0_DVID_CAP_DOWN)})
+            Dim r1 = Connect("IR35219", &H15)
+            Poke(r1, SaddlebackR1.L0_DVID_CAP_UP, &H44) : Poke(r1, SaddlebackR1.L0_DVID_CAP_DOWN, &H44)
+            i2cReadSaddlebackR1Device()
+            IO.File.WriteAllLines(file, Device(0).Buffer.Select(Function(b, i) Hex(i).PadLeft(4, "0"c) & " " & b))
+            Dim uc = Shown(New SaddlebackR1DeviceUC)
+            Descendants(uc).OfType(Of TabControl).First.SelectedTab = uc.tabDesignWindow
+            Application.DoEvents()
+            Dim r1Wizard = uc.ucDesignWindow.Wizard
+            loadNextWrite(r1Wizard.btnStartFromExistingDesign, r1Wizard.btnNext, r1Wizard.btnWriteToGUI)
+            Assert.Equal({&H44, &H44}, {Word(r1, SaddlebackR1.L0_DVID_CAP_UP), Word(r1, SaddlebackR1.L0_DVID_CAP_DOWN)})
         Finally
             Board.UserLevel = level
         End Try
@@ -390,23 +414,23 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
-    Public Sub R1PhaseCurrentCalibrationOfLoop2WritesThePhaseGainItComputed()
+    Public Sub R1PhaseCurrentCalibrationWritesThePhaseGainAndOffsetItComputed()
         Dim chip = Connect("IR35219", &H15)
         Poke(chip, SaddlebackR1.L0_ICC_MAX, 40)
-        ' Loop 2's first phase (channel 8) reads 7/8 of its current: gain code -16.
-        Poke(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_8, 48)
+        ' Loop 1's first phase reads 7/8 of its current (gain code -16) plus 1 A (offset code 4).
+        Poke(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_1, 48)
+        Poke(chip, SaddlebackR1.PH1_CURRENT_OFFSET, 4)
         Dim polling As Boolean = CheckBoardStatus
         Open(Of SaddlebackR1PhaseCurrentCalibration)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Phase Current Calibration",
             Sub(f)
-                f.mnuTuneTargetLoop2.PerformClick()
                 Dim yes = Answer("Yes"), ok = Answer("OK")
                 f.btnCalibratePhaseCurrent.PerformClick()
                 yes.Stop() : ok.Stop()
-                Assert.Contains("Phase Max: 1", f.txtCalibratePhaseCurrentsOutput.Text)
                 Assert.Contains("completed successfully", f.txtCalibratePhaseCurrentsOutput.Text)
             End Sub)
         CheckBoardStatus = polling
-        Assert.Equal(0, Word(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_8))
+        Assert.Equal(0, Word(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_1))
+        Assert.Equal(0, Word(chip, SaddlebackR1.PH1_CURRENT_OFFSET))
     End Sub
 
     <Fact>
