@@ -1,7 +1,8 @@
 ' Stands for: the USB-to-I2C adapter (its firmware, which answers the frames UsbCommandModule sends), the
 ' chips on its I2C bus and, on an SVID002, the voltage regulators on its SVID and AVS buses. Which chips and
 ' regulators there are comes from a plain settings file whose path is in the environment variable
-' BELBETIA_ADAPTER (sample: stubs/adapter.ini). Every reply is computed from the frame and that state.
+' BELBETIA_ADAPTER (sample: stubs/adapter.ini), which also gives the chips' values (registers and their loops'
+' PMBus commands, e.g. what they measure). Every reply is computed from the frame and that state.
 Option Strict Off
 Imports System.IO
 
@@ -39,6 +40,10 @@ Public Class EmulatedChip
     ''' <summary>The programmed MTP/OTP images, by section * 64 + image (sections 0 user, 1 CNFG/MFR,
     ''' 2 trim): the register memory as it was programmed.</summary>
     Public Images As New Dictionary(Of Integer, Byte())
+    ''' <summary>256-register chips: the commands kept at a register they share with other fields, by code,
+    ''' and the field of their name they own there (MFR_FCCM: fccm beside pmbus_address); a write changes
+    ''' that field only.</summary>
+    Public CommandFields As New Dictionary(Of Integer, stRegisterList)
 
     ''' <summary>The byte of register memory that holds field f (of at most 8 bits).</summary>
     Public Function FieldIndex(f As stRegisterList) As Integer
@@ -102,9 +107,10 @@ Public Class EmulatedChip
     ''' stores the image and marks it in its pointer, a load puts the image back.</summary>
     Public Sub Written(index As Integer)
         ' an address written to the chip's address field is where it answers from then on (0, the
-        ' general-call address, moves it nowhere)
+        ' general-call address, moves it nowhere); the field holds the first PMBus address, the
+        ' second stays where it is
         If I2cField.Name IsNot Nothing AndAlso index = FieldIndex(I2cField) AndAlso Field(I2cField) <> 0 Then I2cAddress = Field(I2cField)
-        If PMBusField.Name IsNot Nothing AndAlso index = FieldIndex(PMBusField) AndAlso Field(PMBusField) <> 0 Then PMBusAddresses = New List(Of Integer) From {Field(PMBusField)}
+        If PMBusField.Name IsNot Nothing AndAlso index = FieldIndex(PMBusField) AndAlso Field(PMBusField) <> 0 Then PMBusAddresses = {Field(PMBusField)}.Concat(PMBusAddresses.Skip(1)).ToList()
         If index <> CommandRegister Then Exit Sub
         Dim command = Memory(index)
         If WordRegisters Then
@@ -244,13 +250,15 @@ Public Class EmulatedAdapter
         End Get
     End Property
 
-    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip, each [svid]
+    ''' <summary>Reads "key = value" lines; [adapter] sets the adapter, each [chip] starts a chip (its values as
+    ''' "0xNNN = value" register and "pageN 0xCC = value" PMBus command lines), each [svid]
     ''' an SVID regulator (address = 0..15, port = 8 or 16, its map registers as "map 0xNNNN = value") and
     ''' each [avs] an AVS rail (rail = its select), their registers as "0xNN = value" lines.</summary>
     Public Shared Function Load(path As String) As EmulatedAdapter
         Dim adapter As New EmulatedAdapter
         Dim chip As EmulatedChip = Nothing
         Dim regulator As EmulatedRegulator = Nothing
+        Dim values As New List(Of Tuple(Of EmulatedChip, String, Integer))
         Dim section = ""
         For Each raw In File.ReadAllLines(path)
             Dim line = raw.Split("#"c, ";"c)(0).Trim()
@@ -290,6 +298,7 @@ Public Class EmulatedAdapter
                 If key.StartsWith("0x") Then regulator.Registers(Number(key)) = Number(value)
                 If key.StartsWith("map ") Then regulator.Map(Number(key.Substring(4))) = CByte(Number(value))
             ElseIf chip IsNot Nothing Then
+                If key.StartsWith("0x") OrElse key.StartsWith("page") Then values.Add(Tuple.Create(chip, key, Number(value)))
                 Select Case key
                     Case "name" : chip.Name = value
                     Case "i2c" : chip.I2cAddress = Number(value)
@@ -306,13 +315,15 @@ Public Class EmulatedAdapter
                 End Select
             End If
         Next
-        adapter.Chips.ForEach(AddressOf Seed)
+        adapter.Chips.ForEach(Sub(c) Seed(c, values.Where(Function(v) v.Item1 Is c)))
         Return adapter
     End Function
 
-    ''' <summary>Takes the chip's family from its product ID as the program does, and writes the addresses
-    ''' of the settings file into the family's address fields.</summary>
-    Private Shared Sub Seed(chip As EmulatedChip)
+    ''' <summary>Takes the chip's family from its product ID as the program does, and writes the values and
+    ''' then the addresses of the settings file into its memory: a register "0xNNN" (a word, low byte first,
+    ''' on 16-bit-register chips), the word of PMBus command CC of loop N "pageN 0xCC" (where the chip
+    ''' keeps it), the addresses into the family's address fields.</summary>
+    Private Shared Sub Seed(chip As EmulatedChip, values As IEnumerable(Of Tuple(Of EmulatedChip, String, Integer)))
         Dim part = IDtoPN(chip.ProductId, chip.Silicon)
         ' the silicon version refines the part as the program's scan does
         If part = "IR35221" AndAlso chip.Silicon = 1 Then part = "IR35221R1"
@@ -333,6 +344,18 @@ Public Class EmulatedAdapter
         chip.TrimPointer = ListField(list, "NVM_PTR_TRIM", "OTP_TRIM_PTR")
         chip.UserPointer = ListField(list, "NVM_PTR_USER_LSB", "OTP_USR_PTR")
         chip.UserHighPointer = ListField(list, "NVM_PTR_USER_MSB")
+        ' a command kept at a register it shares with other fields owns the field of its name (MFR_FCCM: fccm)
+        For Each c In PMBusCommandList.ManhattanPMBusCommand
+            Dim own = ListField(list, c.Command.Replace("MFR_", ""))
+            If chip.Mapped(c.Code) AndAlso own.Name IsNot Nothing AndAlso own.Length < 8 AndAlso ManhattanAddressDict(c.Code) = own.Address Then chip.CommandFields(c.Code) = own
+        Next
+        For Each v In values
+            Dim words = v.Item2.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+            For i = 0 To If(chip.WordRegisters OrElse words.Length > 1, 1, 0)
+                Dim index = If(words.Length > 1, chip.CommandIndex(Number(words(0).Substring(4)) And 1, Number(words(1)), i, 2), Number(words(0)) + i)
+                chip.Poke(index, CByte((v.Item3 >> (8 * i)) And &HFF))
+            Next
+        Next
         If chip.I2cField.Name IsNot Nothing AndAlso chip.I2cAddress >= 0 Then chip.SetField(chip.I2cField, chip.I2cAddress)
         If chip.PMBusField.Name IsNot Nothing AndAlso chip.PMBusAddresses.Count > 0 Then chip.SetField(chip.PMBusField, chip.PMBusAddresses(0))
     End Sub
@@ -504,7 +527,8 @@ Public Class EmulatedAdapter
         Dim first = If(IsMappedBlock(chip, data(0)), 2, 1)
         For i = first To data.Length - 1
             Dim index = chip.CommandIndex(loopIndex, data(0), i - first, data.Length - first)
-            chip.Poke(index, data(i))
+            Dim own As stRegisterList
+            If chip.CommandFields.TryGetValue(data(0), own) Then chip.SetField(own, data(i)) Else chip.Poke(index, data(i))
             If chip.Mapped(data(0)) Then chip.Written(index)
         Next
         Select Case data(0)

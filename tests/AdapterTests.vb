@@ -175,6 +175,44 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub RegisterMapWriteKeepsTheSecondPMBusAddressOnTheBus()
+        Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        UsbCommandModule.CheckBoardStatus = True
+        Dim main As New MainForm
+        main.Show()
+        Try
+            main.tsbPopulateDevice.PerformClick()
+            ' the board status poll marks the chip ready
+            Dim until = Now.AddSeconds(10)
+            While GlobalVariables.Device(0).i2cOK <> 2 AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+            main.trvDeviceMgr.SelectedNode = main.trvDeviceMgr.Nodes("Board").Nodes(0)
+            Application.DoEvents()
+            Dim pending As New Stack(Of Control)({main})
+            Dim map As EvsanorRegisterMapUC = Nothing
+            While map Is Nothing AndAlso pending.Count > 0
+                Dim c = pending.Pop()
+                map = TryCast(c, EvsanorRegisterMapUC)
+                For Each child As Control In c.Controls
+                    pending.Push(child)
+                Next
+            End While
+            map.btnWrite.PerformClick()
+
+            main.tsbI2CBus.PerformClick()
+            Dim bus = Application.OpenForms.OfType(Of i2cBusForm)().Single()
+            bus.btnScan.PerformClick()
+            Assert.Equal({"0x12", "0x52", "0x53"}, bus.lstAddress.Items.Cast(Of String)().ToArray())
+            bus.Close()
+        Finally
+            main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AbsentAddressTakesTheNackPath()
         Connect(OneChip)
         SelectDevice("IR35221", &H13)

@@ -306,6 +306,48 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
+    Public Sub ManhattanDesignWizardMovesTheChipToTheNewAddresses()
+        Connect("IR38064", &H11)
+        Device.Clear() : TotalDevice = 0 : Board = New BoardClass()
+        DoNotShowScanOptionAgain = True
+        CheckBoardStatus = True
+        ' the wizard renames the nodes of the program's main window
+        Dim frm = Global.BelbeTia.My.MyProject.Forms.MainForm
+        frm.Show()
+        Try
+            frm.tsbPopulateDevice.PerformClick()
+            WaitFor(Function() Device.All(Function(d) d.i2cOK = 2))
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes(0).Nodes(Device.FindIndex(Function(d) d.PartNumber = "IR38064"))
+            Application.DoEvents()
+            Dim user As New Timer With {.Interval = 50}
+            AddHandler user.Tick, Sub()
+                                      Dim wizard = Application.OpenForms.OfType(Of ManhattanDesignWizardOld).FirstOrDefault(Function(f) f.Visible)
+                                      If wizard Is Nothing Then Exit Sub
+                                      user.Stop()
+                                      Dim inputs = Descendants(wizard).OfType(Of UserInputs).First
+                                      inputs.txtVin.Text = "12.5" : inputs.txtVout.Text = "1.2" : inputs.txtIout.Text = "10"
+                                      wizard.btnNext.PerformClick()
+                                      Dim setup = Descendants(wizard).OfType(Of UserSetup).First
+                                      setup.txtFsw.Text = "600" : setup.txtPMBusAddress.Text = "62" : setup.txtI2CAddress.Text = "21"
+                                      wizard.btnNext.PerformClick()
+                                      wizard.btnNext.PerformClick()
+                                  End Sub
+            user.Start()
+            Dim tools = TabControlOf(Of ManhattanDesignToolsUC)(Descendants(frm).OfType(Of ManhattanDeviceUC).First, "tabDesignTools")
+            Dim tile = tools.Controls.OfType(Of PictureBox).First(Function(p) p.Controls.OfType(Of Label).First.Text = "Design Wizard")
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tile, {EventArgs.Empty})
+            user.Dispose()
+            Assert.Same(Chip(&H21), Chip(&H62))
+
+            frm.tsbPopulateDevice.PerformClick()
+            Dim found = Device.First(Function(d) d.PartNumber = "IR38064")
+            Assert.Equal({&H21, &H62}, {CInt(found.i2cAddress), CInt(found.LoopNumber(0).PMBusAddress)})
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ManhattanPMBusWriteLandsOnItsMappedRegisterOnly()
         Connect("IR38064", &H11)
         Chip(&H11).Memory(&H52) = &H77

@@ -310,6 +310,26 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub StatusCardShowsWhatTheAdapterFileSaysTheChipMeasures()
+        ' READ_VIN 12 V, READ_VOUT 1 V, READ_IOUT 5 A (LINEAR11, exponent -2), READ_TEMPERATURE_1 40 C
+        Dim file = Path.Combine(Path.GetTempPath(), "MainFormTests-telemetry.ini")
+        IO.File.WriteAllText(file, IO.File.ReadAllText(AdapterFile()) & "page0 0x88 = 0xF030" & vbLf & "page0 0x8B = 0x0100" & vbLf &
+                             "page0 0x8C = 0xF014" & vbLf & "page0 0x8D = 0x0028" & vbLf)
+        Dim frm = OpenMainForm(file)
+        Try
+            GlobalVariables.DoNotShowScanOptionAgain = True
+            UsbCommandModule.CheckBoardStatus = True
+            frm.tsbPopulateDevice.PerformClick()
+            Dim card = Function() GlobalVariables.DeviceStatus(0).LoopStatus(0)
+            WaitFor(Function() card().lblTemp.Text = "40 C")
+            Assert.Equal("12.0 V|1.000 V|5.0 A|40 C", String.Join("|", card().lblVin.Text, card().lblVout.Text, card().lblIout.Text, card().lblTemp.Text))
+        Finally
+            frm.Close()
+            Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClearFaultsClearsTheFaultOfA256RegisterChip()
         Dim frm = OpenMainForm(AdapterFile())
         Try
