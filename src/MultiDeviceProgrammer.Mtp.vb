@@ -57,34 +57,42 @@ Partial Public Class MultiDeviceProgrammer
     End Function
 
     ''' <summary>
-    ''' Writes one byte register (Manhattan) from Device(index).Buffer.
+    ''' Writes one byte register (Manhattan) from Device(index).Buffer; bytes = 2 the word at address
+    ''' (Brother), low byte first, as i2cWriteWord does.
     ''' </summary>
-    Private Function DeviceWriteRegister(ByVal index As Integer, ByVal address As Integer) As Integer
-        UsbIOBuffer(0) = 5
+    Private Function DeviceWriteRegister(ByVal index As Integer, ByVal address As Integer, Optional ByVal bytes As Integer = 1) As Integer
+        UsbIOBuffer(0) = 4 + bytes
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 3
         UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = 2
+        UsbIOBuffer(4) = 1 + bytes
         UsbIOBuffer(5) = address
-        UsbIOBuffer(6) = CByte("&H" & Device(index).Buffer(address))
-        UsbTxRequest(7, 1, 5)
+        For i As Integer = 0 To bytes - 1
+            UsbIOBuffer(6 + i) = CByte("&H" & Device(index).Buffer(address + i))
+        Next
+        UsbTxRequest(6 + bytes, 1, 5)
         If UsbIOBuffer(0) >= 1 Then UsbError = -2
         Return UsbError
     End Function
 
     ''' <summary>
-    ''' Reads one byte register (Manhattan) into Device(index).Buffer.
+    ''' Reads one byte register (Manhattan) into Device(index).Buffer; bytes = 2 the word at address
+    ''' (Brother), as i2cReadWord does.
     ''' </summary>
-    Private Function DeviceReadRegister(ByVal index As Integer, ByVal address As Integer) As Integer
+    Private Function DeviceReadRegister(ByVal index As Integer, ByVal address As Integer, Optional ByVal bytes As Integer = 1) As Integer
         UsbIOBuffer(0) = 5
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 5
         UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = 1
+        UsbIOBuffer(4) = bytes
         UsbIOBuffer(5) = 1
         UsbIOBuffer(6) = address
-        UsbTxRequest(7, 2, 5)
-        If UsbError = 0 Then Device(index).Buffer(address) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
+        UsbTxRequest(7, bytes + 1, 5)
+        If UsbError = 0 Then
+            For i As Integer = 0 To bytes - 1
+                Device(index).Buffer(address + i) = Hex(UsbIOBuffer(1 + i)).PadLeft(2, "0")
+            Next
+        End If
         If UsbIOBuffer(0) >= 1 Then UsbError = -2
         Return UsbError
     End Function
@@ -96,7 +104,7 @@ Partial Public Class MultiDeviceProgrammer
     ''' </summary>
     Private Function DevicePmbWriteWord(ByVal index As Integer, ByVal address As Integer) As Integer
         address = address - address Mod 2
-        If Device(index).Family = "Brother" Then Return DeviceI2cWriteWord(index, address)
+        If Device(index).Family = "Brother" Then Return DeviceWriteRegister(index, address, 2)
         UsbIOBuffer(0) = 9
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 3
@@ -119,7 +127,7 @@ Partial Public Class MultiDeviceProgrammer
     ''' </summary>
     Private Function DevicePmbReadWord(ByVal index As Integer, ByVal address As Integer) As Integer
         address = address - address Mod 2
-        If Device(index).Family = "Brother" Then Return DeviceI2cReadWord(index, address)
+        If Device(index).Family = "Brother" Then Return DeviceReadRegister(index, address, 2)
         UsbIOBuffer(0) = 7
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 5
@@ -130,45 +138,6 @@ Partial Public Class MultiDeviceProgrammer
         UsbIOBuffer(7) = address Mod 256
         UsbIOBuffer(8) = address \ 256
         UsbTxRequest(9, 3, 5)
-        If UsbIOBuffer(0) >= 1 Then UsbError = -2
-        If UsbError = 0 Then
-            Device(index).Buffer(address) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
-            Device(index).Buffer(address + 1) = Hex(UsbIOBuffer(2)).PadLeft(2, "0")
-        End If
-        Return UsbError
-    End Function
-
-    ''' <summary>
-    ''' Writes the register word at an even address of a 256-register chip (Brother) through its
-    ''' I2C address, low byte first, as i2cWriteWord does.
-    ''' </summary>
-    Private Function DeviceI2cWriteWord(ByVal index As Integer, ByVal address As Integer) As Integer
-        UsbIOBuffer(0) = 6
-        UsbIOBuffer(1) = 0
-        UsbIOBuffer(2) = 3
-        UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = 3
-        UsbIOBuffer(5) = address
-        UsbIOBuffer(6) = CByte("&H" & Device(index).Buffer(address))
-        UsbIOBuffer(7) = CByte("&H" & Device(index).Buffer(address + 1))
-        UsbTxRequest(8, 1, 5)
-        If UsbIOBuffer(0) >= 1 Then UsbError = -2
-        Return UsbError
-    End Function
-
-    ''' <summary>
-    ''' Reads the register word at an even address of a 256-register chip (Brother) into
-    ''' Device(index).Buffer through its I2C address, as i2cReadWord does.
-    ''' </summary>
-    Private Function DeviceI2cReadWord(ByVal index As Integer, ByVal address As Integer) As Integer
-        UsbIOBuffer(0) = 5
-        UsbIOBuffer(1) = 0
-        UsbIOBuffer(2) = 5
-        UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = 2
-        UsbIOBuffer(5) = 1
-        UsbIOBuffer(6) = address
-        UsbTxRequest(7, 3, 5)
         If UsbIOBuffer(0) >= 1 Then UsbError = -2
         If UsbError = 0 Then
             Device(index).Buffer(address) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
