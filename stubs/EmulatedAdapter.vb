@@ -684,7 +684,7 @@ Public Class EmulatedAdapter
                 If f(4) = 10 AndAlso f(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
                 If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
                 If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded Then RunSvi2Frames()
-                If f(4) = 10 AndAlso f(5) = 2 AndAlso Svi2 IsNot Nothing Then Svi2Telemetry()
+                If f(4) = 10 AndAlso f(5) = 2 Then Svi2Telemetry()
             Case &H12
                 Reply({FpgaRegisters(f(4))})
             Case &H13
@@ -757,9 +757,14 @@ Public Class EmulatedAdapter
 
     ''' <summary>The SVI2 telemetry, read as the next Rx data: VDD in bytes 0-2, VDDNB in 3-5, each its current
     ''' (in 256ths), then its voltage as 9 bits (1 and the VID; inverted, 6.25 mV steps plus 7) and the rail's
-    ''' code (VDD 00, VDDNB 01) in bits 3-2 of the third byte.</summary>
+    ''' code (VDD 00, VDDNB 01) in bits 3-2 of the third byte. With no SVI2 regulator the line is idle: the
+    ''' read gives FF bytes.</summary>
     Private Sub Svi2Telemetry()
         svidRead = 0
+        If Svi2 Is Nothing Then
+            For i = 0 To 63 : SvidReplies(i) = &HFF : Next
+            Exit Sub
+        End If
         For r = 0 To 1
             Dim level = 256 + Svi2.Registers(r)
             SvidReplies(r * 3) = CByte(Math.Min(255, Svi2.Registers(2 + r) * 256 \ 100))

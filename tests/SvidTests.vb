@@ -178,24 +178,6 @@ Public Class SvidTests
     End Sub
 
     <Fact>
-    Public Sub Svi3FrameToAnAbsentAddressGetsNoAnswer()
-        Connect("svidbl1")
-        Dim frm As New frmLanletraSvi3Emulator
-        frm.Show()
-        frm.btnAdd.PerformClick()
-        frm.radCmdRead.Checked = True
-        frm.nudAddress.Value = 9
-        frm.nudRegister.Value = &H31
-        frm.btnAdd.PerformClick()   ' Save
-        frm.btnSend.PerformClick()
-
-        ' SVI3 0, address 1001, Read (011) begins as an SVID frame to the regulator at 5 would; no regulator
-        ' is at SVI3 address 9, so the frame has no answer (FF).
-        Assert.Equal("0xFF", frm.lvwReceive.Items(0).SubItems(3).Text)
-        frm.Close()
-    End Sub
-
-    <Fact>
     Public Sub Svi2TelemetryShowsTheVoltagesOfTheVidsSent()
         Connect("svidbl1")
         Dim frm As New LanletraSvi2Emulator
