@@ -42,7 +42,7 @@ Public Class EmulatedChip
     Public Images As New Dictionary(Of Integer, Byte())
     ''' <summary>256-register chips: the commands kept at a register they share with other fields, by code,
     ''' and the field of their name they own there (MFR_FCCM: fccm beside pmbus_address); a write changes
-    ''' that field only.</summary>
+    ''' that field only, a read returns it.</summary>
     Public CommandFields As New Dictionary(Of Integer, stRegisterList)
 
     ''' <summary>The byte of register memory that holds field f (of at most 8 bits).</summary>
@@ -601,8 +601,9 @@ Public Class EmulatedAdapter
             Case Else
                 Dim first = If(IsMappedBlock(chip, command), 1, 0)
                 If first = 1 Then result(0) = CByte(count - 1)
+                Dim own As stRegisterList
                 For i = first To count - 1
-                    result(i) = chip.Peek(chip.CommandIndex(loopIndex, command, i - first, count - first))
+                    If chip.CommandFields.TryGetValue(command, own) Then result(i) = CByte(chip.Field(own)) Else result(i) = chip.Peek(chip.CommandIndex(loopIndex, command, i - first, count - first))
                 Next
         End Select
         Return result

@@ -207,6 +207,36 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub ManhattanFccmPanelReadsTheModeItWrote()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR38064", &H11, &H51, host)
+        InitManhattanAddressDict()
+        Dim rail = Chip(&H51)
+        ' MFR_FCCM (D9h) is the fccm bit of register 20h; OpenLoop cleared the PMBus address the chip starts with beside it.
+        rail.SetField(rail.PMBusField, &H51)
+        Try
+            ' MFR_FCCM is not among the basic commands.
+            loopPanel.radAllCommands.Checked = True
+            Dim panel = Pick(Of CD9UC)(loopPanel, "MFR_FCCM")
+            panel.radAOT.Checked = True
+            panel.btnWrite.PerformClick()
+            panel.radFCCM.Checked = True
+            panel.btnRead.PerformClick()
+            Assert.True(panel.radAOT.Checked)
+            Assert.False(panel.radFCCM.Checked)
+            panel.radFCCM.Checked = True
+            panel.btnWrite.PerformClick()
+            panel.radAOT.Checked = True
+            panel.btnRead.PerformClick()
+            Assert.True(panel.radFCCM.Checked)
+            Assert.Equal(&H51, rail.Field(rail.PMBusField))
+        Finally
+            loopPanel.radBasicCommands.Checked = True
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FindsACommandInEachFamilyTable()
         Dim families = {"IR38064", "IR35221", "IR35223", "XDPE132G5A", "XDPE162C5"}
         GlobalVariables.Device.Clear()
