@@ -37,11 +37,15 @@ Partial Module UsbCommandModule
                 Else
                     If ManhattanAddressDict.ContainsKey(command) Then
                         address = ManhattanAddressDict(command)
-                        ' Manhattan words are cached high byte first: writeData(0) goes to address
-                        ' + 1 and writeData(1) goes to address. Commands that are not in the
-                        ' dictionary are not cached.
-                        Device(SelectedDeviceIndex).Buffer(address + 1) = Hex(writeData(0)).PadLeft(2, "0")
-                        Device(SelectedDeviceIndex).Buffer(address) = Hex(writeData(1)).PadLeft(2, "0")
+                        ' One byte is cached at address; a word is cached high byte first:
+                        ' writeData(0) goes to address + 1 and writeData(1) goes to address.
+                        ' Commands that are not in the dictionary are not cached.
+                        If writeData.Count = 1 Then
+                            Device(SelectedDeviceIndex).Buffer(address) = Hex(writeData(0)).PadLeft(2, "0")
+                        Else
+                            Device(SelectedDeviceIndex).Buffer(address + 1) = Hex(writeData(0)).PadLeft(2, "0")
+                            Device(SelectedDeviceIndex).Buffer(address) = Hex(writeData(1)).PadLeft(2, "0")
+                        End If
                     End If
                 End If
 

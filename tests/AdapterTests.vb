@@ -177,16 +177,31 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
-    Public Sub PMBusReadOfAManhattanChipGetsItsValue()
+    Public Sub DebuggerWriteProtectionOfAManhattanLoopListsItsCommands()
         Connect("[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
                 "[chip]" & vbLf & "i2c = 0x11" & vbLf & "pmbus = 0x51" & vbLf & "product_id = '4'" & vbLf & "registers = 256" & vbLf)
-        SelectDevice("IR38064", &H11)
-        GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H51
-        UsbCommandModule.InitManhattanAddressDict()
         Dim chip = EmulatedAdapter.Current.ChipAt(&H51)
         chip.Poke(chip.CommandIndex(0, &H1, 0, 1), &H80)     ' OPERATION: on
-
-        Assert.Equal(New Byte() {&H80}, UsbCommandModule.pmbRead(0, 0, &H1, 1))
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        UsbCommandModule.CheckBoardStatus = True
+        Dim main As New MainForm
+        main.Show()
+        main.tsbPopulateDevice.PerformClick()
+        MainFormTests.WaitFor(Function() GlobalVariables.Device(0).i2cOK = 2)
+        main.trvDeviceMgr.SelectedNode = main.trvDeviceMgr.Nodes("Board").Nodes(0).Nodes(0)    ' the loop
+        main.tsbI2cDebugger.PerformClick()
+        Dim debugger = Application.OpenForms.OfType(Of I2CBusDebugger)().Single()
+        Try
+            debugger.TabControl1.SelectedTab = debugger.TabPage3    ' Debug
+            debugger.btnWriteProtection.PerformClick()
+            Dim rows = debugger.txtDebug.Lines.Where(Function(l) l <> "").ToArray()
+            Assert.Contains(rows, Function(r) r.StartsWith("0x80,0x01,0,0x80,"))    ' WRITE_PROTECT 0x80, OPERATION, loop 0, as read
+            Assert.StartsWith("0x00,", rows.Last)
+        Finally
+            debugger.Close()
+            main.Close()
+            GlobalVariables.ActivePanel = ""    ' else the USB timer goes on reading the loop after the next test clears the board
+        End Try
     End Sub
 
     <Fact>
