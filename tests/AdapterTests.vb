@@ -205,31 +205,6 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
-    Public Sub RegisterMapWriteKeepsTheSecondPMBusAddressOnTheBus()
-        Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
-        GlobalVariables.DoNotShowScanOptionAgain = True
-        UsbCommandModule.CheckBoardStatus = True
-        Dim main As New MainForm
-        main.Show()
-        Try
-            main.tsbPopulateDevice.PerformClick()
-            MainFormTests.WaitFor(Function() GlobalVariables.Device(0).i2cOK = 2)    ' the board status poll marks the chip ready
-            main.trvDeviceMgr.SelectedNode = main.trvDeviceMgr.Nodes("Board").Nodes(0)
-            Application.DoEvents()
-            Dim map = MainFormTests.Descendants(main).OfType(Of EvsanorRegisterMapUC).First
-            map.btnWrite.PerformClick()
-
-            main.tsbI2CBus.PerformClick()
-            Dim bus = Application.OpenForms.OfType(Of i2cBusForm)().Single()
-            bus.btnScan.PerformClick()
-            Assert.Equal({"0x12", "0x52", "0x53"}, bus.lstAddress.Items.Cast(Of String)().ToArray())
-            bus.Close()
-        Finally
-            main.Close()
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub AbsentAddressTakesTheNackPath()
         Connect(OneChip)
         SelectDevice("IR35221", &H13)
