@@ -151,6 +151,7 @@ Public Class AdapterTests
         main.Show()
         main.tsbPopulateDevice.PerformClick()
         GlobalVariables.SelectedDeviceIndex = 0
+        MainFormTests.Login(main, "MOUNTAIN")
         main.tsbI2cDebugger.PerformClick()
         Dim debugger = Application.OpenForms.OfType(Of I2CBusDebugger)().Single()
         Dim closer As New Timer With {.Interval = 50}
@@ -189,6 +190,7 @@ Public Class AdapterTests
         main.tsbPopulateDevice.PerformClick()
         MainFormTests.WaitFor(Function() GlobalVariables.Device(0).i2cOK = 2)
         main.trvDeviceMgr.SelectedNode = main.trvDeviceMgr.Nodes("Board").Nodes(0).Nodes(0)    ' the loop
+        MainFormTests.Login(main, "MOUNTAIN")    ' the i2c menu shows from the FAE level up
         main.tsbI2cDebugger.PerformClick()
         Dim debugger = Application.OpenForms.OfType(Of I2CBusDebugger)().Single()
         Try

@@ -33,7 +33,7 @@ Public Class MainFormTests
     ''' <summary>
     ''' Clicks the IC Designer Login button and types the passcode into the login window it opens.
     ''' </summary>
-    Private Shared Sub Login(frm As MainForm, passcode As String)
+    Friend Shared Sub Login(frm As MainForm, passcode As String)
         Dim typer As New Timer With {.Interval = 50}
         AddHandler typer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
