@@ -63,12 +63,12 @@ Public Class BrotherI2CAddressing
 
                 'For writing  No Need ResultCode != 0 check because in previous case autoDetect() function will handle.
                 UpdateWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.I2C_Use_Addr_Offset, Bln2Int(chkUseExternalAddrOffset.Checked))
-                ' Result codes are summed, so any nonzero write result gives an error message;
-                ' only a total of exactly -1 shows the USB message.
-                ResultCode += i2cWriteWord(BrotherRegisterList.Brother.I2C_Use_Addr_Offset.Address)
+                ' Result codes are combined, so any nonzero write result gives an error message;
+                ' a -1 from any write shows the USB message.
+                ResultCode = CombineResult(ResultCode, i2cWriteWord(BrotherRegisterList.Brother.I2C_Use_Addr_Offset.Address))
 
                 UpdateWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.I2C_Device_Address, nudI2CAddress.Value)
-                ResultCode += i2cWriteWord(BrotherRegisterList.Brother.I2C_Device_Address.Address)
+                ResultCode = CombineResult(ResultCode, i2cWriteWord(BrotherRegisterList.Brother.I2C_Device_Address.Address))
 
                 If Device(SelectedDeviceIndex).i2cAddress <> 10 Then
                     ' Example: base 0x20 with pin value 3 gives 0x23.
@@ -97,6 +97,13 @@ Public Class BrotherI2CAddressing
 #End Region
 
 #Region " Private Control Helper Function(s) "
+
+    Private Function CombineResult(ByVal Current As Integer, ByVal NewCode As Integer) As Integer
+        If NewCode = (-1) OrElse Current = 0 Then
+            Return NewCode
+        End If
+        Return Current
+    End Function
 
     Private Sub chkUseExternalAddrOffset_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUseExternalAddrOffset.CheckedChanged
         Dim ResistorValue As Integer
