@@ -428,10 +428,11 @@ ShowUserLeft:
             flagR = ReadRegister(SelectedDeviceIndex, Brother.NVM_TRIM_LOADED)
             Dim flagTrimLoaded As Integer = GetWordRegisterValue(SelectedDeviceIndex, Brother.NVM_TRIM_LOADED)
             If (flagTrimLoaded <> 1) Then
-                ' The command is still issued after this; the caller reads continueProgramming and
+                ' No command is issued after this; the caller reads continueProgramming and
                 ' errorMessage only when the function returns False.
                 continueProgramming = False
                 errorMessage = "The Trim section has not been programmed. The programming process has been aborted."
+                Return False
             End If
 
             'Check the NVM USER LOADED flag
