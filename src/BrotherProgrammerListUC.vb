@@ -47,7 +47,11 @@ Public Class BrotherProgrammerListUC
                 End While
 
             Catch myError As Exception
-
+                MsgBox("The selected file is not a valid config file." & vbCrLf & myError.Message, vbOKOnly Or vbExclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                myOpenDialog.Dispose()
+                Return
             Finally
                 If myStreamReader IsNot Nothing Then myStreamReader.Close()
             End Try
