@@ -77,7 +77,7 @@ Public Class BrotherRegMapDecoder
             End While
 
         Catch ex As Exception
-
+            MessageBox.Show("Register scan stopped early; the register list is incomplete." & Environment.NewLine & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         ' mItemIndex becomes the last filled row, or -1 if none, so the loop below is skipped.
         mItemIndex -= 1
