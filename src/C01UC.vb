@@ -250,25 +250,25 @@ Public Class C01UC
             ' Each i2cWriteWord takes only an address, so its word is staged with
             ' UpdateWordRegisterValue just before; keep each pair together and in this order.
             getTrimLockStatus = UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_LOCK.Address)
-            getTrimLockStatus = UsbCommandModule.i2cReadWord(SugarloafR0RegisterList.SugarloafR0.TRIM_PASSWORD_CORRECT.Address)
+            getTrimLockStatus = getTrimLockStatus Or UsbCommandModule.i2cReadWord(SugarloafR0RegisterList.SugarloafR0.TRIM_PASSWORD_CORRECT.Address)
             ' The word is read back first so the check sees the value on the device. The password
             ' is sent only when it reports 0.
             If (UsbCommandModule.GetWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.TRIM_PASSWORD_CORRECT) = 0) Then
                 UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD, &HA55A)
-                getTrimLockStatus = UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
+                getTrimLockStatus = getTrimLockStatus Or UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
             End If
         End If
 
         ' For SugarloafR0 this write sits between the unlock and the relock, so trimming is left
         ' unlocked only for this one byte.
-        getTrimLockStatus = UsbCommandModule.pmbWriteByte(Address, 1, byteData)
+        getTrimLockStatus = getTrimLockStatus Or UsbCommandModule.pmbWriteByte(Address, 1, byteData)
 
         If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family = "SugarloafR0" Then
             ' Password Locking
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.TRIM_LOCK, 1)
-            getTrimLockStatus = UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_LOCK.Address)
+            getTrimLockStatus = getTrimLockStatus Or UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_LOCK.Address)
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD, 0)
-            getTrimLockStatus = UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
+            getTrimLockStatus = getTrimLockStatus Or UsbCommandModule.i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
         End If
 
 
