@@ -120,6 +120,7 @@ Public Class C02UC
         Dim Byte0PMBusAddress As Byte
         Dim OnOffConfigByteValue As Byte
         Dim iStatus As Integer
+        Dim iWriteStatus As Integer
 
         'Peripheral slave address
         Byte0PMBusAddress = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(GlobalVariables.SelectedLoopIndex).PMBusAddress * 2
@@ -155,6 +156,7 @@ Public Class C02UC
 
         'This write sends only one byte (ON_OFF_CONFIG command)
         iStatus = pmbWriteByte(Byte0PMBusAddress, &H2, OnOffConfigByteValue)
+        iWriteStatus = iStatus
 
         ' Puts the lock back and resets the password try after the write, whatever the write
         ' returned.
@@ -171,7 +173,7 @@ Public Class C02UC
         End If
 
         'Was the write successful?
-        If iStatus = 0 Then
+        If iStatus = 0 And iWriteStatus = 0 Then
             picWrite.Image = My.Resources.Ok
         Else
             picWrite.Image = My.Resources.Close
