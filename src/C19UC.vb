@@ -12,7 +12,7 @@ Public Class C19UC
     Public WriteOnly Property UpdateUC() As Byte()
         Set(ByVal bytData As Byte())
             ' Only the first byte is used, and an empty array throws. Bits decode as in
-            ' btnRead_Click, except that any nonzero speed field shows 400 KHz.
+            ' btnRead_Click.
             Dim strTemp As String = Byte2Bin(bytData(0))
             If strTemp.Substring(0, 1) = "1" Then
                 lblErrorChecking.Text = "Supported"
@@ -21,8 +21,12 @@ Public Class C19UC
             End If
             If strTemp.Substring(1, 2) = "00" Then
                 lblBusSpeed.Text = "100 KHz"
-            Else
+            ElseIf strTemp.Substring(1, 2) = "01" Then
                 lblBusSpeed.Text = "400 KHz"
+            ElseIf strTemp.Substring(1, 2) = "10" Then
+                lblBusSpeed.Text = "1 MHz"
+            Else
+                lblBusSpeed.Text = "Invalid value returned"
             End If
             If strTemp.Substring(3, 1) = "1" Then
                 lblSmbAlertPin.Text = "Yes"
