@@ -178,8 +178,8 @@ Public Class C21UC
 
         numLit = Bin2Hex(Int2Bin(Data, 16))
 
-        value(0) = CByte(numLit.Substring(0, 2))
-        value(1) = CByte(numLit.Substring(2, 2))
+        value(0) = Convert.ToByte(numLit.Substring(2, 2), 16)
+        value(1) = Convert.ToByte(numLit.Substring(0, 2), 16)
 
         Value2LinearDataFormat = value
 
