@@ -55,9 +55,9 @@ Public Class C22UC
 
             ' With exponent -8, -240 * 2^-8 = -0.9375 V.
             TrimVoltage = DispTrim * (2 ^ exponent)
-            ' Recomputed on every update because it depends on the exponent. For -8 it is 65535 /
-            ' 256 = 255.996.
-            nudVoutTrim.Maximum = (65535 * (2 ^ exponent))
+            ' Recomputed on every update because it depends on the exponent. For -8 it is 32767 /
+            ' 256 = 127.996.
+            nudVoutTrim.Maximum = (32767 * (2 ^ exponent))
 
             If TrimVoltage > nudVoutTrim.Maximum Then
                 SetValue(nudVoutTrim, nudVoutTrim.Maximum)
