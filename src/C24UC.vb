@@ -138,6 +138,10 @@ Public Class C24UC
         ' which is sent as 614: low byte 102, high byte 2. If expon is never set (another family,
         ' or loop index 4 and above), it stays 0 and the volts are sent unscaled.
         data = nudVoutMax.Value / (2 ^ expon)
+        If data < 0 Then
+            picWrite.Image = My.Resources.Close
+            Exit Sub
+        End If
 
         ' Sends the low byte first. A result of 0 means success.
         Dim result As Integer = pmbWriteWord(commandByte, commandCode, CLng(data) Mod 256, data \ 256)
