@@ -212,6 +212,8 @@ Public Class C25UC
         If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(GlobalVariables.SelectedLoopIndex).PMBusOK = 2 Then
 
             Select Case GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
+                Case "Manhattan"
+                    exponent = -8 'Manhattan is fixed at -8.
                 Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "Rangeley", "SugarloafR0", "SugarloafR1"
                     ' In PMBus 1.2, the exponent is only derived from VOUT_MODE. This is the exponent mode.
                     Dim index As Integer = CommandName2Index(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, "VOUT_MODE")
@@ -222,7 +224,7 @@ Public Class C25UC
 
             ' Get the margin high voltage percent above Vout.
             Select Case GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
-                Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "Rangeley", "SugarloafR0", "SugarloafR1"
+                Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "Manhattan", "Rangeley", "SugarloafR0", "SugarloafR1"
                     Dim index As Integer = CommandName2Index(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, "VOUT_COMMAND")
                     Dim buffer_index1 As Single = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(GlobalVariables.SelectedLoopIndex).PMBusReadBuffer(index, 1)
                     Dim buffer_index2 As Single = GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LoopNumber(GlobalVariables.SelectedLoopIndex).PMBusReadBuffer(index, 2)
