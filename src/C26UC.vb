@@ -197,14 +197,13 @@ Public Class C26UC
         ' The percent is recomputed only while PMBusOK is 2.
         If Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusOK = 2 Then
 
-            ' This local hides the exponent field. For Saddleback and SaddlebackR1 it stays 0, so
-            ' vout is the raw VOUT_COMMAND word. For Manhattan neither Select matches, so vout
+            ' This local hides the exponent field. For Manhattan neither Select matches, so vout
             ' stays 0 and the label shows "Vout = 0 V".
             Dim exponent As Single
             Dim vout As Single
 
             Select Case Device(SelectedDeviceIndex).Family
-                Case "Evsanor", "EvsanorR1", "SugarloafR0", "SugarloafR1", "Rangeley"
+                Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
 
                     Dim voutModeIndex As Integer = CommandName2Index(SelectedDeviceIndex, SelectedLoopIndex, "VOUT_MODE")
                     Dim bin As String = Byte2Bin(Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusReadBuffer(voutModeIndex, 1))
