@@ -26,15 +26,13 @@ Public Class C27UC
             Exp = BinaryString.Substring(0, 5)
             'Convert the linear format
             result = Sbin2Sng(Mant) * 2 ^ Sbin2Sng(Exp)
-            If result > nudTransitionRate.Maximum Then result = nudTransitionRate.Maximum
-            SetValue(nudTransitionRate, result)
             ' Only Manhattan takes its resolution from the exponent. An exponent outside the five
             ' cases leaves the resolution controls as they were.
             If Device(SelectedDeviceIndex).Family = "Manhattan" Then
                 Select Case Exp
                     Case "00000"
                         ' Checking a radio button runs rad1_CheckedChanged, which sets Maximum to
-                        ' 128 or 64. The assignments below must follow it to put back the device
+                        ' 128, 127.875 or 63.9375. The assignments below must follow it to put back the device
                         ' limit.
                         rad1.Checked = True
                         nudTransitionRate.Increment = 1
@@ -64,6 +62,8 @@ Public Class C27UC
                         nudTransitionRate.Maximum = 63.9375
                 End Select
             End If
+            If result > nudTransitionRate.Maximum Then result = nudTransitionRate.Maximum
+            SetValue(nudTransitionRate, result)
             ' The icons are cleared because this value did not come from a read or write on this
             ' panel.
             picRead.Image = Nothing
@@ -177,7 +177,7 @@ Public Class C27UC
             SetValue(nudTransitionRate, CSng(Math.Round(nudTransitionRate.Value)))
             nudTransitionRate.DecimalPlaces = 0
             nudTransitionRate.Increment = 1
-            ' These maxima of 128 or 64 differ from the per-exponent limits that UpdateUC and
+            ' The maxima of 128 here differ from the per-exponent limits that UpdateUC and
             ' btnRead set.
             nudTransitionRate.Maximum = 128
         ElseIf rad0p5.Checked = True Then
@@ -197,13 +197,13 @@ Public Class C27UC
             SetValue(nudTransitionRate, 0.125 * tempmant)
             nudTransitionRate.DecimalPlaces = 3
             nudTransitionRate.Increment = 0.125
-            nudTransitionRate.Maximum = 128
+            nudTransitionRate.Maximum = 127.875
         Else
             tempmant = Math.Round((nudTransitionRate.Value) / 0.0625)
             SetValue(nudTransitionRate, 0.0625 * tempmant)
             nudTransitionRate.DecimalPlaces = 4
             nudTransitionRate.Increment = 0.0625
-            nudTransitionRate.Maximum = 64
+            nudTransitionRate.Maximum = 63.9375
         End If
     End Sub
     ''' <summary>
@@ -229,6 +229,8 @@ Public Class C27UC
                 AppendRegularText(txtHelp, "   • Set the CML bit in the STATUS_BYTE, " & vbNewLine)
                 AppendRegularText(txtHelp, "   • Set the Invalid Or Unsupported Data Received bit in the STATUS_CML register " & vbNewLine)
                 AppendRegularText(txtHelp, "   • Notify the host by pulling down SAlert")
+                pnlResolution.Visible = True
+                rad1_CheckedChanged(Me, EventArgs.Empty)
             Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 AppendRegularText(txtHelp, "This command specifies the output slew rate during regulation. It does not apply to the initial voltage ramp from 0 volts (turning on, controlled by TON_RISE) or the ramp to 0 volts (turning off, controlled by TOFF_FALL).")
                 ' Hidden because btnWrite ignores the resolution buttons for these families.
