@@ -46,7 +46,7 @@ Public Class C28UC
             Select Case Device(SelectedDeviceIndex).Family
 
                 Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
-                    nudVoutDroop.SetValue(Sbin2Sng(Mantissa) * (2 ^ Sbin2Sng(Exponent)) * 0.01953125)
+                    nudVoutDroop.SetValue(Bin2Int(Mantissa, False) * (2 ^ Sbin2Sng(Exponent)) * 0.01953125)
 
                 Case "Manhattan"
                     nudVoutDroop.SetValue(Sbin2Sng(Mantissa) * (2 ^ Sbin2Sng(Exponent)))
@@ -124,7 +124,7 @@ Public Class C28UC
             Case "Manhattan"
                 AppendRegularText(txtHelp, "The VOUT_DROOP sets the loadline, in mV/A (mΩ) at which the output voltage decreases with output current for use with Adaptive Voltage Positioning requirements. The default value is 0 mΩ. Droop is limited to 180% of the loadline value in NVM. In example, if the Loadline is set to 1.2 mOhms, VOUT_DROOP can be set up to 2.16 mOhms."& vbCrLf & vbCrLf)
                 AppendRegularText(txtHelp, "This command has two data bytes formatted in the 11 Bit Linear Data format. Only a -7 exponent is supported.")
-                nudVoutDroop.Maximum = 16
+                nudVoutDroop.Maximum = 1023 / 128 '7.9921875
             Case "Evsanor", "EvsanorR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 AppendRegularText(txtHelp, "Sets the value for the Adaptive Voltage Positioning feature of Evsanor. Resolution is 5/256 mohms per bit. A value of 0x33 (51 decimal) sets the loadline to ~1 mohm." & vbCrLf & vbCrLf)
                 ' 511 counts at 5/256 mΩ each.
