@@ -92,8 +92,8 @@ Partial Public Class C2BUC
                     ElseIf ControlInNumeric < nudVoutMin.Minimum Then
                         ControlInNumeric = Decimal.ToSingle(nudVoutMin.Minimum)
                     End If
+                    SetValue(nudVoutMin, ControlInNumeric)
             End Select
-            SetValue(nudVoutMin, ControlInNumeric)
 
             picRead.Image = My.Resources.Ok
         Else
