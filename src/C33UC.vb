@@ -49,7 +49,7 @@ Public Class C33UC
                 radExp0.Enabled = False
             End If
 
-            If nudVout.Value < 200 Then
+            If FswKHz < FswMin Or FswKHz > FswMax Then
                 lblWarning.Visible = True
 
                 If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family = "Manhattan" Then
@@ -120,6 +120,7 @@ Public Class C33UC
 
             If nudVout.Value < FswMin Or nudVout.Value > FswMax Then
                 lblWarning.Visible = True
+                lblWarning.Text = "The range of switching frequency" & Chr(13) & Chr(10) & " is from " & FswMin & "KHz to " & FswMax & " KHz."
             Else
                 lblWarning.Visible = False
             End If
@@ -148,7 +149,7 @@ Public Class C33UC
             ' 1500 gives high byte 8 + 2 = 10 (0x0A), low byte 750 Mod 256 = 238 (0xEE), word
             ' 0x0AEE = 750 × 2.
             ManExp = 8 + nudVout.Value \ 512
-            ManMant = nudVout.Value / 2 Mod 256
+            ManMant = nudVout.Value \ 2 Mod 256
         Else
             If radExp0.Checked = True Then
                 ' With exponent 0 the high byte carries only the mantissa's upper three bits.
@@ -157,7 +158,7 @@ Public Class C33UC
                 ManMant = nudVout.Value Mod 256
             ElseIf radExp1.Checked = True Then
                 ManExp = 8 + nudVout.Value \ 512
-                ManMant = nudVout.Value / 2 Mod 256
+                ManMant = nudVout.Value \ 2 Mod 256
             End If
         End If
 
@@ -214,6 +215,7 @@ Public Class C33UC
     Private Sub nudVout_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If nudVout.Value > FswMax Or nudVout.Value < FswMin Then
             lblWarning.Visible = True
+            lblWarning.Text = "The range of switching frequency" & Chr(13) & Chr(10) & " is from " & FswMin & "KHz to " & FswMax & " KHz."
         Else
             lblWarning.Visible = False
         End If
