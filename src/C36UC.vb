@@ -48,6 +48,8 @@ Public Class C36UC
                 ' Math.Round rounds halves to even. For example, 12.25 V / 0.5 gives 24.5, which
                 ' becomes 24 and is written as 12.0 V.
                 Mantissa = Math.Round(nudVinOff.Value / (2 ^ Exponent))
+                ' A negative mantissa is sent as an 11-bit two's complement value.
+                If Mantissa < 0 Then Mantissa += 2048
                 LowerByte = Mantissa Mod 256
                 ' 11111 in the top five bits is an exponent of -1. The \ 2 ^ 8 term adds any
                 ' mantissa bits above the low byte.
@@ -57,6 +59,7 @@ Public Class C36UC
                 ' With exponent -2, 12.0 V gives mantissa 48, which is sent as lower byte &H30 and
                 ' upper byte &HF0.
                 Mantissa = Math.Round(nudVinOff.Value / (2 ^ Exponent))
+                If Mantissa < 0 Then Mantissa += 2048
                 LowerByte = Mantissa Mod 256
                 UpperByte = Bin2Byte("11110000") + CByte(Mantissa \ 2 ^ 8)
         End Select
