@@ -58,6 +58,7 @@ Public Class C38UC
         Dim ExpoStr, MantStr As String
         Dim expo, manti As Single
 
+        If UsbError = 0 Then
         Select Case Device(SelectedDeviceIndex).Family
 
             Case "Saddleback", "SaddlebackR1"
@@ -81,10 +82,11 @@ Public Class C38UC
                 SetValue(nudVout, (expo * 2 ^ manti) * 100)
 
         End Select
+        End If
 
 
-        ' UsbError is checked only after decoding, so the value is shown even when the read
-        ' failed.
+        ' The value is decoded only when the read succeeded, so a failed read keeps the shown
+        ' setting.
         If UsbError = 0 Then    'USB successful
             picRead.Image = My.Resources.Ok
         Else
