@@ -123,6 +123,8 @@ Public Class C39UC
 
                 nudIoutCalOffset.Maximum = 15.75
                 nudIoutCalOffset.Minimum = -16
+                nudIoutCalOffset.Increment = 0.25
+                nudIoutCalOffset.DecimalPlaces = 2
 
                 AppendRegularText(txtHelp, "The IOUT_CAL_OFFSET command can be used to add a positive or negative value to the output of the output current sensing circuit  to calibrate and null out any offsets. The units of the IOUT_CAL_OFFSET are amperes. This command has two data bytes formatted in the 11 Bit Linear Data format. " & vbCrLf & vbCrLf)
                 AppendBoldText(txtHelp, "Only an exponent of -2 is supported. The range is -16A to +15.75A and the resolution is 0.25 A." & vbCrLf & vbCrLf)
@@ -131,6 +133,8 @@ Public Class C39UC
 
                 nudIoutCalOffset.Maximum = 15.75
                 nudIoutCalOffset.Minimum = -16
+                nudIoutCalOffset.Increment = 0.25
+                nudIoutCalOffset.DecimalPlaces = 2
 
                 AppendRegularText(txtHelp, "The IOUT_CAL_OFFSET command can be used to add a positive or negative value to the output of the output current sensing circuit  to calibrate and null out any offsets. The units of the IOUT_CAL_OFFSET are amperes. This command has two data bytes formatted in the 11 Bit Linear Data format. " & vbCrLf & vbCrLf)
                 AppendBoldText(txtHelp, "Only an exponent of -2 is supported. The range is -16A to +15.75A and the resolution is 0.25 A." & vbCrLf & vbCrLf)
