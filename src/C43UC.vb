@@ -28,7 +28,7 @@ Public Class C43UC
             End Select
 
             'Get Vout value range
-            VoutUVWarn = Sbin2Sng(valueString) * 2 ^ exponent
+            VoutUVWarn = ToInt32(valueString, 2) * 2 ^ exponent
             ' Largest 16-bit code times 2^exponent. Example: exponent -8 gives 256 - 0.0039 =
             ' 255.996 V. Set before SetValue so the new value fits the range.
             nudVoutUVWarnLimit.Maximum = 2 ^ (16 + exponent) - 2 ^ exponent
@@ -66,7 +66,7 @@ Public Class C43UC
             readback = Byte2Bin(UCBuffer1(1)) & Byte2Bin(UCBuffer1(0))
 
             'Get Vout value range
-            VoutUVWarn = Sbin2Sng(readback) * 2 ^ exponent
+            VoutUVWarn = ToInt32(readback, 2) * 2 ^ exponent
             ' Uses the Maximum and exponent from the last UpdateUC, so UpdateUC must run before
             ' reading.
             If VoutUVWarn > nudVoutUVWarnLimit.Maximum Then
@@ -91,6 +91,7 @@ Public Class C43UC
         ' Volts to raw code. Example: 1.000 V at exponent -8 is 256, sent as low byte 0, high byte
         ' 1. Math.Round rounds halves to even.
         VoutUVWarn = Round(nudVoutUVWarnLimit.Value / 2 ^ exponent)
+        If VoutUVWarn < 0 Then VoutUVWarn = 0
 
         'Write data
         pausei = pmbWriteWord(UCBuffer0, &H43, VoutUVWarn Mod 256, VoutUVWarn \ 256)
