@@ -80,7 +80,7 @@ Public Class C45UC
         AppendRegularText(txtHelp, "   • Sets the NONE OF THE ABOVE bit in the STATUS_BYTE," & vbCrLf)
         AppendRegularText(txtHelp, "   • Sets the VOUT bit in the STATUS_WORD," & vbCrLf)
         AppendRegularText(txtHelp, "   • Sets the VOUT_UV_FAULT bit in the STATUS_VOUT register, and" & vbCrLf)
-        AppendRegularText(txtHelp, "   • Notifies the host as described in Section 10.2.2 of the PMBus spec.")
+        AppendRegularText(txtHelp, "   • Notifies the host as described in Section 10.2.2 of the PMBus spec." & vbCrLf & vbCrLf)
         AppendBoldText(txtHelp, "This device only supports two responses, ignore and shutdown.")
         txtHelp.ReadOnly = True
     End Sub
