@@ -61,6 +61,9 @@ Public Class C47MUC
         ElseIf (rad8Hiccup.Checked = True) Then
             WriteVal = 184
 
+        Else
+            picWrite.Image = My.Resources.Close
+            Exit Sub
         End If
 
         ReturnValue = pmbWriteByte(PMBusAddress, &H47, WriteVal)
