@@ -157,6 +157,7 @@ Public Class C4AUC
                 Me.btnWrite.Visible = True
 
                 ' On Sugarloaf, loop 0 allows up to 1022 A and the other loops allow up to 510 A.
+                Me.txtHelp.Clear()
                 If SelectedLoopIndex = 0 Then
                     AppendRegularText(Me.txtHelp, "The IOUT_OC_WARN_LIMIT command sets the threshold, in amperes, for the output overcurrent warning. " & vbCrLf & vbCrLf)
                     AppendRegularText(Me.txtHelp, "The range is 0 to 1022A with a resolution of 2A. Only an exponent of +1 is accepted." & vbCrLf & vbCrLf)
