@@ -92,6 +92,12 @@ Public Class C4FUC
                     trkOvtpThresh.Maximum = 255
             End Select
 
+            If Thresh > trkOvtpThresh.Maximum Then
+                trkOvtpThresh.Value = trkOvtpThresh.Maximum
+            Else
+                trkOvtpThresh.Value = CInt(Thresh)
+            End If
+            lblOvtpThresh.Text = "OTP : " + trkOvtpThresh.Value.ToString + " " + ChrW(176) + "C"
 
         End Set
     End Property
@@ -180,6 +186,10 @@ Public Class C4FUC
 
             End If
 
+            If Thresh > trkOvtpThresh.Maximum Then
+                Thresh = trkOvtpThresh.Maximum
+            End If
+
             trkOvtpThresh.Value = CInt(Thresh)
             lblOvtpThresh.Text = "OTP : " + trkOvtpThresh.Value.ToString + " " + ChrW(176) + "C"
         Else
@@ -213,6 +223,12 @@ Public Class C4FUC
 
         'Read OT_WARN_LIMIT command
         Dim _DataWord As Byte() = pmbReadWord(SlaveAddress, &H51)
+
+        If (UsbError <> 0) Then
+            'Display Image As Cross
+            picWrite.Image = My.Resources.Close
+            Return
+        End If
 
         ' Only the low byte of OT_WARN_LIMIT is used, so the warning limit is taken as whole
         ' degrees with exponent 0.
