@@ -82,6 +82,7 @@ Public Class C51UC
                     trkOvtpThresh.Maximum = 255
 
             End Select
+            lblOvtpThresh.Text = "VR_HOT : " & trkOvtpThresh.Value.ToString & " " & ChrW(176) & "C"
         End Set
     End Property
 
@@ -128,6 +129,10 @@ Public Class C51UC
 
         ' &H4F is OT_FAULT_LIMIT, and only its low byte is compared.
         Dim OTFaultLimit As Integer = pmbReadWord(PMBusAddress, &H4F)(0)
+        If UsbError <> 0 Then
+            picWrite.Image = My.Resources.Close
+            Exit Sub
+        End If
         ' A warning limit equal to the fault limit is allowed.
         If (OTFaultLimit < trkOvtpThresh.Value) Then
             MsgBox("OT_WARN_LIMIT should be less than or equal to OT_FAULT_LIMIT." & ControlChars.NewLine & "OT_FAULT_LIMIT :" & OTFaultLimit.ToString & ChrW(176) & "C")
