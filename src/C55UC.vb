@@ -88,7 +88,7 @@ Public Class C55UC
         End Select
 
         ' This rounds to the nearest step, e.g. 15 / 2^-2 = 60 (low byte 3C).
-        mantissa = Math.Round(nudVinOVFaultLimit.Value / (2 ^ exponent))
+        mantissa = Math.Round(value / (2 ^ exponent))
         Value1 = mantissa Mod 256
         ' This puts the exponent in the top 5 bits of the high byte, e.g. 256 - 2 * 8 = 240 (F0);
         ' mantissa \ 256 adds the mantissa's upper 3 bits.
