@@ -15,8 +15,8 @@ Public Class C59UC
 
             'Uso le istruzioni SubString per prendere separatamente le varie componenti del numero
             'riguardanti la frazione e l'esponente, seguendo le indicazioni del datasheet
-            Fraction = CType(ByteArray.Substring(5), Single)
-            Exp = CType(ByteArray.Substring(0, 5), Single)
+            Fraction = Sbin2Sng(ByteArray.Substring(5))
+            Exp = Sbin2Sng(ByteArray.Substring(0, 5))
 
             SetValue(nudVout, Fraction * (2 ^ Exp))
 
