@@ -74,7 +74,7 @@ Public Class C5EUC
             ' The bit string is built high byte first.
             buffer = Byte2Bin(myWord(1))
             buffer = buffer & Byte2Bin(myWord(0))
-            fa = Sbin2Sng(buffer)
+            fa = Bin2Int(buffer, False)
             wordOut = fa * (2 ^ exponent)
 
 
@@ -127,7 +127,7 @@ Public Class C5EUC
                 AppendRegularText(txtHelp, "0.25  40mV  0mV   2.52V" & Chr(13) & Chr(10))
                 AppendRegularText(txtHelp, "0.125  80mV  0mV   5.04V" & Chr(13) & Chr(10) & Chr(13) & Chr(10))
                 AppendRegularText(txtHelp, "For a given VOUT_SCALE_LOOP and VOUT_COMMAND, any POWER_GOOD_ON command that would cause the offset VOUT_COMMAND-POWER_GOOD_ON < 0 mV causes VOUT_COMMAND-POWER_GOOD_ON to be saturated to 0 mV, also causes the PGood signal to be de-asserted. Similarly any POWER_GOOD_ON command that would cause VOUT_COMMAND-POWER_GOOD_ON > 630 mV/(VOUT_SCALE_LOOP) causes VOUT_COMMAND-POWER_GOOD_ON to be saturated to 630 mV/(VOUT_SCALE_LOOP). The offset is truncated to the nearest lower 10 mV/VOUT_SCALE_LOOP.")
-            Case "Evsanor", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
+            Case "Evsanor", "Saddleback", "EvsanorR1", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 AppendRegularText(txtHelp, "The POWER_GOOD_ON command sets the output voltage at which the POWER_GOOD signal is asserted. The data bytes are two bytes formatted according the setting of VOUT_MODE.")
                 AppendRegularText(txtHelp, "The difference between the POWER_GOOD_ON and POWER_GOOD_OFF setting is the hysteresis.")
         End Select
