@@ -132,7 +132,7 @@ Public Class C5FUC
                             "> 630 mV/(VOUT_SCALE_LOOP) causes VOUT_COMMAND-POWER_GOOD_OFF to be " +
                             "saturated to 630 mV/(VOUT_SCALE_LOOP). The offset is truncated to the " +
                             "nearest lower 10 mV/VOUT_SCALE_LOOP.")
-            Case "Evsanor", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
+            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 AppendRegularText(txtHelp, "The POWER_GOOD_OFF command sets the output voltage at " +
                             "which the POWER_GOOD signal is deasserted. The data bytes are two " +
                             "bytes formatted according the setting of the VOUT_MODE." + vbCrLf + vbCrLf)
