@@ -3,12 +3,13 @@ Public Class C86UC
 #Region "Functions"
     Public WriteOnly Property UpdateUC As String
         Set(value As String)
-            Dim EnergyCount As Integer, CurrentSample As Integer
+            Dim EnergyCount As Integer, CurrentSample As Integer, RawSample As Integer
             Dim EnergyCountNow As Single, EnergyAccumulator As Single, AveragePower As Single
 
             ' Bits 24 to 47 hold the sample count, most significant byte first; bits 0 to 15 hold
             ' the accumulator and bits 16 to 23 the rollover count.
             CurrentSample = Bin2Int(value.Substring(24, 8) & value.Substring(32, 8) & value.Substring(40, 8), False)
+            RawSample = CurrentSample
             ' An unchanged count means no new samples and would divide by zero below.
             If CurrentSample = LastSampleCountIn Then Exit Property
             ' A smaller count means the counter wrapped: last 100 and now 40 give MaxSampleCount -
@@ -28,7 +29,7 @@ Public Class C86UC
             ' This property and btnRead share these values, so each delta runs from whichever read
             ' came last.
             LastEnergyCountIn = EnergyCountNow
-            LastSampleCountIn = CurrentSample
+            LastSampleCountIn = RawSample
 
             lblVout.Text = Format(AveragePower, "0.000 W")
             picRead.Image = Nothing
@@ -41,7 +42,7 @@ Public Class C86UC
     Private Sub btnRead_Click(sender As Object, e As EventArgs) Handles btnRead.Click
         Dim Value() As Byte = {0, 0, 0, 0, 0, 0}
         Dim Byte2Read As Byte
-        Dim CurrentSample As Integer
+        Dim CurrentSample As Integer, RawSample As Integer
         Dim EnergyCount As Integer
         Dim EnergyCountNow As Single, EnergyAccumulator As Single, AveragePower As Single
 
@@ -58,6 +59,8 @@ Public Class C86UC
             ' Byte 5 is the most significant sample byte, bytes 1 and 0 form the accumulator, and
             ' byte 2 counts rollovers.
             CurrentSample = Value(5) * 65536 + Value(4) * 256 + Value(3)
+            If CurrentSample = LastSampleCountIn Then Exit Sub
+            RawSample = CurrentSample
             If CurrentSample < LastSampleCountIn Then
                 CurrentSample = MaxSampleCount - LastSampleCountIn + CurrentSample
                 LastSampleCountIn = 0
@@ -69,7 +72,7 @@ Public Class C86UC
             AveragePower = (EnergyCountNow - LastEnergyCountIn) / (CurrentSample - LastSampleCountIn)
 
             LastEnergyCountIn = EnergyCountNow
-            LastSampleCountIn = CurrentSample
+            LastSampleCountIn = RawSample
 
             lblVout.Text = Format(AveragePower, "0.000 W")
             picRead.Image = My.Resources.Ok
