@@ -22,11 +22,13 @@ Public Class C87UC
     Public WriteOnly Property UpdateUC() As String
         Set(ByVal value As String)
             Dim iNewSampleCount As Integer
+            Dim iRawSampleCount As Integer
             Dim sgnNewEnergyCount As Single
             Dim sgnTmp As Single
             Dim iEnergyRollover As Integer
 
             iNewSampleCount = Bin2Int(value.Substring(24, 8) & value.Substring(32, 8) & value.Substring(40, 8), False)
+            iRawSampleCount = iNewSampleCount
 
             ' Equal counts mean no new samples and would make the divisor zero.
             If iNewSampleCount <> LastSampleCountOut Then
@@ -45,7 +47,7 @@ Public Class C87UC
 
                 sgnTmp = (sgnNewEnergyCount - LastEnergyCountOut) / (iNewSampleCount - LastSampleCountOut)
                 LastEnergyCountOut = sgnNewEnergyCount
-                LastSampleCountOut = iNewSampleCount
+                LastSampleCountOut = iRawSampleCount
                 lblVout.Text = Format(sgnTmp, "0.000 W")
 
                 picRead.Image = Nothing
@@ -58,6 +60,7 @@ Public Class C87UC
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
         Dim bytBuffer(5) As Byte
         Dim iNewSampleCount As Integer
+        Dim iRawSampleCount As Integer
         Dim sgnNewEnergyCount As Single
         Dim sgnTmp As Single
         Dim sgnEnergyRollover As Single
@@ -72,6 +75,7 @@ Public Class C87UC
         If UsbError = 0 Then
             ' The sample count is little-endian in bytes 3 to 5.
             iNewSampleCount = bytBuffer(5) * 65536 + bytBuffer(4) * 256 + bytBuffer(3)
+            iRawSampleCount = iNewSampleCount
 
             If iNewSampleCount < LastSampleCountOut Then
                 iNewSampleCount = MaxSampleCount - LastSampleCountOut + iNewSampleCount
@@ -83,10 +87,13 @@ Public Class C87UC
             sgnNewEnergyCount = sgnEnergyRollover * MaxDirectFormatValue + sgnTmp
 
             ' Energy difference over sample difference gives the average since the last read.
-            sgnTmp = (sgnNewEnergyCount - LastEnergyCountOut) / (iNewSampleCount - LastSampleCountOut)
-            LastEnergyCountOut = sgnNewEnergyCount
-            LastSampleCountOut = iNewSampleCount
-            lblVout.Text = Format(sgnTmp, "0.000 W")
+            ' Equal counts mean no new samples and would make the divisor zero.
+            If iNewSampleCount <> LastSampleCountOut Then
+                sgnTmp = (sgnNewEnergyCount - LastEnergyCountOut) / (iNewSampleCount - LastSampleCountOut)
+                LastEnergyCountOut = sgnNewEnergyCount
+                LastSampleCountOut = iRawSampleCount
+                lblVout.Text = Format(sgnTmp, "0.000 W")
+            End If
 
             picRead.Image = My.Resources.Resources.Ok
         Else
