@@ -6,7 +6,7 @@ Public Class C94UC
 
             ' The % format multiplies by 100. For example, value(0) = 37 gives (37 + 3) / 400 =
             ' 0.1, shown as "10.0%". Only the low byte is used.
-            lblVout.Text = Format((((value(0) + C_INT) / 400)), "#0.0%")
+            lblVout.Text = Format((((CInt(value(0)) + C_INT) / 400)), "#0.0%")
             picRead.Image = Nothing
 
         End Set
@@ -32,7 +32,7 @@ Public Class C94UC
                     lblVout.Text = Format(temp, "#0.0%")
 
                 Case Else
-                    lblVout.Text = Format(((returnedData(0) + C_INT) / 400), "#0.0%")
+                    lblVout.Text = Format(((CInt(returnedData(0)) + C_INT) / 400), "#0.0%")
             End Select
 
         Else                                            'error
