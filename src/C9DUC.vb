@@ -43,10 +43,15 @@ Public Class C9DUC
         picWrite.Image = Nothing
 
         ' Short text is zero-padded to four digits, so "A" sends &H0A then &H00. The last two
-        ' digits go in byte 0, matching the read order. Text that isn't hex makes CByte throw
-        ' before anything is sent.
-        uiData(0) = CByte("&H" + txtMFRDate.Text.PadLeft(4, "0").Substring(2, 2))
-        uiData(1) = CByte("&H" + txtMFRDate.Text.PadLeft(4, "0").Substring(0, 2))
+        ' digits go in byte 0, matching the read order. Text that isn't hex shows the failure
+        ' indicator and nothing is sent.
+        Try
+            uiData(0) = CByte("&H" + txtMFRDate.Text.PadLeft(4, "0").Substring(2, 2))
+            uiData(1) = CByte("&H" + txtMFRDate.Text.PadLeft(4, "0").Substring(0, 2))
+        Catch ex As InvalidCastException
+            picWrite.Image = My.Resources.Close
+            Exit Sub
+        End Try
 
 
         RetValue = UsbCommandModule.pmbWriteBlock(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, CByte(&H9D), uiData)
