@@ -71,10 +71,10 @@ Public Class CB0UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
-        ' Text must be exactly four hex digits; MaxLength allows fewer, and a shorter value makes
-        ' Substring throw. The last two digits become the low byte, sent first.
-        WriteData(0) = Bin2Byte(Hex2Bin(txtData.Text.Substring(2, 2), -1))
-        WriteData(1) = Bin2Byte(Hex2Bin(txtData.Text.Substring(0, 2), -1))
+        ' Text is up to four hex digits; MaxLength allows fewer, so a shorter value is padded
+        ' with leading zeros. The last two digits become the low byte, sent first.
+        WriteData(0) = Bin2Byte(Hex2Bin(txtData.Text.PadLeft(4, "0").Substring(2, 2), -1))
+        WriteData(1) = Bin2Byte(Hex2Bin(txtData.Text.PadLeft(4, "0").Substring(0, 2), -1))
 
 
         UsbErr = pmbWriteBlock(RegAddr, SelectedLoopIndex, &HB0, WriteData)
