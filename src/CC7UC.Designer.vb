@@ -38,7 +38,7 @@ Partial Class CC7UC
         Me.nudIoutPeak.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.nudIoutPeak.Increment = New Decimal(New Integer() {1, 0, 0, 196608})
         Me.nudIoutPeak.Location = New System.Drawing.Point(77, 27)
-        Me.nudIoutPeak.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
+        Me.nudIoutPeak.Maximum = New Decimal(New Integer() {1023, 0, 0, 0})
         Me.nudIoutPeak.Name = "nudIoutPeak"
         Me.nudIoutPeak.Size = New System.Drawing.Size(80, 29)
         Me.nudIoutPeak.TabIndex = 597
