@@ -38,7 +38,7 @@ Partial Class CCBUC
         Me.nudIoutValley.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.nudIoutValley.Increment = New Decimal(New Integer() {1, 0, 0, 196608})
         Me.nudIoutValley.Location = New System.Drawing.Point(74, 27)
-        Me.nudIoutValley.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
+        Me.nudIoutValley.Maximum = New Decimal(New Integer() {1023, 0, 0, 0})
         Me.nudIoutValley.Name = "nudIoutValley"
         Me.nudIoutValley.Size = New System.Drawing.Size(83, 29)
         Me.nudIoutValley.TabIndex = 597
