@@ -9,7 +9,7 @@ Public Class CCCUC
             Dim mant As String = word.Substring(0, 5)
             ' The first five characters give the power of two and the rest give the multiplier,
             ' each converted by Bin2Int.
-            SetValue(Me.nudTempValley, Bin2Int(exp, True) * 2 ^ Bin2Int(mant, False))
+            SetValue(Me.nudTempValley, Bin2Int(exp, True) * 2 ^ Bin2Int(mant, True))
             ' A status icon from an earlier click would not match this newly supplied value.
             picRead.Image = Nothing
         End Set
@@ -28,7 +28,7 @@ Public Class CCCUC
             word = Byte2Bin(data(1)) & Byte2Bin(data(0))
             Dim exp As String = word.Substring(5)
             Dim mant As String = word.Substring(0, 5)
-            SetValue(Me.nudTempValley, Bin2Int(exp, True) * 2 ^ Bin2Int(mant, False))
+            SetValue(Me.nudTempValley, Bin2Int(exp, True) * 2 ^ Bin2Int(mant, True))
             picRead.Image = My.Resources.Ok
         Else
             picRead.Image = My.Resources.Close
