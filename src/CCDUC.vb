@@ -19,7 +19,7 @@ Public Class CCDUC
         Set(ByVal value() As Byte)
             Dim msg As String
 
-            msg = Int2Bin(value(0), 16)
+            msg = Byte2Bin(value(1)) & Byte2Bin(value(0))
             For i As Integer = 0 To 9
                 ' Character 15 - i is bit i counted from the least significant end, so phase i+1
                 ' turns red when its bit is 1.
