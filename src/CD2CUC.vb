@@ -72,6 +72,7 @@ Public Class CD2CUC
 
         txtHelp.ReadOnly = True
         FormLoaded = True
+        If TotalDevice > 0 Then nudGamerVoltage_ValueChanged(nudGamerVoltage, EventArgs.Empty)
 
     End Sub
 
@@ -115,8 +116,8 @@ Public Class CD2CUC
 
         Dim ScaleStep As Single
 
-        ' Does nothing until Load has run, so the label keeps its designer text until the first
-        ' change after that.
+        ' Does nothing until Load has run; Load then calls it once, when a device is present, so
+        ' the range and label match the device mode.
         If FormLoaded Then
 
             If Device(SelectedDeviceIndex).DeviceMode = "LANLETRA" Or Device(SelectedDeviceIndex).DeviceMode = "GPU" Then
