@@ -226,8 +226,8 @@ Public Class CD3UC
 
         'Convert the value obtained into a 2 bytes hex
         strHex = Bin2Hex(Int2Bin(Value, 16))
-        ByteBuffer(0) = strHex.Substring(0, 2)
-        ByteBuffer(1) = strHex.Substring(2, 2)
+        ByteBuffer(0) = Convert.ToByte(strHex.Substring(0, 2), 16)
+        ByteBuffer(1) = Convert.ToByte(strHex.Substring(2, 2), 16)
 
         Value2LinearDataFormat = ByteBuffer
     End Function
