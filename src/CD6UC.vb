@@ -48,9 +48,13 @@ Public Class CD6UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
-        ' The text must be one or two hex digits. MaxLength 2 keeps the value within a byte, but
-        ' empty or non-hex text is not converted and nothing here catches that.
-        Dim Data As Byte = CByte("&H" & txtLow.Text)
+        ' The text must be one or two hex digits. MaxLength 2 keeps the value within a byte, and
+        ' empty or non-hex text is not written; the write indicator shows failure instead.
+        Dim Data As Byte
+        If Not Byte.TryParse(txtLow.Text, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, Data) Then
+            picWrite.Image = My.Resources.Close
+            Exit Sub
+        End If
         intError = pmbWriteByte(i2cAddress, &HD6, Data)
 
         If intError = 0 Then
