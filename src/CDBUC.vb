@@ -47,15 +47,16 @@ Public Class CDBUC
         Dim Vout_Exp, Vout_Int, Vout_DataRaw As String
 
         picRead.Image = Nothing
+
+        ' For any other family Data_Byte stays all zero, so 0.000 V is shown.
+        Select Case GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
+            Case "Manhattan", "ManhattanSVID"
+                exponent = -8
+                Data_Byte = pmbReadWord(A, &HDB)
+        End Select
+
         If UsbError = 0 Then
             picRead.Image = My.Resources.Ok
-
-            ' For any other family Data_Byte stays all zero, so 0.000 V is shown.
-            Select Case GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
-                Case "Manhattan", "ManhattanSVID"
-                    exponent = -8
-                    Data_Byte = pmbReadWord(A, &HDB)
-            End Select
 
             ' The low byte comes first, matching the decode in UpdateUC.
             Vout_DataRaw = Data_Byte(1) * 256 + Data_Byte(0)
