@@ -146,9 +146,9 @@ Partial Public Class CinInductorForm
 
 
         ' The Decimal result is rounded to the nearest Integer, with halves going to even: 136 /
-        ' 30 = 4.53 gives 5. If Iout is less than half the per-phase current this gives 0,
-        ' AvgCurrent becomes infinity and no part passes.
-        Dim TotalPhases As Integer = nudIout.Value / nudPerPhase.Value
+        ' 30 = 4.53 gives 5. If Iout is less than half the per-phase current the rounded value
+        ' is 0, so at least one phase is used.
+        Dim TotalPhases As Integer = Math.Max(1, CInt(nudIout.Value / nudPerPhase.Value))
 
         '----Calculate Inductor----
         Dim Vinmax As Single = nudVin.Value * (1 + nudVinTOB.Value * 0.01)
@@ -241,6 +241,7 @@ Partial Public Class CinInductorForm
         Next
 
         dgvInductor.Rows.Clear()
+        dgvInductor.Columns.Clear()
         ' The rows are rebuilt to match NumberOfInductors, so that each row written below exists.
         AddDgvInductor()
         Dim view As DataView = InductorTable.DefaultView
@@ -372,9 +373,9 @@ Partial Public Class CinInductorForm
             ' Rounds up. Example: 194 / 150 gives 2.
             QtyCin = Math.Ceiling(CinRequired / CapUF)
             RipCurrent = CSng(CapacitorTable.Rows(i).Item(4))
-            ' CInt rounds to nearest, halves to even, unlike QtyCin. Example: 4.75 / 3.02 = 1.57
+            ' Rounds up, like QtyCin. Example: 4.75 / 3.02 = 1.57
             ' gives 2.
-            QtyRip = CInt(Icin / RipCurrent)
+            QtyRip = Math.Ceiling(Icin / RipCurrent)
 
             If QtyRip > QtyCin Then
                 ' Padding to two digits keeps the text sort in numeric order for quantities up to
