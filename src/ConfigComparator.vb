@@ -221,6 +221,7 @@ Public Class ConfigComparator
         Dim configOFD As New OpenFileDialog
         Dim configPath As String = ""
         Dim configName As String = ""
+        Dim previousBuffer() As String = Nothing
         With configOFD
             .DefaultExt = "txt"
             .Filter = "3-Column Config File (*.txt)|*.txt|Multi-Image Config File(*.mic)|*.mic|All Supported Files (*.txt; *.mic)|*.txt;*.mic"
@@ -237,9 +238,11 @@ Public Class ConfigComparator
             Case CONFIG_1_INDEX
                 configPath = txtConfigPath1.Text
                 configName = txtDisplayName1.Text
+                previousBuffer = config1Buffer
             Case CONFIG_2_INDEX
                 configPath = txtConfigPath2.Text
                 configName = txtDisplayName2.Text
+                previousBuffer = config2Buffer
         End Select
 
         ' On cancel nothing changes: buffers, flags and text boxes keep their values.
@@ -314,6 +317,7 @@ Public Class ConfigComparator
                     Else
                         txtConfigPath1.Text = configPath
                         txtDisplayName1.Text = configName
+                        config1Buffer = previousBuffer
                         configLoaded(configIndex) = False
                     End If
                 Case CONFIG_2_INDEX
@@ -324,6 +328,7 @@ Public Class ConfigComparator
                     Else
                         txtConfigPath2.Text = configPath
                         txtDisplayName2.Text = configName
+                        config2Buffer = previousBuffer
                         configLoaded(configIndex) = False
                     End If
 
