@@ -36,7 +36,7 @@ Public Class D80UC
 
         ' Shifts the 7-bit PMBus address into the 8-bit address form, e.g. 40h becomes 80h.
         PMBdeviceAdr = Device(SelectedDeviceIndex).LoopNumber(SelectedLoopIndex).PMBusAddress * 2
-        ePageReg = &H7E ' STATUS_CML
+        ePageReg = &H80 ' STATUS_MFR_SPECIFIC
 
         picRead.Image = Nothing
 
