@@ -28,11 +28,9 @@ Public Class DFCUC
 
     If UsbError = False Then
 
-      ' The low byte Temp(0) arrives first. Dropping the first 5 characters removes the Linear-11
-      ' exponent and keeps the 11-bit mantissa, read unsigned.
-      strOne = Byte2Bin(Temp(1)) & Byte2Bin(Temp(0))
-      strTwo = strOne.Substring(5)
-      lblIoutPeak.Text = "Peak Iout : " & CStr(Bin2Int(strTwo, False)) & " A"
+      ' The low byte Temp(0) arrives first. The upper 5 bits are the signed Linear-11
+      ' exponent and the lower 11 bits the signed mantissa.
+      lblIoutPeak.Text = "Peak Iout : " & CStr(LinearDataFormat2Value(Temp)) & " A"
 
       strOne = Byte2Bin(Temp(3)) & Byte2Bin(Temp(2))
       strTwo = strOne
@@ -61,9 +59,7 @@ Public Class DFCUC
 
       picRead.Image = My.Resources.Ok
 
-      strOne = Byte2Bin(Temp(1)) & Byte2Bin(Temp(0))
-      strTwo = strOne.Substring(5)
-      lblIoutPeak.Text = "Peak Iout : " & CStr(Bin2Int(strTwo, False)) & " A"
+      lblIoutPeak.Text = "Peak Iout : " & CStr(LinearDataFormat2Value(Temp)) & " A"
 
       strOne = Byte2Bin(Temp(3)) & Byte2Bin(Temp(2))
       strTwo = strOne
