@@ -68,6 +68,7 @@ Public Class DownloadForm
         Dim devst(256) As Byte
         Dim device_num As UInt32
         Dim i As Int32
+        Dim found As Boolean = False
 
 
         If UsbOk Then
@@ -113,7 +114,8 @@ Public Class DownloadForm
                                 ' the update.
                                 devNum = SI_SetTimeouts(200, 200)
                                 devNum = SI_Open(device_num, hUSBDevice)
-                                If (UsbDeviceType = "usb2bl1~") Or (UsbDeviceType = "usb4bl1~") Or (UsbDeviceType = "usb4bl1~") Then
+                                found = True
+                                If (UsbDeviceType = "usb2bl1~") Or (UsbDeviceType = "svidbl1~") Or (UsbDeviceType = "usb4bl1~") Then
                                     BootloaderMode = True
                                 Else
                                     BootloaderMode = False
@@ -122,7 +124,10 @@ Public Class DownloadForm
                             End If
 
                         Next
-                        Exit For
+                        If found Then
+                            Exit For
+                        End If
+                        System.Threading.Thread.Sleep(2000)
                     Else
                         System.Threading.Thread.Sleep(2000)
                     End If
@@ -277,7 +282,7 @@ Public Class DownloadForm
                         ' Data lands at its 16-bit record address. An address past the end of
                         ' Memory throws, and the Catch turns that into a failed read.
                         Memory(address_buffer + cc) = CByte("&H" & Line.Substring(9 + (cc * 2), 2))
-                        PageFlags((address_buffer + 1) \ 512) = 1
+                        PageFlags((address_buffer + cc) \ 512) = 1
                         checksum += Memory(address_buffer + cc)
                     Next
 
@@ -304,6 +309,8 @@ Public Class DownloadForm
 
             End Try
 
+        Else
+            Return False
         End If
 
         Return True
@@ -579,6 +586,8 @@ Public Class DownloadForm
 
             Next
 
+        Else
+            Return False
         End If
 
         Return True
@@ -655,8 +664,8 @@ Public Class DownloadForm
             If SI_Read(hUSBDevice, buff(0), lengthToRead, serialCount, 0) = 0 Then
                 devinfo.BL_FW_ver_high = buff(0)
                 devinfo.BL_FW_ver_low = buff(1)
-                devinfo.USBX_FWLib_ver_high = ((buff(2) And &HF0) \ 160) + (buff(2) And &HF)
-                devinfo.USBX_FWLib_ver_low = ((buff(3) And &HF0) \ 160) + (buff(3) And &HF)
+                devinfo.USBX_FWLib_ver_high = (((buff(2) And &HF0) \ 16) * 10) + (buff(2) And &HF)
+                devinfo.USBX_FWLib_ver_low = (((buff(3) And &HF0) \ 16) * 10) + (buff(3) And &HF)
                 If (devinfo.USBX_FWLib_ver_low Mod 10 = 0) Then
                     devinfo.USBX_FWLib_ver_low /= 10
                 End If
