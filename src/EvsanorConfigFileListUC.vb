@@ -12,6 +12,7 @@ Public Class EvsanorConfigFileListUC
         Dim config As Integer
         Dim data As String
         Dim configNo As Integer
+        Dim loadFailed As Boolean = False
 
         ' The slot number comes from the clicked label's Tag, not from lbConfigNo; a Tag that is
         ' not an integer exits before any dialog opens.
@@ -30,7 +31,7 @@ Public Class EvsanorConfigFileListUC
             lblConfigFile.Text = cfbw.FileName.Substring(cfbw.FileName.LastIndexOf("\") + 1)
             _configFile = cfbw.FileName
 
-            ' A malformed line silently stops loading, keeping entries already stored.
+            ' A malformed line stops loading with a message, keeping entries already stored.
             Try
                 pcsr = New StreamReader(cfbw.FileName)
                 configLine = pcsr.ReadLine
@@ -49,11 +50,13 @@ Public Class EvsanorConfigFileListUC
                     configLine = pcsr.ReadLine
                 End While
             Catch ex As Exception
+                MsgBox("Could not load config file: " & ex.Message, MsgBoxStyle.Exclamation)
+                loadFailed = True
             Finally
                 If pcsr IsNot Nothing Then pcsr.Close()
             End Try
 
-            lblConfigFile.ForeColor = Color.Black
+            lblConfigFile.ForeColor = If(loadFailed, Color.Red, Color.Black)
             cfbw.InitialDirectory = cfbw.FileName.Substring(0, cfbw.FileName.LastIndexOf("\"))
 
             cfbw.Dispose()
