@@ -156,7 +156,7 @@ Public Class EvsanorConfigurationChecker
     ''' exponent -8 whatever VOUT_MODE the device holds. The \ and Mod operators bind looser than *
     ''' and /, so they split the whole count into a high byte and a low byte. The bytes are joined
     ''' as an "&amp;H" string, which is converted to Integer when passed. Example at 1.0 V:
-    ''' POWER_GOOD_ON is 0.9 * 256 = 230.4, with high byte 0 and low byte rounded by Hex to E6,
+    ''' POWER_GOOD_ON is 0.9 * 256 = 230.4, rounded to 230 before the split into high byte 0 and low byte E6,
     ''' giving &amp;H00E6 = 230. POWER_GOOD_OFF is 0.5 * 256 = 128, giving &amp;H0080. VOUT_RESET is
     ''' 256, giving &amp;H0100.
     ''' </summary>
@@ -338,13 +338,13 @@ Public Class EvsanorConfigurationChecker
         'L0_CMD_VOUT_UV_FAULT_RESPONSE
         CheckRegisterValue(Evsanor.L0_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         'L0_CMD_POWER_GOOD_ON
-        CheckRegisterValue(Evsanor.L0_CMD_POWER_GOOD_ON, "&H" & Hex(0.9 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.9 * L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(Evsanor.L0_CMD_POWER_GOOD_ON, "&H" & Hex(CInt(0.9 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(0.9 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will assert")
         'L0_CMD_POWER_GOOD_OFF
-        CheckRegisterValue(Evsanor.L0_CMD_POWER_GOOD_OFF, "&H" & Hex(0.5 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.5 * L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(Evsanor.L0_CMD_POWER_GOOD_OFF, "&H" & Hex(CInt(0.5 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(0.5 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         'L0_CMD_TON_MAX_FAULT_RESPONSE
         CheckRegisterValue(Evsanor.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
         'L0_CMD_VOUT_RESET
-        CheckRegisterValue(Evsanor.L0_CMD_VOUT_RESET, "&H" & Hex(L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(Evsanor.L0_CMD_VOUT_RESET, "&H" & Hex(CInt(L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Usually set to the intial VOUT_COMMAND setting")
         'L0_CMD_RESET_TRANSITION_RATE
         CheckRegisterRange(Evsanor.L0_CMD_RESET_TRANSITION_RATE, &HE801, &HE8C8, "Never set to 0 or greater than 25mv/usec")
 
@@ -475,13 +475,13 @@ Public Class EvsanorConfigurationChecker
         'L1_CMD_VOUT_UV_FAULT_RESPONSE
         CheckRegisterValue(Evsanor.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         'L1_CMD_POWER_GOOD_ON
-        CheckRegisterValue(Evsanor.L1_CMD_POWER_GOOD_ON, "&H" & Hex(0.9 * L1_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.9 * L1_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(Evsanor.L1_CMD_POWER_GOOD_ON, "&H" & Hex(CInt(0.9 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(0.9 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will assert")
         'L1_CMD_POWER_GOOD_OFF
-        CheckRegisterValue(Evsanor.L1_CMD_POWER_GOOD_OFF, "&H" & Hex(0.5 * L1_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.5 * L1_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(Evsanor.L1_CMD_POWER_GOOD_OFF, "&H" & Hex(CInt(0.5 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(0.5 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         'L1_CMD_TON_MAX_FAULT_RESPONSE
         CheckRegisterValue(Evsanor.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
         'L1_CMD_VOUT_RESET
-        CheckRegisterValue(Evsanor.L1_CMD_VOUT_RESET, "&H" & Hex(L1_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(L1_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(Evsanor.L1_CMD_VOUT_RESET, "&H" & Hex(CInt(L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CInt(L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c), "Usually set to the intial VOUT_COMMAND setting")
         'L1_CMD_RESET_TRANSITION_RATE
         CheckRegisterRange(Evsanor.L1_CMD_RESET_TRANSITION_RATE, &HE801, &HE8C8, "Never set to 0 or greater than 25mv/usec")
     End Sub
