@@ -83,7 +83,8 @@ Partial Public Class EvsanorPIDUC
 
                 Dim MosfetIndex As Integer
                 MosfetIndex = Device(SelectedDeviceIndex).LoopNumber(0).cboHsMosfet
-                ' Setting SelectedIndex outside the list throws, which lands in the Catch below.
+                ' A stored index outside the list falls back to the first entry.
+                If MosfetIndex < 0 OrElse MosfetIndex >= cboHsMosfet.Items.Count Then MosfetIndex = 0
                 cboHsMosfet.SelectedIndex = MosfetIndex
                 ' Indices below mosfetCount are discrete MOSFETs, and anything at or above it is
                 ' labelled as a power stage. The same rule applies to the low-side list.
@@ -94,6 +95,7 @@ Partial Public Class EvsanorPIDUC
                 End If
 
                 MosfetIndex = Device(SelectedDeviceIndex).LoopNumber(0).cboLsMosfet
+                If MosfetIndex < 0 OrElse MosfetIndex >= cboLsMosfet.Items.Count Then MosfetIndex = 0
                 cboLsMosfet.SelectedIndex = MosfetIndex
                 If MosfetIndex < mosfetCount Then
                     lblLsMosfet.Text = "LS MOSFET"
@@ -187,6 +189,7 @@ Partial Public Class EvsanorPIDUC
 
                 Dim MosfetIndex As Integer
                 MosfetIndex = Device(SelectedDeviceIndex).LoopNumber(1).cboHsMosfet
+                If MosfetIndex < 0 OrElse MosfetIndex >= cboHsMosfet.Items.Count Then MosfetIndex = 0
                 cboHsMosfet.SelectedIndex = MosfetIndex
                 If MosfetIndex < mosfetCount Then
                     lblHsMosfet.Text = "HS MOSFET"
@@ -195,6 +198,7 @@ Partial Public Class EvsanorPIDUC
                 End If
 
                 MosfetIndex = Device(SelectedDeviceIndex).LoopNumber(1).cboLsMosfet
+                If MosfetIndex < 0 OrElse MosfetIndex >= cboLsMosfet.Items.Count Then MosfetIndex = 0
                 cboLsMosfet.SelectedIndex = MosfetIndex
                 If MosfetIndex < mosfetCount Then
                     lblLsMosfet.Text = "LS MOSFET"
