@@ -247,11 +247,14 @@ Partial Public Class EvsanorPIDUC
         Try
             ' Kp is set first because PoleZero2Ki and PoleZero2Kd read nudKp. Kp and Kd get the
             ' per-phase offset added, Ki gets none, and the pole codes have it subtracted.
+            ' The pole codes are taken first: each change handler rewrites the pole controls.
+            Dim kpole1Code As Integer = ScaleDownKpole(PoleZero2Kpole1, numberOfPhases)
+            Dim kpole2Code As Integer = ScaleDownKpole(PoleZero2Kpole2, numberOfPhases)
             SetValue(nudKp, ScaleUpKp(PoleZero2Kp))
             SetValue(nudKi, PoleZero2Ki)
             SetValue(nudKd, ScaleUpKd(PoleZero2Kd))
-            SetValue(nudKpole1, ScaleDownKpole(PoleZero2Kpole1, numberOfPhases))
-            SetValue(nudKpole2, ScaleDownKpole(PoleZero2Kpole2, numberOfPhases))
+            SetValue(nudKpole1, kpole1Code)
+            SetValue(nudKpole2, kpole2Code)
             bodeCrossoverFreq = -1
             bodePhaseMargin = -1
             bodeGainMargin = -1
@@ -528,13 +531,13 @@ Partial Public Class EvsanorPIDUC
                 value = value + 4
 
             Case 5
-                value = value + 4
+                value = value + 5
 
             Case 6
                 value = value + 5
 
             Case 7
-                value = value + 5
+                value = value + 6
 
             Case 8
                 value = value + 6
@@ -861,9 +864,9 @@ Partial Public Class EvsanorPIDUC
         ' This is 2*PI*1,000,000, the last point at 1 MHz. The sweep has 271 points, 0 to 270, so
         ' bodePhase and bodeGain must already be at least that large.
         w(270) = 6283185.307179586
-        ' 0 marks "crossover not yet found" for the test below, so after this method the value is
-        ' 0, not -1, when the gain never changes sign.
-        bodeCrossoverFreq = 0
+        ' -1 marks "crossover not yet found" for the test below, so after this method the value is
+        ' -1 when the gain never changes sign.
+        bodeCrossoverFreq = -1
         ZoutMax = 0
         ZoutOLMax = 0
         For i = 0 To 270    ' Calculating Loop Gain and Phase
@@ -874,7 +877,7 @@ Partial Public Class EvsanorPIDUC
             ' A sign change between consecutive gain samples brackets the crossover, and only the
             ' first one is kept. The i > 0 guard skips point 0, whose previous value is only the
             ' seed of 1.
-            If (bodeGain(i) * houseKeepingStep < 0) And (i > 0) And (bodeCrossoverFreq = 0) Then    'find Crossover
+            If (bodeGain(i) * houseKeepingStep < 0) And (i > 0) And (bodeCrossoverFreq = -1) Then    'find Crossover
                 Dim answer As Single
                 answer = FindCrossoverFreq(CSng(w(i - 1)), CSng(w(i)))
                 bodeCrossoverFreq = CSng(answer / (2 * PI))
