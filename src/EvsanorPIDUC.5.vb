@@ -687,6 +687,16 @@ Partial Public Class EvsanorPIDUC
             pt4.Y -= LineSpacing
 
         Next
+
+        DotHpen.Dispose()
+        DotHpenRed.Dispose()
+        Hpen.Dispose()
+        HpenX.Dispose()
+        DarkGridPen.Dispose()
+        FontArial8.Dispose()
+        FontArial8Bold.Dispose()
+        FontArial9Bold.Dispose()
+        TextFormat.Dispose()
     End Sub
 
     ''' <summary>
@@ -790,6 +800,11 @@ Partial Public Class EvsanorPIDUC
         ptwopen.DashPattern = dashValues
 
         gBode.DrawPath(ptwopen, PhasePath)
+
+        hpen.Dispose()
+        GainPath.Dispose()
+        ptwopen.Dispose()
+        PhasePath.Dispose()
 
     End Sub
 
