@@ -29,6 +29,7 @@ Partial Public Class EvsanorPIDUC
         'Create the database of mosfet FETs and PowIRstages
         cboHsMosfet.Items.Add("IRF6810_25V")  'HS
         hsMosfet(index).PartNo = "IRF6810"
+        hsMosfet(index).Rds = 5.6
         hsMosfet(index).Rds10v = 4
         hsMosfet(index).Rg = 0.4
         hsMosfet(index).Vth = 1.6
