@@ -164,6 +164,16 @@ Partial Public Class EvsanorPIDUC
             point3.Y = point3.Y - ygrid
             point4.Y = point4.Y - ygrid
         Next
+        tGreenTol.Dispose()
+        tRedTol.Dispose()
+        tgray.Dispose()
+        tgraylt.Dispose()
+        tblack.Dispose()
+        fnt1.Dispose()
+        fnt2.Dispose()
+        fnt3.Dispose()
+        fntb.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -253,6 +263,8 @@ Partial Public Class EvsanorPIDUC
 
         Dim p1 As New Pen(Color.Green, 2)
         gZout.DrawPath(p1, g1_path)
+        p1.Dispose()
+        g1_path.Dispose()
 
     End Sub
 
@@ -334,6 +346,8 @@ Partial Public Class EvsanorPIDUC
 
         Dim p1 As New Pen(Color.Red, 2)
         gZout.DrawPath(p1, g1_path)
+        p1.Dispose()
+        g1_path.Dispose()
 
     End Sub
 
