@@ -255,8 +255,12 @@ Public Class EvsanorPhaseCurrentCalibration
 
             Log("Loop" & OtherLoopNumber & " Vout = " & OtherLoopVoltageOut & " V")
 
+            Dim OriginalOtherOperation As Byte = 0
+            Dim OriginalOtherOnOffConfig As Byte = 0
             If OtherLoopVoltageOut > 0 Then
                 Log("Other Loop is on. We need to shut it off.")
+                OriginalOtherOperation = pmbReadByte(PMBusAddress, OtherLoopNumber, pmbusCmd.CMD_OPERATION)
+                OriginalOtherOnOffConfig = pmbReadByte(PMBusAddress, OtherLoopNumber, pmbusCmd.CMD_ON_OFF_CONFIG)
 
                 'SET OTHER LOOP OPERATION TO OFF
                 Log("Set other Loop OPERATION to OFF")
@@ -289,6 +293,7 @@ Public Class EvsanorPhaseCurrentCalibration
                     Log("Error writing to Phase Gating")
                     Log("Error code: " & returnWriteError)
                     tssMessage.ForeColor = Drawing.Color.Red
+                    CleanupVRTT("Register access failed. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -311,6 +316,7 @@ Public Class EvsanorPhaseCurrentCalibration
                         tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & returnWriteError
                         Log("Error writing to L1 select_phase")
                         tssMessage.ForeColor = Drawing.Color.Red
+                        CleanupVRTT("Register access failed. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
 
@@ -321,6 +327,7 @@ Public Class EvsanorPhaseCurrentCalibration
                         Log("Error writing to L1 px_select")
                         tssMessage.Text = "Write failure when writing to px_select. Error code: " & returnWriteError
                         tssMessage.ForeColor = Drawing.Color.Red
+                        CleanupVRTT("Register access failed. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
 
@@ -378,6 +385,7 @@ Public Class EvsanorPhaseCurrentCalibration
                                     tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & returnWriteError
                                     Log("Error writing to L1 select_phase")
                                     tssMessage.ForeColor = Drawing.Color.Red
+                                    CleanupVRTT("Register access failed. Aborting Phase Current Calibration.")
                                     Exit Sub
                                 End If
 
@@ -516,6 +524,7 @@ Public Class EvsanorPhaseCurrentCalibration
                         tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & returnWriteError
                         Log("Error writing to L1 select_phase")
                         tssMessage.ForeColor = Drawing.Color.Red
+                        CleanupVRTT("Register access failed. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
 
@@ -540,6 +549,9 @@ Public Class EvsanorPhaseCurrentCalibration
 
                         Dim RegisterPhaseCurrentOffset() As stRegisterList = {EvsanorRegisterList.Evsanor.PH1_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH2_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH3_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH4_CURRENT_OFFSET, _
                                                                               EvsanorRegisterList.Evsanor.PH5_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH6_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH7_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH8_CURRENT_OFFSET}
+                        If TargetLoopNumber <> 0 Then
+                            RegisterPhaseCurrentOffset = {EvsanorRegisterList.Evsanor.PH8_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH7_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH6_CURRENT_OFFSET, EvsanorRegisterList.Evsanor.PH5_CURRENT_OFFSET}
+                        End If
                         Log("Getting phase current offset value")
                         returnWriteError = ReadRegister(deviceIndex, RegisterPhaseCurrentOffset(PhaseNum))
 
@@ -775,13 +787,19 @@ Public Class EvsanorPhaseCurrentCalibration
             WriteWordRegister(deviceIndex, EvsanorRegisterList.Evsanor.PHASE_GATE, 0)
 
 
-            ' Only the target loop's OPERATION and ON_OFF_CONFIG are put back to the values read
-            ' at the start.
+            ' The target loop's OPERATION and ON_OFF_CONFIG are put back to the values read at the
+            ' start, and the other loop's as well if it was shut off.
             Log("Set OPERATION back to original value")
             pmbWriteByte(PMBusAddress, TargetLoopNumber, pmbusCmd.CMD_OPERATION, OriginalL1Operation)
 
             Log("Set ON_OFF_CONFIG back to original value")
             pmbWriteByte(PMBusAddress, TargetLoopNumber, pmbusCmd.CMD_ON_OFF_CONFIG, OriginalL1OnOffConfig)
+
+            If OtherLoopVoltageOut > 0 Then
+                Log("Set other Loop OPERATION and ON_OFF_CONFIG back to original values")
+                pmbWriteByte(PMBusAddress, OtherLoopNumber, pmbusCmd.CMD_OPERATION, OriginalOtherOperation)
+                pmbWriteByte(PMBusAddress, OtherLoopNumber, pmbusCmd.CMD_ON_OFF_CONFIG, OriginalOtherOnOffConfig)
+            End If
 
             Log("Debug: Iin tuning is currently not implemented. Please wait for a future release.")
 
@@ -958,6 +976,8 @@ Public Class EvsanorPhaseCurrentCalibration
 
             Next
 
+            btnCalibratePhaseCurrent.Visible = False
+            txtCalibratePhaseCurrentsOutput.Visible = False
             manualControlsAlreadyLoaded = True
         Else
             ' make all controls visible if they are already intiailized
