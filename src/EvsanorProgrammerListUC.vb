@@ -60,6 +60,9 @@ Public Class EvsanorProgrammerListUC
                 End While
 
             Catch ex As Exception
+                MsgBox("Could not load config file: " & ex.Message, MsgBoxStyle.Exclamation)
+                Me.lblConfigFile.Text = "Click to select a config file"
+                Me._configFile = Nothing
             Finally
                 If LoadFile IsNot Nothing Then LoadFile.Close()
             End Try
@@ -67,6 +70,8 @@ Public Class EvsanorProgrammerListUC
             openfiledialog.InitialDirectory = openfiledialog.FileName.Substring(0, openfiledialog.FileName.LastIndexOf("\"))
             openfiledialog.Dispose()
             openfiledialog = Nothing
+        Else
+            openfiledialog.Dispose()
         End If
     End Sub
 
