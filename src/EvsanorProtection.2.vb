@@ -136,6 +136,8 @@ Partial Public Class EvsanorProtection
             Dim fieldBits As String
             Dim startIndex As Integer
             hexString = Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.PACKAGE_CONFIG), 10)
+            startIndex = 0
+            fieldBits = hexString.Substring(startIndex, 2)
 
             Dim str As String
             ' The bit is inverted: a checked box writes 0 and a cleared box writes 1.
