@@ -285,12 +285,12 @@ Public Class EvsanorR1ConfigurationChecker
         CheckRegisterValue(EvsanorR1.L0_CMD_VOUT_OV_FAULT_RESPONSE, &H80, "Always enable shutdown")
         CheckRegisterValue(EvsanorR1.L0_CMD_VOUT_UV_FAULT_RESPONSE, &H80, "Always enable shutdown")
         ' The target is built as an "&H" string, high byte then low byte, and that string is
-        ' converted to Integer at the call. Mod binds looser than * and /, so the low byte is the
-        ' whole scaled value Mod 256. Example: raw VOUT_COMMAND 320 with exponent -8 gives
+        ' converted to Integer at the call. The low byte is the rounded scaled value Mod 256.
+        ' Example: raw VOUT_COMMAND 320 with exponent -8 gives
         ' L0_voutCommand 1.25; 0.9 * 1.25 / 2^-8 ≈ 288, so "&H01" + "20" gives &H0120 = 288.
-        CheckRegisterValue(EvsanorR1.L0_CMD_POWER_GOOD_ON, "&H" + Hex(CLng(0.9 * L0_voutCommand / 2 ^ L0_voutMode) \ 256).PadLeft(2, "0") + Hex(0.9 * L0_voutCommand / 2 ^ L0_voutMode Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(EvsanorR1.L0_CMD_POWER_GOOD_ON, "&H" + Hex(CLng(0.9 * L0_voutCommand / 2 ^ L0_voutMode) \ 256).PadLeft(2, "0") + Hex(CLng(0.9 * L0_voutCommand / 2 ^ L0_voutMode) Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will assert")
         ' Same encoding at 50 percent: with raw VOUT_COMMAND 320 the target is 160, "&H00A0".
-        CheckRegisterValue(EvsanorR1.L0_CMD_POWER_GOOD_OFF, "&H" + Hex(CLng(0.5 * L0_voutCommand / 2 ^ L0_voutMode) \ 256).PadLeft(2, "0") + Hex(0.5 * L0_voutCommand / 2 ^ L0_voutMode Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(EvsanorR1.L0_CMD_POWER_GOOD_OFF, "&H" + Hex(CLng(0.5 * L0_voutCommand / 2 ^ L0_voutMode) \ 256).PadLeft(2, "0") + Hex(CLng(0.5 * L0_voutCommand / 2 ^ L0_voutMode) Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(EvsanorR1.L0_CMD_TON_MAX_FAULT_RESPONSE, &H0, "Usually ignore")
         ' Dividing by 2^L0_voutMode undoes the scaling done in Load, so the target is the raw
         ' VOUT_COMMAND read when the form loaded; 320 becomes "&H0140".
@@ -379,8 +379,8 @@ Public Class EvsanorR1ConfigurationChecker
         CheckRegisterValue(EvsanorR1.L1_CMD_VOUT_OV_FAULT_RESPONSE, &H80, "Always enable shutdown")
         CheckRegisterValue(EvsanorR1.L1_CMD_VOUT_UV_FAULT_RESPONSE, &H80, "Always enable shutdown")
         ' Same encoding as the L0 power-good targets, using the L1 values read in Load.
-        CheckRegisterValue(EvsanorR1.L1_CMD_POWER_GOOD_ON, "&H" + Hex(CLng(0.9 * L1_voutCommand / 2 ^ L1_voutMode) \ 256).PadLeft(2, "0") + Hex(0.9 * L1_voutCommand / 2 ^ L1_voutMode Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(EvsanorR1.L1_CMD_POWER_GOOD_OFF, "&H" + Hex(CLng(0.5 * L1_voutCommand / 2 ^ L1_voutMode) \ 256).PadLeft(2, "0") + Hex(0.5 * L1_voutCommand / 2 ^ L1_voutMode Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(EvsanorR1.L1_CMD_POWER_GOOD_ON, "&H" + Hex(CLng(0.9 * L1_voutCommand / 2 ^ L1_voutMode) \ 256).PadLeft(2, "0") + Hex(CLng(0.9 * L1_voutCommand / 2 ^ L1_voutMode) Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(EvsanorR1.L1_CMD_POWER_GOOD_OFF, "&H" + Hex(CLng(0.5 * L1_voutCommand / 2 ^ L1_voutMode) \ 256).PadLeft(2, "0") + Hex(CLng(0.5 * L1_voutCommand / 2 ^ L1_voutMode) Mod 256).PadLeft(2, "0"), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(EvsanorR1.L1_CMD_TON_MAX_FAULT_RESPONSE, &H0, "Usually ignore")
         ' The target is the raw L1 VOUT_COMMAND read when the form loaded.
         CheckRegisterValue(EvsanorR1.L1_CMD_VOUT_RESET, "&H" + Hex(CLng(L1_voutCommand / 2 ^ L1_voutMode) \ 256).PadLeft(2, "0") + Hex(L1_voutCommand / 2 ^ L1_voutMode Mod 256).PadLeft(2, "0"), "Usually set to the intial VOUT_COMMAND setting")
