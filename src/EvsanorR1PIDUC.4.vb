@@ -184,14 +184,17 @@ Partial Public Class EvsanorR1PIDUC
     Private Sub btnPoleZero2Pid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPoleZero2Pid.Click
         'Kp, Ki, Kd
         Try
+            ' PoleZero2Kpole1 and PoleZero2Kpole2 return a 0–15 device index; ScaleDownKpole turns
+            ' it into the displayed value. Both are taken first: each change handler rewrites the
+            ' pole controls.
+            Dim kpole1Code As Int32 = ScaleDownKpole(PoleZero2Kpole1, numberOfPhases)
+            Dim kpole2Code As Int32 = ScaleDownKpole(PoleZero2Kpole2, numberOfPhases)
             ' Kp is set first because PoleZero2Ki and PoleZero2Kd read nudKp.Value to decode Kp.
             SetValue(nudKp, ScaleUpKp(PoleZero2Kp))
             SetValue(nudKi, PoleZero2Ki)
             SetValue(nudKd, ScaleUpKd(PoleZero2Kd))
-            ' PoleZero2Kpole1 and PoleZero2Kpole2 return a 0–15 device index; ScaleDownKpole turns
-            ' it into the displayed value.
-            SetValue(nudKpole1, ScaleDownKpole(PoleZero2Kpole1, numberOfPhases))
-            SetValue(nudKpole2, ScaleDownKpole(PoleZero2Kpole2, numberOfPhases))
+            SetValue(nudKpole1, kpole1Code)
+            SetValue(nudKpole2, kpole2Code)
             bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1 : CalculateBodePhaseGain() : picBodePlot.Invalidate()
             If bodeCrossoverFreq = -1 Then txtCrossOverFreq.Text = "---" _
             Else txtCrossOverFreq.Text = Format(Abs(bodeCrossoverFreq / 1000), "##0.0")
@@ -362,11 +365,11 @@ Partial Public Class EvsanorR1PIDUC
             Case 4
                 value = value + 4
             Case 5
-                value = value + 4
+                value = value + 5
             Case 6
                 value = value + 5
             Case 7
-                value = value + 5
+                value = value + 6
             Case 8
                 value = value + 6
         End Select
@@ -585,14 +588,14 @@ Partial Public Class EvsanorR1PIDUC
         Next
         ' The last point, 2π·1 MHz, closes the final decade.
         w(270) = 6283185.307179586
-        ' Here 0 means the crossover is not yet found, so only the first gain sign change is used.
-        bodeCrossoverFreq = 0 : ZoutMax = 0 : ZoutOLMax = 0
+        ' Here -1 means the crossover is not yet found, so only the first gain sign change is used.
+        bodeCrossoverFreq = -1 : ZoutMax = 0 : ZoutOLMax = 0
         For i = 0 To 270
             CalculateZout(i, w(i))
             bodeData = CalculateWcoPhaseGain(w(i))
             bodePhase(i) = bodeData.Phase : bodeGain(i) = bodeData.Gain
 
-            If bodeGain(i) * lastGain < 0 And i > 0 And bodeCrossoverFreq = 0 Then
+            If bodeGain(i) * lastGain < 0 And i > 0 And bodeCrossoverFreq = -1 Then
                 Dim f As Single = FindCrossoverFreq(w(i - 1), w(i))
                 ' f is in rad/s; dividing by 2π gives Hz, and the display shows kHz.
                 bodeCrossoverFreq = f / (2 * PI)
