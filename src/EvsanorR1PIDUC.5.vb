@@ -722,6 +722,15 @@ Partial Public Class EvsanorR1PIDUC
             pArrowVerticalBase1.Y = pArrowVerticalBase1.Y - heightCnt
 
         Next
+        brushgrid.Dispose()
+        brushgridBold.Dispose()
+        graybrush.Dispose()
+        lightGraybrush.Dispose()
+        blackPen.Dispose()
+        fontLegend.Dispose()
+        fontLegendRot.Dispose()
+        fontTitle.Dispose()
+        formatStringRot.Dispose()
     End Sub
     ''' <summary>
     ''' bodeGain and bodePhase need at least 270 entries. Point i = 90·k + c maps to 1 kHz·10^k·(1 +
@@ -822,5 +831,9 @@ Partial Public Class EvsanorR1PIDUC
         brushCurvePhasePurplePath.DashStyle = System.Drawing.Drawing2D.DashStyle.Custom
         brushCurvePhasePurplePath.DashPattern = dashValues
         gBode.DrawPath(brushCurvePhasePurplePath, phaseGrafPath)
+        gainGrafPath.Dispose()
+        brushCurveGainPath.Dispose()
+        phaseGrafPath.Dispose()
+        brushCurvePhasePurplePath.Dispose()
     End Sub
 End Class
