@@ -24,6 +24,7 @@ Partial Public Class EvsanorR1PIDUC
         cnt = 0
         cboHsMosfet.Items.Add("IRF6810_25V")
         hsMosfet(cnt).PartNo = "IRF6810"
+        hsMosfet(cnt).Rds = 5.6
         hsMosfet(cnt).Rds10v = 4
         hsMosfet(cnt).Rg = 0.4
         hsMosfet(cnt).Vth = 1.6
