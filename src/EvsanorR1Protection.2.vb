@@ -111,6 +111,7 @@ Partial Public Class EvsanorR1Protection
         If chkTsen2En.Checked = True Then replacement = "0" Else replacement = "1"
 
         Dim bit_index As Integer = 3
+        leading_bits = bit_mapping.Substring(start_index, 2)
         Dim new_value As String = bit_mapping.Substring(0, start_index) + leading_bits + bit_mapping.Substring(start_index + 2, bit_index - start_index - 2) + replacement + bit_mapping.Substring(bit_index + 1)
 
         UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorR1.PACKAGE_CONFIG, Bin2Int(new_value, False))
