@@ -58,7 +58,7 @@ Public Class EvsanorRegMapDecoder
                 index += 1
             End While
         Catch ex As Exception
-
+            MessageBox.Show("The register list is incomplete: " & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         ' decodeIndex points one past the last filled row. If nothing was added it becomes -1 and
