@@ -1,3 +1,5 @@
+Imports System.Linq
+
 Public Class FloatingStatusForm
     Public DeviceStatusAdded As Boolean = False
     ''' <summary>
@@ -45,6 +47,9 @@ Public Class FloatingStatusForm
     Public Sub AddDeviceStatus(ByVal deviceIterator As Integer)
         ' Removes the designer button and any panel from an earlier call, so a repeat call shows
         ' only this device.
+        For Each oldButton As Button In Me.Controls.OfType(Of Button)().ToList()
+            oldButton.Dispose()
+        Next
         Me.Controls.Clear()
 
         Dim btnClose As New Button
