@@ -26,9 +26,12 @@ Public Class HD5UC
         offset1 = &HD5
 
         VidOffset = pmbReadByte(address, offset1)
-        SetValue(nudVout, VidOffset)
 
         If UsbError = 0 Then
+            picRead.Image = My.Resources.Ok
+            SetValue(nudVout, VidOffset)
+        Else
+            picRead.Image = My.Resources.Close
         End If
     End Sub
 
@@ -44,7 +47,6 @@ Public Class HD5UC
         offset1 = &HD5
 
         VidOffset = pmbReadByte(address, offset1)
-        SetValue(nudVout, VidOffset)
 
         If UsbError = 0 Then
             picRead.Image = My.Resources.Ok
