@@ -34,6 +34,7 @@ Public Class HE0UC
             txtLast6thSVIDCommand.Text = Hex(SVIDCommand).ToString.PadLeft(2, "0")
             txtLast6thSVIDData.Text = Hex(SVIDData).ToString.PadLeft(2, "0")
         Else
+            picRead.Image = My.Resources.Close
         End If
     End Sub
 
