@@ -23,7 +23,7 @@ Public Class HE7UC
         VModeDec = Bin2Int(Int2Bin(VModeByte, 5), True)
 
         'Retrieve the connected loop's VBOOT value (if successful) and display it in the UI
-        nudVboot.Maximum = (2 ^ 16 - (2 ^ VModeDec)) * (2 ^ VModeDec)
+        nudVboot.Maximum = (2 ^ 16 - 1) * (2 ^ VModeDec)
         ' Step and range follow the exponent. They are set before the value so that the value read
         ' falls inside the new range. With exponent -9 the step is 2^-9 (about 0.00195 V) and the
         ' maximum is just under 128 V.
@@ -68,7 +68,7 @@ Public Class HE7UC
         VModeDec = Bin2Int(Int2Bin(VModeByte, 5), True)
 
         'Retrieve the connected loop's VBOOT value (if successful) and display it in the UI
-        nudVboot.Maximum = (2 ^ 16 - (2 ^ VModeDec)) * (2 ^ VModeDec)
+        nudVboot.Maximum = (2 ^ 16 - 1) * (2 ^ VModeDec)
         nudVboot.Increment = 2 ^ VModeDec
         rpData = pmbReadWord(PMBusAddress, &HE7)
         If UsbError = 0 Then
