@@ -52,7 +52,7 @@ Public Class HE9UC
         picWrite.Image = Nothing
 
         'Write Mfr_Iout1_Max
-        pmbWriteWord(PMBusAdd, SelectedLoopIndex, 233, (CByte(nudMfrIout1Max.Value) Mod 256), (CByte(nudMfrIout1Max.Value) \ 256))
+        pmbWriteWord(PMBusAdd, SelectedLoopIndex, 233, CByte(CInt(nudMfrIout1Max.Value) Mod 256), CByte(CInt(nudMfrIout1Max.Value) \ 256))
 
         ' UsbError is checked straight after the write, so the icon reports only this write.
         If (UsbError = 0) Then
