@@ -59,11 +59,13 @@ Partial Public Class HelpMTP
                 '=====================================================================================================
                 '   Set up device-specific messages.
                 '=====================================================================================================
-                lblTrim.Text = "Trim"
-                lblUser.Text = "User"
                 lblMfr.Text = "Mfr"
-                lblRO.Text = "Read-Only"
-                lblRW.Text = "Read-Write"
+                If selectedTab <> "Common" Then
+                    lblTrim.Text = "Trim"
+                    lblUser.Text = "User"
+                    lblRO.Text = "Read-Only"
+                    lblRW.Text = "Read-Write"
+                End If
 
         End Select
 
