@@ -248,7 +248,7 @@ Partial Public Class I2CBusDebugger
 
     Private Sub btnWritePattern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWritePattern.Click
         Dim slvAddr As Byte
-        Dim regAddr As Byte
+        Dim regAddr As Integer
 
         ' The orange status colour doubles as a busy flag, and a click while it is orange does
         ' nothing.
@@ -280,7 +280,7 @@ Partial Public Class I2CBusDebugger
 
     Private Sub btnReadEEPROM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadEEPROM.Click
         Dim slvAddr As Byte
-        Dim regAddr As Byte
+        Dim regAddr As Integer
         Dim rdData As Byte
 
         If tssMessage.BackColor <> Color.Orange Then
@@ -341,7 +341,7 @@ Partial Public Class I2CBusDebugger
 
 #Region "WP Load Save"
     Private Sub btnGroupCmdLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGroupCmdLoad.Click
-        Dim filereader As System.IO.StreamReader
+        Dim filereader As System.IO.StreamReader = Nothing
         Dim AllItem As ListViewItem
         Dim Subitem As ListViewItem.ListViewSubItem
         Dim iLine As String
@@ -402,6 +402,7 @@ Partial Public Class I2CBusDebugger
                 filereader.Close()
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
+                If filereader IsNot Nothing Then filereader.Close()
             End Try
             ' This runs even when loading failed, and then works on whatever rows were added
             ' before the error.
@@ -411,7 +412,7 @@ Partial Public Class I2CBusDebugger
     End Sub                         'Loads Parameters
 
     Private Sub btnGroupCmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGroupCmdSave.Click
-        Dim filewriter As System.IO.StreamWriter
+        Dim filewriter As System.IO.StreamWriter = Nothing
         Dim iData As ListViewItem            'Datarow to extract data from datatable
         Dim myNewLine As String
         Dim i As Int32
@@ -449,6 +450,7 @@ Partial Public Class I2CBusDebugger
                 filewriter.Close()
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
+                If filewriter IsNot Nothing Then filewriter.Close()
             End Try
         End If
     End Sub                         'Saves Parameters
