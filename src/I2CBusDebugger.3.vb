@@ -199,12 +199,12 @@ Partial Public Class I2CBusDebugger
                 MrwBufferIndex += 1
             End If
             If chkGroupCmdPEC.Checked Then
-                ' The CRC runs over the first bytNoByte + 1 entries of bytAddress, which holds the
+                ' The CRC runs over the first bytNoByte + 2 entries of bytAddress, which holds the
                 ' address, command, low and high bytes in that order.
-                MrwCmdBuffer(MrwBufferIndex) = CRC8(bytAddress, bytNoByte + 1)
-                ' With two data bytes, index - 4 is the count byte, so adding one makes the count
+                MrwCmdBuffer(MrwBufferIndex) = CRC8(bytAddress, bytNoByte + 2)
+                ' Index - bytNoByte - 2 is the count byte, so adding one makes the count
                 ' cover the PEC byte as well.
-                MrwCmdBuffer(MrwBufferIndex - 4) += 1
+                MrwCmdBuffer(MrwBufferIndex - bytNoByte - 2) += 1
                 MrwBufferIndex += 1
             End If
         Next
@@ -496,7 +496,7 @@ Partial Public Class I2CBusDebugger
             If Device(SelectedDeviceIndex).Family = "Evsanor" Then
                 ' The StreamWriter overwrites any earlier results file of the same name on the
                 ' desktop.
-                Dim SW As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\PAGE_PLUS_READ_Results.csv")
+                Using SW As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\PAGE_PLUS_READ_Results.csv")
 
                 SW.WriteLine("CommandCode, LoopNumber, NormalData, PPRData, Pass/Fail")
 
@@ -627,6 +627,7 @@ Partial Public Class I2CBusDebugger
                 End If
 
                 SW.Close()
+                End Using
 
                 MsgBox("Finished Testing")
             Else
