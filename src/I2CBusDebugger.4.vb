@@ -9,6 +9,7 @@ Partial Public Class I2CBusDebugger
         ' Opening the path this way replaces any earlier results file; if OPERATION_Test writes no
         ' rows, only the header remains.
         Dim oWrite As New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\OPERATION_Results.csv")
+        Try
         oWrite.WriteLine("OPERATIONValue, LoopNumber, TargetVoltage, ActualVoltage, Pass/Fail, Reason")
         Dim OperationValue As Byte
 
@@ -27,7 +28,9 @@ Partial Public Class I2CBusDebugger
             OPERATION_Test(OperationValue, oWrite)
         Next
 
-        oWrite.Close()
+        Finally
+            oWrite.Close()
+        End Try
 
         MsgBox("Finished Testing")
 
