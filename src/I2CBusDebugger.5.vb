@@ -78,7 +78,7 @@ Partial Public Class I2CBusDebugger
 
                 ' Both bytes are padded to eight bits, and byte 0 becomes the high half. For
                 ' example, {16, 0} becomes 0001000000000000b = 4096, and 4096 × 2^-12 = 1.0.
-                Dim voltageCalculation As Integer = Bin2Int(Int2Bin(tempVoltage(0), 8) & Int2Bin(tempVoltage(1), 8), False) * (2 ^ exp)
+                Dim voltageCalculation As Double = Bin2Int(Int2Bin(tempVoltage(0), 8) & Int2Bin(tempVoltage(1), 8), False) * (2 ^ exp)
                 'check if the output is something around 1 volt, not necessarily one volt.
                 If voltageCalculation > 1 - dblFloatingPointTolerance And voltageCalculation < 1 + dblFloatingPointTolerance Then
                     'running this makes an assumption that the system is starting small, it makes it easy to perform a superset type of program.. 
@@ -573,6 +573,7 @@ Partial Public Class I2CBusDebugger
         End Select
 
 
+        swResultFile.Close()
         Return Nothing
     End Function
 
@@ -581,7 +582,7 @@ Partial Public Class I2CBusDebugger
     ''' read. Byte 0 gets the low eight bits and byte 1 the high eight. For example, 1 V at exponent
     ''' -12 is 4096, giving byte 0 = 0 and byte 1 = 16.
     ''' </summary>
-    Private Function voltage2DataByte(voltage As Int32) As Byte()
+    Private Function voltage2DataByte(voltage As Double) As Byte()
 
         'Determine vout exponent.
         Dim expoVout As Integer = determineVoutExponent()
@@ -590,7 +591,7 @@ Partial Public Class I2CBusDebugger
         Dim zVolt As String = Int2Bin(voltage / (2 ^ expoVout), 16)
 
         'Store ZVout in two bytes (could add a check to make sure less than 2^15
-        Dim dataBytes(2) As Byte
+        Dim dataBytes(1) As Byte
         ' Substring(8, 8) needs Int2Bin to return at least 16 characters.
         dataBytes(0) = Bin2Int(zVolt.Substring(8, 8), False)
         dataBytes(1) = Bin2Int(zVolt.Substring(0, 8), False)
@@ -624,20 +625,20 @@ Partial Public Class I2CBusDebugger
     End Function
 
     ''' <summary>
-    ''' Byte 0 forms the leading bits of the value. At least two bytes are required.
+    ''' Byte 1 forms the leading bits of the value. At least two bytes are required.
     ''' </summary>
     Private Function getUnsignedValueAccordingToVOUT_MODE(data() As Byte) As Double
         Dim expo As Integer = determineVoutExponent()
 
         Dim dataVoltageFloat As Single
-        dataVoltageFloat = Bin2Int(Int2Bin(data(0), -1) & Int2Bin(data(1), -1), False) * 2 ^ expo
+        dataVoltageFloat = Bin2Int(Int2Bin(data(1), 8) & Int2Bin(data(0), 8), False) * 2 ^ expo
 
         Return dataVoltageFloat
     End Function
     Private Function getSignedValueAccordingToVOUT_MODE(data() As Byte) As Double
         Dim expo As Integer = determineVoutExponent()
 
-        Dim dataStr As String = Int2Bin(data(0), -1) & Int2Bin(data(1), -1)
+        Dim dataStr As String = Int2Bin(data(1), 8) & Int2Bin(data(0), 8)
         ' The first character of the bit string is the sign. Its implicit conversion from "0" or
         ' "1" is compared to 1 below.
         Dim dataSign As Integer = dataStr.Substring(0, 1)
