@@ -23,6 +23,7 @@ Partial Public Class I2CBusDebugger
                 ' This constructor creates the file or overwrites it, so each run replaces the
                 ' previous results.
                 Dim resultsFileStream As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\Unsupported_Data_Results.csv")
+                Try
                 resultsFileStream.WriteLine("CommandCode, LoopNumber, OriginalData, WriteData, NewData, NACKPosition, STATUS_WORD_Value, STATUS_CML_Value, Pass/Fail")
 
                 ' LoopNumber is passed to every bus call. The 0x05 branch also converts it with
@@ -171,7 +172,7 @@ Partial Public Class I2CBusDebugger
                                             Dim strOriginalData As String = ""
                                             Dim strWriteData As String = ""
                                             Dim strNewData As String = ""
-                                            For ByteArrayLocation = 0 To Command.NumberOfBytes - 1
+                                            For ByteArrayLocation = 0 To ValidMFR_ADDRESSCommand.NumberOfBytes - 1
                                                 strOriginalData = Hex(OriginalData(ByteArrayLocation)).PadLeft(2, "0") + strOriginalData
                                                 strWriteData = Hex(OriginalMFR_ADDRESSData(ByteArrayLocation)).PadLeft(2, "0") + strWriteData
                                                 strNewData = Hex(NewData(ByteArrayLocation)).PadLeft(2, "0") + strNewData
@@ -216,8 +217,10 @@ Partial Public Class I2CBusDebugger
                         pmbWrite(SelectedDeviceIndex, LoopNumber, &H3, New Byte() {})
                     Next
                 Next
-                ' Close flushes the rows to disk. It is only reached when no call above throws.
+                Finally
+                ' Close flushes the rows to disk. It is also reached when a call above throws.
                 resultsFileStream.Close()
+                End Try
                 MsgBox("Finished Testing")
             Else
                 MsgBox("The selected device is not supported.")
