@@ -347,7 +347,7 @@ Public Class LanletraSvi2Emulator
                     NoS2Frame = 0
                 End If
 
-                Dim myStreamReader As New System.IO.StreamReader(S2Quickload(S2QkSelected))
+                Using myStreamReader As New System.IO.StreamReader(S2Quickload(S2QkSelected))
                 inputLine = myStreamReader.ReadLine()
                 NoS2Frame = 0
                 Do While inputLine <> ""
@@ -361,6 +361,7 @@ Public Class LanletraSvi2Emulator
                     inputLine = myStreamReader.ReadLine()
                 Loop
                 myStreamReader.Close()
+                End Using
 
                 SequenceS2ListView()
             End If
@@ -375,7 +376,7 @@ Public Class LanletraSvi2Emulator
         If txtS2QkVid.Text = "" Then
             tmpV = 0
         Else
-            tmpV = "&H" & txtS2QkVid.Text
+            If Not Integer.TryParse(txtS2QkVid.Text, System.Globalization.NumberStyles.HexNumber, Nothing, tmpV) Then Exit Sub
         End If
         If tmpV > 247 Then
             lblS2QkVid.Text = "Off"
@@ -391,7 +392,7 @@ Public Class LanletraSvi2Emulator
         If txtS2QkVid.Text = "" Then
             tmpV = 0
         Else
-            tmpV = "&H" & txtS2QkVid.Text
+            If Not Integer.TryParse(txtS2QkVid.Text, System.Globalization.NumberStyles.HexNumber, Nothing, tmpV) Then Exit Sub
         End If
         If tmpV > 247 Then
             lblS2QkVid.Text = "Off"
@@ -573,7 +574,7 @@ Public Class LanletraSvi2Emulator
                     NoS2Frame = 0
                 End If
 
-                Dim myStreamReader As New System.IO.StreamReader(OpenFileDialog1.FileName)
+                Using myStreamReader As New System.IO.StreamReader(OpenFileDialog1.FileName)
                 inputLine = myStreamReader.ReadLine()
                 NoS2Frame = 0
                 ' Each line holds 14 comma-separated fields: the item text, 12 middle fields, then
@@ -589,6 +590,9 @@ Public Class LanletraSvi2Emulator
                     inputLine = myStreamReader.ReadLine()
                 Loop
                 myStreamReader.Close()
+                End Using
+
+                SequenceS2ListView()
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
             End Try
@@ -692,6 +696,7 @@ Public Class LanletraSvi2Emulator
             MakeLanletraFrame(i)
         Next
         WriteFpgaFrame(NoS2Frame)
+        System.Threading.Thread.Sleep(5)
         WriteFpgaReg(14, NoS2Frame - 1)
         System.Threading.Thread.Sleep(5)
         ' Register 15 adds 1 for hardware looping. The 3.4 MHz value is always the 20 MHz value
@@ -991,6 +996,7 @@ Public Class LanletraSvi2Emulator
         newItem.SubItems.Add(lblS2TriggerEdge.Text)
         newItem.SubItems.Add(nudS2Delay.Value.ToString)
         newItem.SubItems.Add(lblS2TssTimer.Text)
+        newItem.UseItemStyleForSubItems = False
 
 
         If newItem.SubItems(10).Text = "Delay" Then
