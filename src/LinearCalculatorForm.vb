@@ -32,7 +32,8 @@ Public Class LinearCalculatorForm
 
     Private Sub btnValueToLinear_Click(sender As Object, e As EventArgs) Handles btnValueToLinear.Click
 
-        Dim value As Single = txtValue.Text
+        Dim value As Single
+        If Not Single.TryParse(txtValue.Text, value) Then Exit Sub
         ' The mantissa must fit the range -1024 to 1023. For example, 12.5 with exponent -2 gives
         ' 50.
         Dim mantissaVal As Single = Math.Round((value / (2 ^ (Convert.ToDouble(nudExponent.Value)))), 0)
@@ -126,7 +127,7 @@ Public Class LinearCalculatorForm
         vout_command = Hex2Bin(txtVoutCommandHigh.Text.PadLeft(2, "0"c), -1) & Hex2Bin(txtVoutCommandLow.Text.PadLeft(2, "0"c), -1)
         lblVoutCommand.Text = vout_command.Substring(0, 4) & " " & vout_command.Substring(4, 4) & " " & vout_command.Substring(8, 4) & " " & vout_command.Substring(12, 4)
 
-        Dim num As Integer = Bin2Int((Hex2Bin(txtVoutCommandHigh.Text, -1) & Hex2Bin(txtVoutCommandLow.Text, -1)), False)
+        Dim num As Integer = Bin2Int(vout_command, False)
         SetValue(nudVout, num * (2 ^ Convert.ToDouble(nudVoutModeExp.Value)))
         lblActualVout.Text = Format(nudVout.Value, "0.000") & " V"
 
@@ -151,7 +152,8 @@ Public Class LinearCalculatorForm
 
     Private Sub nudExponent_ValueChanged(sender As Object, e As EventArgs) Handles nudExponent.ValueChanged
         Dim mantissa As Integer
-        Dim val As Single = txtValue.Text
+        Dim val As Single
+        Single.TryParse(txtValue.Text, val)
         Dim sngexp As Single = Convert.ToSingle(nudExponent.Value)
 
         ' A higher exponent halves the mantissa so the value stays about the same.
@@ -164,7 +166,7 @@ Public Class LinearCalculatorForm
                 SetValue(nudMantissa, mantissa)
             End If
         ElseIf sngexp < previousExp Then
-            If mantissa = 0 Then
+            If nudMantissa.Value = 0 Then
                 mantissa = Math.Round((val / (2 ^ (Convert.ToDouble(nudExponent.Value)))), 0)
             Else
                 mantissa = nudMantissa.Value * 2
