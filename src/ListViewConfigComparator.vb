@@ -324,6 +324,8 @@ Public Class ListViewConfigComparator
         ' Captured before the dialog so that a failed load can restore what was shown.
         Dim failedConfigPath As String = ""
         Dim failedConfigName As String = ""
+        Dim failedConfigBuffer1() As String = config1Buffer
+        Dim failedConfigBuffer2() As String = config2Buffer
 
         Dim filter As String = ""
 
@@ -434,6 +436,7 @@ Public Class ListViewConfigComparator
                         txtDisplayName1.Text = openDialog.FileName.Substring(openDialog.FileName.LastIndexOf("\") + 1, openDialog.FileName.LastIndexOf(".") - (openDialog.FileName.LastIndexOf("\") + 1))
                         configLoaded(configIndex) = True
                     Else
+                        config1Buffer = failedConfigBuffer1
                         txtConfigPath1.Text = failedConfigPath
                         txtDisplayName1.Text = failedConfigName
                         configLoaded(configIndex) = False
@@ -445,6 +448,7 @@ Public Class ListViewConfigComparator
                         txtDisplayName2.Text = openDialog.FileName.Substring(openDialog.FileName.LastIndexOf("\") + 1, openDialog.FileName.LastIndexOf(".") - (openDialog.FileName.LastIndexOf("\") + 1))
                         configLoaded(configIndex) = True
                     Else
+                        config2Buffer = failedConfigBuffer2
                         txtConfigPath2.Text = failedConfigPath
                         txtDisplayName2.Text = failedConfigName
                         configLoaded(configIndex) = False
@@ -749,6 +753,8 @@ Public Class ListViewConfigComparator
                         loop0CompareSet.Add(addLine)
                     ElseIf regMap(ctr, Me.LOOPS_INDEX) = "Loop1" Then
                         loop1CompareSet.Add(addLine)
+                    ElseIf regMap(ctr, Me.LOOPS_INDEX) = "Loop2" Then
+                        loop2CompareSet.Add(addLine)
                     End If
                 Next
 
@@ -826,9 +832,10 @@ Public Class ListViewConfigComparator
                         deviceCompareSets(2)(loop1Ctr).MeaningList(0) = DecodeRegisterValue(family, registerPMBDecode.Name, Getbuffervalue(family, config1Buffer, registerPMBDecode), config1Buffer)
                         loop1Ctr += 1
                     ElseIf regMap(ctr, Me.LOOPS_INDEX) = "Loop2" Then
-                        deviceCompareSets(0)(commonCtr)(0) = "0x" & Hex(Getbuffervalue(family, config1Buffer, registerPMBDecode)).PadLeft(2, "0")
-                        deviceCompareSets(0)(commonCtr).MeaningList(0) = DecodeRegisterValue(family, registerPMBDecode.Name, Getbuffervalue(family, config1Buffer, registerPMBDecode), config1Buffer)
-                        commonCtr += 1
+                        GlobalVariables.SelectedLoopIndex = 2
+                        deviceCompareSets(3)(loop2Ctr)(0) = "0x" & Hex(Getbuffervalue(family, config1Buffer, registerPMBDecode)).PadLeft(2, "0")
+                        deviceCompareSets(3)(loop2Ctr).MeaningList(0) = DecodeRegisterValue(family, registerPMBDecode.Name, Getbuffervalue(family, config1Buffer, registerPMBDecode), config1Buffer)
+                        loop2Ctr += 1
                     End If
                 Next
             End If
@@ -868,8 +875,7 @@ Public Class ListViewConfigComparator
                              "EvsanorR1", _
                              "Saddleback", _
                              "SaddlebackR1", _
-                             "Brother", _
-                             "Rangeley"
+                             "Brother"
                             registerInfo.Address = regMap(ctr, Me.ADDRESS_INDEX)
 
                             ' Needs to be tailored for every single one.
@@ -877,7 +883,8 @@ Public Class ListViewConfigComparator
                             registerInfo.Address = "&H" & regMap(ctr, Me.ADDRESS_INDEX)
 
                         Case "SugarloafR0", _
-                             "SugarloafR1"
+                             "SugarloafR1", _
+                             "Rangeley"
 
                             registerInfo.Address = regMap(ctr, Me.ADDRESS_INDEX)
 
@@ -975,11 +982,11 @@ Public Class ListViewConfigComparator
                                                 registerCommandCode = PMBusCommandCode.DEV_MFR_MODEL
                                                 registerParameters(2) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_MODEL.Address + 1)
                                                 registerParameters(1) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_MODEL.Address)
-                                            Case SugarloafR0RegisterList.SugarloafR0.L0_CMD_MFR_REVISION.Name
+                                            Case RangeleyRegisterList.Rangeley.L0_CMD_MFR_REVISION.Name
                                                 registerCommandCode = PMBusCommandCode.DEV_MFR_REV
                                                 registerParameters(2) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_REVISION.Address + 1)
                                                 registerParameters(1) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_REVISION.Address)
-                                            Case SugarloafR0RegisterList.SugarloafR0.L0_CMD_MFR_DATE.Name
+                                            Case RangeleyRegisterList.Rangeley.L0_CMD_MFR_DATE.Name
                                                 registerCommandCode = PMBusCommandCode.DEV_MFR_DATE
                                                 registerParameters(2) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_DATE.Address + 1)
                                                 registerParameters(1) = "&H" & config2Buffer(RangeleyRegisterList.Rangeley.PMB_MFR_DATE.Address)
