@@ -130,6 +130,9 @@ Partial Public Class MainForm
                                         ' The "Board" node and a child keyed by devNameforSVI3
                                         ' must already exist, because the key lookup returns
                                         ' Nothing when a key is absent.
+                                        For Each oldNode As TreeNode In trvDeviceMgr.Nodes("Board").Nodes(devNameforSVI3).Nodes.Find(treeNodeDevice.Name, False)
+                                            If oldNode.Text = treeNodeDevice.Text Then oldNode.Remove()
+                                        Next
                                         trvDeviceMgr.Nodes("Board").Nodes(devNameforSVI3).Nodes.Add(treeNodeDevice)
                                     Next
                                 End If
@@ -147,6 +150,8 @@ Partial Public Class MainForm
                                 tssMessage.ForeColor = Color.Red
                             End If
                         Else
+                            tssMessage.Text = "Check device Vcc and i2c"
+                            tssMessage.ForeColor = Color.Red
                         End If
                         tssMessage.BackColor = Color.White
                     End If
