@@ -115,8 +115,8 @@ Partial Public Class MainForm
                             ret = i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
                         End If
 
-                        ' This result is replaced by the result of the final password-clear write
-                        ' below, so the status bar reflects that last write.
+                        ' This result is kept unless it is 0, in which case the result of the final
+                        ' password-clear write below is used instead.
                         DummyError = i2cWriteSugarloafR0Device()
 
                         ' Lock the banks
@@ -126,9 +126,10 @@ Partial Public Class MainForm
                         ' Re-lock the device. Not needed in this tool, but it is required when in production
                         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD, &H0)
                         ' This writes 0 to TRIM_TRY_PASSWORD after the banks are locked. Its
-                        ' result becomes the status code, and a nonzero value is reported as a
-                        ' device or I2C problem.
-                        DummyError = i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
+                        ' result becomes the status code if the settings write succeeded, and a
+                        ' nonzero value is reported as a device or I2C problem.
+                        ret = i2cWriteWord(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.Address)
+                        If DummyError = 0 Then DummyError = ret
                     Else
                         ' -2 means the I2C link is not ready; address handling and the settings
                         ' write are skipped entirely.
@@ -211,7 +212,8 @@ Partial Public Class MainForm
 
                         ' Re-lock the device. Not needed in this tool, but it is required when in production
                         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.TRIM_TRY_PASSWORD, &H0)
-                        DummyError = i2cWriteWord(SugarloafR1RegisterList.SugarloafR1.TRIM_TRY_PASSWORD.Address)
+                        ret = i2cWriteWord(SugarloafR1RegisterList.SugarloafR1.TRIM_TRY_PASSWORD.Address)
+                        If DummyError = 0 Then DummyError = ret
                     Else
                         DummyError = -2
                     End If
@@ -414,7 +416,7 @@ Partial Public Class MainForm
                         End If
 
                         ' As in the Sugarloaf cases, this result is replaced by the final
-                        ' password-clear write.
+                        ' password-clear write only when it is 0.
                         DummyError = i2cWriteRangeleyDevice()
 
                         ' Lock the banks
@@ -423,7 +425,8 @@ Partial Public Class MainForm
 
                         ' Re-lock the device. Not needed in this tool, but it is required when in production
                         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.TRIM_TRY_PASSWORD, &H0)
-                        DummyError = i2cWriteWord(RangeleyRegisterList.Rangeley.TRIM_TRY_PASSWORD.Address)
+                        ret = i2cWriteWord(RangeleyRegisterList.Rangeley.TRIM_TRY_PASSWORD.Address)
+                        If DummyError = 0 Then DummyError = ret
                     Else
                         DummyError = -2
                     End If
@@ -443,8 +446,8 @@ Partial Public Class MainForm
             tssMessage.Text = "Check USB cable connections"
             tssMessage.ForeColor = Color.Red
         Else
-            ' This branch covers -2 and any nonzero code other than -1 returned by the final
-            ' write.
+            ' This branch covers -2 and any nonzero code other than -1 returned by the settings
+            ' or final write.
             tssMessage.Text = "Check device 3.3V and i2c connection/address"
             tssMessage.ForeColor = Color.Red
         End If
