@@ -64,6 +64,9 @@ Partial Public Class MainForm
                 CurrentPanel.Hide()
                 ' The board view is rebuilt on each selection, and DeviceStatus(i) is replaced by
                 ' the new control.
+                For k As Integer = pnlBoardStatus.Controls.Count - 1 To 0 Step -1
+                    pnlBoardStatus.Controls(k).Dispose()
+                Next
                 pnlBoardStatus.Controls.Clear()
 
                 For i = 0 To TotalDevice - 1
