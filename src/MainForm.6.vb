@@ -18,6 +18,7 @@ Partial Public Class MainForm
         ' property of DeviceClass or LoopClass stops it from being restored from existing files.
         Dim devClass As Type = GetType(DeviceClass)
         Dim LoopClass As Type = GetType(DeviceClass.LoopClass)
+        Dim startCulture As CultureInfo = Thread.CurrentThread.CurrentCulture
 
         ' Polling is halted so that neither timer runs while Device and DeviceStatus are cleared
         ' and filled again.
@@ -84,7 +85,7 @@ Partial Public Class MainForm
                         AddDevice(FirstName)
 
                         line = sr.ReadLine()
-                        If Device(DevNum).ConfigFile.Contains("\") Then
+                        If line.Contains("\") Then
                             Device(DevNum).ConfigFile = line.Substring(line.IndexOf(":") + 2)
                         Else
                             Device(DevNum).ConfigFile = "No configuration file specified"
@@ -181,6 +182,15 @@ Partial Public Class MainForm
                                                 propVal(x * 16 + y) = line.Substring(y * 3, 2)
                                             Next
                                         Next
+                                    Else
+                                        propVal = New String(&HFF) {}
+
+                                        For x As Integer = 0 To 15
+                                            line = sr.ReadLine()
+                                            For y As Integer = 0 To 15
+                                                propVal(x * 16 + y) = line.Substring(y * 3, 2)
+                                            Next
+                                        Next
                                     End If
 
                                     ' The buffer is stored under BufferLoadDesign rather than
@@ -260,6 +270,10 @@ Partial Public Class MainForm
                                     If sr.EndOfStream Or line.Contains("DeviceClass") Then
                                         Add_IC &= "This design file does not contain a " & LoopName & " for Device" &
                                             Device.Count & Environment.NewLine
+                                        sr.Close()
+                                        MsgBox(Add_IC, MsgBoxStyle.Information)
+                                        Timer1.Start()
+                                        UsbCommandModule.StartUsbTimer()
                                         Exit Sub
                                     End If
                                 Loop Until line.Contains(LoopName)
@@ -307,6 +321,13 @@ Partial Public Class MainForm
                                                 For l As Integer = 0 To 5
                                                     propVal(k * 6 + l) = CType(0, String)
                                                 Next
+                                            Else
+                                                For l As Integer = 0 To 4
+                                                    propVal(k * 6 + l) = line.Substring(0, line.IndexOf(" "))
+                                                    line = line.Substring(line.IndexOf(" ") + 1)
+                                                Next
+
+                                                propVal(k * 6 + 5) = line
                                             End If
 
                                         Next
@@ -495,6 +516,11 @@ Partial Public Class MainForm
                                     If sr.EndOfStream Or line.Contains("DeviceClass") Then
                                         Add_IC &= "This design file does not contain a " & LoopName & " for Device" &
                                             Device.Count & Environment.NewLine
+                                        If IsBoard Then Thread.CurrentThread.CurrentCulture = OldCulture
+                                        sr.Close()
+                                        MsgBox(Add_IC, MsgBoxStyle.Information)
+                                        Timer1.Start()
+                                        UsbCommandModule.StartUsbTimer()
                                         Exit Sub
                                     End If
                                 Loop Until line.Contains(LoopName)
@@ -618,6 +644,11 @@ Partial Public Class MainForm
 
                 Case Else
                     Add_IC &= "This version of the GUI cannot support Design File v" & designVersion & Environment.NewLine
+                    sr.Close()
+                    MsgBox(Add_IC, MsgBoxStyle.Information)
+                    Timer1.Start()
+                    UsbCommandModule.StartUsbTimer()
+                    Exit Sub
 
             End Select
 
@@ -625,6 +656,7 @@ Partial Public Class MainForm
 
             ' The message shows the last line read, which is normally the one that failed to
             ' parse.
+            Thread.CurrentThread.CurrentCulture = startCulture
             MsgBox("Reading """ & designFile & """ error on line: " & line)
             If sr IsNot Nothing Then sr.Close()
             Timer1.Start()
