@@ -445,7 +445,7 @@ Partial Public Class MainForm
                 ' The address is shown as two hex digits, e.g. 0x0A gives "::i2c x0A".
                 trvDeviceMgr.Nodes(0).Nodes(k).Text = Device(k).DeviceText & "::i2c x" & Hex(Device(k).i2cAddress).PadLeft(2, "0")
                 Select Case Device(k).Family
-                    Case "Evsanor", "EvsanorR1", "Manhattan", "Saddleback", "SugarloafR0", "SugarloafR1", "Rangeley"      'Managhattan start supportiing
+                    Case "Evsanor", "EvsanorR1", "Manhattan", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"      'Managhattan start supportiing
                         For i As Integer = 0 To Device(k).NumberOfLoops - 1
                             trvDeviceMgr.Nodes(0).Nodes(k).Nodes(i).Text = Device(k).LoopNumber(i).LoopText & "::pmb x" & Hex(Device(k).LoopNumber(i).PMBusAddress).PadLeft(2, "0")
                         Next
