@@ -189,7 +189,7 @@ Partial Public Class MainForm
 
         If result = Windows.Forms.DialogResult.OK Then
             'Save the generated default array to an output file
-            Dim oWrite As IO.StreamWriter = New StreamWriter(FileIO.SpecialDirectories.Desktop & "\outputfile.txt")
+            Dim oWrite As IO.StreamWriter = New StreamWriter(OpenDialog.FileName)
             oWrite.WriteLine("Private SugarloafR1Defaults() As String = { _")
 
             Dim output As String = ""
