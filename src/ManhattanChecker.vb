@@ -117,18 +117,18 @@ Public Class ManhattanChecker
         CheckRegisterValue(ManhattanRegisterList.Manhattan.IOUT_OC_WARN_LIMIT_HIGH, &HF8, "Coerce to F8, high byte reserved.")    :      CheckRegisterRange(ManhattanRegisterList.Manhattan.IOUT_OC_WARN_LIMIT_LOW, 0, 100, "Valid Range 0-50A, Set below OCP Fault Threshold.")
         ' An out-of-range value gets the midpoint 33 \ 2 = 16 (0x10) as its suggestion.
         CheckRegisterValue(ManhattanRegisterList.Manhattan.VIN_UV_WARN_LIMIT_HIGH, &HF8, "Coerce to F8, high byte reserved.")  :     CheckRegisterRange(ManhattanRegisterList.Manhattan.VIN_UV_WARN_LIMIT_LOW, 0, 33, "Valid Range 0.0 - 16.5V in 0.5V steps, Default Value 0.5V 0x01.")
-        ' The code is Vout x 1.2 x 256. The high byte rounds the whole code before \ 256, and the
-        ' low byte takes Mod 256 before CInt rounds. At 1.2 V the code is 368.64, giving high 1
-        ' and low 112.64, which rounds to 113 (0x71).
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_HIGH, CInt(Math.Round(1.2 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 120%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_LOW, CInt(1.2 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 120%.")
+        ' The code is Vout x 1.2 x 256. Both bytes round the whole code first, then take \ 256
+        ' and Mod 256. At 1.2 V the code is 368.64, which rounds to 369, giving high 1
+        ' and low 113 (0x71).
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_HIGH, CInt(Math.Round(1.2 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 120%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_LOW, CInt(Math.Round(1.2 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 120%.")
         CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_RESPONSE, &H80, "Default Value, Shutdown.")
         ' Same derivation at 115%. At 0.5 V the code is 147.2, giving high 0 and low 0x93.
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_WARN_LIMIT_HIGH, CInt(Math.Round(1.15 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 115%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_WARN_LIMIT_LOW, CInt(1.15 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 115%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_WARN_LIMIT_HIGH, CInt(Math.Round(1.15 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 115%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_OV_WARN_LIMIT_LOW, CInt(Math.Round(1.15 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 115%.")
         ' Same derivation at 80%. The 80% code is also used for POWER_GOOD_OFF below.
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_FAULT_LIMIT_HIGH, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 80%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_FAULT_LIMIT_LOW, CInt(0.8 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 80%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_FAULT_LIMIT_HIGH, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 80%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_FAULT_LIMIT_LOW, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 80%.")
         CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_FAULT_RESPONSE, &H0, "Default Value, Ignore.")
         ' Same derivation at 85%. The 85% code is also used for POWER_GOOD_ON below.
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_WARN_LIMIT_HIGH, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 85%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_WARN_LIMIT_LOW, CInt(0.85 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 85%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_WARN_LIMIT_HIGH, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 85%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_UV_WARN_LIMIT_LOW, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 85%.")
         CheckRegisterValue(ManhattanRegisterList.Manhattan.FCCM, &H1, "Default Value (CCM)")
         ' Both bytes come from the Fsw encoding in btnCheck_Click, so a list choice above 1023 is
         ' compared in its scaled form.
@@ -151,11 +151,11 @@ Public Class ManhattanChecker
         CheckRegisterValue(ManhattanRegisterList.Manhattan.MFR_REVISION, &H0, "The mfr model if set to zero this is the IR revision.")
         ' Power-good on and off reuse the 85% and 80% codes of the UV warn and fault limits. At
         ' 1.2 V the 85% code is 261.12, giving high 1, low 5.
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_ON_HIGH, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 85%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_ON_LOW, CInt(0.85 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 85%.")
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_OFF_HIGH, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 80%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_OFF_LOW, CInt(0.8 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 80%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_ON_HIGH, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 85%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_ON_LOW, CInt(Math.Round(0.85 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 85%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_OFF_HIGH, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 80%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.POWER_GOOD_OFF_LOW, CInt(Math.Round(0.8 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 80%.")
         ' Range 0 to 0x7F; a failure suggests (0 + 127) \ 2 = 63 (0x3F).
         CheckRegisterValue(ManhattanRegisterList.Manhattan.TOFF_DELAY_HIGH, &H0, "Coerce to 00")  :  CheckRegisterRange(ManhattanRegisterList.Manhattan.TOFF_DELAY_LOW, 0, &H7F, "0 to 127mS options, Default Value (0mS delay)")
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.TOFF_FALL_HIGH, &H0, "Coerce to 00")  :      CheckRegisterRange(ManhattanRegisterList.Manhattan.TOFF_FALL_LOW, 0, &H7F, "1 to 127mS options, Default Value (1mS delay)")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.TOFF_FALL_HIGH, &H0, "Coerce to 00")  :      CheckRegisterRange(ManhattanRegisterList.Manhattan.TOFF_FALL_LOW, 1, &H7F, "1 to 127mS options, Default Value (1mS delay)")
         CheckRegisterValue(ManhattanRegisterList.Manhattan.TON_DELAY_HIGH, &H0, "Coerce to 00")  :       CheckRegisterRange(ManhattanRegisterList.Manhattan.TON_DELAY_LOW, 0, &H7F, "0 to 127mS options, Default Value (0mS delay)")
         ' The lower bound here is 2, so the suggestion is (2 + 127) \ 2 = 64 (0x40).
         CheckRegisterValue(ManhattanRegisterList.Manhattan.TON_RISE_HIGH, &H0, "Coerce to 00")  :      CheckRegisterRange(ManhattanRegisterList.Manhattan.TON_RISE_LOW, 2, &H7F, "2 to 127mS options, Default Value (2mS delay)")
@@ -170,8 +170,8 @@ Public Class ManhattanChecker
         CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_LOW, USER_VOUT_LOW, "USER_VOUT_VAL decoded into Manhattan Vout settings codes.")
         ' Margin high and low are 105% and 95% of Vout, built the same way as the fault limits. At
         ' 1.2 V the 105% code is 322.56, giving high 1 and low 0x43.
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_HIGH_HIGH, CInt(Math.Round(1.05 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 105%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_HIGH_LOW, CInt(1.05 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 105%.")
-        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_LOW_HIGH, CInt(Math.Round(0.95 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 95%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_LOW_LOW, CInt(0.95 * USER_VOUT_VAL / 0.00390625 Mod 256), "USER_VOUT_VAL decoded & scaled 95%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_HIGH_HIGH, CInt(Math.Round(1.05 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 105%.")  : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_HIGH_LOW, CInt(Math.Round(1.05 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 105%.")
+        CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_LOW_HIGH, CInt(Math.Round(0.95 * USER_VOUT_VAL / 0.00390625) \ 256), "USER_VOUT_VAL decoded & scaled 95%.") : CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_MARGIN_LOW_LOW, CInt(Math.Round(0.95 * USER_VOUT_VAL / 0.00390625) Mod 256), "USER_VOUT_VAL decoded & scaled 95%.")
         ' Only the high byte is fixed here. The low byte is checked further down, once the Vout
         ' band is known.
         CheckRegisterValue(ManhattanRegisterList.Manhattan.VOUT_SCALE_LOOP_HIGH, &HE8, "Coerce to E8")
