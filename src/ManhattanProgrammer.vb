@@ -340,7 +340,7 @@ Public Class ManhattanProgrammer
 
         If error_code = 0 And strCommand = "000" Then
             txtLog.AppendText("   Read MTP succeeded" + Microsoft.VisualBasic.vbCrLf)
-            Return False
+            Return True
         End If
         txtLog.AppendText("   Error : read OTP failed" + Microsoft.VisualBasic.vbCrLf)
         Return False
