@@ -89,10 +89,10 @@ Public Class MapViewComparator
     End Sub
     'When the window is closed by the user, it simply hides the window using the Hide() method
     Private Sub AcadiaMapViewComparator_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Only owner closing or an application exit call really closes the form. Every other
-        ' reason, including the user's close button, is cancelled and the form is hidden so it can
-        ' be shown again.
-        If Not (e.CloseReason = CloseReason.FormOwnerClosing) And Not (e.CloseReason = CloseReason.ApplicationExitCall) Then
+        ' Only owner closing, an application exit call, Windows shutdown/logoff or task manager
+        ' really closes the form. Every other reason, including the user's close button, is
+        ' cancelled and the form is hidden so it can be shown again.
+        If Not (e.CloseReason = CloseReason.FormOwnerClosing) And Not (e.CloseReason = CloseReason.ApplicationExitCall) And Not (e.CloseReason = CloseReason.WindowsShutDown) And Not (e.CloseReason = CloseReason.TaskManagerClosing) Then
             e.Cancel = True       ' Close only when the application is going away.
             Me.Hide()
         End If
