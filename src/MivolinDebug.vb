@@ -111,6 +111,7 @@ Public Class MivolinDebug
         UsbIOBuffer(6) = &H8D
 
         Try
+            UsbError = 0
             iolen = 0
             Dim txcount As Integer = 7
             UsbStatus = SI_Write(hUSBDevice, UsbIOBuffer(0), txcount, iolen, 0)
@@ -126,16 +127,14 @@ Public Class MivolinDebug
             UsbStatus = SI_Read(hUSBDevice, UsbIOBuffer(0), rxcount, iolen, 0)
             If iolen <> rxcount Or UsbStatus <> 0 Then
                 UsbError = -1        ' error
-            Else
-                UsbError = 0
             End If
         Catch ex As Exception
             UsbError = -1
         End Try
 
-        ' Only a zero status stores the reply, so on failure the row keeps whatever it held
+        ' Only a clean write and full read store the reply, so on failure the row keeps whatever it held
         ' before.
-        If UsbStatus = 0 Then
+        If UsbError = 0 Then
             data(LogCounter, 0) = UsbIOBuffer(1)
             data(LogCounter, 1) = UsbIOBuffer(2)
             tssMessage.Text = "Ready"
@@ -150,7 +149,7 @@ Public Class MivolinDebug
 
 
         tssMessage.BackColor = Color.White
-        tssMessage.Text = "Ready"
+        If UsbError = 0 Then tssMessage.Text = "Ready"
 
 
     End Sub
