@@ -3,6 +3,8 @@ Imports System.IO
 Partial Public Class MultiDeviceProgrammer
     Inherits System.Windows.Forms.Form
 
+    Private lastProductionDirectory As String = ""
+
 #Region "START-UP"
     Private Sub MultiDeviceProgrammer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Must be sized before AddDeviceProgram fills one entry per device.
@@ -11,6 +13,9 @@ Partial Public Class MultiDeviceProgrammer
         AddDeviceProgram()
 
         For i As Integer = 0 To TotalDevice - 1
+            If ConfigFile(i) IsNot Nothing Then
+                ConfigFile(i).Dispose()
+            End If
             ConfigFile(i) = New DeviceClass(Device(i).PartNumber)
         Next
     End Sub
@@ -96,7 +101,8 @@ Partial Public Class MultiDeviceProgrammer
             .Filter = "Production files (*.pdc)|*.pdc|All files (*.*)|*.*" ' Sets the file format filters
             .FilterIndex = 1        ' Sets the initial selected format filter
             .Title = "Open File"    ' Sets the string containing the dialog title
-            .CheckFileExists = False ' Displays a warning  if  the  user  specifies a non-existent file
+            .CheckFileExists = True ' Displays a warning  if  the  user  specifies a non-existent file
+            .InitialDirectory = lastProductionDirectory
         End With
 
         ' Wait for the user to select a file
@@ -113,7 +119,7 @@ Partial Public Class MultiDeviceProgrammer
             ' Every leading line containing "//" counts as a header. The headers (version, date,
             ' CRC) are not part of the CRC, so only the device lines and "[End]" are checked, the
             ' same lines the save routine hashes.
-            While s.Contains("//")
+            While s IsNot Nothing AndAlso s.Contains("//")
                 If s.Contains("CRC32") Then
                     ' Skips the 14 characters of "//CRC32   : 0x" and keeps the 8 hex digits. With
                     ' no CRC32 header line fileCRC stays empty, and the check below then reports
@@ -172,7 +178,7 @@ Partial Public Class MultiDeviceProgrammer
                     ucProgrammingList(index).lblConfigFile.Text = s.Substring(14)
 
                     ' Update color in the lblConfigFile
-                    If s = "Click to select a config file" Then
+                    If s.Substring(14) = "Click to select a config file" Then
                         ucProgrammingList(index).lblConfigFile.ForeColor = Color.Blue
                     Else
                         ucProgrammingList(index).lblConfigFile.ForeColor = Color.Black
@@ -240,7 +246,7 @@ Partial Public Class MultiDeviceProgrammer
                     byteCount = index
                 End If
             Next
-            openFileDialog1.InitialDirectory = Mid(openFileDialog1.FileName, 1, byteCount - 1)
+            lastProductionDirectory = Mid(openFileDialog1.FileName, 1, byteCount - 1)
         End If
 
         openFileDialog1.Dispose()
@@ -266,6 +272,7 @@ Partial Public Class MultiDeviceProgrammer
             .FilterIndex = 1        ' Sets the initial selected format filter
             .OverwritePrompt = True ' Prompts if the user want to overwrite a same name file
             .Title = "Save File"    ' Sets the string containing the dialog title.
+            .InitialDirectory = lastProductionDirectory
         End With
 
         ' Wait for the user to select a file
@@ -362,7 +369,7 @@ Partial Public Class MultiDeviceProgrammer
                     byteCount = index
                 End If
             Next
-            saveFileDialog1.InitialDirectory = Mid(saveFileDialog1.FileName, 1, byteCount - 1)
+            lastProductionDirectory = Mid(saveFileDialog1.FileName, 1, byteCount - 1)
         End If
 
         ' Destruct
