@@ -45,7 +45,9 @@ Partial Public Class MultiDeviceProgrammer
 
                         ' Waits 50 ms between the command write and the full register read-back.
                         Threading.Thread.Sleep(50)
-                        If DeviceReadAllRegister(i) <> MTP_ERRORCODE.NO_ERROR Then
+                        If error1 <> MTP_ERRORCODE.NO_ERROR Or error2 <> MTP_ERRORCODE.NO_ERROR Then
+                            txtLog.AppendText("error : " + "Device " + (i + 1).ToString + " " + "OTP command write failed" + vbCrLf)
+                        ElseIf DeviceReadAllRegister(i) <> MTP_ERRORCODE.NO_ERROR Then
                             ' Device numbers in the log are one-based, so index 0 is shown as
                             ' "Device 1".
                             txtLog.AppendText("error : " + "Device " + (i + 1).ToString + " " + "Read all register failed" + vbCrLf)
@@ -221,8 +223,12 @@ Partial Public Class MultiDeviceProgrammer
                     ' For each device, the registers are read first, then CheckMTPLeft runs, then
                     ' ProgramMTP, in that order.
                     j = DeviceReadAllRegister(i)
-                    CheckMTPLeft(i)
-                    ProgramMTP(i)
+                    If j <> MTP_ERRORCODE.NO_ERROR Then
+                        txtLog.AppendText("error : " + "Device " + (i + 1).ToString + " " + "Read all register failed" + vbCrLf)
+                    Else
+                        CheckMTPLeft(i)
+                        ProgramMTP(i)
+                    End If
                     txtLog.AppendText(vbCrLf)
                 Next
                 txtLog.AppendText("=== Programming ends " + DateTime.Now.ToString + " ===" + vbCrLf)
