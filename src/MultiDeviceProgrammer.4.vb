@@ -156,7 +156,7 @@ Partial Public Class MultiDeviceProgrammer
         UsbIOBuffer(1) = &H7
         UsbIOBuffer(2) = &HD
         UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = &H4
+        UsbIOBuffer(4) = &H7
 
         ' transfer registers
         For writeCounter = 0 To 6
@@ -540,7 +540,7 @@ Partial Public Class MultiDeviceProgrammer
         UsbIOBuffer(1) = &H7
         UsbIOBuffer(2) = &HD
         UsbIOBuffer(3) = Device(index).i2cAddress * 2
-        UsbIOBuffer(4) = &H4
+        UsbIOBuffer(4) = &H7
 
         ' transfer registers
         For writeCounter = 0 To 6
