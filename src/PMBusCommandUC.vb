@@ -396,10 +396,10 @@ Public Class PMBusCommandUC
                 Next
 
             Case "SugarloafR0", "SugarloafR1"
-                For i = 0 To numRangeleyPMBusCommands - 1
-                    commandstr = Hex(RangeleyPMBusCommandSwitcherSorted(i).Code).PadLeft(2, "0")
-                    cboPMBcommand.Items.Add(commandstr & " " & RangeleyPMBusCommandSwitcherSorted(i).Command)
-                    PMBcommand.Add(RangeleyPMBusCommandSwitcherSorted(i))
+                For i = 0 To noSugarloafR0PMBusCommandSwitcher - 1
+                    commandstr = Hex(SugarloafR0PMBusCommandSwitcherSorted(i).Code).PadLeft(2, "0")
+                    cboPMBcommand.Items.Add(commandstr & " " & SugarloafR0PMBusCommandSwitcherSorted(i).Command)
+                    PMBcommand.Add(SugarloafR0PMBusCommandSwitcherSorted(i))
                 Next
 
             Case "Rangeley"
@@ -1276,8 +1276,9 @@ Public Class PMBusCommandUC
                             Next
                     End Select
 
-                    ' Code 1B does not pass readbuf to its panel here; only the refill above and
-                    ' the switch of the current panel take place.
+                    ' Code 1B passes the refilled readbuf to its panel before switching the
+                    ' current panel.
+                    pmbC1B.UpdateUC = readbuf
                     currentControl = pmbC1B
                     pmbC1B.Show()
 
