@@ -146,6 +146,8 @@ Public Class PMBusConfigComparison
     ' ------------------------------------------------------------------------------------------
     Private Sub LoadCompareSets1()
         Dim openLoadFileDialog As New OpenFileDialog
+        Dim ExcelObj As Excel.Application = Nothing
+        Dim RecipeBook As Excel.Workbook = Nothing
 
         Try
             With openLoadFileDialog
@@ -158,8 +160,6 @@ Public Class PMBusConfigComparison
                 ' --------------------------------------------------------------------------------------------
                 '   initializing objects for reading excel document
                 ' --------------------------------------------------------------------------------------------
-                Dim ExcelObj As Excel.Application
-                Dim RecipeBook As Excel.Workbook
                 ExcelObj = New Excel.Application
                 RecipeBook = ExcelObj.Workbooks.Open(openLoadFileDialog.FileName)
 
@@ -236,11 +236,12 @@ Public Class PMBusConfigComparison
                 btnLoadConfig2.Enabled = True
                 btnReadDevice2.Enabled = True
                 txtDisplayName2.Enabled = True
-            Else
-                Config1Loaded = False
             End If
 
         Catch ex As Exception
+            If RecipeBook IsNot Nothing Then RecipeBook.Close()
+            If ExcelObj IsNot Nothing Then ExcelObj.Quit()
+            If Config1Loaded = False Then deviceCompareSets.Clear()
             MsgBox("Invalid Config File!")
         End Try
 
@@ -257,6 +258,8 @@ Public Class PMBusConfigComparison
     ' ------------------------------------------------------------------------------------------
     Private Sub LoadCompareSets2()
         Dim openLoadFileDialog As New OpenFileDialog
+        Dim ExcelObj As Excel.Application = Nothing
+        Dim RecipeBook As Excel.Workbook = Nothing
 
         Try
 
@@ -270,8 +273,6 @@ Public Class PMBusConfigComparison
                 ' --------------------------------------------------------------------------------------------
                 '   initializing objects for reading excel document
                 ' --------------------------------------------------------------------------------------------
-                Dim ExcelObj As Excel.Application
-                Dim RecipeBook As Excel.Workbook
                 ExcelObj = New Excel.Application
                 RecipeBook = ExcelObj.Workbooks.Open(openLoadFileDialog.FileName)
 
@@ -313,11 +314,11 @@ Public Class PMBusConfigComparison
                     compareSummary(i).Columns(5).Text = "Meaning (" & txtDisplayName2.Text & ")"
                 Next i
 
-            Else
-                Config2Loaded = False
             End If
 
         Catch ex As Exception
+            If RecipeBook IsNot Nothing Then RecipeBook.Close()
+            If ExcelObj IsNot Nothing Then ExcelObj.Quit()
             MsgBox("Invalid Config File!")
         End Try
 
@@ -478,7 +479,7 @@ Public Class PMBusConfigComparison
 
                 deviceCompareSets.Add(PMBusCol)
             Else
-                While PMBusData(commandCounter, nameIndex) <> ""
+                While commandCounter < deviceCompareSets(i).Count AndAlso PMBusData(commandCounter, nameIndex) <> ""
                     ' --------------------------------------------------------------------------------------
                     deviceCompareSets(i)(commandCounter)(configIndex) = ("0x" & PMBusData(commandCounter, dataIndex))
                     deviceCompareSets(i)(commandCounter).MeaningList(configIndex) = PMBusData(commandCounter, meaningIndex)
