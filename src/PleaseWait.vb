@@ -1,7 +1,7 @@
 Public Class PleaseWait
     Public progressBarValue As Integer
     Private Sub PleaseWait_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
-        For Each c In Me.Controls.Item(0).Controls
+        For Each c In Me.Controls
             With c
                 ' Matches the exact type name only, so derived control types keep their designer
                 ' font.
