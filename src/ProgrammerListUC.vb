@@ -16,6 +16,7 @@ Partial Public Class EvsanorR1ProgrammerListUC
         Dim configValue As String
         Dim configFile As IO.StreamReader
         Dim row As Integer
+        Dim loaded As Boolean = False
 
         ' The sender's Tag must hold the row number, or the click is ignored.
         If Integer.TryParse(CType(sender, Label).Tag.ToString, row) = False Then Exit Sub
@@ -50,12 +51,14 @@ Partial Public Class EvsanorR1ProgrammerListUC
                     End If
                     configRecord = configFile.ReadLine
                 End While
+                loaded = True
             Catch ex As Exception
+                MsgBox("Could not read config file: " & ex.Message, MsgBoxStyle.Exclamation)
             Finally
                 If configFile IsNot Nothing Then configFile.Close()
             End Try
 
-            lblConfigFile.ForeColor = Color.Black
+            If loaded Then lblConfigFile.ForeColor = Color.Black
             dlgConfigFile.InitialDirectory = dlgConfigFile.FileName.Substring(0, dlgConfigFile.FileName.LastIndexOf("\"))
             dlgConfigFile.Dispose()
             dlgConfigFile = Nothing
