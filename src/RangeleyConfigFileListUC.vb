@@ -25,7 +25,7 @@ Public Class RangeleyConfigFileListUC
             .Filter = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
             .FilterIndex = 1
             .Title = "Open File"
-            .CheckFileExists = False
+            .CheckFileExists = True
         End With
 
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -73,6 +73,8 @@ Public Class RangeleyConfigFileListUC
             ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             ofd.Dispose()
             ofd = Nothing
+        Else
+            ofd.Dispose()
         End If
     End Sub
 
