@@ -6,6 +6,7 @@ Public Class RangeleyDataLogger
     Dim LogCounter As Integer    'logging time counter
 
     Dim IoutPeakA, IoutPeakB As Single
+    Dim LastLogDirectory As String = ""
 
     Private Sub btnDataLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDataLog.Click
         Dim SavePath As New SaveFileDialog
@@ -18,6 +19,7 @@ Public Class RangeleyDataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
             If SavePath.ShowDialog() = DialogResult.OK Then
@@ -36,7 +38,7 @@ Public Class RangeleyDataLogger
                 For j As Integer = 1 To SavePath.FileName.Length
                     If Mid(SavePath.FileName, j, 1) = "\" Then LastSlash = j
                 Next
-                SavePath.InitialDirectory = Mid(SavePath.FileName, 1, LastSlash - 1)
+                LastLogDirectory = Mid(SavePath.FileName, 1, LastSlash - 1)
                 SavePath.Dispose()
                 SavePath = Nothing
 
@@ -149,7 +151,7 @@ Public Class RangeleyDataLogger
             End If
             tssMessage.BackColor = Color.White
 
-            tssMessage.Text = "Ready"
+            If ReadErr = 0 Then tssMessage.Text = "Ready"
         End If
     End Sub
 
