@@ -43,7 +43,11 @@ Partial Public Class RangeleyPIDUC
         _loopNumber = loopNo
 
         InitializeMosfet()
-        RestoreSettings()
+        Try
+            RestoreSettings()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         ' -1 means not yet found for crossover, phase margin and gain margin. These are set before
         ' CalculateBodePhaseGain so that any value it stores is not overwritten afterwards.

@@ -149,9 +149,10 @@ Partial Public Class RangeleyPIDUC
             End If
 
         Catch ex As Exception
-            ' A failure anywhere above leaves the controls set so far in place and only falls back
-            ' to the first MOSFET entries. Nothing is rethrown.
+            ' A failure anywhere above leaves the controls set so far in place, falls back to the
+            ' first MOSFET entries and is then passed on to the caller.
             cboHsMosfet.SelectedIndex = 0 : cboLsMosfet.SelectedIndex = 0
+            Throw
         End Try
     End Sub
 
@@ -180,7 +181,12 @@ Partial Public Class RangeleyPIDUC
     ''' device again.
     ''' </summary>
     Private Sub btnSyncReg_Click(sender As Object, e As EventArgs) Handles btnSyncReg.Click
-        RestoreSettings()
+        Try
+            RestoreSettings()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Return
+        End Try
         bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
         CalculateBodePhaseGain()
         CalculateGainZeroPole()
