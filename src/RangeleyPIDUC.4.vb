@@ -83,8 +83,8 @@ Partial Public Class RangeleyPIDUC
             SetValue(nudKp, ScaleUpKp(PoleZero2Kp()))
             SetValue(nudKi, PoleZero2Ki())
             SetValue(nudKd, ScaleUpKd(PoleZero2Kd()))
-            SetValue(nudKpole1, ModifyKpoles(PoleZero2Kpole1(), numberOfPhases))
-            SetValue(nudKpole2, ModifyKpoles(PoleZero2Kpole2(), numberOfPhases))
+            SetValue(nudKpole1, PoleZero2Kpole1() - ModifyKpoles(0, numberOfPhases))
+            SetValue(nudKpole2, PoleZero2Kpole2() - ModifyKpoles(0, numberOfPhases))
 
             ' -1 marks "not found". Margins still at -1 after the sweep show as N/A.
             bodeCrossoverFreq = -1
@@ -94,6 +94,7 @@ Partial Public Class RangeleyPIDUC
             CalculateBodePhaseGain()
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -540,8 +541,8 @@ Partial Public Class RangeleyPIDUC
                 fArray(i) = freqArr(i) / 1000
                 wArray(i) = 2 * Math.PI * freqArr(i)
             Next
-            ' 0 means no crossover yet, so only the first 0 dB crossing is kept.
-            bodeCrossoverFreq = 0
+            ' -1 means no crossover yet, so only the first 0 dB crossing is kept.
+            bodeCrossoverFreq = -1
             ZoutMax = 0
             ZoutOLMax = 0
             For i = 0 To numDataPts
@@ -555,7 +556,7 @@ Partial Public Class RangeleyPIDUC
                 bodeGain(i) = stBGResult.Gain
 
                 'if at crossover frequency
-                If (bodeGain(i) * GainPrev) < 0 And i > 0 And bodeCrossoverFreq = 0 Then
+                If (bodeGain(i) * GainPrev) < 0 And i > 0 And bodeCrossoverFreq = -1 Then
                     Wco = FindCrossoverFreq(wArray(i - 1), wArray(i))
                     bodeCrossoverFreq = Wco / (2 * Math.PI)
                     bodePhaseMargin = Math.Abs(CalculateWcoPhaseGain(Wco).Phase)
