@@ -21,6 +21,7 @@ Partial Public Class RangeleyPIDUC
         idx = 0
         cboHsMosfet.Items.Add("IRF6810_25V")
         hsMosfet(idx).PartNo = "IRF6810"
+        hsMosfet(idx).Rds = 5.6
         hsMosfet(idx).Rds10v = 4.0
         hsMosfet(idx).Rg = 0.4
         hsMosfet(idx).Vth = 1.6
