@@ -253,6 +253,17 @@ Partial Public Class RangeleyPIDUC
             Pixel4.Y = Pixel4.Y - HorSubGridLines
 
         Next k
+
+        ucGreen.Dispose()
+        ucRed.Dispose()
+        gridColorLightGray.Dispose()
+        gridColorGray.Dispose()
+        gridColorBlack.Dispose()
+        xAxisLineNumbers.Dispose()
+        gainAndPhaseNumbers.Dispose()
+        HorLineNumbers.Dispose()
+        gainAndPhaseTitle.Dispose()
+        xAxisTitle.Dispose()
     End Sub
 
     Private Sub chtBodePlot_Click(sender As Object, e As EventArgs) Handles chtBodePlot.Click
@@ -367,6 +378,8 @@ Partial Public Class RangeleyPIDUC
 
         'Draw the curve
         gZout.DrawPath(pGainPen, gainCoords)
+        pGainPen.Dispose()
+        gainCoords.Dispose()
 
     End Sub
 
@@ -466,6 +479,8 @@ Partial Public Class RangeleyPIDUC
 
         'Draw the curve
         gZout.DrawPath(gPen, gainCoords)
+        gPen.Dispose()
+        gainCoords.Dispose()
 
     End Sub
 
