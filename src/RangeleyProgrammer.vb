@@ -467,11 +467,20 @@ Public Class RangeleyProgrammer
         ' TRIM_LOCK back to 1 on the device and "0000" to TRIM_TRY_PASSWORD, on success and
         ' failure alike.
         UpdateWordRegisterValue(SelectedDeviceIndex, Rangeley.TRIM_LOCK, 0)
+        registerData = GetWordRegisterData(SelectedDeviceIndex, Rangeley.TRIM_LOCK.Address)
+        ErrorCode = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, Rangeley.TRIM_LOCK.Address, registerData)
         UpdateWordRegisterValue(SelectedDeviceIndex, Rangeley.I2C_PMB_ADDR_LOCK, 0)
+        registerData = GetWordRegisterData(SelectedDeviceIndex, Rangeley.I2C_PMB_ADDR_LOCK.Address)
+        ErrorCode = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, Rangeley.I2C_PMB_ADDR_LOCK.Address, registerData)
         'Check if the password has already been entered
         ErrorCode = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, Rangeley.TRIM_PASSWORD_CORRECT.Address)
+        If ErrorCode = 0 Then
+            Dim passwordAddress As Integer = Rangeley.TRIM_PASSWORD_CORRECT.Address - Rangeley.TRIM_PASSWORD_CORRECT.Address Mod 2
+            Device(SelectedDeviceIndex).Buffer(passwordAddress) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
+            Device(SelectedDeviceIndex).Buffer(passwordAddress + 1) = Hex(UsbIOBuffer(2)).PadLeft(2, "0")
+        End If
 
-        If GetWordRegisterValue(SelectedDeviceIndex, Rangeley.TRIM_PASSWORD_CORRECT) = 0 Then
+        If ErrorCode <> 0 OrElse GetWordRegisterValue(SelectedDeviceIndex, Rangeley.TRIM_PASSWORD_CORRECT) = 0 Then
 
             ErrorCode = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, Rangeley.TRIM_TRY_PASSWORD.Address, "A55A")
 
