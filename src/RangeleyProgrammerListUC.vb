@@ -35,7 +35,8 @@ Public Class RangeleyProgrammerListUC
             lblConfigFile.Text = dlgOpenFile.FileName.Substring(dlgOpenFile.FileName.LastIndexOf("\") + 1)
             _configFile = dlgOpenFile.FileName
 
-            ' A read or parse error ends loading silently, keeping pairs already stored.
+            ' A read or parse error ends loading with a message, keeping pairs already stored; the
+            ' file then counts as not chosen.
             Try
                 strRead = New StreamReader(dlgOpenFile.FileName)
                 tempStr = strRead.ReadLine
@@ -54,12 +55,14 @@ Public Class RangeleyProgrammerListUC
                     tempStr = strRead.ReadLine
                 End While
             Catch ex As Exception
-
+                MsgBox("Could not load config file: " & ex.Message, vbExclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
             Finally
                 If strRead IsNot Nothing Then strRead.Close()
             End Try
 
-            lblConfigFile.ForeColor = Color.Black
+            If _configFile IsNot Nothing Then lblConfigFile.ForeColor = Color.Black
             dlgOpenFile.InitialDirectory = dlgOpenFile.FileName.Substring(0, dlgOpenFile.FileName.LastIndexOf("\"))
             dlgOpenFile.Dispose()
             dlgOpenFile = Nothing
