@@ -16,9 +16,10 @@ Partial Public Class RangeleyProtection
         Dim newVrHotBin1, newVrHotBin2 As Single
 
         ' The orange back colour doubles as a busy flag, so a second Apply or OK while a write is
-        ' running returns at once. It is set back to white only at the end of this method.
+        ' running returns at once. It is set back to white when this method ends, on any path.
         If Me.tssMessage.BackColor = Color.Orange Then Exit Sub
         Me.tssMessage.BackColor = Color.Orange
+        Try
 
         ' temperature threshold, WORD, Page 0
         UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L0_CMD_OT_WARN_LIMIT, Me.trkLoop1OvtpThresh.Value)
@@ -103,7 +104,7 @@ Partial Public Class RangeleyProtection
             ' Worked example: a 1.0 V reading, index 0 and exponent -9 give 1.05 × 512 = 537.6
             ' counts. These are split into low and high bytes for &H40.
             newVrHotBin1 = vrhotNewVal1 / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tempVal1, 5), True)
-            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H40, newVrHotBin1 Mod 256, newVrHotBin1 \ 256)
+            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H40, CInt(newVrHotBin1) Mod 256, CInt(newVrHotBin1) \ 256)
         End If
         UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L1_RELATIVE_OVP_THRESH_EN, Me.cboLoop2ReltiveOVPThrEn.SelectedIndex)
         If Me.cboLoop2ReltiveOVPThrEn.SelectedIndex = 1 Then
@@ -113,31 +114,35 @@ Partial Public Class RangeleyProtection
             vrhotNewVal2 = vrhotVal2 + (cboLoop2OvpThreshold.SelectedIndex + 1) * 0.05
             tempVal2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H20, False)
             newVrHotBin2 = vrhotNewVal2 / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tempVal2, 5), True)
-            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H40, newVrHotBin2 Mod 256, newVrHotBin2 \ 256)
+            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H40, CInt(newVrHotBin2) Mod 256, CInt(newVrHotBin2) \ 256)
         End If
         UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L0_RELATIVE_UVP_THRESH_EN, Me.cboLoop1ReltiveUVPThrEn.SelectedIndex)
         If Me.cboLoop1ReltiveUVPThrEn.SelectedIndex = 1 Then
             UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L0_RELATIVE_UVP_THRESH, Me.cboLoop1UvpThreshold.SelectedIndex)
         Else
-            ' This uses vrhotVal1 and tempVal1, which are read only in the OVP branch above. The
-            ' OVP block must therefore stay before this one.
+            ' vrhotVal1 and tempVal1 are read here as well, because the OVP branch above may not
+            ' have run.
+            vrhotVal1 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H8B, True)
+            tempVal1 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H20, False)
             vrhotNewVal1 = vrhotVal1 - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05
             ' The result is clamped at 0 so that a large step below a low output never produces a
             ' negative limit.
             If vrhotNewVal1 < 0 Then vrhotNewVal1 = 0
             ' The same exponent scaling is used here as for &H40. The result goes to &H44.
             newVrHotBin1 = vrhotNewVal1 / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tempVal1, 5), True)
-            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H44, newVrHotBin1 Mod 256, newVrHotBin1 \ 256)
+            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H44, CInt(newVrHotBin1) Mod 256, CInt(newVrHotBin1) \ 256)
         End If
         UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L1_RELATIVE_UVP_THRESH_EN, Me.cboLoop2ReltiveUVPThrEn.SelectedIndex)
         If Me.cboLoop2ReltiveUVPThrEn.SelectedIndex = 1 Then
             UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, RangeleyRegisterList.Rangeley.L1_RELATIVE_UVP_THRESH, Me.cboLoop2UvpThreshold.SelectedIndex)
         Else
-            ' This uses vrhotVal2 and tempVal2, which are read in the loop 2 OVP branch above.
+            ' vrhotVal2 and tempVal2 are read here as well, because the loop 2 OVP branch may not have run.
+            vrhotVal2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H8B, True)
+            tempVal2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H20, False)
             vrhotNewVal2 = vrhotVal2 - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05
             If vrhotNewVal2 < 0 Then vrhotNewVal2 = 0
             newVrHotBin2 = vrhotNewVal2 / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tempVal2, 5), True)
-            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H44, newVrHotBin2 Mod 256, newVrHotBin2 \ 256)
+            UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H44, CInt(newVrHotBin2) Mod 256, CInt(newVrHotBin2) \ 256)
         End If
 
         ' update fixed OVP threshold 
@@ -193,7 +198,9 @@ Partial Public Class RangeleyProtection
             End If
         End If
 
-        Me.tssMessage.BackColor = Color.White
+        Finally
+            Me.tssMessage.BackColor = Color.White
+        End Try
     End Sub
 
     ''' <summary>
