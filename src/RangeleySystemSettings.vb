@@ -362,9 +362,9 @@ Public Class RangeleySystemSettings
             Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value + offset
             Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value + offset
 
-            ' Only this result decides the status text: 0 means ready, -1 means USB, and anything
+            ' The summed result decides the status text: 0 means ready, -1 means USB, and anything
             ' else means a device or address problem.
-            ret = i2cWriteRangeleyDevice()
+            ret += i2cWriteRangeleyDevice()
             Select Case ret
                 Case 0
                     MainForm.tssMessage.Text = "Ready"
