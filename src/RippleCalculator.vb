@@ -91,7 +91,7 @@ Public Class RippleCalculator
                 ' run first.
                 Vrippleinductorend = Vrippleinductorstart
             Else
-                Vrippleinductorstart = (Vrippleinductor * 0.5) - (CDbl(RPLnudVout.Value) * TimeStart / Lind)
+                Vrippleinductorstart = (Vrippleinductor * 0.5) - (CDbl(RPLnudVout.Value) * (TimeStart - vrise) / Lind)
             End If
             IcintoCore = 0.0#
             IcintoCore = Math.Round(IcintoCore, 1)
