@@ -200,7 +200,7 @@ Public Class SVI3LoopXUC
                             ElseIf loadLoop2SVi3 Then
                                 curReg = Rangeley.L1_SVI3_I_IN_SCALE
                             End If
-                            lvi.SubItems.Add("RW")
+                            lvi.SubItems.Add("R/W")
                         Case "svi3_default_slew_rate"
                             If loadLoop1SVi3 Then
                                 curReg = Rangeley.L0_SVI3_DEFAULT_SLEW_RATE
@@ -958,6 +958,13 @@ Public Class SVI3LoopXUC
 
                 Value = GetWordRegisterValue(GlobalVariables.SelectedDeviceIndex, curReg)
                 ucSvi3RegAccess.txtBoxRegister.Text = "vid_max"
+
+                isRegisterValid = CheckRegisterValueValidity(Value, CInt(ucSvi3RegAccess.nudRegValueSvi3Page.Maximum), CInt(ucSvi3RegAccess.nudRegValueSvi3Page.Minimum))
+                If isRegisterValid = True Then
+                    ucSvi3RegAccess.nudRegValueSvi3Page.Value = Value
+                Else
+                    ucSvi3RegAccess.nudRegValueSvi3Page.Value = ucSvi3RegAccess.nudRegValueSvi3Page.Minimum
+                End If
                 ucSvi3RegAccess.txtBoxRegDecodeVal.Text = DecodeRegisterValue("Rangeley", "vid_max", Value, Nothing)
                 ucSvi3RegAccess.richtxtBoxRegDescription.Text = "Maximum settable VID command. 0 = disabled. Maximum VID = reg[7:0] * 10 mV + 250mV"
 
@@ -1526,8 +1533,8 @@ Public Class SVI3LoopXUC
         Dim returnCode As Integer = -1
         Try
 
-            ' SelectedItems(0) throws when nothing is selected. The empty catch then ends the
-            ' handler with both status images left as they were.
+            ' SelectedItems(0) throws when nothing is selected. The catch then ends the
+            ' handler with the write status image showing Close.
             Dim selectRegister As String = lvwSummary.SelectedItems(0).Text
             For i = 0 To reg.Length - 2
                 If (i = 535) Then Exit For
@@ -1564,7 +1571,7 @@ Public Class SVI3LoopXUC
                 startBinary = readDataBin.Substring(0, regPos)
                 ' The splice needs regPos + RegSize to be no more than the string length (16
                 ' characters, as the byte split below assumes). Otherwise Substring throws, the
-                ' catch swallows it, and no write is sent.
+                ' catch shows Close, and no write is sent.
                 endBinary = readDataBin.Substring(regPos + RegSize)
                 ' Read-modify-write of one field inside the 16-bit word. For example, the word is
                 ' 0x1234 = "0001001000110100", with pos 4, width 4 and new value 15. That gives
@@ -1593,7 +1600,7 @@ Public Class SVI3LoopXUC
             End If
 
         Catch ex As Exception
-
+            ucSvi3RegAccess.picWrite.Image = My.Resources.Close
         End Try
 
     End Sub
@@ -1673,7 +1680,7 @@ Public Class SVI3LoopXUC
             End If
 
         Catch ex As Exception
-
+            ucSvi3RegAccess.picRead.Image = My.Resources.Close
         End Try
     End Sub
 
