@@ -186,18 +186,18 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
         ' The expected word re-encodes 90% of L0_voutCommand in steps of 0.00390625 (1/256), as a
         ' high byte and a low byte in hex that are joined back into one word. For a 1.0 V command,
-        ' 0.9 / 0.00390625 = 230.4; the high byte is 00 and Hex rounds the low byte to E6, giving
+        ' 0.9 / 0.00390625 = 230.4; CInt rounds it to 230, so the high byte is 00 and the low byte E6, giving
         ' 0x00E6 = 230. The step here is always 1/256, whatever VOUT_MODE held when the form
         ' loaded.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L0_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L0_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
         ' Same encoding at 50%. A 1.0 V command gives 0.5 / 0.00390625 = 128, so high byte 00 and
         ' low byte 80 form 0x0080 = 128.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L0_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L0_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
         ' Same encoding at 100%. A 1.0 V command gives 256, which splits into high byte 01 and low
         ' byte 00 and joins back to 0x0100 = 256. If VOUT_COMMAND read 0 when the form loaded, all
         ' three expected words here are 0.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(L0_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L0_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L0_voutCommand / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt(L0_voutCommand / (0.00390625)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         ' The lower bound of 1 keeps 0 out, as the text asks. A reading of 0 proposes 1, and
         ' anything above the top proposes 59592.
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L0_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
@@ -264,10 +264,10 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L1_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L1_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L1_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L1_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(L1_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L1_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L1_voutCommand / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt(L1_voutCommand / (0.00390625)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L1_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
 
     End Sub
@@ -376,10 +376,10 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L0_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L0_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L0_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L0_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(L0_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L0_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L0_voutCommand / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt(L0_voutCommand / (0.00390625)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L0_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
 
         CheckValueOrRange(SaddlebackRegisterList.Saddleback.L1_D_BOOST, 0, 5, 9, "Typical Range")
@@ -442,10 +442,10 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L1_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L1_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L1_voutCommand) / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L1_voutCommand) / (0.00390625)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(L1_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L1_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L1_voutCommand / (0.00390625)) \ 256).PadLeft(2, "0") & Hex(CInt(L1_voutCommand / (0.00390625)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L1_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
 
     End Sub
@@ -554,7 +554,7 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_OPERATION, 128, "On with VOUT_COMMAND in control of the output voltage")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_ON_OFF_CONFIG, 22, "Enable Pin Only, Hard Stop, Active High")
         ' 20 read as a 5-bit signed exponent is -12. The POWER_GOOD and VOUT_RESET words below are
-        ' still encoded in 1/256 steps.
+        ' encoded in steps of 2 to the VOUT_MODE exponent read when the form loaded.
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_MODE, 20, "Exp = -12 Recommended for high accuracy")
         CheckRegisterValues(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_SCALE_LOOP, 59400, 59396, "")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L0_CMD_FREQUENCY_SWITCH, 400, 600, "Recommended range is 400 - 600kHz")
@@ -564,10 +564,10 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L0_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L0_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L0_voutCommand) / (2 ^ L0_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L0_voutCommand) / (2 ^ L0_voutMode)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L0_voutCommand) / (2 ^ L0_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L0_voutCommand) / (2 ^ L0_voutMode)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(L0_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L0_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L0_voutCommand / (2 ^ L0_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt(L0_voutCommand / (2 ^ L0_voutMode)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L0_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
 
         '_________________________________________________________________________________________________________________________
@@ -634,10 +634,10 @@ Public Class SaddlebackConfigurationChecker_old
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Always enable shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_OT_FAULT_RESPONSE, 128, "Usually set to shutdown.")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.5 * L1_voutCommand) / (0.00390625) \ 256).PadLeft(2, "0") & Hex((0.5 * L1_voutCommand) / (0.00390625) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L1_voutCommand) / (2 ^ L1_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt((0.9 * L1_voutCommand) / (2 ^ L1_voutMode)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will assert")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.5 * L1_voutCommand) / (2 ^ L1_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt((0.5 * L1_voutCommand) / (2 ^ L1_voutMode)) Mod 256).PadLeft(2, "0")), "Set to some percentage of Vboot voltage so the PG signal will de-assert")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually ignore")
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(L1_voutCommand / (0.00390625) \ 256).PadLeft(2, "0") & Hex(L1_voutCommand / (0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(CInt(L1_voutCommand / (2 ^ L1_voutMode)) \ 256).PadLeft(2, "0") & Hex(CInt(L1_voutCommand / (2 ^ L1_voutMode)) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting")
         CheckRegisterRange(SaddlebackRegisterList.Saddleback.L1_CMD_RESET_TRANSITION_RATE, 1, 59592, "Never set to 0 or greater than 25mv/usec")
 
     End Sub
