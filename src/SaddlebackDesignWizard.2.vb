@@ -78,8 +78,8 @@ Partial Public Class SaddlebackDesignWizard
 
         'Fault Monitor Configuration
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.BROTHER_FAULT_EN, 0, "Always 0", True)
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.PHASE_HL_FAULT_EN, 0, "Typically 0", True)
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.PHASE_WEAK_FAULT_EN, 0, "Typically 0", True)
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.PHASE_HL_FAULT_EN, 0, "Typically 0", False)
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.PHASE_WEAK_FAULT_EN, 0, "Typically 0", False)
 
         ' Relative OVP,UVP
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_RELATIVE_OVP_THRESH_EN, 1, "Set to 1 for tracking OVP", True)
@@ -172,20 +172,20 @@ Partial Public Class SaddlebackDesignWizard
         ' high byte (integer division by 256) and a low byte (Mod 256), each written as two hex
         ' digits and then parsed back. For 1.0 V, 230.4 gives high "00" and low "E6", so 230
         ' (about 0.898 V). For 1.8 V, 414.72 gives "01" and "9F", so 415.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex((0.9 * L0_voutCommand) / (1 / 256) \ 2 ^ 8) _
-                           .PadLeft(2, "0"c) & Hex((0.9 * L0_voutCommand) / (1 / 256) Mod 2 ^ 8).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND", False)
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CInt((0.9 * L0_voutCommand) / (1 / 256)) \ 2 ^ 8) _
+                           .PadLeft(2, "0"c) & Hex(CInt((0.9 * L0_voutCommand) / (1 / 256)) Mod 2 ^ 8).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND", False)
         ' This uses the same encoding at 80%. For 1.0 V, 204.8 rounds to 205 (0xCD), which sits
         ' below the 230 expected for power-good on.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex((0.8 * L0_voutCommand) / (1 / 256) \ 2 ^ 8) _
-                           .PadLeft(2, "0"c) & Hex((0.8 * L0_voutCommand) / (1 / 256) Mod 2 ^ 8).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND", False)
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CInt((0.8 * L0_voutCommand) / (1 / 256)) \ 2 ^ 8) _
+                           .PadLeft(2, "0"c) & Hex(CInt((0.8 * L0_voutCommand) / (1 / 256)) Mod 2 ^ 8).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND", False)
         ' The expected limit is the rise time rounded by CInt, and no hint text is passed for this
         ' rule.
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_LIMIT, CInt(L0_tonRise), "", False)
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually Ignore Fault", False)
         ' Reset expects VOUT_COMMAND itself in the same 1/256 V encoding. For 1.0 V this gives
         ' "01" and "00", so 256 (0x0100).
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex((L0_voutCommand) / (1 / 256) \ 2 ^ 8) _
-                           .PadLeft(2, "0"c) & Hex((L0_voutCommand) / (1 / 256) Mod 2 ^ 8).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting", False)
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CInt((L0_voutCommand) / (1 / 256)) \ 2 ^ 8) _
+                           .PadLeft(2, "0"c) & Hex(CInt((L0_voutCommand) / (1 / 256)) Mod 2 ^ 8).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting", False)
 
     End Sub
 
