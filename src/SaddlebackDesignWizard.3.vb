@@ -189,17 +189,17 @@ Partial Public Class SaddlebackDesignWizard
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Typically set to Shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Typically set to Shutdown")
         'make sure this is a valid value for VNOM
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CLng((0.9 * L0_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(((0.9 * L0_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CLng((0.9 * L0_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng((0.9 * L0_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
         ' Same scaling at 80%. For 0.5V, 0.8 * 0.5 * 256 = 102.4 steps, which gives 00 and 66, so
         ' 102 (about 0.398V).
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CLng((0.8 * L0_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(((0.8 * L0_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CLng((0.8 * L0_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng((0.8 * L0_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
 
         ' CInt rounds half to even, so a start-up time of 2.5 expects 2 and 3.5 expects 4. No
         ' message is passed for this check.
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_LIMIT, CInt(L0_tonRise))
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually Ignore Fault")
         'make sure this is the value you want for VNOM
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CLng(L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex((L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L0_CMD_VOUT_RESET, CInt("&H" & Hex(CLng(L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng(L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
 
 
         'Configure OVP Threshold to Support use with External Vout OVP Comparator
@@ -307,16 +307,16 @@ Partial Public Class SaddlebackDesignWizard
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_OV_FAULT_RESPONSE, 128, "Typically set to Shutdown")
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Typically set to Shutdown")
         'make sure this is a valid value for VNOM
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CLng((0.9 * L1_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(((0.9 * L1_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_ON, CInt("&H" & Hex(CLng((0.9 * L1_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng((0.9 * L1_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
         ' Same scaling at 80%, applied to L1_voutCommand.
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CLng((0.8 * L1_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(((0.8 * L1_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(CLng((0.8 * L1_voutCommand) / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng((0.8 * L1_voutCommand) / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
 
         ' Rounds half to even like the L0 check, applied to L1_tonRise. No message is passed here
         ' either.
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_TON_MAX_FAULT_LIMIT, CInt(L1_tonRise))
         CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually Ignore Fault")
         'make sure this is the value you want for VNOM
-        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(CLng(L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex((L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackRegisterList.Saddleback.L1_CMD_VOUT_RESET, CInt("&H" & Hex(CLng(L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0"c) & Hex(CLng(L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
     End Sub
 
 End Class
