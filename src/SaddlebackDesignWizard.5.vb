@@ -18,6 +18,8 @@ Partial Public Class SaddlebackDesignWizard
         Dim error_code As Integer = 0
         Const ConfigFileVersion As String = "2.0"
         Dim PMBusData As String
+        Dim sw As StreamWriter = Nothing
+        Dim file As StreamWriter = Nothing
 
         Dim reg As RegistryKey
         If Environment.Is64BitOperatingSystem = True Then
@@ -35,15 +37,19 @@ Partial Public Class SaddlebackDesignWizard
                 .Title = "Save File"
             End With
             If SaveFileDialog1.ShowDialog = DialogResult.OK Then
-                DeviceInDesign.ConfigFile = SaveFileDialog1.FileName
-                Dim sw As New StreamWriter(SaveFileDialog1.FileName) 'Create or open an existing file
+                Dim ConfigFileName As String = SaveFileDialog1.FileName
+                If ConfigFileName.EndsWith(".pcd", StringComparison.OrdinalIgnoreCase) Then
+                    ConfigFileName = Path.ChangeExtension(ConfigFileName, ".txt")
+                End If
+                DeviceInDesign.ConfigFile = ConfigFileName
+                sw = New StreamWriter(ConfigFileName) 'Create or open an existing file
 
                 Dim DialogForm As New SaddlebackRegMapPassword("User Password  0x")
                 Dim strValue As String = "0000"
                 If DialogForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     strValue = DialogForm.txtPassword.Text
-                    DialogForm.Dispose()
                 End If
+                DialogForm.Dispose()
 
                 Dim ci As CultureInfo = CultureInfo.CreateSpecificCulture("en-us")
 
@@ -60,7 +66,8 @@ Partial Public Class SaddlebackDesignWizard
                 configLines += 1
                 Dim Key As RegistryKey
                 Key = reg.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
-                configstrings(configLines) = "//Company : " & Key.GetValue("RegisteredOrganization").ToString
+                configstrings(configLines) = "//Company : " & Key.GetValue("RegisteredOrganization", "").ToString
+                Key.Close()
                 configLines += 1
                 PMBusData = ""
                 If GlobalVariables.Board.UserLevel = "FAE" Or GlobalVariables.Board.UserLevel = "ICDESIGN" Or GlobalVariables.Board.UserLevel = "POWERUSER" Then
@@ -174,7 +181,7 @@ Partial Public Class SaddlebackDesignWizard
 
                 sw.Close()
 
-                Dim file As New StreamWriter(SaveFileDialog1.FileName.Replace(".txt", ".pcd")) 'Create or open an existing file
+                file = New StreamWriter(ConfigFileName.Replace(".txt", ".pcd")) 'Create or open an existing file
 
                 file.WriteLine("// BelbeTia Design File - Version 4", ci)
                 file.WriteLine("// Culture " & System.Threading.Thread.CurrentThread.CurrentCulture.Name & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ci)
@@ -293,6 +300,10 @@ Partial Public Class SaddlebackDesignWizard
 
         Catch ex As Exception
             error_code = -1
+        Finally
+            If sw IsNot Nothing Then sw.Close()
+            If file IsNot Nothing Then file.Close()
+            reg.Close()
         End Try
 
         Return error_code
