@@ -30,16 +30,16 @@ Public Class SaddlebackDeviceMode
 
     Private Sub SaveSettings()
 
-        ' Anything but PMBus, even neither button checked, writes &HB0; loop 2 is written even
-        ' when its group is disabled.
+        ' Only a checked button writes its value; loop 2 is written only when its group is
+        ' enabled.
         If radLoop1PMBusMode.Checked = True Then
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.L0_CMD_OPERATION, &H80)
-        Else
+        ElseIf radLoop1AVSMode.Checked = True Then
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.L0_CMD_OPERATION, &HB0)
         End If
-        If radLoop2PMBusMode.Checked = True Then
+        If grpLoop2.Enabled AndAlso radLoop2PMBusMode.Checked = True Then
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.L1_CMD_OPERATION, &H80)
-        Else
+        ElseIf grpLoop2.Enabled AndAlso radLoop2AVSMode.Checked = True Then
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.L1_CMD_OPERATION, &HB0)
         End If
         UtilityModule.UpdateDeviceMode(GlobalVariables.SelectedDeviceIndex)
