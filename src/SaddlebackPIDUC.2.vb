@@ -47,7 +47,11 @@ Partial Public Class SaddlebackPIDUC
 
         InitializeMosfet()
 
-        RestoreSettings()
+        Try
+            RestoreSettings()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         ' These three are set to -1 after RestoreSettings and before the first Bode calculation,
         ' so that calculation starts from -1 in each.

@@ -192,16 +192,22 @@ Partial Public Class SaddlebackPIDUC
                 DCR = Device(SelectedDeviceIndex).LoopNumber(1).nudDCR * (10 ^ -3)
             End If
         Catch ex As Exception
-            ' Any failure while restoring resets both selections to the first entry. Fields
-            ' set before the failure keep their new values, and later ones keep their old
-            ' values.
+            ' Any failure while restoring resets both selections to the first entry and is
+            ' passed on to the caller. Fields set before the failure keep their new values,
+            ' and later ones keep their old values.
             cboHsMosfet.SelectedIndex = 0
             cboLsMosfet.SelectedIndex = 0
+            Throw
         End Try
     End Sub
 
     Private Sub btnSyncReg_Click(sender As Object, e As System.EventArgs) Handles btnSyncReg.Click
-        RestoreSettings()
+        Try
+            RestoreSettings()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Return
+        End Try
         ' -1 clears the crossover and margin results left from the previous settings before
         ' the plots are recomputed.
         bodeCrossoverFreq = -1
