@@ -245,7 +245,7 @@ Partial Public Class SaddlebackPIDUC
             wco.Gain = usergain_mag
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return wco
