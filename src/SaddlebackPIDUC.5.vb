@@ -25,6 +25,7 @@ Partial Public Class SaddlebackPIDUC
         ' stage. Here they fill indices 0 to 6.
         cboHsMosfet.Items.Add("IRF6810_25V")
         hsMosfet(i).PartNo = "IRF6810"
+        hsMosfet(i).Rds = 5.6
         hsMosfet(i).Rds10v = 4
         hsMosfet(i).Rg = 0.4
         hsMosfet(i).Vth = 1.6
