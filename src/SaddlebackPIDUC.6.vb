@@ -187,6 +187,17 @@ Partial Public Class SaddlebackPIDUC
             ptLineR.Y -= hStep
         Next i
 
+        PenOLBrakeRipple.Dispose()
+        PenOLStandy.Dispose()
+        PenZoutUser.Dispose()
+        PenDarkGrey.Dispose()
+        PenBlack.Dispose()
+        fontSmall.Dispose()
+        fontMedium.Dispose()
+        fontAbsoluteSmall.Dispose()
+        fontBold.Dispose()
+        stringFormat.Dispose()
+
     End Sub
 
     ''' <summary>
@@ -285,6 +296,8 @@ Partial Public Class SaddlebackPIDUC
         Dim penClosedLoop As New System.Drawing.Pen(System.Drawing.Color.Green, 2)
 
         gZout.DrawPath(penClosedLoop, myBraidPath)
+        penClosedLoop.Dispose()
+        myBraidPath.Dispose()
 
     End Sub
 
@@ -372,6 +385,8 @@ Partial Public Class SaddlebackPIDUC
         Dim penOL As New System.Drawing.Pen(System.Drawing.Color.Red, 2)
 
         gZout.DrawPath(penOL, myBraidPath)
+        penOL.Dispose()
+        myBraidPath.Dispose()
 
     End Sub
 
