@@ -70,21 +70,25 @@ Public Class SaddlebackPIDUC_Requirements
 
         lblFcoReq.Text = "Crossover Frequency: " & _FcoMinControl.Text & "KHz < " & _FcoControl.Text & "KHz < " & _FcoMaxControl.Text & "KHz"
         Dim Zero As Single
-        ' Zero stays 0 when either zero reads "Imaginary"; otherwise both texts must parse as
-        ' numbers, and the smaller one is taken as dominant.
-        If _Zero1Control.Text <> "Imaginary" And _Zero2Control.Text <> "Imaginary" Then
-            If CSng(_Zero1Control.Text) > CSng(_Zero2Control.Text) Then
-                Zero = _Zero2Control.Text
-            Else : Zero = _Zero1Control.Text
+        Try
+            ' Zero stays 0 when either zero reads "Imaginary"; otherwise both texts must parse as
+            ' numbers, and the smaller one is taken as dominant.
+            If _Zero1Control.Text <> "Imaginary" And _Zero2Control.Text <> "Imaginary" Then
+                If CSng(_Zero1Control.Text) > CSng(_Zero2Control.Text) Then
+                    Zero = _Zero2Control.Text
+                Else : Zero = _Zero1Control.Text
+                End If
             End If
-        End If
-        ' FoMin and FoMax scale Fo, and Zero is multiplied by 1000 for display, e.g. Zero 1.5
-        ' gives "1500.0Hz".
-        lblDominantZeroReq.Text = "Dominant Zero: " & _FoMinControl.Text * _FoControl.Text & "Hz < " & Format(Zero * 1000, "0.0Hz") & " < " & _FoMaxControl.Text * _FoControl.Text & "Hz"
-        lblPMReq.Text = "Phase Margin: " & _PMMinControl.Text & "degrees < " & _PMControl.Text & "degrees < " & _PMMaxControl.Text & "degrees"
-        lblGMReq.Text = "Gain Margin: " & _GMMinControl.Text & "dB < " & _GMControl.Text & "dB < " & _GMMaxControl.Text & "dB"
-        ' Each label's text must be numeric; for example, 2 × 0.5 × 3 gives "3.000".
-        lblFactorReq.Text = "Factor: " & _FactorMinControl.Text & " < " & Format(_KdControl.Text * _Kpole1Control.Text * _Kpole2Control.Text, "0.000") & " < " & _FactorMaxControl.Text
+            ' FoMin and FoMax scale Fo, and Zero is multiplied by 1000 for display, e.g. Zero 1.5
+            ' gives "1500.0Hz".
+            lblDominantZeroReq.Text = "Dominant Zero: " & _FoMinControl.Text * _FoControl.Text & "Hz < " & Format(Zero * 1000, "0.0Hz") & " < " & _FoMaxControl.Text * _FoControl.Text & "Hz"
+            lblPMReq.Text = "Phase Margin: " & _PMMinControl.Text & "degrees < " & _PMControl.Text & "degrees < " & _PMMaxControl.Text & "degrees"
+            lblGMReq.Text = "Gain Margin: " & _GMMinControl.Text & "dB < " & _GMControl.Text & "dB < " & _GMMaxControl.Text & "dB"
+            ' Each label's text must be numeric; for example, 2 × 0.5 × 3 gives "3.000".
+            lblFactorReq.Text = "Factor: " & _FactorMinControl.Text & " < " & Format(_KdControl.Text * _Kpole1Control.Text * _Kpole2Control.Text, "0.000") & " < " & _FactorMaxControl.Text
+        Catch ex As InvalidCastException
+            ' The other window's text is not numeric right now; keep the labels until a later tick.
+        End Try
 
     End Sub
 End Class
