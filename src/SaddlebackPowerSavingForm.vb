@@ -178,7 +178,6 @@ Partial Public Class SaddlebackPowerSaving
     Private Sub nudLoop1DeOffAdj_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLoop1OffTimeAdj.ValueChanged
         ' One step is 62.5 ns, so a value of 4 shows 250 ns.
         lblLoop1OffTimeAdj.Text = (nudLoop1OffTimeAdj.Value * 62.5).ToString & " ns"
-        tkbLoop2Phase3Delta.Value = tkbLoop2Phase4Delta.Value
     End Sub
 
     ''' <summary>
