@@ -59,9 +59,9 @@ Public Class SaddlebackProgrammerListUC
             End Try
             Me.lblConfigFile.ForeColor = Drawing.Color.Black
             configFileOFD.InitialDirectory = configFileOFD.FileName.Substring(0, configFileOFD.FileName.LastIndexOf("\"))
-            configFileOFD.Dispose()
-            configFileOFD = Nothing
         End If
+        configFileOFD.Dispose()
+        configFileOFD = Nothing
     End Sub
 
     Public Property FileName() As String
