@@ -156,9 +156,11 @@ Partial Public Class SaddlebackProtection
         If cboLoop1ReltiveUVPThrEn.SelectedIndex = 1 Then
             UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L0_RELATIVE_UVP_THRESH, cboLoop1UvpThreshold.SelectedIndex)
         Else
+            L0_VIN = UsbCommandModule.GetPmbRegisterValue(SelectedDeviceIndex, 0, 139, True)
+            L0_VIN_OV_EXT_SCALE_MFR_REG = CInt(UsbCommandModule.GetPmbRegisterValue(SelectedDeviceIndex, 0, 32, False))
             L0_VIN_OV_MFR_FIXED = CSng(L0_VIN - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05)
-            ' Reuses L0_VIN and L0_VIN_OV_EXT_SCALE_MFR_REG from the fixed-OVP branch above, so
-            ' moving or dropping those reads changes this result. The threshold sits (index + 1) *
+            ' Reads L0_VIN and L0_VIN_OV_EXT_SCALE_MFR_REG here, as the fixed-OVP branch above
+            ' may not have run. The threshold sits (index + 1) *
             ' 0.05 V below L0_VIN.
             If L0_VIN_OV_MFR_FIXED < 0 Then
                 ' The clamp keeps the value non-negative. A negative Single would give a negative
@@ -175,9 +177,11 @@ Partial Public Class SaddlebackProtection
         If cboLoop2ReltiveUVPThrEn.SelectedIndex = 1 Then
             UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L1_RELATIVE_UVP_THRESH, cboLoop2UvpThreshold.SelectedIndex)
         Else
+            L1_VIN = UsbCommandModule.GetPmbRegisterValue(SelectedDeviceIndex, 1, 139, True)
+            L1_VIN_OV_EXT_SCALE_MFR_REG = CInt(UsbCommandModule.GetPmbRegisterValue(SelectedDeviceIndex, 1, 32, False))
             L1_VIN_OV_MFR_FIXED = CSng(L1_VIN - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05)
-            ' Same rule as Loop 1: reuses L1_VIN and the exponent read in the Loop 2 fixed-OVP
-            ' branch, and clamps at 0 so CByte cannot overflow.
+            ' Same rule as Loop 1: reads L1_VIN and the exponent for Loop 2 here, and clamps at 0
+            ' so CByte cannot overflow.
             If L1_VIN_OV_MFR_FIXED < 0 Then
                 L1_VIN_OV_MFR_FIXED = 0
             End If
