@@ -52,6 +52,8 @@ Public Class SaddlebackR1ConfigFileListUC
             oFile.InitialDirectory = oFile.FileName.Substring(0, oFile.FileName.LastIndexOf("\"))
             oFile.Dispose()
             oFile = Nothing
+        Else
+            oFile.Dispose()
         End If
 
     End Sub
