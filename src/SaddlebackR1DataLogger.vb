@@ -5,6 +5,7 @@ Public Class SaddlebackR1DataLogger
     Private LogCounter As Integer
     Private IoutPeakA As Single
     Private IoutPeakB As Single
+    Private LastLogDirectory As String = ""
 
 #Region "Datalogger"
 
@@ -26,6 +27,7 @@ Public Class SaddlebackR1DataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
             ' Start logger
             If LoggerDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -50,7 +52,7 @@ Public Class SaddlebackR1DataLogger
                 ' Mid is 1-based. For C:\logs\a.csv the last backslash is at 8, giving C:\logs.
                 ' With no backslash the result is empty.
                 txtDirectory = Mid(txtFilePath, 1, LastBackslash - 1)
-                LoggerDialog.InitialDirectory = txtDirectory
+                LastLogDirectory = txtDirectory
 
                 LoggerDialog.Dispose()
                 LoggerDialog = Nothing
@@ -156,7 +158,6 @@ Public Class SaddlebackR1DataLogger
                 tssMessage.ForeColor = Color.Red
             End If
             tssMessage.BackColor = Color.White
-            tssMessage.Text = "Ready"
         End If
 
     End Sub
