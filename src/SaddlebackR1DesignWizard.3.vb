@@ -137,10 +137,10 @@ Partial Public Class SaddlebackR1DesignWizard
         ' Expected value is 90% of VOUT_COMMAND in 1/256 V steps (0.00390625 = 1/256). "\ 256"
         ' gives the high byte and "Mod 256" the low byte; each goes to two hex digits and is
         ' parsed back. For 1.0 V: 0.9 × 256 = 230.4, high "00", low rounds to 230 = "E6", so 230.
-        CheckRegisterValue(SaddlebackR1.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(0.9 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.9 * L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackR1.L0_CMD_POWER_GOOD_ON, CInt("&H" & Hex(0.9 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(CInt(0.9 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 90% of VOUT_COMMAND")
         ' Same encoding at 80%. For 1.0 V: 0.8 × 256 = 204.8, and the low byte rounds to 205 =
         ' "CD", so 205.
-        CheckRegisterValue(SaddlebackR1.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(0.8 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(0.8 * L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
+        CheckRegisterValue(SaddlebackR1.L0_CMD_POWER_GOOD_OFF, CInt("&H" & Hex(0.8 * L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(CInt(0.8 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Typically 80% of VOUT_COMMAND")
 
         ' CInt rounds to the nearest integer, with halves going to the even value. The hint text
         ' is empty here.
@@ -149,7 +149,7 @@ Partial Public Class SaddlebackR1DesignWizard
 
         ' Same encoding with no scaling. For 1.0 V: 256 gives high "01" and low "00", so "0100" =
         ' 256.
-        CheckRegisterValue(SaddlebackR1.L0_CMD_VOUT_RESET, CInt("&H" & Hex(L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(L0_voutCommand / 0.00390625 Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
+        CheckRegisterValue(SaddlebackR1.L0_CMD_VOUT_RESET, CInt("&H" & Hex(L0_voutCommand / 0.00390625 \ 256).PadLeft(2, "0"c) & Hex(CInt(L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0"c)), "Usually set to the intial VOUT_COMMAND setting")
 
     End Sub
 
