@@ -142,14 +142,14 @@ Partial Public Class SaddlebackR1DesignWizard
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Typically set to Shutdown", False)
         ' The expected POWER_GOOD_ON is 90% of VOUT_COMMAND counted in steps of 0.00390625
         ' (1/256). It is rebuilt as a 16-bit word from a high-byte hex string and a low-byte hex
-        ' string. Hex rounds the fractional low part, so the word equals the rounded count. For
+        ' string. Both bytes are taken from the rounded count, so the word equals the rounded count. For
         ' 1.2 that is 0.9*1.2*256 = 276.48, giving high "01" and low 20.48 rounded to "14", and
         ' "&H0114" is 276.
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_POWER_GOOD_ON, CInt("&H" + Hex(CLng(0.9 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_POWER_GOOD_ON, CInt("&H" + Hex(CLng(0.9 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(0.9 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
         ' Same encoding at 80%, so the off threshold sits below the on threshold and gives
         ' hysteresis; keep that order if either factor changes. For 1.2 this is 0.8*1.2*256 =
         ' 245.76, giving high "00" and low "F6", which is 246.
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_POWER_GOOD_OFF, CInt("&H" + Hex(CLng(0.8 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((0.8 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_POWER_GOOD_OFF, CInt("&H" + Hex(CLng(0.8 * L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(0.8 * L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
         ' CInt rounds to the nearest whole number and sends exact halves to the even one, so a
         ' rise of 2.5 expects 2 and a rise of 3.5 expects 4. The empty message gives no hint text
         ' for this check.
@@ -157,7 +157,7 @@ Partial Public Class SaddlebackR1DesignWizard
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually Ignore Fault", False)
         ' Full VOUT_COMMAND in the same 1/256 steps with no scaling factor. For 1.2 this is 307.2,
         ' giving high "01" and low "33", which is 307.
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_VOUT_RESET, CInt("&H" + Hex(CLng(L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L0_CMD_VOUT_RESET, CInt("&H" + Hex(CLng(L0_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(L0_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting", False)
 
         'now the corresponding L1 (loop 1) registers that we want for this design
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_RELATIVE_OVP_THRESH_EN, 1, "Set to 1 for tracking OVP", True)
@@ -221,11 +221,11 @@ Partial Public Class SaddlebackR1DesignWizard
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_VOUT_UV_FAULT_RESPONSE, 128, "Typically set to Shutdown", False)
         ' Same 90% encoding as L0, but taken from L1_voutCommand, so each loop's thresholds follow
         ' its own output voltage.
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_POWER_GOOD_ON, CInt("&H" + Hex(CLng(0.9 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((0.9 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_POWER_GOOD_OFF, CInt("&H" + Hex(CLng(0.8 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((0.8 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_POWER_GOOD_ON, CInt("&H" + Hex(CLng(0.9 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(0.9 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_POWER_GOOD_OFF, CInt("&H" + Hex(CLng(0.8 * L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(0.8 * L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Typical Setting", False)
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_TON_MAX_FAULT_LIMIT, CInt(L1_tonRise), "", False)
         CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_TON_MAX_FAULT_RESPONSE, 0, "Usually Ignore Fault", False)
-        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_VOUT_RESET, CInt("&H" + Hex(CLng(L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex((L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting", False)
+        CheckRegisterValue(SaddlebackR1RegisterList.SaddlebackR1.L1_CMD_VOUT_RESET, CInt("&H" + Hex(CLng(L1_voutCommand / 0.00390625) \ 256).PadLeft(2, "0") & Hex(CLng(L1_voutCommand / 0.00390625) Mod 256).PadLeft(2, "0")), "Usually set to the intial VOUT_COMMAND setting", False)
 
     End Sub
 
