@@ -10,7 +10,7 @@ Partial Public Class SaddlebackR1DesignWizard
         'Save current setting of the selected loop into configuration file
         Const LINES As Integer = 4001
         Dim i As Integer
-        Dim OutputFile As System.IO.StreamWriter
+        Dim OutputFile As System.IO.StreamWriter = Nothing
         Dim Result As New DialogResult
         Dim pf As New SaveFileDialog
         Dim bufferCounter As Integer
@@ -48,6 +48,7 @@ Partial Public Class SaddlebackR1DesignWizard
 
             'process the response
             If Result = Windows.Forms.DialogResult.OK Then
+                If String.Equals(System.IO.Path.GetExtension(pf.FileName), ".pcd", StringComparison.OrdinalIgnoreCase) Then pf.FileName = System.IO.Path.ChangeExtension(pf.FileName, ".txt")
                 DeviceInDesign.ConfigFile = pf.FileName
 
                 'save register map first
@@ -56,8 +57,8 @@ Partial Public Class SaddlebackR1DesignWizard
                 Dim userPassHex As String = "0000"
                 If regMapPassFrm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     userPassHex = regMapPassFrm.txtPassword.Text
-                    regMapPassFrm.Dispose()
                 End If
+                regMapPassFrm.Dispose()
 
                 Dim nullCultureInfo As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
                 lineString(lineCounter) = "//CRC8  : 0x"
@@ -72,7 +73,7 @@ Partial Public Class SaddlebackR1DesignWizard
                 lineCounter += 1
                 firmwareKey = regKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
 
-                lineString(lineCounter) = "//Company : " & firmwareKey.GetValue("RegisteredOrganization").ToString
+                lineString(lineCounter) = "//Company : " & firmwareKey.GetValue("RegisteredOrganization", "").ToString
                 lineCounter += 1
                 Dim hexString As String
                 Dim byteString As String = ""
@@ -218,7 +219,7 @@ Partial Public Class SaddlebackR1DesignWizard
                 OutputFile.Close()
 
                 'save design file
-                OutputFile = New System.IO.StreamWriter(pf.FileName.Replace(".txt", ".pcd"))
+                OutputFile = New System.IO.StreamWriter(System.IO.Path.ChangeExtension(pf.FileName, ".pcd"))
 
                 OutputFile.WriteLine("// BelbeTia Design File - Version 4", nullCultureInfo)
                 OutputFile.WriteLine("// Culture " & Threading.Thread.CurrentThread.CurrentCulture.Name & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, nullCultureInfo)
@@ -333,6 +334,7 @@ Partial Public Class SaddlebackR1DesignWizard
             pf.Dispose()
             pf = Nothing
         Catch ex As Exception
+            If OutputFile IsNot Nothing Then OutputFile.Close()
             saveFilesResult = -1
         End Try
         Return saveFilesResult
