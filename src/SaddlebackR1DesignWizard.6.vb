@@ -143,7 +143,7 @@ Partial Public Class SaddlebackR1DesignWizard
                 Dim bytes(1) As Byte
                 bytes(0) = lowByte
                 bytes(1) = highByte
-                decodedText = PMBusDecode(91, bytes)
+                decodedText = PMBusDecode(93, bytes)
             Case "POWER_GOOD_ON"
                 decodedText = Format(registerValue * Math.Pow(2, voutModeExponent), "#0.000") & " V"
             Case "POWER_GOOD_OFF"
@@ -179,7 +179,7 @@ Partial Public Class SaddlebackR1DesignWizard
                 Dim bytes(1) As Byte
                 bytes(0) = lowByte
                 bytes(1) = highByte
-                decodedText = PMBusDecode(106, bytes)
+                decodedText = PMBusDecode(107, bytes)
             Case "VOUT_RESET"
                 decodedText = Format(registerValue * Math.Pow(2, voutModeExponent), "#0.000") & " V"
         End Select
