@@ -105,8 +105,13 @@ Partial Public Class SaddlebackR1PIDUC
 
             'Cbank12
             Cbank12 = C1 + C2
-            ESLbank12 = ESL1 + ESL2
-            ESRbank12 = ESR1 + ESR2
+            If (quantityBank1 <> 0 And quantityBank2 <> 0) Then
+                ESLbank12 = 1 / (1 / ESL1 + 1 / ESL2)
+                ESRbank12 = 1 / (1 / ESR1 + 1 / ESR2)
+            Else
+                ESLbank12 = ESL1 + ESL2
+                ESRbank12 = ESR1 + ESR2
+            End If
 
             'Cbank3
             If (quantityBank3 = 0) Then
