@@ -27,6 +27,7 @@ Partial Public Class SaddlebackR1PIDUC
         ' The high-side and low-side rows share this index. index is advanced only after both rows
         ' of a part are filled.
         hsMosfet(index).PartNo = "IRF6810"
+        hsMosfet(index).Rds = 5.6
         hsMosfet(index).Rds10v = 4.0
         hsMosfet(index).Rg = 0.4     ' 0.4 (0.71) ohms
         hsMosfet(index).Vth = 1.6     ' 1 adj to 1.6
