@@ -64,8 +64,8 @@ Public Class SaddlebackR1PIDUC_Requirements
         Dim TempDZ As Single
         ' The dominant zero is the smaller of the two zeros. If either reads "Imaginary", TempDZ
         ' stays 0 and shows as 0.0Hz.
-        If _Zero1Control.Text <> "Imaginary" And _Zero2Control.Text <> "Imaginary" Then
-            ' Text that is not numeric and not "Imaginary" makes CSng throw here.
+        If _Zero1Control.Text <> "Imaginary" And _Zero2Control.Text <> "Imaginary" AndAlso IsNumeric(_Zero1Control.Text) AndAlso IsNumeric(_Zero2Control.Text) Then
+            ' Text that is not numeric also leaves TempDZ at 0.
             If CSng(_Zero1Control.Text) > CSng(_Zero2Control.Text) Then
                 TempDZ = _Zero2Control.Text
             Else
@@ -73,7 +73,9 @@ Public Class SaddlebackR1PIDUC_Requirements
             End If
         End If
         ' The bounds are multipliers of Fo. For example, FoMin 0.5 with Fo 2000 gives 1000Hz.
-        lblDominantZeroReq.Text = "Dominant Zero: " & CDbl(_FoMinControl.Text) * CDbl(_FoControl.Text) & "Hz < " & Format(TempDZ * 1000, "0.0Hz") & " < " & CDbl(_FoMaxControl.Text) * CDbl(_FoControl.Text) & "Hz"
+        If IsNumeric(_FoMinControl.Text) AndAlso IsNumeric(_FoControl.Text) AndAlso IsNumeric(_FoMaxControl.Text) Then
+            lblDominantZeroReq.Text = "Dominant Zero: " & CDbl(_FoMinControl.Text) * CDbl(_FoControl.Text) & "Hz < " & Format(TempDZ * 1000, "0.0Hz") & " < " & CDbl(_FoMaxControl.Text) * CDbl(_FoControl.Text) & "Hz"
+        End If
         lblPMReq.Text = "Phase Margin: " + _PMMinControl.Text + "degrees < " + _PMControl.Text + "degrees < " + _PMMaxControl.Text + "degrees"
         lblGMReq.Text = "Gain Margin: " + _GMMinControl.Text + "dB < " + _GMControl.Text + "dB < " + _GMMaxControl.Text + "dB"
         ' Factor is Kd*Kpole1*Kpole2. For example, 2*0.5*3 shows as 3.000.
