@@ -271,4 +271,22 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub VoutTrimAboveTheLargestStepIsWrittenAsTheLargestStep()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            ' Exponent -8 (VOUT_MODE 18h): the largest trim is 7FFFh, 32767 x 2^-8 = 127.996 V.
+            rail.Poke(rail.Slot(0, &H20), &H18)
+            loopPanel.btnReadOnce.PerformClick()
+            Dim trim = Pick(Of C22UC)(loopPanel, "VOUT_TRIM")
+            trim.nudVoutTrim.SetValue(200)
+            trim.btnWrite.PerformClick()
+            Assert.Equal(&H7FFF, rail.Peek(rail.Slot(0, &H22)) + 256 * rail.Peek(rail.Slot(0, &H22) + 1))
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class
