@@ -289,4 +289,21 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SaddlebackDroopAtItsMaximumReadsBack()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR35223", &H14, &H56, host)
+        Try
+            ' 20 mOhm is 1024 steps of 5/256 mOhm: 0400h.
+            Dim droop = Pick(Of C28UC)(loopPanel, "VOUT_DROOP")
+            droop.nudVoutDroop.SetValue(20)
+            droop.btnWrite.PerformClick()
+            droop.nudVoutDroop.SetValue(0)
+            droop.btnRead.PerformClick()
+            Assert.Equal(20D, droop.nudVoutDroop.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class
