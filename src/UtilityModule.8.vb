@@ -482,6 +482,7 @@ Partial Module UtilityModule
                 ' delta over the sample delta since the previous &H86 read. Example: last 1000
                 ' energy over 100 samples, now 1500 over 150, gives 500 / 50 = 10.000 W.
                 SampleCount = data(6) * &H10000 + data(5) * &H100 + data(4)
+                Dim RawSampleCount As Integer = SampleCount
                 ' If the sample count went backwards, it is treated as one rollover. The count is
                 ' rebased so that, with the last value reset to 0, the divisor becomes
                 ' (MaxSampleCount - last) + current, which is the span across the wrap.
@@ -497,11 +498,12 @@ Partial Module UtilityModule
                 ' the previous read of this same code. Input (&H86) and output (&H87) keep
                 ' separate last values, so mixing the two reads does not mix their deltas.
                 LastEnergyCountIn = EnergyCount
-                LastSampleCountIn = SampleCount
+                LastSampleCountIn = RawSampleCount
                 tempString = Format(Power, "0.000 W")
             Case &H87
                 ' This is the same layout as &H86, but all state goes to the Out counters.
                 SampleCount = Bin2Int(Byte2Bin(data(6)) & Byte2Bin(data(5)) & Byte2Bin(data(4)), False)
+                Dim RawSampleCount As Integer = SampleCount
                 If SampleCount < LastSampleCountOut Then
                     SampleCount = (MaxSampleCount - LastSampleCountOut) + SampleCount
                     LastSampleCountOut = 0
@@ -511,7 +513,7 @@ Partial Module UtilityModule
                 EnergyCount = MSB * MaxDirectFormatValue + MantissaEnergy
                 Dim Power As Single = (EnergyCount - LastEnergyCountOut) / (SampleCount - LastSampleCountOut)
                 LastEnergyCountOut = EnergyCount
-                LastSampleCountOut = SampleCount
+                LastSampleCountOut = RawSampleCount
                 tempString = Format(Power, "0.000 W")
             Case &H88
                 Mantissa = Byte2Bin(data(1)).Substring(5, 3) + Byte2Bin(data(0))
