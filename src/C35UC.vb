@@ -67,6 +67,7 @@ Public Class C35UC
                 ' The volts are scaled by the 0.5 V step and rounded; e.g. 12.5 V gives m = 25, so
                 ' bm = 25 and bp = &HF8.
                 m = Math.Round(nudVinOn.Value / 2 ^ p)
+                If m < 0 Then m += 2048
                 bm = m Mod 256              ' get the low-order byte of Vin
                 ' The top five bits 11111 hold exponent -1 and the low three bits take the
                 ' mantissa's high bits, which stay 0 up to the 33 V maximum (m = 66).
@@ -74,6 +75,7 @@ Public Class C35UC
             Case "SaddlebackR1", "Evsanor", "Saddleback", "EvsanorR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                 p = -2
                 m = Math.Round(nudVinOn.Value / 2 ^ p)
+                If m < 0 Then m += 2048
                 bm = m Mod 256              ' get the low-order byte of Vin
                 ' The top five bits 11110 hold exponent -2; 15.75 V gives m = 63, so only bm
                 ' carries the mantissa.
