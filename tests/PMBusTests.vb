@@ -119,6 +119,22 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub FrequencySwitchPanelWritesAnOddFrequencyWithExponentOne()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            ' 1535 kHz goes out halved with exponent 1: mantissa 767 (02FFh), word 0AFFh.
+            Dim fsw = Pick(Of C33UC)(loopPanel, "FREQUENCY_SWITCH")
+            fsw.nudVout.Value = 1535
+            fsw.btnWrite.PerformClick()
+            Assert.Equal(&HAFF, rail.Peek(rail.Slot(0, &H33)) + 256 * rail.Peek(rail.Slot(0, &H33) + 1))
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ContinuousReadingRefreshesTheStatusLabels()
         Dim host As Form = Nothing
         Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
