@@ -135,6 +135,22 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub DutyCyclePanelShowsAHighLowByte()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR35221", &H12, &H52, host)
+        Dim rail = Chip(&H52)
+        Try
+            ' The low byte scaled as (255 + 3) / 400 = 64.5%.
+            rail.Poke(rail.Slot(0, &H94), &HFF)
+            Dim duty = Pick(Of C94UC)(loopPanel, "READ_DUTY_CYCLE")
+            duty.btnRead.PerformClick()
+            Assert.Equal(Format(0.645, "#0.0%"), duty.lblVout.Text)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ContinuousReadingRefreshesTheStatusLabels()
         Dim host As Form = Nothing
         Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
