@@ -298,7 +298,7 @@ Partial Public Class SaddlebackDesignWizard
                 If value > 1023 Then
                     'find the two digit precision first
                     tempHighVal = CByte(8 + (value \ 512))
-                    tempLowVal = CByte(value / 2 Mod 256)
+                    tempLowVal = CByte(value \ 2 Mod 256)
                 Else
                     'find the two digit precision first
                     tempHighVal = CByte(value \ 256)

@@ -255,7 +255,7 @@ Partial Public Class SaddlebackR1DesignWizard
                 ' bits. Example: 1200 gives high 10 and low 88, which decodes as 600 * 2 = 1200.
                 If value > 1023 Then
                     highByte = CByte(8 + CLng(value) \ 512)
-                    lowByte = CByte(value / 2 Mod 256)
+                    lowByte = CByte(value \ 2 Mod 256)
                 Else
                     highByte = CByte(CLng(value) \ 256)
                     lowByte = CByte(value Mod 256)
