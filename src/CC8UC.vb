@@ -29,7 +29,7 @@ Public Class CC8UC
 
             ' The right 11 bits are the multiplier and the left 5 bits the power of two. For
             ' example, low &H1E and high &H00 give 30 x 2^0 = 30 C.
-            SetValue(nudTempPeak, Bin2Int(Exponent, True) * 2 ^ Bin2Int(Mantissa, False))
+            SetValue(nudTempPeak, Bin2Int(Exponent, True) * 2 ^ Bin2Int(Mantissa, True))
 
             picRead.Image = Nothing
 
@@ -58,7 +58,7 @@ Public Class CC8UC
             Dim Exponent As String = value.Substring(5) 'Right 11 bits.
             Dim Mantissa As String = value.Substring(0, 5) 'Left 5 bits.
 
-            SetValue(nudTempPeak, Bin2Int(Exponent, True) * 2 ^ Bin2Int(Mantissa, False))
+            SetValue(nudTempPeak, Bin2Int(Exponent, True) * 2 ^ Bin2Int(Mantissa, True))
 
             picRead.Image = My.Resources.Ok
 
