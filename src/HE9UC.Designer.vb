@@ -48,7 +48,7 @@ Partial Class HE9UC
         '
         Me.nudMfrIout1Max.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.nudMfrIout1Max.Location = New System.Drawing.Point(67, 17)
-        Me.nudMfrIout1Max.Maximum = New Decimal(New Integer() {255, 0, 0, 0})
+        Me.nudMfrIout1Max.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.nudMfrIout1Max.Name = "nudMfrIout1Max"
         Me.nudMfrIout1Max.Size = New System.Drawing.Size(102, 31)
         Me.nudMfrIout1Max.TabIndex = 953
