@@ -40,10 +40,10 @@ Public Class CB1UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
-        ' Text must hold exactly four hex digits or Substring throws. The box shows byte 1 first,
+        ' Text is up to four hex digits, padded with leading zeros. The box shows byte 1 first,
         ' so digits 3-4 (byte 0) go in the third argument.
-        Dim HighByte As Byte = Bin2Byte(Hex2Bin(txtData.Text.Substring(2, 2), -1))
-        Dim LowByte As Byte = Bin2Byte(Hex2Bin(txtData.Text.Substring(0, 2), -1))
+        Dim HighByte As Byte = Bin2Byte(Hex2Bin(txtData.Text.PadLeft(4, "0").Substring(2, 2), -1))
+        Dim LowByte As Byte = Bin2Byte(Hex2Bin(txtData.Text.PadLeft(4, "0").Substring(0, 2), -1))
 
         RetVal = pmbWriteBlock2(Address, &HB1, HighByte, LowByte)
         If RetVal = (0) Then
