@@ -196,6 +196,23 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub TemperatureValleyReadsANegativeExponent()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            ' MFR_TEMP_VALLEY F832h in LINEAR11: 50 x 2^-1 = 25 C.
+            Dim valley = Pick(Of CCCUC)(loopPanel, "MFR_TEMP_VALLEY")
+            rail.Poke(rail.Slot(0, &HCC), &H32)
+            rail.Poke(rail.Slot(0, &HCC) + 1, &HF8)
+            valley.btnRead.PerformClick()
+            Assert.Equal(25D, valley.nudTempValley.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SvpPageTestReadsBackEachPage()
         Dim host As Form = Nothing
         OpenLoop("IR35221", &H12, &H52, host)
