@@ -213,6 +213,23 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub IoutValleyShowsACurrentAbove256A()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("XDPE132G5A", &H16, &H5A, host)
+        Dim rail = Chip(&H5A)
+        Try
+            ' MFR_IOUT_VALLEY 012Ch in LINEAR11: 300 x 2^0 = 300 A, within loop 1's 0 to 1023 A.
+            Dim valley = Pick(Of CCBUC)(loopPanel, "MFR_IOUT_VALLEY")
+            rail.Poke(rail.Slot(0, &HCB), &H2C)
+            rail.Poke(rail.Slot(0, &HCB) + 1, &H1)
+            valley.btnRead.PerformClick()
+            Assert.Equal(300D, valley.nudIoutValley.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SvpPageTestReadsBackEachPage()
         Dim host As Form = Nothing
         OpenLoop("IR35221", &H12, &H52, host)
