@@ -231,6 +231,21 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub LcRippleFindsAnInductorForASinglePhaseDesign()
+        Dim main As MainForm = StartBoard()
+        WithForm(Of CinInductorForm)(
+            Sub() main.tsbLCRipple.PerformClick(),
+            Sub(f)
+                ' 10 A at 30 A per phase is one phase.
+                f.nudIout.Value = 10
+                f.Button1.PerformClick()
+                Assert.Equal("Recommended Inductors", f.lblInductor.Text)
+                Assert.Equal(7, f.dgvInductor.Columns.Count)
+            End Sub)
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub ComparatorShowsTheOneRegisterThatDiffers()
         Dim main As MainForm = StartBoard()
         SelectedDeviceIndex = 0
