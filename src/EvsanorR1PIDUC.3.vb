@@ -96,13 +96,15 @@ Partial Public Class EvsanorR1PIDUC
 
                 Dim i As Integer
                 i = Device(SelectedDeviceIndex).LoopNumber(0).cboHsMosfet
-                ' Setting an index outside the item list throws, which sends control to the catch.
+                ' A stored index outside the item list falls back to the first entry.
+                If i < 0 OrElse i >= cboHsMosfet.Items.Count Then i = 0
                 cboHsMosfet.SelectedIndex = i
                 ' Indices at or above mosfetCount select a power stage rather than a discrete
                 ' MOSFET, so the label changes with it.
                 If i < mosfetCount Then lblHsMosfet.Text = "HS MOSFET" Else lblHsMosfet.Text = "PowIRstage"
 
                 i = Device(SelectedDeviceIndex).LoopNumber(0).cboLsMosfet
+                If i < 0 OrElse i >= cboLsMosfet.Items.Count Then i = 0
                 cboLsMosfet.SelectedIndex = i
                 If i < mosfetCount Then lblLsMosfet.Text = "LS MOSFET" Else lblLsMosfet.Text = "PowIRstage"
 
@@ -190,10 +192,12 @@ Partial Public Class EvsanorR1PIDUC
 
                 Dim i As Integer
                 i = Device(SelectedDeviceIndex).LoopNumber(1).cboHsMosfet
+                If i < 0 OrElse i >= cboHsMosfet.Items.Count Then i = 0
                 cboHsMosfet.SelectedIndex = i
                 If i < mosfetCount Then lblHsMosfet.Text = "HS MOSFET" Else lblHsMosfet.Text = "PowIRstage"
 
                 i = Device(SelectedDeviceIndex).LoopNumber(1).cboLsMosfet
+                If i < 0 OrElse i >= cboLsMosfet.Items.Count Then i = 0
                 cboLsMosfet.SelectedIndex = i
                 If i < mosfetCount Then lblLsMosfet.Text = "LS MOSFET" Else lblLsMosfet.Text = "PowIRstage"
 
