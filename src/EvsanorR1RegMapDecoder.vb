@@ -30,7 +30,8 @@ Public Class EvsanorR1RegMapDecoder
         ' 501.
         iTotalElements = CInt((reg.Length) / 8)
 
-        ' Any exception ends the scan, and the rows collected before it are still shown.
+        ' Any exception ends the scan with a message, and the rows collected before it are still
+        ' shown.
         Try
             Do While i < iTotalElements
 
@@ -61,6 +62,7 @@ Public Class EvsanorR1RegMapDecoder
 
             Loop
         Catch ex As Exception
+            MessageBox.Show("The register list is incomplete: " & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         ' Now the last filled index, or -1 when nothing was collected, so the fill loop is
         ' skipped.
