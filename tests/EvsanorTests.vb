@@ -256,6 +256,20 @@ Public Class EvsanorTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationCheckerProposesPowerGoodOnFromTheVoutCommand()
+        Dim chip = Connect("IR35221", &H12)
+        Poke(chip, Evsanor.L0_CMD_VOUT_MODE, &H18)
+        Poke(chip, Evsanor.L0_CMD_VOUT_COMMAND, 284)
+        i2cReadEvsanorDevice()
+        Dim form = Shown(New EvsanorConfigurationChecker)
+        form.btnCheck.PerformClick()
+        ' 0.9 * 284 counts is 255.6, which rounds to 256 (&H0100).
+        Dim row = form.lvwChecker.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "POWER_GOOD_ON")
+        Assert.Equal("256", row.SubItems(4).Text)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub PidPresetSavesAndLoadsTheCompensator()
         Connect("IR35221R1", &H13)
         Dim form = Shown(New EvsanorR1PID)
