@@ -282,6 +282,22 @@ Public Class EvsanorTests
     End Sub
 
     <Fact>
+    Public Sub PoleZeroToPidOnFivePhasesShowsTheKpCodeWithTheFivePhaseOffset()
+        Dim chip = Connect("IR35221R1", &H13)
+        ' Five phases on loop 1: the registers hold the count minus one.
+        Poke(chip, EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX, 4)
+        Poke(chip, EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM, 4)
+        i2cReadEvsanorR1Device()
+        Dim form = Shown(New EvsanorR1PID)
+        Dim pid = form.Controls.OfType(Of EvsanorR1PIDUC).First(Function(p) p.LoopNumber = 0)
+        ' 12 dB is Kp code 36; five phases show it as 36 + 5, which the decoder takes 5 off again.
+        SetValue(pid.nudPoleZeroGain, 12)
+        pid.btnPoleZero2Pid.PerformClick()
+        Assert.Equal(41D, pid.nudKp.Value)
+        Assert.Equal(41, GetWordRegisterValue(0, EvsanorR1.L0_KP))
+    End Sub
+
+    <Fact>
     Public Sub PhaseCurrentCalibrationOfAnR1DeviceDrivesTheLoad()
         Dim chip = Connect("IR35221R1", &H13)
         Dim polling As Boolean = CheckBoardStatus
