@@ -232,7 +232,7 @@ Public Class SvpPMBus
                 Dim below_max As Single = CSng(max_value - 0.1)
                 Dim above_max As Double = max_value + 0.1
 
-                UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, CByte(GlobalVariables.SelectedLoopIndex), vout_cmd_struc.Code, voltage2DataByte(CInt(below_max)))
+                UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, CByte(GlobalVariables.SelectedLoopIndex), vout_cmd_struc.Code, voltage2DataByte(below_max))
                 lstActualFaults = PMBusDataGenerator.readDeviceFaults()
 
                 'verify that the last write did not cause an error
@@ -251,7 +251,7 @@ Public Class SvpPMBus
                     End If
                 Next
 
-                UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, CByte(GlobalVariables.SelectedLoopIndex), vout_cmd_struc.Code, voltage2DataByte(CInt(above_max)))
+                UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, CByte(GlobalVariables.SelectedLoopIndex), vout_cmd_struc.Code, voltage2DataByte(above_max))
                 ' Expected faults build up in this list and are never removed. Any later check in
                 ' the same call also requires these strings.
                 lstExpectedFaults.Add("None of the Above")
@@ -354,8 +354,8 @@ Public Class SvpPMBus
                 Dim limit_value As Single = CSng(getUnsignedValueAccordingToVOUT_MODE(data_in))
                 Dim below_limit As Single = CSng(limit_value - 0.1)
                 Dim above_limit As Single = CSng(limit_value + 0.1)
-                Dim below_data As Byte() = voltage2DataByte(CInt(below_limit))
-                Dim above_data As Byte() = voltage2DataByte(CInt(above_limit))
+                Dim below_data As Byte() = voltage2DataByte(below_limit)
+                Dim above_data As Byte() = voltage2DataByte(above_limit)
 
                 ' The output is set below the limit before the limit is written, so writing the
                 ' limit alone should raise no warning. Raising the output above the limit
@@ -407,8 +407,8 @@ Public Class SvpPMBus
                 Dim limit_value As Single = CSng(getUnsignedValueAccordingToVOUT_MODE(data_in))
                 Dim below_limit As Single = CSng(limit_value - 0.1)
                 Dim above_limit As Single = CSng(limit_value + 0.1)
-                Dim below_data As Byte() = voltage2DataByte(CInt(below_limit))
-                Dim above_data As Byte() = voltage2DataByte(CInt(above_limit))
+                Dim below_data As Byte() = voltage2DataByte(below_limit)
+                Dim above_data As Byte() = voltage2DataByte(above_limit)
 
                 ' Mirror of the over-voltage case. The output starts above the limit and is then
                 ' dropped below it to provoke the under-voltage warning.
@@ -741,12 +741,12 @@ Public Class SvpPMBus
     ''' voltage of 1 becomes 4096 before conversion to 16 bits. The last 8 characters go to data(0)
     ''' and the first 8 to data(1).
     ''' </summary>
-    Private Function voltage2DataByte(ByVal voltage As Integer) As Byte()
+    Private Function voltage2DataByte(ByVal voltage As Double) As Byte()
         ' Reads VOUT_MODE from the device on every call, so the encoding follows the mode
         ' currently set.
         Dim voutExp As Integer = determineVoutExponent()
         Dim strBinVoltage As String = Int2Bin(CInt(voltage / (2 ^ voutExp)), 16)
-        Dim data(2) As Byte
+        Dim data(1) As Byte
         data(0) = CByte(Bin2Int(strBinVoltage.Substring(8, 8), False))
         data(1) = CByte(Bin2Int(strBinVoltage.Substring(0, 8), False))
 
@@ -778,9 +778,9 @@ Public Class SvpPMBus
 
     Private Function getUnsignedValueAccordingToVOUT_MODE(ByVal data() As Byte) As Double
         Dim VOUT_MODE As Integer = determineVoutExponent()
-        ' data(0) bits come first in the combined string, so data(0) is the more significant part.
+        ' data(1) bits come first in the combined string, so data(1) is the more significant part.
         ' CSng narrows the result to Single precision before it is returned as Double.
-        Dim value As Single = CSng(Bin2Int(Int2Bin(data(0), -1) & Int2Bin(data(1), -1), False) * (2 ^ VOUT_MODE))
+        Dim value As Single = CSng(Bin2Int(Int2Bin(data(1), 8) & Int2Bin(data(0), 8), False) * (2 ^ VOUT_MODE))
 
         Return value
     End Function
@@ -792,7 +792,7 @@ Public Class SvpPMBus
     ''' </summary>
     Private Function getSignedValueAccordingToVOUT_MODE(ByVal data() As Byte) As Double
         Dim VOUT_MODE As Integer = determineVoutExponent()
-        Dim s As String = Int2Bin(data(0), -1) & Int2Bin(data(1), -1)
+        Dim s As String = Int2Bin(data(1), 8) & Int2Bin(data(0), 8)
         Dim sign As Integer = CInt(s.Substring(0, 1))
         Dim value As Single
 
