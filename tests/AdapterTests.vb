@@ -142,6 +142,32 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerGroupCommandWithPecSendsOneDataByteAndItsPec()
+        Connect(OneChip)
+        Dim debugger As New I2CBusDebugger
+        debugger.Show()
+        Try
+            debugger.TabControl1.SelectedTab = debugger.tabGroupCommand
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.txtGroupCmdAddress.Text = "52"
+            debugger.txtGroupCmdCommand.Text = "21"
+            debugger.txtGroupCmdLowByte.Text = "34"
+            debugger.txtGroupCmdHighByte.Text = "00"
+            debugger.nudGroupCmdNoByte.Value = 1
+            debugger.btnGroupCmdAdd.PerformClick()
+            debugger.chkGroupCmdPEC.Checked = True
+            debugger.btnGroupCmdSend.PerformClick()
+
+            ' The PEC of A4 21 34 is D4; it follows the data byte.
+            Dim chip = EmulatedAdapter.Current.ChipAt(&H52)
+            Assert.Equal(CByte(&H34), chip.Peek(chip.Slot(0, &H21)))
+            Assert.Equal(CByte(&HD4), chip.Peek(chip.Slot(0, &H21) + 1))
+        Finally
+            debugger.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DebuggerPagePlusReadTestReadsTheBlockCommands()
         Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
         ' The results file goes to the user's desktop; Mono takes it from XDG_DESKTOP_DIR.
