@@ -168,6 +168,30 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DebuggerWritesAndReadsARegisterRangeEndingAt255()
+        Connect(OneChip)
+        Dim debugger As New I2CBusDebugger
+        debugger.Show()
+        Try
+            debugger.TabControl1.SelectedTab = debugger.TabPage1
+            debugger.nudFromSlaveAddress.Value = &H12
+            debugger.nudToSlaveAddress.Value = &H12
+            debugger.nudToRegisterAddress.Value = &HFF
+            debugger.nudFromRegisterAddress.Value = &HFE
+            debugger.nudFixedData.Value = &H5A
+            debugger.btnWritePattern.PerformClick()
+            Assert.Equal(CByte(&H5A), EmulatedAdapter.Current.ChipAt(&H12).Peek(&HFE))
+            Assert.Equal(Color.White, debugger.tssMessage.BackColor)
+
+            debugger.btnReadEEPROM.PerformClick()
+            Assert.Contains("FF:", debugger.txtReadBlock.Text)
+            Assert.Equal(Color.White, debugger.tssMessage.BackColor)
+        Finally
+            debugger.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DebuggerPagePlusReadTestReadsTheBlockCommands()
         Connect(OneChip.Replace("pmbus = 0x52", "pmbus = 0x52, 0x53"))
         ' The results file goes to the user's desktop; Mono takes it from XDG_DESKTOP_DIR.
