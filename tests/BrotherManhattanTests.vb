@@ -306,6 +306,20 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
+    Public Sub ManhattanCheckerAcceptsAnOvFaultLimitWhoseLowByteCarries()
+        Connect("IR38064", &H11)
+        ' 0.832 V x 1.2 x 256 = 255.59, which rounds to 0x0100: high 01, low 00.
+        Device(0).Buffer(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_HIGH.Address) = "01"
+        Device(0).Buffer(ManhattanRegisterList.Manhattan.VOUT_OV_FAULT_LIMIT_LOW.Address) = "00"
+        Using form As New ManhattanChecker
+            form.Show()
+            form.nudVout.Value = 0.832D
+            form.btnCheck.PerformClick()
+            Assert.DoesNotContain("vout_ov_fault_limit_low", form.lvwChecker.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ManhattanDesignWizardMovesTheChipToTheNewAddresses()
         Connect("IR38064", &H11)
         Device.Clear() : TotalDevice = 0 : Board = New BoardClass()
