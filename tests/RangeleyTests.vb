@@ -585,4 +585,21 @@ Public Class RangeleyTests
         Assert.DoesNotContain("Loop 1 VIN_OFF must not be set below 4.5V", found)
     End Sub
 
+    <Fact>
+    Public Sub ComparatorDecodesTheSecondDeviceReadAsTheFirst()
+        Connect()
+        Dim rows As ListViewItem() = Nothing
+        WhenOpen(Of ListViewConfigComparator)(Sub(f)
+                                                  f.btnReadRegisters1.PerformClick()
+                                                  f.btnReadRegisters2.PerformClick()
+                                                  rows = Descendants(f).OfType(Of ListView).SelectMany(Function(l) l.Items.Cast(Of ListViewItem)).ToArray
+                                                  f.Close()
+                                              End Sub)
+        OpenUtility(DeviceControl(), "Configuration Comparator")
+        WaitFor(Function() rows IsNot Nothing)
+        ' The same registers on both sides: each row's two meanings agree, PMBus rows too.
+        Assert.NotEmpty(rows)
+        Assert.All(rows, Sub(r) Assert.Equal(r.SubItems(3).Text, r.SubItems(5).Text))
+    End Sub
+
 End Class
