@@ -424,10 +424,15 @@ SkipLeft:
     Private Function ProgramUser(ByVal listIndex As Integer, ByVal imageIndex As Integer) As Boolean
         UpdateWordRegisterValue(SelectedDeviceIndex, SugarloafR0.TRIM_LOCK, 0)
         UpdateWordRegisterValue(SelectedDeviceIndex, SugarloafR0.I2C_PMB_ADDR_LOCK, 0)
-        Dim status As Integer = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.TRIM_PASSWORD_CORRECT.Address)
+        Dim status As Integer = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.TRIM_LOCK.Address, GetWordRegisterData(SelectedDeviceIndex, SugarloafR0.TRIM_LOCK.Address))
+        status = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.TRIM_PASSWORD_CORRECT.Address)
+        If status = 0 Then
+            Device(SelectedDeviceIndex).Buffer(SugarloafR0.TRIM_PASSWORD_CORRECT.Address - SugarloafR0.TRIM_PASSWORD_CORRECT.Address Mod 2) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
+            Device(SelectedDeviceIndex).Buffer(SugarloafR0.TRIM_PASSWORD_CORRECT.Address - SugarloafR0.TRIM_PASSWORD_CORRECT.Address Mod 2 + 1) = Hex(UsbIOBuffer(2)).PadLeft(2, "0")
+        End If
 
         ' The password is written only when TRIM_PASSWORD_CORRECT reads as 0.
-        If (GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0.TRIM_PASSWORD_CORRECT) = 0) Then
+        If status <> 0 OrElse GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0.TRIM_PASSWORD_CORRECT) = 0 Then
             status = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.TRIM_TRY_PASSWORD.Address, "A55A")
         End If
 
