@@ -493,9 +493,14 @@ label:
 
         Dim PassFail As Integer
         Dim registerValue As String
+        PassFail = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.TRIM_LOCK.Address, GetWordRegisterData(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.TRIM_LOCK.Address))
         PassFail = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT.Address)
+        If PassFail = 0 Then
+            Device(SelectedDeviceIndex).Buffer(SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT.Address - SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT.Address Mod 2) = Hex(UsbIOBuffer(1)).PadLeft(2, "0")
+            Device(SelectedDeviceIndex).Buffer(SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT.Address - SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT.Address Mod 2 + 1) = Hex(UsbIOBuffer(2)).PadLeft(2, "0")
+        End If
         ' The password is written only when the password-correct value is zero.
-        If GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT) = 0 Then
+        If PassFail <> 0 OrElse GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.TRIM_PASSWORD_CORRECT) = 0 Then
             PassFail = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.TRIM_TRY_PASSWORD.Address, "A55A")
         End If
 
