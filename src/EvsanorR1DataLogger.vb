@@ -189,7 +189,6 @@ Public Class EvsanorR1DataLogger
         End If
 
         tssMessage.BackColor = Color.White
-        tssMessage.Text = "Ready"
 
     End Sub
     Private Sub WriteDataLogger()

@@ -148,7 +148,6 @@ Public Class SaddlebackDataLogger
 
 
             tssMessage.BackColor = Color.White
-            tssMessage.Text = "Ready"
 
         End If
     End Sub

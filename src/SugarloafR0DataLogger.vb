@@ -150,7 +150,6 @@ Public Class SugarloafR0DataLogger
             End If
         End If
         tssMessage.BackColor = Color.White
-        tssMessage.Text = "Ready"
 
     End Sub
 

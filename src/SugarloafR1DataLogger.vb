@@ -136,7 +136,6 @@ Public Class SugarloafR1DataLogger
             End If
 
             tssMessage.BackColor = Color.White
-            tssMessage.Text = "Ready"
 
 Exit_Sub:
     End Sub
