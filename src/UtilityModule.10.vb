@@ -59,7 +59,7 @@ Partial Module UtilityModule
         line(index) = "//Created by : " & SystemInformation.UserName
         index = index + 1
         RegVal = RegL0.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
-        line(index) = "//Company : " & RegVal.GetValue("RegisteredOrganization").ToString()
+        line(index) = "//Company : " & RegVal.GetValue("RegisteredOrganization", "").ToString()
         index = index + 1
 
 

@@ -237,7 +237,7 @@ Partial Module UtilityModule
         RegLength = RegLength + 1
         Dim CurVerRegKey As Microsoft.Win32.RegistryKey
         CurVerRegKey = LocalMachineKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
-        RegString(RegLength) = "//Company : " & CurVerRegKey.GetValue("RegisteredOrganization").ToString()        'user computer settings
+        RegString(RegLength) = "//Company : " & CurVerRegKey.GetValue("RegisteredOrganization", "").ToString()        'user computer settings
         RegLength = RegLength + 1
 
         Dim crcArray As Byte()

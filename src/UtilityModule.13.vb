@@ -76,7 +76,7 @@ Partial Module UtilityModule
         lineCount = lineCount + 1
         Obj = regKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
 
-        Lines(lineCount) = "//Company : " & Obj.GetValue("RegisteredOrganization").ToString
+        Lines(lineCount) = "//Company : " & Obj.GetValue("RegisteredOrganization", "").ToString
         lineCount = lineCount + 1
         Dim PMBusData As String = ""
 
