@@ -104,8 +104,13 @@ Partial Public Class SaddlebackPIDUC
 
             'Bank 1 and 2 combined
             C12 = C1 + C2
-            ESL12 = ESL1 + ESL2
-            ESR12 = ESR1 + ESR2
+            If qty1 <> 0 And qty2 <> 0 Then
+                ESL12 = 1 / (1 / ESL1 + 1 / ESL2)
+                ESR12 = 1 / (1 / ESR1 + 1 / ESR2)
+            Else
+                ESL12 = ESL1 + ESL2
+                ESR12 = ESR1 + ESR2
+            End If
 
             'Bank3 - All components and parasitics are per cap
             If qty3 = 0 Then
