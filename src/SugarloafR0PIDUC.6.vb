@@ -35,6 +35,7 @@ Partial Public Class SugarloafR0PIDUC
         ' enter the IRF6810
         cboHsMosfet.Items.Add("IRF6810_25V")                    'enter parts into Hs MOSFET list
         hsMosfet(i).PartNo = "IRF6810"                          'Part Number
+        hsMosfet(i).Rds = 5.6F                                  'on resistance @4.5v Vgs
         hsMosfet(i).Rds10v = 4.0F                               'on resistance @10v Vgs
         hsMosfet(i).Rg = 0.4F                                   'Gate Resistance
         hsMosfet(i).Vth = 1.6F                                  'Thrshold Voltage @ 1mA

@@ -27,6 +27,7 @@ Partial Public Class SugarloafR1PIDUC
         ' matching data, so either side can take any of them.
         cboHsMosfet.Items.Add("IRF6810_25V")          'MOSFET0
         hsMosfet(i).PartNo = "IRF6810"
+        hsMosfet(i).Rds = 5.6
         hsMosfet(i).Rds10v = 4.0
         hsMosfet(i).Rg = 0.4
         hsMosfet(i).Vth = 1.6
