@@ -72,13 +72,13 @@ Partial Public Class EvsanorR1Protection
         ' The exponent comes from the low 5 bits of VOUT_MODE (0x20) read as a signed number. With
         ' exponent -9, 1.10 V × 512 gives 563.2 as the raw value.
         sngCalOVVin1 = CSng(sngNavgVinLoop1 / (2 ^ (Bin2Int(Int2Bin(intNavgVinLoop1, 5), True))))
-        UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H40, (sngCalOVVin1 Mod 256), (sngCalOVVin1 \ 256))
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H40, (CInt(sngCalOVVin1) Mod 256), (CInt(sngCalOVVin1) \ 256))
 
         sngLoop2VinOn = CSng(GetPmbRegisterValue(SelectedDeviceIndex, 1, &H8B, True)) 'Vout
         sngNavgVinLoop2 = CSng(sngLoop2VinOn + (cboLoop2OvpThreshold.SelectedIndex + 1) * 0.05)
         intNavgVinLoop2 = GetPmbRegisterValue(SelectedDeviceIndex, 1, &H20, False)
         sngCalOVVin2 = CSng(sngNavgVinLoop2 / (2 ^ (Bin2Int(Int2Bin(intNavgVinLoop2, 5), True))))
-        UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H40, (sngCalOVVin2 Mod 256), (sngCalOVVin2 \ 256))
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H40, (CInt(sngCalOVVin2) Mod 256), (CInt(sngCalOVVin2) \ 256))
 
         'UV FAULT LIMIT-(Vout - 50mV to Vout-450mV)
         sngLoop1VinOFF = CSng(sngLoop1VinOn - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05)
@@ -86,12 +86,12 @@ Partial Public Class EvsanorR1Protection
         ' value.
         If sngLoop1VinOFF < 0 Then sngLoop1VinOFF = 0
         sngCalOVVin1 = CSng((sngLoop1VinOFF) / (2 ^ (Bin2Int(Int2Bin(intNavgVinLoop1, 5), True))))
-        UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H44, (sngCalOVVin1 Mod 256), (sngCalOVVin1 \ 256))
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 0, &H44, (CInt(sngCalOVVin1) Mod 256), (CInt(sngCalOVVin1) \ 256))
 
         sngLoop2VinOFF = CSng(sngLoop2VinOn - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05)
         If sngLoop2VinOFF < 0 Then sngLoop2VinOFF = 0
         sngCalOVVin2 = CSng((sngLoop2VinOFF) / (2 ^ (Bin2Int(Int2Bin(intNavgVinLoop2, 5), True))))
-        UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H44, (sngCalOVVin2 Mod 256), (sngCalOVVin2 \ 256))
+        UpdatePmbRegisterValue(SelectedDeviceIndex, 1, &H44, (CInt(sngCalOVVin2) Mod 256), (CInt(sngCalOVVin2) \ 256))
 
         ' The combo index is written as-is, so the order of the combo items is the register
         ' encoding.

@@ -136,7 +136,7 @@ Partial Public Class SaddlebackProtection
             ' Mod 256 and \ 256 split the scaled value into low and high bytes, and both round.
             ' For example, 588.8 gives low 77 and high 2, which is 589. A scaled value of 65536 or
             ' more makes CByte throw OverflowException.
-            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 0, 64, CByte(L0_VIN_OV_MFR_FIXED_REG Mod 256), CByte(L0_VIN_OV_MFR_FIXED_REG \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 0, 64, CByte(CInt(L0_VIN_OV_MFR_FIXED_REG) Mod 256), CByte(CInt(L0_VIN_OV_MFR_FIXED_REG) \ 256))
         End If
 
         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L1_RELATIVE_OVP_THRESH_EN, cboLoop2ReltiveOVPThrEn.SelectedIndex)
@@ -149,7 +149,7 @@ Partial Public Class SaddlebackProtection
             L1_VIN_OV_EXT_SCALE_MFR_REG = CInt(UsbCommandModule.GetPmbRegisterValue(SelectedDeviceIndex, 1, 32, False))
             L1_VIN_OV_MFR_FIXED_REG = CSng(L1_VIN_OV_MFR_FIXED / (2 ^ Bin2Int(Int2Bin(L1_VIN_OV_EXT_SCALE_MFR_REG, 5), True)))
 
-            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 1, 64, CByte(L1_VIN_OV_MFR_FIXED_REG Mod 256), CByte(L1_VIN_OV_MFR_FIXED_REG \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 1, 64, CByte(CInt(L1_VIN_OV_MFR_FIXED_REG) Mod 256), CByte(CInt(L1_VIN_OV_MFR_FIXED_REG) \ 256))
         End If
         '-----------------------------------------------------------
         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L0_RELATIVE_UVP_THRESH_EN, cboLoop1ReltiveUVPThrEn.SelectedIndex)
@@ -170,7 +170,7 @@ Partial Public Class SaddlebackProtection
 
             L0_VIN_OV_MFR_FIXED_REG = CSng(L0_VIN_OV_MFR_FIXED / (2 ^ Bin2Int(Int2Bin(L0_VIN_OV_EXT_SCALE_MFR_REG, 5), True)))
 
-            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 0, 68, CByte(L0_VIN_OV_MFR_FIXED_REG Mod 256), CByte(L0_VIN_OV_MFR_FIXED_REG \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 0, 68, CByte(CInt(L0_VIN_OV_MFR_FIXED_REG) Mod 256), CByte(CInt(L0_VIN_OV_MFR_FIXED_REG) \ 256))
         End If
 
         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, L1_RELATIVE_UVP_THRESH_EN, cboLoop2ReltiveUVPThrEn.SelectedIndex)
@@ -188,7 +188,7 @@ Partial Public Class SaddlebackProtection
 
             L1_VIN_OV_MFR_FIXED_REG = CSng(L1_VIN_OV_MFR_FIXED / (2 ^ Bin2Int(Int2Bin(L1_VIN_OV_EXT_SCALE_MFR_REG, 5), True)))
 
-            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 1, 68, CByte(L1_VIN_OV_MFR_FIXED_REG Mod 256), CByte(L1_VIN_OV_MFR_FIXED_REG \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(SelectedDeviceIndex, 1, 68, CByte(CInt(L1_VIN_OV_MFR_FIXED_REG) Mod 256), CByte(CInt(L1_VIN_OV_MFR_FIXED_REG) \ 256))
         End If
 
         UsbCommandModule.UpdateWordRegisterValue(SelectedDeviceIndex, FIXED_OVP_THRESH, cboFixedOVPThreshold.SelectedIndex) 'Fixed OVP Threshold

@@ -103,7 +103,7 @@ Partial Public Class SaddlebackR1Protection
             ' 32. With an exponent of -9, 1.15 V becomes about 589, split into a low byte of about
             ' 77 and a high byte of 2.
             Dim tmpTargetVoltageFR As Single = tmpTargetVoltage / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tmpVoutModeFR, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 64, (tmpTargetVoltageFR Mod 256), tmpTargetVoltageFR \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 64, (CInt(tmpTargetVoltageFR) Mod 256), CInt(tmpTargetVoltageFR) \ 256)
         End If
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L1_RELATIVE_OVP_THRESH_EN, cboLoop2ReltiveOVPThrEn.SelectedIndex)
         If cboLoop2ReltiveOVPThrEn.SelectedIndex = 1 Then 'Use Relative Threshold 
@@ -113,7 +113,7 @@ Partial Public Class SaddlebackR1Protection
             Dim tmpTargetVoltage As Single = (tmpVoutFR2 + (cboLoop2OvpThreshold.SelectedIndex + 1) * 0.05)
             tmpVoutModeFR2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 32, False) '020
             Dim tmpTargetVoltageFR As Single = tmpTargetVoltage / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tmpVoutModeFR2, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 64, (tmpTargetVoltageFR Mod 256), tmpTargetVoltageFR \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 64, (CInt(tmpTargetVoltageFR) Mod 256), CInt(tmpTargetVoltageFR) \ 256)
         End If
 
         'UVP-----
@@ -130,7 +130,7 @@ Partial Public Class SaddlebackR1Protection
                 tmpTargetVoltage1 = 0.0 'Above calculation can give Negative Voltage
             End If
             Dim tmpTargetVoltageFR As Single = tmpTargetVoltage1 / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tmpVoutModeFR, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 68, (tmpTargetVoltageFR Mod 256), tmpTargetVoltageFR \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 68, (CInt(tmpTargetVoltageFR) Mod 256), CInt(tmpTargetVoltageFR) \ 256)
 
         End If
 
@@ -147,7 +147,7 @@ Partial Public Class SaddlebackR1Protection
                 tmpTargetVoltage1 = 0.0 'Above calculation can give Negative Voltage
             End If
             Dim tmpTargetVoltageFR As Single = tmpTargetVoltage1 / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(tmpVoutModeFR2, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 68, (tmpTargetVoltageFR Mod 256), tmpTargetVoltageFR \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 68, (CInt(tmpTargetVoltageFR) Mod 256), CInt(tmpTargetVoltageFR) \ 256)
         End If
 
         'UVP -----------OVP

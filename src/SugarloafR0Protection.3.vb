@@ -127,9 +127,9 @@ Partial Public Class SugarloafR0Protection
             ' The exponent comes from the command-32 reading and is decoded as signed. Dividing by
             ' 2^exponent gives the raw count. For example, with exponent -9, 1.15 V becomes 588.8.
             i1Loop1ThrVoltPhase = i / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(loop1RegValue, 5), True)
-            ' Low byte first. For 588.8, CByte rounds 76.8 to 77, and \ rounds to 589 before
-            ' dividing to give 2, so the register receives 2*256+77 = 589.
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 64, CByte(i1Loop1ThrVoltPhase Mod 256), CByte(i1Loop1ThrVoltPhase \ 256))
+            ' Low byte first. For 588.8, CInt rounds to 589 before both the Mod and the \, giving
+            ' 77 and 2, so the register receives 2*256+77 = 589.
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 64, CByte(CInt(i1Loop1ThrVoltPhase) Mod 256), CByte(CInt(i1Loop1ThrVoltPhase) \ 256))
 
         End If
 
@@ -151,7 +151,7 @@ Partial Public Class SugarloafR0Protection
             '-------------------------------------------
             loop2RegValue = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 32, False)
             i1Loop2ThrVoltPhase = i / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(loop2RegValue, 5), True)
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 64, CByte(i1Loop2ThrVoltPhase Mod 256), CByte(i1Loop2ThrVoltPhase \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 64, CByte(CInt(i1Loop2ThrVoltPhase) Mod 256), CByte(CInt(i1Loop2ThrVoltPhase) \ 256))
 
         End If
 
@@ -177,7 +177,7 @@ Partial Public Class SugarloafR0Protection
             'Coverting to Managed Value
             '-------------------------------------------
             i2Loop1ThrVoltPhase = i / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(loop1RegValue, 5), True)
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 68, CByte(i2Loop1ThrVoltPhase Mod 256), CByte(i2Loop1ThrVoltPhase \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 68, CByte(CInt(i2Loop1ThrVoltPhase) Mod 256), CByte(CInt(i2Loop1ThrVoltPhase) \ 256))
 
         End If
 
@@ -198,7 +198,7 @@ Partial Public Class SugarloafR0Protection
             'Coverting to Managed Value
             '-------------------------------------------
             i2Loop2ThrVoltPhase = i / 2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(loop2RegValue, 5), True)
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 68, CByte(i2Loop2ThrVoltPhase Mod 256), CByte(i2Loop2ThrVoltPhase \ 256))
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 68, CByte(CInt(i2Loop2ThrVoltPhase) Mod 256), CByte(CInt(i2Loop2ThrVoltPhase) \ 256))
 
         End If
 

@@ -113,7 +113,7 @@ Partial Public Class SugarloafR1Protection
             ' the scale in 0x20. For example, 0.9 with index 1 gives 1.0, and if that power is -9
             ' the result is 512, sent as low byte 0 and high byte 2.
             tmpV = ovpThrPct / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(vin1UvThrPct, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H40, tmpV Mod 256, tmpV \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H40, CInt(tmpV) Mod 256, CInt(tmpV) \ 256)
         End If
 
         'Loop 2 OV Relative En
@@ -127,7 +127,7 @@ Partial Public Class SugarloafR1Protection
             ' Same absolute-threshold calculation as loop 1, using loop 2's 0x8B and 0x20
             ' readings.
             tmpV = ovpThrPct / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(vin2UvThrPct, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H40, tmpV Mod 256, tmpV \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H40, CInt(tmpV) Mod 256, CInt(tmpV) \ 256)
         End If
 
         'Loop 1 UV Relative En
@@ -142,7 +142,7 @@ Partial Public Class SugarloafR1Protection
             ' A negative threshold cannot be encoded, so it is floored at 0.
             If uvpOnThrPct < 0 Then uvpOnThrPct = 0
             tmpV = uvpOnThrPct / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(vin1UvThrPct, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H44, tmpV Mod 256, tmpV \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H44, CInt(tmpV) Mod 256, CInt(tmpV) \ 256)
         End If
 
         'Loop 2 UV Relative En
@@ -155,7 +155,7 @@ Partial Public Class SugarloafR1Protection
             ' Floored at 0 for the same reason as loop 1.
             If uvpOnThrPct < 0 Then uvpOnThrPct = 0
             tmpV = uvpOnThrPct / (2 ^ UtilityModule.Bin2Int(UtilityModule.Int2Bin(vin2UvThrPct, 5), True))
-            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H44, tmpV Mod 256, tmpV \ 256)
+            UsbCommandModule.UpdatePmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H44, CInt(tmpV) Mod 256, CInt(tmpV) \ 256)
         End If
 
         ' Fixed OVP thresh
