@@ -121,8 +121,10 @@ Partial Public Class SaddlebackR1Protection
         If cboLoop1ReltiveUVPThrEn.SelectedIndex = 1 Then 'Use Relative Threshold 
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L0_RELATIVE_UVP_THRESH, cboLoop1UvpThreshold.SelectedIndex)
         Else 'Use Fixed programmable Threshold 
-            ' Reuses the loop 1 output voltage and mode read in the OVP block above, so this block
-            ' has to stay after it. Each step subtracts 50 mV: 1.00 V with index 1 gives 0.90 V.
+            ' Reads the loop 1 output voltage and mode again, as the OVP block above may not have
+            ' run. Each step subtracts 50 mV: 1.00 V with index 1 gives 0.90 V.
+            tmpVoutFR = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 139, True) '08B
+            tmpVoutModeFR = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 32, False) '020
             Dim tmpTargetVoltage1 As Single
             tmpTargetVoltage1 = (tmpVoutFR - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05)
 
@@ -139,8 +141,10 @@ Partial Public Class SaddlebackR1Protection
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L1_RELATIVE_UVP_THRESH, cboLoop2UvpThreshold.SelectedIndex)
         Else 'Use Fixed programmable Threshold 
 
-            ' Reuses the loop 2 output voltage and mode read in the OVP block above, so this block
-            ' has to stay after it.
+            ' Reads the loop 2 output voltage and mode again, as the OVP block above may not have
+            ' run.
+            tmpVoutFR2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 139, True) '08B
+            tmpVoutModeFR2 = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 32, False) '020
             Dim tmpTargetVoltage1 As Single
             tmpTargetVoltage1 = (tmpVoutFR2 - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05)
             If tmpTargetVoltage1 < 0.0 Then

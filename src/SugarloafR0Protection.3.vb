@@ -161,14 +161,16 @@ Partial Public Class SugarloafR0Protection
         '======================================================
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.L0_RELATIVE_UVP_THRESH_EN, cboLoop1ReltiveUVPThrEn.SelectedIndex)
 
-        ' The fixed-UVP path uses the voltage and exponent read in the fixed-OVP branch above.
-        ' These are read only there and stay 0 when that branch did not run.
+        ' The fixed-UVP path reads the voltage and exponent again, as the fixed-OVP branch above
+        ' may not have run.
         If cboLoop1ReltiveUVPThrEn.SelectedIndex = 1 Then
             ' UVP Based on relative threshold
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.L0_RELATIVE_UVP_THRESH, cboLoop1UvpThreshold.SelectedIndex)
 
         Else
             ' UVP Based on fixed threshold
+            udsLoop1ThresholdVoltage = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 139, True)
+            loop1RegValue = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, 32, False)
             i = udsLoop1ThresholdVoltage - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05 'decrease by 50mV per step
             ' Clamping to 0 keeps the negative result of a large step count away from CByte, which
             ' throws on negative input.
@@ -191,6 +193,8 @@ Partial Public Class SugarloafR0Protection
 
         Else
             ' UVP Based on fixed threshold
+            udsLoop2ThresholdVoltage = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 139, True)
+            loop2RegValue = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, 32, False)
             i = udsLoop2ThresholdVoltage - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05 'decrease by 50mV per step
             ' Same clamp as loop 1, for the same reason.
             If i < 0 Then i = 0

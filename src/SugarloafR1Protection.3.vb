@@ -137,7 +137,9 @@ Partial Public Class SugarloafR1Protection
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.L0_RELATIVE_UVP_THRESH, cboLoop1UvpThreshold.SelectedIndex)
         Else
             ' The UV threshold sits below the 0x8B reading by (index + 1) * 0.05 and uses the
-            ' scale read from 0x20 in the OVP block above.
+            ' scale read from 0x20. Both are read here, as the OVP block above may not have run.
+            vin1OvThrPct = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H8B, True)
+            vin1UvThrPct = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 0, &H20, False)
             uvpOnThrPct = vin1OvThrPct - (cboLoop1UvpThreshold.SelectedIndex + 1) * 0.05
             ' A negative threshold cannot be encoded, so it is floored at 0.
             If uvpOnThrPct < 0 Then uvpOnThrPct = 0
@@ -151,6 +153,8 @@ Partial Public Class SugarloafR1Protection
         If cboLoop2ReltiveUVPThrEn.SelectedIndex = 1 Then
             UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.L1_RELATIVE_UVP_THRESH, cboLoop2UvpThreshold.SelectedIndex)
         Else
+            vin2OvThrPct = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H8B, True)
+            vin2UvThrPct = UsbCommandModule.GetPmbRegisterValue(GlobalVariables.SelectedDeviceIndex, 1, &H20, False)
             uvpOnThrPct = vin2OvThrPct - (cboLoop2UvpThreshold.SelectedIndex + 1) * 0.05
             ' Floored at 0 for the same reason as loop 1.
             If uvpOnThrPct < 0 Then uvpOnThrPct = 0
