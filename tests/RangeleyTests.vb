@@ -232,6 +232,22 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub ProtectionWritesAFixedUvpLimitBelowTheOutputWithRelativeOvp()
+        Connect()
+        Telemetry()
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        OpenDesignTool(Of RangeleyProtection)(DeviceControl(), "Protection",
+            Sub(f)
+                f.cboLoop1ReltiveOVPThrEn.SelectedIndex = 1
+                f.cboLoop1ReltiveUVPThrEn.SelectedIndex = 0
+                f.cboLoop1UvpThreshold.SelectedIndex = 1
+                f.btnOK.PerformClick()
+            End Sub)
+        ' 1 V - 2 * 50 mV = 0.9 V, in steps of 2^-8 V: 230.
+        Assert.Equal(230, Chip().Peek(Chip().Slot(0, &H44)) + 256 * Chip().Peek(Chip().Slot(0, &H44) + 1))
+    End Sub
+
+    <Fact>
     Public Sub PowerSavingShowsPhaseSheddingPerLoopAndWritesIt()
         Connect()
         Device(0).LoopNumber(0).nudVin = 12 : Device(0).LoopNumber(0).nudVout = 1
