@@ -248,6 +248,22 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub ProtectionWritesAFixedOvpLimitWhoseCountRoundsUpToTheNextByte()
+        Connect()
+        Telemetry()
+        Chip().Poke(Chip().Slot(0, &H8B), 230) : Chip().Poke(Chip().Slot(0, &H8B) + 1, 0)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        OpenDesignTool(Of RangeleyProtection)(DeviceControl(), "Protection",
+            Sub(f)
+                f.cboLoop1ReltiveOVPThrEn.SelectedIndex = 0
+                f.cboLoop1OvpThreshold.SelectedIndex = 1
+                f.btnOK.PerformClick()
+            End Sub)
+        ' 230/256 V + 2 * 50 mV, in steps of 2^-8 V: 255.6, which rounds to 256.
+        Assert.Equal(256, Chip().Peek(Chip().Slot(0, &H40)) + 256 * Chip().Peek(Chip().Slot(0, &H40) + 1))
+    End Sub
+
+    <Fact>
     Public Sub PowerSavingShowsPhaseSheddingPerLoopAndWritesIt()
         Connect()
         Device(0).LoopNumber(0).nudVin = 12 : Device(0).LoopNumber(0).nudVout = 1
