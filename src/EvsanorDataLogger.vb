@@ -4,6 +4,7 @@ Public Class EvsanorDataLogger
     Dim LogCounter As Integer
     Dim IoutPeakA As Single
     Dim IoutPeakB As Single
+    Dim LastLogDirectory As String = ""
 
     Private Sub btnDataLog_Click(sender As Object, e As EventArgs) Handles btnDataLog.Click
         Dim OpenFileDialog2 As SaveFileDialog = New SaveFileDialog
@@ -19,6 +20,7 @@ Public Class EvsanorDataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
             If OpenFileDialog2.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -36,7 +38,7 @@ Public Class EvsanorDataLogger
                 For i = 1 To OpenFileDialog2.FileName.Length
                     If Mid(OpenFileDialog2.FileName, i, 1) = "\" Then SplitPosition = i
                 Next
-                OpenFileDialog2.InitialDirectory = Mid(OpenFileDialog2.FileName, 1, SplitPosition - 1)
+                LastLogDirectory = Mid(OpenFileDialog2.FileName, 1, SplitPosition - 1)
                 OpenFileDialog2.Dispose()
                 OpenFileDialog2 = Nothing
                 btnDataLog.BackColor = Color.DarkOrange

@@ -6,6 +6,7 @@ Public Class EvsanorR1DataLogger
     Dim LogCounter As Integer
     Dim IoutPeakA As Single
     Dim IoutPeakB As Single
+    Dim LastLogDirectory As String = ""
 
 
     ''' <summary>
@@ -32,6 +33,7 @@ Public Class EvsanorR1DataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
             ' Launch the browse dialog
@@ -60,7 +62,7 @@ Public Class EvsanorR1DataLogger
                         mySlash = n
                     End If
                 Next
-                SaveFileDialog1.InitialDirectory = Mid(SaveFileDialog1.FileName, 1, mySlash - 1)
+                LastLogDirectory = Mid(SaveFileDialog1.FileName, 1, mySlash - 1)
                 SaveFileDialog1.Dispose()
                 SaveFileDialog1 = Nothing
 

@@ -4,6 +4,7 @@ Public Class SaddlebackDataLogger
     Private LogCounter As Integer
     Private IoutPeakA As Single
     Private IoutPeakB As Single
+    Private LastLogDirectory As String = ""
 
 
     Private Sub btnDataLog_Click(sender As Object, e As EventArgs) Handles btnDataLog.Click
@@ -21,6 +22,7 @@ Public Class SaddlebackDataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
 
@@ -41,7 +43,7 @@ Public Class SaddlebackDataLogger
                 For i = 1 To sdlgFileSave.FileName.Length
                     If Mid(sdlgFileSave.FileName, i, 1) = "\" Then j = i
                 Next
-                sdlgFileSave.InitialDirectory = Mid(sdlgFileSave.FileName, 1, j - 1)
+                LastLogDirectory = Mid(sdlgFileSave.FileName, 1, j - 1)
                 sdlgFileSave.Dispose()
                 sdlgFileSave = Nothing
 

@@ -4,6 +4,7 @@ Public Class SugarloafR0DataLogger
     Private LogCounter As Integer
     Private IoutPeakA As Single
     Private IoutPeakB As Single
+    Private LastLogDirectory As String = ""
 
     Private Sub btnDataLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDataLog.Click
         Dim i, iFileNameLength As Integer
@@ -20,6 +21,7 @@ Public Class SugarloafR0DataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
             If oSaveFileDialog.ShowDialog = DialogResult.OK Then
@@ -41,7 +43,7 @@ Public Class SugarloafR0DataLogger
                         iFileNameLength = i
                     End If
                 Next i
-                oSaveFileDialog.InitialDirectory = Mid(oSaveFileDialog.FileName, 1, iFileNameLength - 1)
+                LastLogDirectory = Mid(oSaveFileDialog.FileName, 1, iFileNameLength - 1)
                 oSaveFileDialog.Dispose()
                 oSaveFileDialog = Nothing
 

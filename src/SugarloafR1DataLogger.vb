@@ -3,6 +3,7 @@ Public Class SugarloafR1DataLogger
     Dim oLogger As System.IO.StreamWriter
     Dim LogCounter As Integer
     Dim IoutPeakA, IoutPeakB As Single
+    Dim LastLogDirectory As String = ""
 
     Private Sub btnDataLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDataLog.Click
         Dim i, j As Integer
@@ -18,6 +19,7 @@ Public Class SugarloafR1DataLogger
                 .FilterIndex = 1
                 .OverwritePrompt = True
                 .Title = "Save File"
+                .InitialDirectory = LastLogDirectory
             End With
 
             If fd.ShowDialog() = DialogResult.OK Then
@@ -35,7 +37,7 @@ Public Class SugarloafR1DataLogger
                         j = i
                     End If
                 Next
-                fd.InitialDirectory = Mid(fd.FileName, 1, j - 1)
+                LastLogDirectory = Mid(fd.FileName, 1, j - 1)
 
                 fd.Dispose()
                 fd = Nothing

@@ -2,6 +2,7 @@ Public Class manhattanDataLogger
 	Dim DataLoggingGo As Boolean = False
 	Dim oLogger As IO.StreamWriter
 	Dim LogCounter As Integer
+	Dim LastLogDirectory As String = ""
 
 	Private Sub btnDataLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDataLog.Click
 		Dim i, j As Integer
@@ -16,6 +17,7 @@ Public Class manhattanDataLogger
 				.FilterIndex = 1
 				.OverwritePrompt = True
 				.Title = "Save File"
+				.InitialDirectory = LastLogDirectory
 			End With
 
 			If f.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -33,7 +35,7 @@ Public Class manhattanDataLogger
 						j = i
 					End If
 				Next
-				f.InitialDirectory = Mid(f.FileName, 1, j - 1)
+				LastLogDirectory = Mid(f.FileName, 1, j - 1)
 				f.Dispose()
 				f = Nothing
 
