@@ -73,6 +73,8 @@ Public Class ProgrammingListUC
             dialog.InitialDirectory = dialog.FileName.Substring(0, dialog.FileName.LastIndexOf("\"))
             dialog.Dispose()
             dialog = Nothing
+        Else
+            dialog.Dispose()
         End If
     End Sub
 

@@ -60,6 +60,8 @@ Public Class SaddlebackR1ProgrammerListUC
             openFile.InitialDirectory = openFile.FileName.Substring(0, openFile.FileName.LastIndexOf("\"))
             openFile.Dispose()
             openFile = Nothing
+        Else
+            openFile.Dispose()
         End If
     End Sub
 

@@ -60,6 +60,8 @@ Public Class SugarloafR0ConfigFileListUC
             fd.InitialDirectory = fd.FileName.Substring(0, fd.FileName.LastIndexOf("\"))
             fd.Dispose()
             fd = Nothing
+        Else
+            fd.Dispose()
         End If
 
     End Sub

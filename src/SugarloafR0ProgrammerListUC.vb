@@ -79,6 +79,8 @@ Public Class SugarloafR0ProgrammerListUC
             dlg.InitialDirectory = dlg.FileName.Substring(0, dlg.FileName.LastIndexOf("\"))
             dlg.Dispose()
             dlg = Nothing
+        Else
+            dlg.Dispose()
         End If
     End Sub
 

@@ -61,6 +61,8 @@ Public Class SugarloafR1ConfigFileListUC
             ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\"))
             ofd.Dispose()
             ofd = Nothing
+        Else
+            ofd.Dispose()
         End If
 
     End Sub

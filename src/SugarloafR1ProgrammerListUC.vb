@@ -64,6 +64,8 @@ Public Class SugarloafR1ProgrammerListUC
             configFileDialog.Dispose()
             configFileDialog = Nothing
 
+        Else
+            configFileDialog.Dispose()
         End If
 
     End Sub
