@@ -36,8 +36,8 @@ Public Class ProgrammingListUC
             _configFile = dialog.FileName     'Store the name of the config file selected.
 
 
-            ' A bad line ends reading silently. Pairs stored before it are kept, and the label
-            ' still turns black.
+            ' A bad line ends reading with a message and clears the file choice. Pairs stored
+            ' before it are kept.
             Try
                 sr = New StreamReader(dialog.FileName)
 
@@ -63,6 +63,11 @@ Public Class ProgrammingListUC
                 End While
 
             Catch ex As Exception
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, vbOKOnly Or vbExclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                dialog.Dispose()
+                Return
             Finally
                 If sr IsNot Nothing Then
                     sr.Close()

@@ -52,7 +52,11 @@ Public Class SaddlebackR1ProgrammerListUC
                     ConfigLine = strmCnfg.ReadLine
                 Loop
             Catch ex As Exception
-
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                openFile.Dispose()
+                Return
             Finally
                 If strmCnfg IsNot Nothing Then strmCnfg.Close()
             End Try

@@ -14,6 +14,7 @@ Public Class SugarloafR0ConfigFileListUC
         Dim fd As New OpenFileDialog
         Dim myStreamReader As StreamReader
         Dim no As Integer
+        Dim loadFailed As Boolean = False
 
         ' The label's Tag holds the config number used as the table's first index.
         If Not Integer.TryParse(DirectCast(sender, Label).Tag.ToString, no) Then
@@ -51,12 +52,14 @@ Public Class SugarloafR0ConfigFileListUC
                     buf = myStreamReader.ReadLine
                 Loop
             Catch ex As Exception
+                MsgBox("Could not load config file: " & ex.Message, vbExclamation)
+                loadFailed = True
             Finally
                 If myStreamReader IsNot Nothing Then
                     myStreamReader.Close()
                 End If
             End Try
-            Me.lblConfigFile.ForeColor = Color.Black
+            Me.lblConfigFile.ForeColor = If(loadFailed, Color.Red, Color.Black)
             fd.InitialDirectory = fd.FileName.Substring(0, fd.FileName.LastIndexOf("\"))
             fd.Dispose()
             fd = Nothing

@@ -67,7 +67,11 @@ Public Class SugarloafR0ProgrammerListUC
                 End While
 
             Catch ex As Exception
-
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                dlg.Dispose()
+                Return
             Finally
                 If myStreamReader IsNot Nothing Then
                     myStreamReader.Close()

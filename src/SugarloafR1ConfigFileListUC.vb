@@ -18,6 +18,7 @@ Public Class SugarloafR1ConfigFileListUC
         Dim usbAddress As String
         Dim stm As StreamReader
         Dim ind As Integer
+        Dim loadFailed As Boolean = False
 
         If Integer.TryParse(CType(sender, Label).Tag.ToString, ind) = False Then
             Exit Sub
@@ -32,7 +33,7 @@ Public Class SugarloafR1ConfigFileListUC
         If ofd.ShowDialog = DialogResult.OK Then
             lblConfigFile.Text = ofd.FileName.Substring(ofd.FileName.LastIndexOf("\") + 1)
             _configFile = ofd.FileName
-            ' Any exception ends the load silently, keeping entries already stored for this slot.
+            ' Any exception ends the load with a message, keeping entries already stored.
             Try
                 stm = New StreamReader(ofd.FileName)
 
@@ -52,12 +53,14 @@ Public Class SugarloafR1ConfigFileListUC
                     inString = stm.ReadLine
                 End While
             Catch ex As Exception
+                MsgBox("Could not load config file: " & ex.Message, MsgBoxStyle.Exclamation)
+                loadFailed = True
             Finally
                 If stm IsNot Nothing Then
                     stm.Close()
                 End If
             End Try
-            lblConfigFile.ForeColor = Color.Black
+            lblConfigFile.ForeColor = If(loadFailed, Color.Red, Color.Black)
             ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\"))
             ofd.Dispose()
             ofd = Nothing

@@ -53,7 +53,11 @@ Public Class SugarloafR1ProgrammerListUC
                 End While
 
             Catch ex As Exception
-
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                configFileDialog.Dispose()
+                Return
             Finally
                 If sReader IsNot Nothing Then sReader.Close()
             End Try
