@@ -292,6 +292,19 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub PidPoleZeroKeepsThePoleCodesOfAFourPhaseLoop()
+        Connect()
+        OpenDesignTool(Of RangeleyPID)(DeviceControl(), "PID",
+            Sub(f)
+                Dim uc = f.Controls.OfType(Of RangeleyPIDUC).First(Function(u) u.LoopNumber = 0)
+                uc.nudKp.Value = 20 : uc.nudKi.Value = 30 : uc.nudKd.Value = 20 : uc.nudKpole1.Value = 6 : uc.nudKpole2.Value = 6
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(uc.btnPoleZero2Pid, {EventArgs.Empty})
+                f.btnOK.PerformClick()
+            End Sub, Function(f) f.Controls.OfType(Of RangeleyPIDUC).Any())
+        Assert.Equal({6, 6}, {ChipField(R.L0_KPOLE1), ChipField(R.L0_KPOLE2)})
+    End Sub
+
+    <Fact>
     Public Sub SystemSettingsWritesTheSwitchingFrequency()
         Connect()
         OpenDesignTool(Of RangeleySystemSettings)(DeviceControl(), "System Settings",
