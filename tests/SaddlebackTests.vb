@@ -192,6 +192,23 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
+    Public Sub ProtectionWritesAFixedUvpBelowVoutWhenTheOvpIsRelative()
+        Dim chip = Connect("IR35223", &H14)
+        ' VOUT_MODE exponent -8 and READ_VOUT 1 V (256 steps) in loop 1.
+        chip.Memory(&H600 + 2 * &H20) = &H18 : chip.Memory(&H600 + 2 * &H8B + 1) = 1
+        i2cReadSaddlebackDevice()
+        Open(Of SaddlebackProtection)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "Protection",
+            Sub(f)
+                f.cboLoop1ReltiveOVPThrEn.SelectedIndex = 1
+                f.cboLoop1ReltiveUVPThrEn.SelectedIndex = 0
+                f.cboLoop1UvpThreshold.SelectedIndex = 0
+                f.btnApply.PerformClick()
+            End Sub)
+        ' 1 V - 0.05 V = 0.95 V, 243 steps of 1/256 V.
+        Assert.Equal(243, chip.Memory(&H600 + 2 * &H44 + 1) * 256 + chip.Memory(&H600 + 2 * &H44))
+    End Sub
+
+    <Fact>
     Public Sub PowerSavingOpensWithTheDeviceValuesAndWritesThem()
         Dim chip = Connect("IR35219", &H15)
         Poke(chip, SaddlebackR1.L0_LE_TH, 3)
