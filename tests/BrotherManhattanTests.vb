@@ -184,11 +184,12 @@ Public Class BrotherManhattanTests
 
     ''' <summary>Clicks every tile of a tab and returns the dialogs that opened, closing each as a user would.</summary>
     Private Shared Function OpenEveryTile(tab As Control) As List(Of String)
-        Dim opened As New List(Of String)
+        Dim opened As New List(Of String), seen As New HashSet(Of Form)
         Dim user As New Timer With {.Interval = 100}
+        ' A tick during a screen's Load may see it again on the next tick: each screen counts once.
         AddHandler user.Tick, Sub()
                                   For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                      opened.Add(f.GetType().Name)
+                                      If seen.Add(f) Then opened.Add(f.GetType().Name)
                                       f.Close()
                                   Next
                               End Sub
