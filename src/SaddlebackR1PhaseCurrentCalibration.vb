@@ -21,6 +21,12 @@ Public Class SaddlebackR1PhaseCurrentCalibration
     Private manualControlsAlreadyLoaded As Boolean = False
 
     ''' <summary>
+    ''' Set when a run turns telemetry updates off, so CleanupVRTT can turn them back on.
+    ''' </summary>
+    Private telemetryWasEnabled As Boolean = False
+    Private boardStatusWasEnabled As Boolean = False
+
+    ''' <summary>
     ''' The writer is opened at the start of each run and closed by CleanupVRTT or on connection
     ''' failure. Log writes to it, so Log must only run while it is open.
     ''' </summary>
@@ -106,6 +112,8 @@ Public Class SaddlebackR1PhaseCurrentCalibration
             ' Disable automatic updates so they don't cause any random commands to read/write data (a potential conflict). 
             If MainForm.tsmEnableTelemetryUpdate.Checked = True Then
                 Log("Disabling automatic updates so they do not interfere with testing.")
+                telemetryWasEnabled = True
+                boardStatusWasEnabled = CheckBoardStatus
                 MainForm.tsmEnableTelemetryUpdate.Checked = False
                 CheckBoardStatus = False
                 Log("")
@@ -342,6 +350,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                     Log("Error writing to Phase Gating")
                     Log("Error code: " & msgCommunicationStatus)
                     tssMessage.ForeColor = Color.Red
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -368,6 +377,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                         tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & msgCommunicationStatus
                         Log("Error writing to L1 select_phase")
                         tssMessage.ForeColor = Color.Red
+                        CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
 
@@ -378,6 +388,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                         Log("Error writing to L1 px_select")
                         tssMessage.Text = "Write failure when writing to px_select. Error code: " & msgCommunicationStatus
                         tssMessage.ForeColor = Color.Red
+                        CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
                     ' Sources one phase (one phase gate has to be on)
@@ -436,6 +447,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                                     tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & msgCommunicationStatus
                                     Log("Error writing to L1 select_phase")
                                     tssMessage.ForeColor = Color.Red
+                                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                                     Exit Sub
                                 End If
 
@@ -620,6 +632,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                         tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & msgCommunicationStatus
                         Log("Error writing to L1 select_phase")
                         tssMessage.ForeColor = Color.Red
+                        CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                         Exit Sub
                     End If
 
@@ -660,14 +673,21 @@ Public Class SaddlebackR1PhaseCurrentCalibration
 
                         Dim phaseCurrentOffsetAddress() As stRegisterList
 
-                        phaseCurrentOffsetAddress = New stRegisterList() {SaddlebackR1RegisterList.SaddlebackR1.PH1_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH2_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH3_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH4_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH5_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH6_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH7_CURRENT_OFFSET,
-                                                                          SaddlebackR1RegisterList.SaddlebackR1.PH8_CURRENT_OFFSET}
+                        If TargetLoopNumber = CONST_LOOP_NO_1 Then
+                            phaseCurrentOffsetAddress = New stRegisterList() {SaddlebackR1RegisterList.SaddlebackR1.PH1_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH2_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH3_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH4_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH5_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH6_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH7_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH8_CURRENT_OFFSET}
+                        Else
+                            phaseCurrentOffsetAddress = New stRegisterList() {SaddlebackR1RegisterList.SaddlebackR1.PH8_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH7_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH6_CURRENT_OFFSET,
+                                                                              SaddlebackR1RegisterList.SaddlebackR1.PH5_CURRENT_OFFSET}
+                        End If
 
                         Log("Getting phase current offset value")
                         msgCommunicationStatus = ReadRegister(deviceIndex, phaseCurrentOffsetAddress(phaseIndex))
@@ -684,7 +704,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                         Dim phaseCurrentOffsetSettingInCurrent As Single = phaseCurrentOffsetSettingInt * 0.25
 
                         ' Figure out how much of a change there is between the current setting (as calculated above) and the change we are adding to the current setting. 
-                        Dim phaseCurrentOffsetSettingNewSetting As Integer = CInt(phaseCurrentOffsetSettingInCurrent + difCurrentOffset)
+                        Dim phaseCurrentOffsetSettingNewSetting As Single = phaseCurrentOffsetSettingInCurrent + difCurrentOffset
 
                         ' Check that our new value is not too high or too low for the register.
                         If phaseCurrentOffsetSettingNewSetting > 7.75 Then
@@ -695,8 +715,8 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                             Exit Sub
                         End If
 
-                        ' The new offset is held in whole amps after CInt rounding. A present
-                        ' setting of 0.5 A plus an error of 1.3 A gives 1.8, which is held as 2.
+                        ' The new offset is held in amps and rounded to 0.25 A steps below. A
+                        ' present setting of 0.5 A plus an error of 1.3 A gives 1.8, written as 7 steps.
                         Dim newPhaseCurrentOffsetSettingValueAsTwosComp As Integer
 
                         Log("Writing new phase current offset value: " & difCurrentOffset & " A")
@@ -1036,6 +1056,12 @@ Public Class SaddlebackR1PhaseCurrentCalibration
 
         Me.Cursor = Cursors.Arrow
 
+        If telemetryWasEnabled Then
+            MainForm.tsmEnableTelemetryUpdate.Checked = True
+            CheckBoardStatus = boardStatusWasEnabled
+            telemetryWasEnabled = False
+        End If
+
         ' After this, Log must not be called until a new run reopens the writer.
         oWrite.Close()
     End Sub
@@ -1120,7 +1146,7 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                 phaseOffsetNud.TextAlign = HorizontalAlignment.Right
                 ' The offset field sits one field height below the gain field of the same row.
                 phaseOffsetNud.Location = New Point(startXLocationForNudsAndLabels + ((phaseIndex \ 4) * 200), startYLocationForNudsAndLabels + phaseGainNud.Height + ((phaseOffsetNud.Height * 2) + heightBetweenFields) * (phaseIndex Mod 4))
-                phaseOffsetNud.Name = "nudPhaseGain" & phaseIndex
+                phaseOffsetNud.Name = "nudPhaseOffset" & phaseIndex
                 phaseOffsetNud.Visible = True
 
                 ' Add them to the program
@@ -1160,6 +1186,9 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                 Me.Controls.Add(readButton)
                 AddHandler readButton.Click, AddressOf ReadButton_Click
             Next
+
+            btnCalibratePhaseCurrent.Visible = False
+            txtCalibratePhaseCurrentsOutput.Visible = False
 
             manualControlsAlreadyLoaded = True
         Else
