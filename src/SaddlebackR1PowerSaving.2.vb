@@ -184,7 +184,6 @@ Partial Public Class SaddlebackR1PowerSaving
     Private Sub nudLoop1DeOffAdj_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLoop1OffTimeAdj.ValueChanged
         ' Each off-time adjustment step is 62.5 ns, so a value of 3 shows 187.5 ns.
         lblLoop1OffTimeAdj.Text = (nudLoop1OffTimeAdj.Value * 62.5).ToString & " ns"
-        tkbLoop2Phase3Delta.Value = tkbLoop2Phase4Delta.Value
     End Sub
 
     Private Sub nudLoop1DePw_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLoop1DePw.ValueChanged
