@@ -224,7 +224,7 @@ Public Class SaddlebackR1SystemSettings
 
             ' The status codes are 0 for success, -1 for a USB problem, and any other value for a
             ' device or bus problem.
-            tempStatus = i2cWriteSaddlebackDevice()
+            tempStatus = tempStatus + i2cWriteSaddlebackDevice()
             If tempStatus = 0 Then
                 MainForm.tssMessage.Text = "Ready"
                 MainForm.tssMessage.ForeColor = Color.Black
