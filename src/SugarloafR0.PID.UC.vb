@@ -219,6 +219,16 @@ Partial Public Class SugarloafR0PIDUC
             HorzDashPt4.Y = CInt(HorzDashPt4.Y - sglVertDivision)
         Next
 
+        myPen.Dispose()
+        myPen2.Dispose()
+        PenGrid.Dispose()
+        PenGrid2.Dispose()
+        PenBnd.Dispose()
+        sf.Dispose()
+        hf.Dispose()
+        sf1.Dispose()
+        hf1.Dispose()
+        sf2.Dispose()
     End Sub
 
     ''' <summary>
@@ -310,6 +320,8 @@ Partial Public Class SugarloafR0PIDUC
         Next
         Dim PenCurve As New Pen(Color.Green, 2)
         gZout.DrawPath(PenCurve, DrawPath)
+        PenCurve.Dispose()
+        DrawPath.Dispose()
 
     End Sub
 
@@ -401,6 +413,8 @@ Partial Public Class SugarloafR0PIDUC
         Next
         Dim PenCurve As New Pen(Color.Red, 2)
         gZout.DrawPath(PenCurve, DrawPath)
+        PenCurve.Dispose()
+        DrawPath.Dispose()
 
     End Sub
 
