@@ -52,7 +52,7 @@ Partial Class SugarloafR0LoadlineNTC
         'btnApply
         '
         Me.btnApply.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btnApply.Location = New System.Drawing.Point(385, 412)
+        Me.btnApply.Location = New System.Drawing.Point(285, 412)
         Me.btnApply.Name = "btnApply"
         Me.btnApply.Size = New System.Drawing.Size(80, 24)
         Me.btnApply.TabIndex = 883
