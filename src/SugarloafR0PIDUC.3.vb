@@ -199,9 +199,10 @@ Partial Public Class SugarloafR0PIDUC
         Catch ex As Exception
             ' An exception stops the load at the failing step. An out-of-range stored combo index
             ' is one example. Both MOSFET selections are then reset to the first entry, and every
-            ' field after the failing step keeps its previous value.
+            ' field after the failing step keeps its previous value, so the user is told.
             cboHsMosfet.SelectedIndex = 0
             cboLsMosfet.SelectedIndex = 0
+            System.Windows.Forms.MessageBox.Show("Could not restore settings: " & ex.Message, "Restore Settings", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region
