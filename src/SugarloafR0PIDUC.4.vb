@@ -217,15 +217,19 @@ Partial Public Class SugarloafR0PIDUC
             SetValue(nudKp, ScaleUpKp(PoleZero2Kp()))
             SetValue(nudKi, PoleZero2Ki())
             SetValue(nudKd, ScaleUpKd(PoleZero2Kd()))
-            SetValue(nudKpole1, ModifyKpoles(PoleZero2Kpole1(), numberOfPhases))
-            SetValue(nudKpole2, ModifyKpoles(PoleZero2Kpole2(), numberOfPhases))
+            SetValue(nudKpole1, PoleZero2Kpole1() - ModifyKpoles(0, numberOfPhases))
+            SetValue(nudKpole2, PoleZero2Kpole2() - ModifyKpoles(0, numberOfPhases))
 
             bodeCrossoverFreq = -1
             bodePhaseMargin = -1
             bodeGainMargin = -1
             CalculateBodePhaseGain()
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, "Pole/Zero to PID")
+            bodeCrossoverFreq = -1
+            bodePhaseMargin = -1
+            bodeGainMargin = -1
+            CalculateBodePhaseGain()
         End Try
 
     End Sub
@@ -750,7 +754,7 @@ Partial Public Class SugarloafR0PIDUC
                 WcoTimes2T(i) = 2 * Math.PI * wco(i)   '--- angular frequency
             Next
 
-            bodeCrossoverFreq = 0  '--- 0 until the crossover frequency is found
+            bodeCrossoverFreq = -1  '--- -1 until the crossover frequency is found
             ZoutMax = 0
             ZoutOLMax = 0
             For i As Integer = 0 To numberOfPoints
@@ -759,9 +763,9 @@ Partial Public Class SugarloafR0PIDUC
                 bodePhase(i) = wcoPhaseGain.Phase       '--- store phase
                 bodeGain(i) = wcoPhaseGain.Gain         '--- store gain
 
-                ' Only the first gain sign change is refined, because bodeCrossoverFreq is nonzero
+                ' Only the first gain sign change is refined, because bodeCrossoverFreq is no longer -1
                 ' after it. The i > 0 test keeps the seeded lastGain from counting as a crossing.
-                If bodeGain(i) * lastGain < 0 And i > 0 And bodeCrossoverFreq = 0 Then      ' does it change sign from last cycle
+                If bodeGain(i) * lastGain < 0 And i > 0 And bodeCrossoverFreq = -1 Then      ' does it change sign from last cycle
                     wcoResult = FindCrossoverFreq(WcoTimes2T(i - 1), WcoTimes2T(i))
                     ' FindCrossoverFreq works in angular frequency, so dividing by 2π gives Hz.
                     ' The phase margin is evaluated at the angular value.
