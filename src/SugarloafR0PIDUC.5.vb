@@ -8,7 +8,7 @@ Partial Public Class SugarloafR0PIDUC
     ''' </summary>
     Private Function CalculateWcoPhaseGain(ByVal w As Single) As stBode
         Dim bode As stBode
-        ' Any exception is swallowed and bode is returned as it stands. CalculateZout has no such
+        ' Any exception is passed on to the caller rather than returning bode. CalculateZout has no such
         ' guard.
         Try
 
@@ -308,7 +308,7 @@ Partial Public Class SugarloafR0PIDUC
             bode.Phase = phase
             bode.Gain = gain
         Catch ex As Exception
-
+            Throw
         End Try
         Return bode
     End Function
