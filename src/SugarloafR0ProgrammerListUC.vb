@@ -3,6 +3,7 @@ Imports System.IO
 Public Class SugarloafR0ProgrammerListUC
 
     Private _configFile As String
+    Private _configDir As String
 
     Private Sub lblConfigFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblConfigFile.Click
         Dim myStreamReader As StreamReader
@@ -28,6 +29,7 @@ Public Class SugarloafR0ProgrammerListUC
             .FilterIndex = 1
             .Title = "Open File"
             .CheckFileExists = False
+            .InitialDirectory = _configDir
         End With
 
         ' Show open file dialog box
@@ -80,7 +82,7 @@ Public Class SugarloafR0ProgrammerListUC
 
             lblConfigFile.ForeColor = Color.Black
             'Save the directory
-            dlg.InitialDirectory = dlg.FileName.Substring(0, dlg.FileName.LastIndexOf("\"))
+            _configDir = dlg.FileName.Substring(0, dlg.FileName.LastIndexOf("\"))
             dlg.Dispose()
             dlg = Nothing
         Else
