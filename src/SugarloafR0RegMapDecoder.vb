@@ -57,6 +57,7 @@ Public Class SugarloafR0RegMapDecoder
                 index += 1
             End While
         Catch ex As Exception
+            MessageBox.Show("Register scan stopped; later registers are not listed." & vbCrLf & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' Makes Rindex the last filled row; with no rows it becomes -1 and the fill loop runs zero
         ' times.
