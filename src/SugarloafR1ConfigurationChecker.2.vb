@@ -176,7 +176,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_PHASE_CURRENT_LIMIT, 100, 150, "recommended range is 50A to 75A ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KP, 60, 90, "normal range is 60 to 90 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KI, 50, 70, "normal range is 50 to 70 dec ", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 89, 127, "normal range is 95 to 127 dec ", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 95, 127, "normal range is 95 to 127 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE1, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE2, 2, 6, "normal range is 2 to 6", False)
         ' Loop L0 expects 1 for a large C_OUT, and loop L1 expects 0 for less COUT. The two loops
@@ -199,7 +199,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         ' Worked from the messages, the rep-rate threshold is about 47KHz per code: 1 gives 47KHz
         ' and 2 gives 94KHz.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_FREQ_TH, 2, "enable HSPB with load rep rate above or 94 KHz", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ERR_TH, 2, 4, "enable HSPB with error voltage = 12mv or 16mV", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ERR_TH, 3, 4, "enable HSPB with error voltage = 12mv or 16mV", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_THRESH, 5, 10, "typically between 5 to 10A", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ENTER_LATENCY, 0, "enter HSPB with 0 nsec delay", False)
         ' Code 7 gives the 2.3usec HSPB exit delay.
@@ -348,7 +348,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_DUTYC_NOM, 6, "should be 6 for Vorager PS", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISNS_HCR_SENSE, 0, "set to 0 for non-VoyagerHC PS", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISNS_AFE_ATTENUATION_ENABLE, 0, "set to 0 for non-VoyagerHC PS", False)
-        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISNS_D_GAIN, 12, "set gain to 11 for Voyager PS", False)
+        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISNS_D_GAIN, 11, "set gain to 11 for Voyager PS", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_VAUX_B1, 4, "set lower boundary to 5V for Voyager PS", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISNS_VAUX_GAIN1, 8, "gain set to 8  for Voyager PS", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_VAUX_B2, 3, "set upper boundary to 5V  for Voyager PS", False)
@@ -360,7 +360,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_ISYN_I, 2, "set the I term to 2", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_IOUT_CALC_METHOD, 0, "measured current except short off times", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_PWM_NEG_DLY, 0, "0 nsec fall edge delay to cal emulated current", False)
-        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_PWM_POS_DLY, 0, "20 nsec rise edge delay to cal emulated current", False)
+        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_PWM_POS_DLY, 2, "20 nsec rise edge delay to cal emulated current", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_LOADLINE_BW, 8, 12, "normal range for load line BW ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_DUTYC_ADJ, 0, 4, "typically set to 2 ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_VMAX_VALUE, 10, 15, "typically set to 15 ", False)
