@@ -172,7 +172,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
 
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KP, 60, 90, "normal range is 60 to 90 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KI, 50, 70, "normal range is 50 to 70 dec ", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 89, 127, "normal range is 95 to 127 dec ", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 95, 127, "normal range is 95 to 127 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE1, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE2, 2, 6, "normal range is 2 to 6", False)
 
@@ -248,7 +248,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
 
         ' VOUT_COMMAND below is scaled by this exponent, so its range has to change together with
         ' this value.
-        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VOUT_MODE, 14, "set VOUT_MODE to -12", False)
+        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VOUT_MODE, 20, "set VOUT_MODE to -12", False)
         ' With the VOUT_MODE exponent of -12 from the line above, volts = code / 4096. So 2458
         ' gives about 0.600V and 4096 gives exactly 1.000V. If the expected VOUT_MODE changes,
         ' these bounds no longer mean 0.6V to 1V.
@@ -262,7 +262,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
         ' These bounds are Linear11 with exponent -2, the same as VIN_ON. The upper bound 61472
         ' equals the VIN_ON lower bound, which is 8V.
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61466, 61472, "normal range is 6V to 8V", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61464, 61472, "normal range is 6V to 8V", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_IOUT_OC_FAULT_RESPONSE, 192, "Recommended OCP fault response: Shutdown", False)
         ' These bounds are Linear11 with exponent -4. 57552 has mantissa 208, so 208 / 16 = 13V.
         ' 57584 has mantissa 240, so 240 / 16 = 15V.
