@@ -166,7 +166,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_PHASE_CURRENT_LIMIT, 100, 150, "recommended range is 50A to 75A ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KP, 60, 90, "normal range is 60 to 90 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KI, 50, 70, "normal range is 50 to 70 dec ", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 89, 127, "normal range is 95 to 127 dec ", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 95, 127, "normal range is 95 to 127 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE1, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE2, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_DIODE_EMU_X2, 1, "enable 2x with large C_OUT", False)
@@ -185,7 +185,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_FC_EXIT_ERR_TH, 3, 7, "normal range is 12 to 28 mV,  should be same as or 1 less than entry_err value", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_FC_EXIT_SLOPE_TH, 0, "use 0 for best ATA performance", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_FREQ_TH, 2, "enable HSPB with load rep rate above or 94 KHz", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ERR_TH, 2, 4, "enable HSPB with error voltage = 12mV or 16mV", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ERR_TH, 3, 4, "enable HSPB with error voltage = 12mV or 16mV", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_THRESH, 5, 10, "typically between 5 to 10A", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_ENTER_LATENCY, 0, "enter HSPB with 0 nsec delay", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_HSPB_EXIT_LATENCY, 7, "delay HSPB exit 2.3usec  ", False)
@@ -298,7 +298,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_FC_EXIT_SLOPE_TH, 0, "use 0 for best ATA performance", False)
         ' Each count is 47kHz: 1 gives 47kHz and 2 gives 94kHz, the loop 0 value.
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_HSPB_FREQ_TH, 1, 2, "enable HSPB with load rep rate above 47 or 94 KHz", False)
-        ' Loop 0 accepts 2 to 4 here. Loop 1 fixes the value at 4, which is 16mV at 4mV per count.
+        ' Loop 0 accepts 3 to 4 here. Loop 1 fixes the value at 4, which is 16mV at 4mV per count.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_HSPB_ERR_TH, 4, "enable HSPB with error voltage = 16mV", False)
         ' Loop 0 accepts 5 to 10 here. Loop 1 fixes the value at 10.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_HSPB_THRESH, 10, "enable HSPB with phase current delta = 10A", False)
