@@ -232,6 +232,7 @@ Partial Public Class SugarloafR1PIDUC
             ' unchanged. Only the two MOSFET selections fall back to the first entry.
             cboHsMosfet.SelectedIndex = 0
             cboLsMosfet.SelectedIndex = 0
+            System.Windows.Forms.MessageBox.Show("Could not restore settings: " & ex.Message, "Restore Settings", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
     End Sub
