@@ -201,8 +201,8 @@ Partial Public Class SugarloafR1PIDUC
             SetValue(nudKi, PoleZero2Ki())
             SetValue(nudKd, ScaleUpKd(PoleZero2Kd()))     'Adjust the Kd for new equation when convering PoleZero2Pid
 
-            SetValue(nudKpole1, ModifyKpoles(PoleZero2Kpole1(), numberOfPhases))
-            SetValue(nudKpole2, ModifyKpoles(PoleZero2Kpole2(), numberOfPhases))
+            SetValue(nudKpole1, PoleZero2Kpole1() - ModifyKpoles(0, numberOfPhases))
+            SetValue(nudKpole2, PoleZero2Kpole2() - ModifyKpoles(0, numberOfPhases))
 
             bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
             CalculateBodePhaseGain()
@@ -678,7 +678,7 @@ Partial Public Class SugarloafR1PIDUC
                 freqHz(ctr) = 2 * Math.PI * w(ctr)
             Next
 
-            bodeCrossoverFreq = 0   'Initializing to 0
+            bodeCrossoverFreq = -1   'Initializing to -1
             ZoutMax = 0   'Initializing to 0
             ZoutOLMax = 0   'Initializing to 0
 
@@ -690,7 +690,7 @@ Partial Public Class SugarloafR1PIDUC
                 bodeGain(ctr) = bodePhaseGain.Gain
 
                 'Find the crossover frequency
-                If (bodeGain(ctr) * previousGain) < 0 And ctr > 0 And bodeCrossoverFreq = 0 Then
+                If (bodeGain(ctr) * previousGain) < 0 And ctr > 0 And bodeCrossoverFreq = -1 Then
                     ' This runs only on the first sign change of gain. A sample that is exactly 0
                     ' does not count as a sign change.
                     temp = FindCrossoverFreq(freqHz(ctr - 1), freqHz(ctr))
