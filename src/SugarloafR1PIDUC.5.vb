@@ -17,7 +17,7 @@ Partial Public Class SugarloafR1PIDUC
     Private Function CalculateWcoPhaseGain(ByVal w As Single) As stBode
         Dim returnValue As New stBode
         ' Only exceptions such as a MOSFET combo box with no selection (SelectedIndex -1) end in
-        ' the catch, and the returned stBode then has neither Phase nor Gain set. Floating-point
+        ' the catch, which passes them on to the caller. Floating-point
         ' division by zero does not throw here.
         Try
 
@@ -268,7 +268,7 @@ Partial Public Class SugarloafR1PIDUC
             returnValue.Phase = Phase
             returnValue.Gain = Gain
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return returnValue
