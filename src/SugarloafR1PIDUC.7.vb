@@ -134,8 +134,8 @@ Partial Public Class SugarloafR1PIDUC
         ' Only interior divisions get dashes, since the top and bottom borders are already drawn.
         For iCtr = 1 To iInc - 1
             gZout.DrawLine(OpenLoopPen, iOLStart2, iOLEnd2)
-            iOLStart2.Y -= fYSpacing
-            iOLEnd2.Y -= fYSpacing
+            iOLStart2.Y = CInt(iOLStart.Y - fYSpacing * (iCtr + 1))
+            iOLEnd2.Y = iOLStart2.Y
         Next
 
         iOLStart = New Point(iLeftOff + 3, picZoutPlot.Height - iBottomOff)
@@ -147,9 +147,20 @@ Partial Public Class SugarloafR1PIDUC
 
         For iCtr = 1 To iOLInc - 1
             gZout.DrawLine(ClosedLoopPen, iOLStart2, iOLEnd2)
-            iOLStart2.Y -= fYSpacing
-            iOLEnd2.Y -= fYSpacing
+            iOLStart2.Y = CInt(iOLStart.Y - fYSpacing * (iCtr + 1))
+            iOLEnd2.Y = iOLStart2.Y
         Next
+
+        OpenLoopPen.Dispose()
+        ClosedLoopPen.Dispose()
+        OpenPen2.Dispose()
+        ClosedPen2.Dispose()
+        BoldBlack.Dispose()
+        FreqLabel.Dispose()
+        GainLabel.Dispose()
+        AxisLabel.Dispose()
+        PlotTitle.Dispose()
+        FreqLabelDrawingFormat.Dispose()
 
     End Sub
 
@@ -222,11 +233,15 @@ Partial Public Class SugarloafR1PIDUC
             bDrawPt = (lastY > iTop) And (Y > iTop) And (lastY < picZoutPlot.Height - iBott) And (Y < picZoutPlot.Height - iBott)
             If bDrawPt = True Then
                 GainPath.AddLine(lastX, lastY, X, Y)
+            Else
+                GainPath.StartFigure()
             End If
         Next
 
         Dim GainPen As New Pen(Color.Green, 2)
         gZout.DrawPath(GainPen, GainPath)
+        GainPen.Dispose()
+        GainPath.Dispose()
 
     End Sub
 
@@ -298,12 +313,14 @@ Partial Public Class SugarloafR1PIDUC
             If bDrawPt = True Then
                 GainPath.AddLine(lastX, lastY, X, Y)
             Else
-
+                GainPath.StartFigure()
             End If
         Next
 
         Dim GainPen As New Pen(Color.Red, 2)
         gZout.DrawPath(GainPen, GainPath)
+        GainPen.Dispose()
+        GainPath.Dispose()
 
     End Sub
 
