@@ -229,7 +229,6 @@ Partial Public Class SugarloafR1PowerSaving
     Private Sub nudLoop1DeOffAdj_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop1OffTimeAdj.ValueChanged
         ' One step is 62.5 ns, so a code of 4 shows 250 ns.
         lblLoop1OffTimeAdj.Text = (nudLoop1OffTimeAdj.Value * 62.5).ToString() + " ns"
-        tkbLoop2Phase3Delta.Value = tkbLoop2Phase4Delta.Value
     End Sub
 
     Private Sub nudLoop1DePw_ValueChanged(sender As Object, e As EventArgs) Handles nudLoop1DePw.ValueChanged
