@@ -111,6 +111,8 @@ Public Class SugarloafR1RegMapDecoder
                     lstItem = lvwLoop1RegDecode.Items.Add(lvwDecodeItem(i, 0))
                 Case "Loop1"
                     lstItem = lvwLoop2RegDecode.Items.Add(lvwDecodeItem(i, 0))
+                Case Else
+                    Continue For
             End Select
 
             lstItem.SubItems.Add(lvwDecodeItem(i, 1))
