@@ -149,7 +149,7 @@ Public Class SugarloafR1SystemSettings
                 Else
                     regval -= 128 'remove preceding 1
                     regval *= 2
-                    If nudLoop1Vboot.Value > 247 Then
+                    If regval > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format((248 - regval) * 0.00625, "0.000") & " V"
@@ -247,7 +247,7 @@ Public Class SugarloafR1SystemSettings
             ' The 8 added to the high byte sets exponent bit 0 (word bit 11). value \ 512 supplies
             ' mantissa bits 8 to 10. Example: 1500 gives high byte 10 and low byte 750 Mod 256 =
             ' 238, so the word is 0x0AEE.
-            l0FswMantissa = (nudLoop1Fsw.Value / 2) Mod 256
+            l0FswMantissa = (nudLoop1Fsw.Value \ 2) Mod 256
         Else
             l0FswExponent = (nudLoop1Fsw.Value \ 256)
             l0FswMantissa = nudLoop1Fsw.Value Mod 256
@@ -265,7 +265,7 @@ Public Class SugarloafR1SystemSettings
         Dim l1FswMantissa As Byte
         If nudLoop2Fsw.Value > 1023 Then
             l1FswExponent = 8 + (nudLoop2Fsw.Value \ 512)
-            l1FswMantissa = (nudLoop2Fsw.Value / 2) Mod 256
+            l1FswMantissa = (nudLoop2Fsw.Value \ 2) Mod 256
         Else
             l1FswExponent = (nudLoop2Fsw.Value \ 256)
             l1FswMantissa = nudLoop2Fsw.Value Mod 256
@@ -403,7 +403,7 @@ Public Class SugarloafR1SystemSettings
                 Else
                     regval -= 128
                     regval *= 2
-                    If nudLoop1Vboot.Value > 247 Then
+                    If regval > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format((248 - regval) * 0.00625, "0.000") & " V"
