@@ -184,7 +184,7 @@ Partial Public Class SvidMFEmulator
         strQkCommand = "00111"
         ' The register number travels in the data byte of the frame, so it must give at least 8
         ' bits for the Substring calls below.
-        strQkReg = Hex2Bin(txtStQkReg.Text, -1)
+        strQkReg = Hex2Bin(txtStQkReg.Text.PadLeft(2, "0"c), -1)
         strQkParity = CalcParity(strQkAddress & strQkCommand & strQkReg)
 
         ' Write one command frame
