@@ -382,6 +382,9 @@ Partial Public Class SvidMFEmulator
             If TypeOf ex Is IOException Then
                 MsgBox("File is open. Close it, then click OK.")
                 writer = New StreamWriter(outputFileName)
+            Else
+                MsgBox(ex.Message)
+                Exit Sub
             End If
         End Try
 
