@@ -165,11 +165,12 @@ Partial Public Class SvidMFEmulator
 
         If OpenFileDialog.ShowDialog() = _
             DialogResult.OK Then
+            Dim objReader As System.IO.StreamReader = Nothing
             Try
 
                 lvwSvidTool.Items.Clear()
                 NoSvidFrame = 0
-                Dim objReader As New System.IO.StreamReader(OpenFileDialog.FileName)
+                objReader = New System.IO.StreamReader(OpenFileDialog.FileName)
                 NoSvidFrame = 0
                 rowOfText = objReader.ReadLine
                 ' A first line shorter than 12 characters makes Substring throw, and the Catch
@@ -261,6 +262,8 @@ Partial Public Class SvidMFEmulator
                 objReader.Close()
             Catch Ex As Exception
                 MessageBox.Show(Ex.ToString)
+            Finally
+                If objReader IsNot Nothing Then objReader.Close()
             End Try
             ' This runs even after a failed load, on whatever rows were added before the error.
             SequenceSvidTool()
