@@ -75,8 +75,8 @@ Partial Public Class SvidRegMapControls
     End Sub
 
     ''' <summary>
-    ''' Unlike a read, a write does not update Device(SelectedDeviceIndex).Buffer, so a later full
-    ''' read still compares against the old entry.
+    ''' Like a read, a successful write updates Device(SelectedDeviceIndex).Buffer, so a later full
+    ''' read compares against the written value.
     ''' </summary>
     Private Sub btnSvidWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSvidWrite.Click
         Dim FpgaStatus As Integer = 0
@@ -89,6 +89,7 @@ Partial Public Class SvidRegMapControls
             If cboDeviceFamily.SelectedIndex = 0 Or cboDeviceFamily.SelectedIndex = 1 Then
                 FpgaStatus = SvidWriteReg8(txtByteAddress.Text, txtByteData.Text)
                 If FpgaStatus = 0 Then
+                    If TotalDevice > 0 Then Device(SelectedDeviceIndex).Buffer(Hex2Int(txtByteAddress.Text)) = txtByteData.Text
                     MainForm.tssMessage.Text = "Ready"
                     MainForm.tssMessage.ForeColor = Color.Black
                 Else
@@ -98,6 +99,7 @@ Partial Public Class SvidRegMapControls
             Else
                 FpgaStatus = SvidWriteReg16(txtByteAddress.Text, txtByteData.Text)
                 If FpgaStatus = 0 Then
+                    If TotalDevice > 0 Then Device(SelectedDeviceIndex).Buffer(Hex2Int(txtByteAddress.Text)) = txtByteData.Text
                     MainForm.tssMessage.Text = "Ready"
                     MainForm.tssMessage.ForeColor = Color.Black
                 Else
@@ -118,20 +120,30 @@ Partial Public Class SvidRegMapControls
         ' name.
         Dim file As New System.IO.StreamWriter(filePath)
         Try
-            ' This always uses the 16-bit read for addresses 0 to &HFFF, whatever the device
-            ' family. Each access sleeps 15 ms, so the sleeps alone hold the form for about 4096 x
-            ' 15 = 61.4 s.
-            For i As Integer = 0 To 4095
+            ' This uses the 8-bit read for addresses 0 to &HFF when an 8-bit family is selected,
+            ' and the 16-bit read for addresses 0 to &HFFF otherwise. Each access sleeps 15 ms, so
+            ' on the 16-bit path the sleeps alone hold the form for about 4096 x 15 = 61.4 s.
+            Dim is8Bit As Boolean = cboDeviceFamily.SelectedIndex = 0 Or cboDeviceFamily.SelectedIndex = 1
+            For i As Integer = 0 To If(is8Bit, 255, 4095)
                 ' If the busy flag is already set, this address is skipped rather than retried, so
                 ' it is neither read nor logged.
                 If MainForm.tssMessage.BackColor = Color.Orange Then Continue For
                 MainForm.tssMessage.BackColor = Color.Orange
                 If UsbOk = True Then ' Check USB connection before attempting to communicate with USB SVID Board
 
-                    ReadStatus = SvidReadReg16(Bin2Hex(Int2Bin(i, 16)).ToString.PadLeft(4, "0"))
+                    If is8Bit Then
+                        ReadStatus = SvidReadReg8(Bin2Hex(Int2Bin(i, 16)).ToString.PadLeft(4, "0"))
+                    Else
+                        ReadStatus = SvidReadReg16(Bin2Hex(Int2Bin(i, 16)).ToString.PadLeft(4, "0"))
+                    End If
                     If ReadStatus = 0 Then
-                        Data1 = Int2Bin(FpgaRxData(8), 8)
-                        Data1 = Data1.Substring(2, 6) & Int2Bin(FpgaRxData(9), 8).Substring(0, 2)
+                        If is8Bit Then
+                            Data1 = Int2Bin(FpgaRxData(4), 8)
+                            Data1 = Data1.Substring(2, 6) & Int2Bin(FpgaRxData(5), 8).Substring(0, 2)
+                        Else
+                            Data1 = Int2Bin(FpgaRxData(8), 8)
+                            Data1 = Data1.Substring(2, 6) & Int2Bin(FpgaRxData(9), 8).Substring(0, 2)
+                        End If
                         txtByteData.Text = Bin2Hex(Data1)
                         txtByteAddress.Text = Bin2Hex(Int2Bin(i, 16)).ToString.PadLeft(4, "0")
 
@@ -149,9 +161,10 @@ Partial Public Class SvidRegMapControls
                     End If
 
                 Else
-                    ' This is inside the loop, so without the board it is shown once per address,
-                    ' up to 4096 times.
+                    ' Without the board this is shown once and the loop ends.
                     MsgBox("SVID OpenPower board is required")
+                    MainForm.tssMessage.BackColor = Color.White
+                    Exit For
                 End If
                 MainForm.tssMessage.BackColor = Color.White
             Next
