@@ -230,6 +230,7 @@ Partial Public Class SvidRegMapControls
 
     Private Sub btnRunTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunTest.Click
         btnRunTest.Enabled = False
+        Try
 
         'Device Family
         deviceFamily = cboDeviceFamily.Text
@@ -241,6 +242,12 @@ Partial Public Class SvidRegMapControls
         'Protection Type
         protType = cboProtectionType.SelectedIndex
 
+        runTest()
+        Catch ex As InvalidCastException
+            System.Windows.Forms.MessageBox.Show(ex.Message)
+        Finally
+            btnRunTest.Enabled = True
+        End Try
     End Sub
 #End Region
 
