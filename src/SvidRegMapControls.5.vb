@@ -51,7 +51,7 @@ Partial Public Class SvidRegMapControls
             'Check if register was read protected; register should not be read protected unless it is in the ProtectionRegistersTelemetry list
             If isUnpopulated = True Then
             ElseIf readValue = initialRegMap.Item(register) Then
-            ElseIf isTelemetry = True And readValue <> &HFF Then
+            ElseIf isTelemetry = True And readValue = &HFF Then
             ElseIf readValue <> &HFF Then
             ElseIf readValue = &HFF Then
                 ' Only a readback of 0xFF gets this far; every other value has already passed
@@ -464,12 +464,12 @@ Partial Public Class SvidRegMapControls
                     performSVIDReadAll()
                     If protSection = 0 Then
                         failureMessage2 = failureMessage2 & checkTrimProtOff(&HAA)
-                        failureMessage2 += svidTestUntestedTrimregistersProtectionOff(&H55)
+                        failureMessage2 += svidTestUntestedTrimregistersProtectionOff(&HAA)
                     Else
                         failureMessage2 += checkTrimProtOn()
-                        failureMessage2 += svidTestUntestedTrimRegistersProtectionOn(&H55)
+                        failureMessage2 += svidTestUntestedTrimRegistersProtectionOn(&HAA)
                     End If
-                    failureMessage2 = failureMessage2 & checkNonTrimProtectionOn(protRegs, &H55)
+                    failureMessage2 = failureMessage2 & checkNonTrimProtectionOn(protRegs, &HAA)
                     failureMessage2 = failureMessage2 & svidTestUntestedNonTrimRegistersProtectionOn(protRegs, &HAA)
                     failureMessage2 = failureMessage2 & svidTestReadWriteTrimPwProtectedRegisterProtectionOff(protRegs, &HAA)
                     If failureMessage2 <> "" Then failureMessage2 = "    Unlocked Trim and Right Trim Password, attempted to write to &HAA:" & vbNewLine & failureMessage2
@@ -593,9 +593,9 @@ Partial Public Class SvidRegMapControls
                     performReadAll()
                     failureMessage2 = failureMessage2 & checkTrimProtOff(&HAA) 'Writing AA to confirm AA, 55, 65, D9, ED are unprotected
                     failureMessage2 = failureMessage2 & checkNonTrimProtectionOff(&HAA)
-                    failureMessage2 += testUntestedTrimregistersProtectionOff(&H55) 'Writing to untested registers to confirm they can be written to unless named AA, 55, 65, ED, D9
-                    failureMessage2 += testUntestedNonTrimRegistersProtectionOff(&H55)
-                    failureMessage2 = failureMessage2 & testReadWriteTrimPwProtectedRegisterProtectionOff(protRegs, &H55)
+                    failureMessage2 += testUntestedTrimregistersProtectionOff(&HAA) 'Writing to untested registers to confirm they can be written to unless named AA, 55, 65, ED, D9
+                    failureMessage2 += testUntestedNonTrimRegistersProtectionOff(&HAA)
+                    failureMessage2 = failureMessage2 & testReadWriteTrimPwProtectedRegisterProtectionOff(protRegs, &HAA)
                     If failureMessage2 <> "" Then failureMessage2 = "    Unlocked Trim and Right Trim Password, attempted to write to &HAA:" & vbNewLine & failureMessage2
             End Select
             ' Called once per round, after both patterns. The messages are appended to
