@@ -61,7 +61,7 @@ Partial Public Class SvidRegMapControls
                     Next
                     acadiaWriteTestRegisters(testRegs, "55") 'write to testreghs with all good vals
                     performReadAll()
-                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, "55")
+                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, Hex2Int("55"))
                     If userPassed <> "" Then userPassed = "    Unlocked Trim and Locked Debug, attempted to write 0x55" & vbNewLine & userPassed
                     acadiaWriteTestRegisters(testRegs, "AA") 'write to testreghs with all good vals
                     performReadAll()
@@ -77,7 +77,7 @@ Partial Public Class SvidRegMapControls
                     Next
                     acadiaWriteTestRegisters(testRegs, "55") 'write to testreghs with all good vals
                     performReadAll()
-                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, "55")
+                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, Hex2Int("55"))
                     If userPassed <> "" Then userPassed = "    Locked Trim and unLocked Debug, attempted to write 0x55" & vbNewLine & userPassed
                     acadiaWriteTestRegisters(testRegs, "AA") 'write to testreghs with all good vals
                     performReadAll()
@@ -96,7 +96,7 @@ Partial Public Class SvidRegMapControls
                     Next
                     acadiaWriteTestRegisters(testRegs, "55") 'write to testreghs with all good vals
                     performReadAll()
-                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, "55")
+                    userPassed = userPassed & checkWriteProtectionOn(protRegsList, testRegs, Hex2Int("55"))
                     If userPassed <> "" Then userPassed = "    Locked Trim and Locked Debug, attempted to write 0x55" & vbNewLine & userPassed
                     acadiaWriteTestRegisters(testRegs, "AA") 'write to testreghs with all good vals
                     performReadAll()
