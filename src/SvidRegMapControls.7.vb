@@ -78,10 +78,11 @@ Partial Public Class SvidRegMapControls
         Call goodUserPassword()
         Call performReadAll()
         For Each PRTP_Reg In ProtectionRegistersTrimPw
+            Dim skipReg As Boolean = False
             For Each DNWT_Reg In DoNotWriteTrimRegisters
-                If PRTP_Reg = DNWT_Reg Then Continue For
-                Device(SelectedDeviceIndex).Buffer(PRTP_Reg) = Hex(initialRegMap(PRTP_Reg))
+                If PRTP_Reg = DNWT_Reg Then skipReg = True
             Next
+            If Not skipReg Then Device(SelectedDeviceIndex).Buffer(PRTP_Reg) = Hex(initialRegMap(PRTP_Reg))
         Next
         Device(SelectedDeviceIndex).Buffer(storedPwLSBReg) = Hex(userPwLSB)
         Device(SelectedDeviceIndex).Buffer(storedPwMSBReg) = Hex(userPwMSB)
@@ -204,9 +205,9 @@ Partial Public Class SvidRegMapControls
         Dim tMSB As Integer = trimPwMSBRegister
         ' The value is moved by one and never below zero: 0x00 becomes 0x01 and 0x5A becomes 0x59.
         If trimPwMSB <> 0 Then
-            performI2CWrite(deviceAddress, tMSB, Hex(trimPwMSB - 1))
+            performI2CWrite(deviceAddress, tMSB, trimPwMSB - 1)
         Else
-            performI2CWrite(deviceAddress, tMSB, Hex(trimPwMSB + 1))
+            performI2CWrite(deviceAddress, tMSB, trimPwMSB + 1)
         End If
         If testPwLSB = True Then
             If trimPwLSB <> 0 Then 'fixes loop
@@ -235,9 +236,9 @@ Partial Public Class SvidRegMapControls
         Dim tMSB As Integer = cnfgPwMSBRegister
         ' 0x00 becomes 0x01; any other value is lowered by one, e.g. 0x10 becomes 0x0F.
         If cnfgPwMSB <> 0 Then
-            performI2CWrite(deviceAddress, tMSB, Hex(cnfgPwMSB - 1))
+            performI2CWrite(deviceAddress, tMSB, cnfgPwMSB - 1)
         Else
-            performI2CWrite(deviceAddress, tMSB, Hex(cnfgPwMSB + 1))
+            performI2CWrite(deviceAddress, tMSB, cnfgPwMSB + 1)
         End If
         If testPwLSB = True Then
             If cnfgPwLSB <> 0 Then 'fixes loop
@@ -384,6 +385,7 @@ Partial Public Class SvidRegMapControls
 
         GPIBBus.WriteString("ID?")
         GPIBBus.WriteString("OUT ON")
+        GPIBBus.IO.Close()
 
         ' Sets 3.3 V with a 3.5 V over-voltage limit and a 0.5 A current limit.
         SetXantrex(3.3, 3.5, 0.5)
@@ -408,6 +410,7 @@ Partial Public Class SvidRegMapControls
         GPIBBus.WriteString("OUT ON")
 
         SetXantrex(3.3, 3.5, 0.5)
+        GPIBBus.IO.Close()
     End Sub
 
     ''' <summary>
@@ -431,6 +434,7 @@ Partial Public Class SvidRegMapControls
                 Threading.Thread.Sleep(100)
 
             Finally
+                GPIBBus.IO.Close()
             End Try
         Catch ex As DataException
             MessageBox.Show("XantrexInit()" & vbNewLine & ex.Message)
@@ -560,9 +564,9 @@ Partial Public Class SvidRegMapControls
         Dim tempVal As Byte
         Dim errMsg As String = ""
         For Each reg In untestedTrimRegisters
-            defaultRegValue = performRead(deviceAddress, reg)
+            defaultRegValue = Hex2Int(performRead(deviceAddress, reg))
             performI2CWrite(deviceAddress, reg, regVal)
-            tempVal = performRead(deviceAddress, reg)
+            tempVal = Hex2Int(performRead(deviceAddress, reg))
             If tempVal = initialRegMap(reg) Then
             Else
                 ' The test functions only ever clear protectionTestPass; the caller has to set it
@@ -586,9 +590,9 @@ Partial Public Class SvidRegMapControls
         Dim errMsg As String = ""
         Dim tempVal As Byte
         For Each reg In untestedTrimRegisters
-            defaultRegValue = performRead(deviceAddress, reg)
+            defaultRegValue = Hex2Int(performRead(deviceAddress, reg))
             performI2CWrite(deviceAddress, reg, regVal)
-            tempVal = performRead(deviceAddress, reg)
+            tempVal = Hex2Int(performRead(deviceAddress, reg))
             If tempVal <> regVal Then
                 protectionTestPass = False
                 errMsg = errMsg & "        Register 0x" & Hex(reg) & " is Write Protected when it should not be, its current value is 0x" & Hex(tempVal) & vbNewLine
@@ -610,9 +614,9 @@ Partial Public Class SvidRegMapControls
         Dim bool As Boolean
         Dim errMsg As String = ""
         For Each reg In untestedNonTrimRegisters
-            defaultRegVal = performRead(deviceAddress, reg)
+            defaultRegVal = Hex2Int(performRead(deviceAddress, reg))
             performI2CWrite(deviceAddress, reg, regVal)
-            tempVal = performRead(deviceAddress, reg)
+            tempVal = Hex2Int(performRead(deviceAddress, reg))
             For Each ProtReg In protRegs
                 If reg = ProtReg Then
                     bool = True
@@ -647,9 +651,9 @@ Partial Public Class SvidRegMapControls
         Dim errMsg As String = ""
         Dim tempVal As Byte
         For Each reg In untestedNonTrimRegisters
-            defaultRegValue = performRead(deviceAddress, reg)
+            defaultRegValue = Hex2Int(performRead(deviceAddress, reg))
             performI2CWrite(deviceAddress, reg, regVal)
-            tempVal = performRead(deviceAddress, reg)
+            tempVal = Hex2Int(performRead(deviceAddress, reg))
             If tempVal <> regVal Then
                 protectionTestPass = False
                 errMsg = errMsg & "        Register 0x" & Hex(reg) & " is write protected when it should not be, its current value is 0x" & Hex(tempVal) & vbNewLine
@@ -672,9 +676,9 @@ Partial Public Class SvidRegMapControls
         Dim tempVal As Byte
         Dim errMsg As String = ""
         For Each reg In readWriteTrimPwProtectedRegisters
-            defaultRegVal = performRead(deviceAddress, reg)
+            defaultRegVal = Hex2Int(performRead(deviceAddress, reg))
             performI2CWrite(deviceAddress, reg, regVal)
-            tempVal = performRead(deviceAddress, reg)
+            tempVal = Hex2Int(performRead(deviceAddress, reg))
             If tempVal = initialRegMap(reg) Then
 
             Else

@@ -15,6 +15,9 @@ Namespace Global.Ivi.Visa.Interop
         Public Sub New(ByVal resourceName As String)
             Me.ResourceName = resourceName
         End Sub
+
+        Public Sub Close()
+        End Sub
     End Class
 
     Public Class ResourceManager
