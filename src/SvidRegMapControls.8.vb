@@ -13,10 +13,10 @@ Partial Public Class SvidRegMapControls
 
         For Each register In readWriteTrimPwProtectedRegisters
             Dim protReg As Boolean = False
-            Dim origionalRegVal As Integer = performRead(deviceAddress, register)
+            Dim origionalRegVal As Integer = Hex2Int(performRead(deviceAddress, register))
             performI2CWrite(deviceAddress, register, regVal)
             ' The read-back is held as a Byte, so it is compared as an 8-bit value.
-            Dim newRegVal As Byte = performRead(deviceAddress, register)
+            Dim newRegVal As Byte = Hex2Int(performRead(deviceAddress, register))
             ' A match ends the search with protReg True. Otherwise each pass sets it False, and an
             ' empty protRegs leaves the initial False.
             For Each reg In protRegs
