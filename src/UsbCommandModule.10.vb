@@ -541,8 +541,8 @@ Partial Module UsbCommandModule
         Dim BinStr As String                   'String to store the Register bit string  conversion value
         Dim UpdateStr As String                'String to store the cascade of individual bit strings 
 
-        ' Values above 2 ^ Length are reduced to 2 ^ Length before packing.
-        If registerValue > 2 ^ register.Length Then registerValue = 2 ^ register.Length
+        ' Values at or above 2 ^ Length are reduced to 2 ^ Length - 1 before packing.
+        If registerValue >= 2 ^ register.Length Then registerValue = 2 ^ register.Length - 1
         ' Offset counts from the left of the bit string of the single byte at register.Address.
         BinStr = Hex2Bin(Device(SelectedDeviceIndex).Buffer(register.Address), -1)
 
@@ -577,7 +577,7 @@ Partial Module UsbCommandModule
     Public Function ReadRegister(ByVal deviceIndex As Integer, ByVal register As stRegisterList) As Integer
         Dim registerValue As Integer
         ' These families are read as word registers. All others are read one byte at a time.
-        If Device(deviceIndex).Family = "Evsanor" Or Device(deviceIndex).Family = "EvsanorR1" Or Device(SelectedDeviceIndex).Family = "Saddleback" Or Device(SelectedDeviceIndex).Family = "SaddlebackR1" Or Device(SelectedDeviceIndex).Family = "SugarloafR0" Or Device(SelectedDeviceIndex).Family = "SugarloafR1" Or Device(SelectedDeviceIndex).Family = "Rangeley" Then
+        If Device(deviceIndex).Family = "Evsanor" Or Device(deviceIndex).Family = "EvsanorR1" Or Device(deviceIndex).Family = "Saddleback" Or Device(deviceIndex).Family = "SaddlebackR1" Or Device(deviceIndex).Family = "SugarloafR0" Or Device(deviceIndex).Family = "SugarloafR1" Or Device(deviceIndex).Family = "Rangeley" Then
             registerValue = i2cReadWord(register.Address)
         Else
             registerValue = I2cReadRegister(register.Address)
@@ -648,8 +648,8 @@ Partial Module UsbCommandModule
 
         AddrOdd = register.Address - (register.Address Mod 2)
         BinStr = Hex2Bin(Device(index).Buffer(AddrOdd + 1), -1) + Hex2Bin(Device(index).Buffer(AddrOdd), -1)
-        ' Values above 2 ^ Length are reduced to 2 ^ Length before packing.
-        If registerValue > 2 ^ register.Length Then registerValue = 2 ^ register.Length
+        ' Values at or above 2 ^ Length are reduced to 2 ^ Length - 1 before packing.
+        If registerValue >= 2 ^ register.Length Then registerValue = 2 ^ register.Length - 1
         'Replace the old bit values with new bit value without disturbing the existing values.
         'Else part of the register will be padded with existing values
         UpdateStr = BinStr.Substring(0, register.Offset) + Int2Bin(registerValue, register.Length) + BinStr.Substring((register.Offset + register.Length))
@@ -686,7 +686,7 @@ Partial Module UsbCommandModule
             ' VOUT values use all 16 bits as the mantissa. The exponent is the 5-bit form of the
             ' value decoded for command &H20, read as signed.
             BinaryRawString = Byte2Bin(HexValuePair(1)) + Byte2Bin(HexValuePair(0))
-            Exponent = Bin2Int(Int2Bin(GetPmbRegisterValue(SelectedDeviceIndex, loopIndex, &H20, False), 5), True)
+            Exponent = Bin2Int(Int2Bin(GetPmbRegisterValue(deviceIndex, loopIndex, &H20, False), 5), True)
             RegisterValue = Sbin2Sng(BinaryRawString) * (2 ^ Exponent)
         Else
             ' In PMBus Linear11 the top 5 bits of the high byte are a two's-complement exponent
@@ -701,8 +701,8 @@ Partial Module UsbCommandModule
 
     Public Sub UpdatePmbRegisterValue(ByVal deviceIndex As Integer, ByVal loopIndex As Integer, ByVal registerAddress As Integer, ByVal lowByte As Byte, highByte As Byte)
         registerAddress = ((loopIndex + 1) * 1024) + (512 + (registerAddress * 2))
-        Device(SelectedDeviceIndex).Buffer(registerAddress) = Hex(lowByte).PadLeft(2, "0"c)
-        Device(SelectedDeviceIndex).Buffer(registerAddress + 1) = Hex(highByte).PadLeft(2, "0"c)
+        Device(deviceIndex).Buffer(registerAddress) = Hex(lowByte).PadLeft(2, "0"c)
+        Device(deviceIndex).Buffer(registerAddress + 1) = Hex(highByte).PadLeft(2, "0"c)
     End Sub
 
     Public Function pmbReadByte(ByVal slaveAddress As Byte, ByVal command As Byte) As Byte
