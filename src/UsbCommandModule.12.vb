@@ -150,7 +150,7 @@ Partial Module UsbCommandModule
 
         If OnlineMode Then
 
-            Select Case Device(SelectedDeviceIndex).Family
+            Select Case Device(deviceIndex).Family
                 Case "Rangeley", "Evsanor", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "EvsanorR1"
 
                     UsbIOBuffer(0) = 11 + dataToWrite.Count
@@ -220,7 +220,7 @@ Partial Module UsbCommandModule
             '===== DEBUG / DEVICELESS
 
             UsbError = 0
-            Select Case Device(SelectedDeviceIndex).Family
+            Select Case Device(deviceIndex).Family
                 Case "Rangeley", "Evsanor", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "EvsanorR1"
                     Select Case commandCode
                         Case 27
@@ -257,8 +257,8 @@ Partial Module UsbCommandModule
             End Select
 
             Dim readBack(2) As Byte
-            readBack(0) = UtilityModule.Bin2Byte(UtilityModule.Hex2Bin(Device(SelectedDeviceIndex).Buffer(bufferAddress), -1))
-            readBack(1) = UtilityModule.Bin2Byte(UtilityModule.Hex2Bin(Device(SelectedDeviceIndex).Buffer(bufferAddress + 1), -1))
+            readBack(0) = UtilityModule.Bin2Byte(UtilityModule.Hex2Bin(Device(deviceIndex).Buffer(bufferAddress), -1))
+            readBack(1) = UtilityModule.Bin2Byte(UtilityModule.Hex2Bin(Device(deviceIndex).Buffer(bufferAddress + 1), -1))
             Return readBack
         End If
 
