@@ -156,20 +156,20 @@ Partial Module UsbCommandModule
 
                 Case Else
 
-                    UsbIOBuffer(0) = Convert.ToByte((11 + data.Length) Mod 256)
-                    UsbIOBuffer(1) = Convert.ToByte((11 + data.Length) \ 256)
+                    UsbIOBuffer(0) = Convert.ToByte((5 + data.Length) Mod 256)
+                    UsbIOBuffer(1) = Convert.ToByte((5 + data.Length) \ 256)
                     UsbIOBuffer(2) = Convert.ToByte(3)
                     UsbIOBuffer(3) = Convert.ToByte(slaveAddress)
-                    'The Action field, value of 4 signifies a write block operation
-                    UsbIOBuffer(4) = Convert.ToByte(4)
+                    'The number of bytes written: command, count and data
+                    UsbIOBuffer(4) = Convert.ToByte(2 + data.Length)
                     'The Command field
                     UsbIOBuffer(5) = commandCode
                     'The Number of Bytes field
                     UsbIOBuffer(6) = Convert.ToByte(data.Length)
                     For i As Integer = 0 To data.Length - 1
-                        UsbIOBuffer(13 + i) = data(i)
+                        UsbIOBuffer(7 + i) = data(i)
                     Next
-                    Emul = UsbTxRequest(13 + data.Length, 1, SmbDebugLevels.UsbSmbus)
+                    Emul = UsbTxRequest(7 + data.Length, 1, SmbDebugLevels.UsbSmbus)
 
             End Select
             GlobalVariables.NackPosition = UsbIOBuffer(0)
@@ -263,20 +263,20 @@ Partial Module UsbCommandModule
 
 
                 Case Else
-                    UsbIOBuffer(0) = Convert.ToByte((11 + data.Length) Mod 256)
-                    UsbIOBuffer(1) = Convert.ToByte((11 + data.Length) \ 256)
+                    UsbIOBuffer(0) = Convert.ToByte((5 + data.Length) Mod 256)
+                    UsbIOBuffer(1) = Convert.ToByte((5 + data.Length) \ 256)
                     UsbIOBuffer(2) = Convert.ToByte(3)
                     UsbIOBuffer(3) = GlobalVariables.Device(deviceIndex).LoopNumber(loopIndex).PMBusAddress * 2
-                    'The Action field, value of 4 signifies a write block operation
-                    UsbIOBuffer(4) = Convert.ToByte(4)
+                    'The number of bytes written: command, count and data
+                    UsbIOBuffer(4) = Convert.ToByte(2 + data.Length)
                     'The Command field
                     UsbIOBuffer(5) = commandCode
                     'The Number of Bytes field
                     UsbIOBuffer(6) = Convert.ToByte(data.Length)
                     For i As Integer = 0 To data.Length - 1
-                        UsbIOBuffer(13 + i) = data(i)
+                        UsbIOBuffer(7 + i) = data(i)
                     Next
-                    Emul = UsbTxRequest(13 + data.Length, 1, SmbDebugLevels.UsbSmbus)
+                    Emul = UsbTxRequest(7 + data.Length, 1, SmbDebugLevels.UsbSmbus)
             End Select
             GlobalVariables.NackPosition = UsbIOBuffer(0)
             If UsbIOBuffer(0) >= 1 Then UsbError = -2
