@@ -184,7 +184,7 @@ Partial Module UsbCommandModule
                     UsbIOBuffer(1) = 0
                     UsbIOBuffer(2) = 5
                     UsbIOBuffer(3) = slaveAddress
-                    UsbIOBuffer(4) = 3
+                    UsbIOBuffer(4) = 7
                     UsbIOBuffer(5) = 1
                     UsbIOBuffer(6) = command
                     i = UsbTxRequest(7, 8, 5)
