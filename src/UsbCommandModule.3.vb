@@ -71,7 +71,7 @@ Partial Module UsbCommandModule
                     wlen += 1
                     lgth += 5
                     ReadLength += 9
-                Case "Manhattan"
+                Case "Manhattan", "ManhattanSVID"
                     wBuffer(wlen) = &H0S 'Petrol command
                     wlen += 1
                     wBuffer(wlen) = GlobalVariables.Device(z).ProductID 'Product ID
@@ -268,6 +268,10 @@ Partial Module UsbCommandModule
                                 wlen += 1
                             Next z
                             Continue For
+                        Case "Lucas", "LucasB"
+                            ' The 16-byte reply is skipped so later devices stay aligned.
+                            wlen += 16
+                            Continue For
                         Case "Brother"
                             If ForceI2cPMBusOk = True Then
                                 Device(x).i2cOK = 2
@@ -298,7 +302,7 @@ Partial Module UsbCommandModule
                             wlen += 2
 
                             Continue For
-                        Case "Manhattan"
+                        Case "Manhattan", "ManhattanSVID"
                             ' Reply layout: 2 flag bytes, five 2-byte fields (Ton_Max, Vout, Iout,
                             ' Temp, STATUS_WORD), then 3 single bytes, for 15 in all.
                             If ForceI2cPMBusOk = True Then
