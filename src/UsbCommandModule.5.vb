@@ -135,10 +135,10 @@ Partial Module UsbCommandModule
                 pmbWriteRegister(SugarloafR0RegisterList.SugarloafR0.TRIM_TRY_PASSWORD.address)
                 ' The command is followed by the number of bytes to transfer, then the data, and then the command checksum
                 For l = 0 To dataArraySize
-                    ' The address is 40 + userOTPIndex * 77 + l, with l from 0 to 77. Block 1
-                    ' reads 117 through 194, which is 78 addresses at four entries each, filling
+                    ' The address is 40 + userOTPIndex * 78 + l, with l from 0 to 77. Block 1
+                    ' reads 118 through 195, which is 78 addresses at four entries each, filling
                     ' all 312 slots.
-                    UpdateWordRegisterValue(CInt(deviceIndex), SugarloafR0RegisterList.SugarloafR0.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * dataArraySize + l)
+                    UpdateWordRegisterValue(CInt(deviceIndex), SugarloafR0RegisterList.SugarloafR0.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * (dataArraySize + 1) + l)
 
                     pmbWriteRegister(SugarloafR0RegisterList.SugarloafR0.PMB_USER_DATA_00.address)
 
@@ -178,7 +178,7 @@ Partial Module UsbCommandModule
                 pmbWriteRegister(SugarloafR1RegisterList.SugarloafR1.TRIM_TRY_PASSWORD.address)
                 ' The command is followed by the number of bytes to transfer, then the data, and then the command checksum
                 For l = 0 To dataArraySize
-                    UpdateWordRegisterValue(CInt(deviceIndex), SugarloafR1RegisterList.SugarloafR1.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * dataArraySize + l)
+                    UpdateWordRegisterValue(CInt(deviceIndex), SugarloafR1RegisterList.SugarloafR1.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * (dataArraySize + 1) + l)
 
                     pmbWriteRegister(SugarloafR1RegisterList.SugarloafR1.PMB_USER_DATA_00.address)
 
@@ -254,9 +254,9 @@ Partial Module UsbCommandModule
                 pmbWriteRegister(SaddlebackRegisterList.Saddleback.TRIM_TRY_PASSWORD.address)
                 ' The command is followed by the number of bytes to transfer, then the data, and then the command checksum
                 For l = 0 To dataArraySize
-                    ' On this family FPGA_RW_5 carries the address, 37 + userOTPIndex * 68 + l.
-                    ' Block 1 reads 105 through 173.
-                    UpdateWordRegisterValue(CInt(deviceIndex), SaddlebackRegisterList.Saddleback.FPGA_RW_5, arrayStartIndex + userOTPIndex * dataArraySize + l)
+                    ' On this family FPGA_RW_5 carries the address, 37 + userOTPIndex * 69 + l.
+                    ' Block 1 reads 106 through 174.
+                    UpdateWordRegisterValue(CInt(deviceIndex), SaddlebackRegisterList.Saddleback.FPGA_RW_5, arrayStartIndex + userOTPIndex * (dataArraySize + 1) + l)
 
                     pmbWriteRegister(SaddlebackRegisterList.Saddleback.FPGA_RW_5.address)
 
@@ -286,7 +286,7 @@ Partial Module UsbCommandModule
                 pmbWriteRegister(RangeleyRegisterList.Rangeley.TRIM_TRY_PASSWORD.address)
                 ' The command is followed by the number of bytes to transfer, then the data, and then the command checksum
                 For l = 0 To dataArraySize
-                    UpdateWordRegisterValue(CInt(deviceIndex), RangeleyRegisterList.Rangeley.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * dataArraySize + l)
+                    UpdateWordRegisterValue(CInt(deviceIndex), RangeleyRegisterList.Rangeley.PMB_USER_DATA_00, arrayStartIndex + userOTPIndex * (dataArraySize + 1) + l)
 
                     pmbWriteRegister(RangeleyRegisterList.Rangeley.PMB_USER_DATA_00.address)
 
