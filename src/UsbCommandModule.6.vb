@@ -88,7 +88,7 @@ Partial Module UsbCommandModule
                             If PMBusCommandList.ManhattanPMBusCommand(j).Type = "W" Then
                                 'Word (4-digit Hex) written as a set of 2 Hex Numbers
                                 k = 0
-                                Device(deviceNo).LoopNumber(0).PMBusReadBuffer(j, 0) = 0
+                                Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(j, 0) = 0
                             ElseIf PMBusCommandList.ManhattanPMBusCommand(j).Command = "SMBALERT_MASK" Then
                                 'Special Case for SMBALERT_MASK, written as a set of 2 Hex Numbers
                                 For k = 0 To 14
@@ -119,7 +119,7 @@ Partial Module UsbCommandModule
                             If PMBusCommandList.EvsanorPMBusCommandSwitcher(j).Type = "W" Then
                                 'Word (4-digit Hex) written as a set of 2 Hex Numbers
                                 k = 0
-                                Device(deviceNo).LoopNumber(0).PMBusReadBuffer(j, 0) = 0
+                                Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(j, 0) = 0
                             ElseIf PMBusCommandList.EvsanorPMBusCommandSwitcher(j).Command = "SMBALERT_MASK" Then
                                 'Special Case for SMBALERT_MASK, written as a set of 2 Hex Numbers
                                 For k = 0 To 17
@@ -142,7 +142,7 @@ Partial Module UsbCommandModule
                             If PMBusCommandList.SaddlebackPMBusCommandSwitcher(j).Type = "W" Then
                                 'Word (4-digit Hex) written as a set of 2 Hex Numbers
                                 k = 0
-                                Device(deviceNo).LoopNumber(0).PMBusReadBuffer(j, 0) = 0
+                                Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(j, 0) = 0
                             ElseIf PMBusCommandList.SaddlebackPMBusCommandSwitcher(j).Command = "SMBALERT_MASK" Then
                                 'Special Case for SMBALERT_MASK, written as a set of 2 Hex Numbers
                                 For k = 0 To 17
