@@ -19,7 +19,7 @@ Partial Module UsbCommandModule
                     ' 0x642.
                     AddressBase = (loopNo + 1) * &H400 + &H200 + PMBusCommandList.EvsanorPMBusCommandSwitcher(I).Code * 2
                     If PMBusCommandList.EvsanorPMBusCommandSwitcher(I).Type = "W" Then
-                        GlobalVariables.Device(deviceNo).LoopNumber(0).PMBusReadBuffer(I, 0) = 0
+                        GlobalVariables.Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(I, 0) = 0
                     Else
                         If PMBusCommandList.EvsanorPMBusCommandSwitcher(I).Command = "SMBALERT_MASK" Then
                             For J = 0 To 5
@@ -112,7 +112,7 @@ Partial Module UsbCommandModule
                 For I = 0 To PMBusCommandList.NoSaddlebackPMBusCommandSwitcher - 1
                     AddressBase = (loopNo + 1) * &H400 + &H200 + PMBusCommandList.SaddlebackPMBusCommandSwitcher(I).Code * 2
                     If PMBusCommandList.SaddlebackPMBusCommandSwitcher(I).Type = "W" Then
-                        GlobalVariables.Device(deviceNo).LoopNumber(0).PMBusReadBuffer(I, 0) = 0
+                        GlobalVariables.Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(I, 0) = 0
                     Else
                         If PMBusCommandList.SaddlebackPMBusCommandSwitcher(I).Command = "SMBALERT_MASK" Then
                             For J = 0 To 5
@@ -142,7 +142,7 @@ Partial Module UsbCommandModule
                 For I = 0 To PMBusCommandList.NoSugarloafR0PMBusCommandSwitcher - 1
                     AddressBase = (loopNo + 1) * &H400 + &H200 + PMBusCommandList.SugarloafR0PMBusCommandSwitcher(I).Code * 2
                     If PMBusCommandList.SugarloafR0PMBusCommandSwitcher(I).Type = "W" Then
-                        GlobalVariables.Device(deviceNo).LoopNumber(0).PMBusReadBuffer(I, 0) = 0
+                        GlobalVariables.Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(I, 0) = 0
                     Else
                         If PMBusCommandList.SugarloafR0PMBusCommandSwitcher(I).Command = "SMBALERT_MASK" Then
                             For J = 0 To 5
@@ -179,7 +179,7 @@ Partial Module UsbCommandModule
                 For I = 0 To PMBusCommandList.numRangeleyPMBusCommands - 1
                     AddressBase = (loopNo + 1) * &H400 + &H200 + PMBusCommandList.RangeleyPMBusCommandSwitcher(I).Code * 2
                     If PMBusCommandList.RangeleyPMBusCommandSwitcher(I).Type = "W" Then
-                        GlobalVariables.Device(deviceNo).LoopNumber(0).PMBusReadBuffer(I, 0) = 0
+                        GlobalVariables.Device(deviceNo).LoopNumber(loopNo).PMBusReadBuffer(I, 0) = 0
                     Else
                         If PMBusCommandList.RangeleyPMBusCommandSwitcher(I).Command = "SMBALERT_MASK" Then
                             For J = 0 To 5
@@ -224,6 +224,7 @@ Partial Module UsbCommandModule
         Dim SendBufferPointer As Integer = 0
         Dim ExtraNoByte As Integer
         Dim MrwRemainingBytes As Integer
+        Dim Result As Integer
 
         ExtraNoByte = 0
         MrwRemainingBytes = MrwBufferIndex
@@ -290,8 +291,8 @@ Partial Module UsbCommandModule
                     Try
                         Length = &H3D + 3
                         NoBytesWritten = 0
-                        UsbError = SI_Write(hUSBDevice, SendBuffer(0), Length, NoBytesWritten, 0)
-                        If NoBytesWritten <> Length Or UsbError <> 0 Then UsbError = -1 Else UsbError = 0
+                        Result = SI_Write(hUSBDevice, SendBuffer(0), Length, NoBytesWritten, 0)
+                        If NoBytesWritten <> Length Or Result <> 0 Then UsbError = -1
                     Catch ex As Exception
 
                     End Try
@@ -316,10 +317,10 @@ Partial Module UsbCommandModule
                 Try
                     Length = MrwRemainingBytes + 3
                     NoBytesWritten = 0
-                    ' Every packet overwrites UsbError, so on return it reflects this final write
-                    ' only.
-                    UsbError = SI_Write(hUSBDevice, SendBuffer(0), Length, NoBytesWritten, 0)
-                    If NoBytesWritten <> Length Or UsbError <> 0 Then UsbError = -1 Else UsbError = 0
+                    ' Later packets set UsbError only when they fail, so on return it reflects
+                    ' any failed packet of the sequence.
+                    Result = SI_Write(hUSBDevice, SendBuffer(0), Length, NoBytesWritten, 0)
+                    If NoBytesWritten <> Length Or Result <> 0 Then UsbError = -1
                 Catch ex As Exception
 
                 End Try
