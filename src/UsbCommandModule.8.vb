@@ -34,6 +34,14 @@ Partial Module UsbCommandModule
                     ' all.
                     UsbTxRequest(5, 257, 50)
 
+                Case "Lucas", "LucasB"
+                    'Send register address to target device
+                    UsbIOBuffer(0) = 3
+                    UsbIOBuffer(1) = 0
+                    ' The reply holds the status byte, all 256 registers and then 8 phase
+                    ' coefficient bytes, 265 bytes in all.
+                    UsbTxRequest(5, 265, 50)
+
                 Case Else
                     'Not Used
             End Select
@@ -302,7 +310,7 @@ Partial Module UsbCommandModule
             UsbIOBuffer(0) = 5
             UsbIOBuffer(1) = 0
             UsbIOBuffer(2) = 5
-            UsbIOBuffer(3) = regAddress * 2
+            UsbIOBuffer(3) = Device(SelectedDeviceIndex).i2cAddress * 2
             UsbIOBuffer(4) = 1
             UsbIOBuffer(5) = 1
             UsbIOBuffer(6) = regAddress
@@ -320,7 +328,7 @@ Partial Module UsbCommandModule
             End If
 
         Else
-            Return CInt(Device(SelectedDeviceIndex).Buffer(regAddress))
+            Return CInt("&H" & Device(SelectedDeviceIndex).Buffer(regAddress))
 
         End If
 
@@ -352,7 +360,7 @@ Partial Module UsbCommandModule
             End If
 
         Else
-            Return CByte(Device(SelectedDeviceIndex).Buffer(regAddress))
+            Return CByte("&H" & Device(SelectedDeviceIndex).Buffer(regAddress))
 
         End If
 
