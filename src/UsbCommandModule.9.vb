@@ -320,7 +320,7 @@ Partial Module UsbCommandModule
 
             Next
 
-            UsbError = UsbTxRequest(3 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
+            UsbError = UsbTxRequest(5 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
 
             If UsbError <> 0 Then
                 Return UsbError
@@ -395,7 +395,7 @@ Partial Module UsbCommandModule
 
             Next
 
-            UsbError = UsbTxRequest(3 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
+            UsbError = UsbTxRequest(5 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
 
             If UsbError <> 0 Then
                 Return UsbError
@@ -488,6 +488,8 @@ Partial Module UsbCommandModule
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LATCHED_PROG)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LATCHED_PROG)
 
+                Else
+                    Return UsbError
                 End If
 
                 If UsbIOBuffer(0) > &H0 Then
@@ -544,6 +546,8 @@ Partial Module UsbCommandModule
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LATCHED_PROG)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LATCHED_PROG)
 
+                Else
+                    Return UsbError
                 End If
 
                 If UsbIOBuffer(0) > &H0 Then
@@ -600,6 +604,8 @@ Partial Module UsbCommandModule
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.LATCHED_PROG)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.LATCHED_PROG)
 
+                Else
+                    Return UsbError
                 End If
 
                 If UsbIOBuffer(0) > &H0 Then
@@ -643,7 +649,7 @@ Partial Module UsbCommandModule
 
             Next
 
-            UsbError = UsbTxRequest(3 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
+            UsbError = UsbTxRequest(5 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
 
             If UsbError <> 0 Then
                 Return UsbError
@@ -715,7 +721,7 @@ Partial Module UsbCommandModule
 
             Next
 
-            UsbError = UsbTxRequest(3 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
+            UsbError = UsbTxRequest(5 + 768, &H1, 5 + (300 * DelayFactor))  'Timeout = default, DelayMultiple = default mS
 
             If UsbError <> 0 Then
                 Return UsbError
@@ -800,6 +806,8 @@ Partial Module UsbCommandModule
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.LATCHED_PROG)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.LATCHED_PROG)
 
+                Else
+                    Return UsbError
                 End If
 
                 If UsbIOBuffer(0) > &H0 Then
