@@ -216,8 +216,8 @@ Partial Module UsbCommandModule
                     Status = SI_SetTimeouts(500, 500)
                     ' Open i2c master USB
                     Status = SI_Open(DeviceList, hUSBDevice)
-                    UsbOk = True
-                    If Not BootloaderMode Then
+                    UsbOk = (Status = 0)
+                    If UsbOk AndAlso Not BootloaderMode Then
                         If LegacyDongle Then
                             GetBuildNumberLD()
                         Else
@@ -287,7 +287,7 @@ Partial Module UsbCommandModule
                     If CheckBoardStatus And (ActivePanel = "PMBus" AndAlso EnableReadPMBus) Then
                         DeviceString = GlobalVariables.Device(SelectedDeviceIndex).Family
                         Select Case DeviceString
-                            Case "Manhattan"
+                            Case "Manhattan", "ManhattanSVID"
                                 ReadPMBusCommand(SelectedDeviceIndex, 0)
                             Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1", "Rangeley"
                                 For LoopIndex = 0 To 1
