@@ -34,6 +34,7 @@ Partial Module UtilityModule
         End If
 
         Dim MapFileStream As New StreamWriter(targetFile.FileName)
+        Try
 
         GlobalVariables.Device(deviceIndex).ConfigFile = targetFile.FileName
         Dim frmPassword As New SugarloafR0RegMapPassword("User Password  0x")
@@ -41,8 +42,8 @@ Partial Module UtilityModule
         Dim UserPassword As String = "0000"
         If frmPassword.ShowDialog = DialogResult.OK Then
             UserPassword = frmPassword.txtPassword.Text
-            frmPassword.Dispose()
         End If
+        frmPassword.Dispose()
 
         Dim CI As System.Globalization.CultureInfo
         CI = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
@@ -183,7 +184,13 @@ Partial Module UtilityModule
             MapFileStream.WriteLine(line(idx))
         Next
 
-        MapFileStream.Close()
+        Finally
+            MapFileStream.Close()
+            If RegVal IsNot Nothing Then
+                RegVal.Close()
+            End If
+            RegL0.Close()
+        End Try
     End Sub
 
 #End Region
