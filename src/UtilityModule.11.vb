@@ -24,12 +24,17 @@ Partial Module UtilityModule
             Else
                 l_oReg = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry32)
             End If
-            Org = (l_oReg.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion").GetValue("RegisteredOrganization")).ToString
+            Using l_oReg
+                Using l_oSub As Microsoft.Win32.RegistryKey = l_oReg.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
+                    Org = (l_oSub.GetValue("RegisteredOrganization")).ToString
+                End Using
+            End Using
         Catch ex As Exception
             Org = "Unknown Organization"
         End Try
 
         fsConfig = New StreamWriter(targetFile.FileName)
+        Try
         lineIndex1 = 0
         Device(deviceIndex).ConfigFile = targetFile.FileName
 
@@ -37,8 +42,8 @@ Partial Module UtilityModule
         userPassword = "0000"
         If regPassword.ShowDialog() = DialogResult.OK Then
             userPassword = regPassword.txtPassword.Text
-            regPassword.Dispose()
         End If
+        regPassword.Dispose()
 
         iFormatter = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
 
@@ -168,7 +173,9 @@ Partial Module UtilityModule
         For i As Integer = 0 To lineIndex1 - 1 Step 1
             fsConfig.WriteLine(LineIndex(i))
         Next
-        fsConfig.Close()
+        Finally
+            fsConfig.Close()
+        End Try
     End Sub
 
 #End Region
@@ -291,13 +298,13 @@ Partial Module UtilityModule
                 ConfigFile = New StreamReader(targetFile.FileName)
 
                 NewLine = ConfigFile.ReadLine
-                While NewLine <> Nothing
+                While NewLine IsNot Nothing
                     If NewLine.Contains("//CRC32") Then Exit While
                     NewLine = ConfigFile.ReadLine
                 End While
 
 
-                If NewLine <> Nothing Then
+                If NewLine IsNot Nothing Then
                     sCRC32 = NewLine.Substring(12)
                     NewLine = ConfigFile.ReadLine
                     configIndex = 0
@@ -317,7 +324,7 @@ Partial Module UtilityModule
                     ConfigFile.BaseStream.Position = 0
                     NewLine = ConfigFile.ReadLine
 
-                    While NewLine.Contains("//")
+                    While NewLine.Contains("//") OrElse NewLine = ""
                         NewLine = ConfigFile.ReadLine
                     End While
                     While NewLine <> ""
