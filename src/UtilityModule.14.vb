@@ -156,6 +156,7 @@ Partial Module UtilityModule
             Return Nothing
         Finally
             If fin IsNot Nothing Then fin.Close()
+            selector.Dispose()
         End Try
         Return data
     End Function
