@@ -155,7 +155,7 @@ Partial Module UtilityModule
     ''' Address.
     ''' </summary>
     Public Function GetMuxedROValue(ByVal deviceIndex As Integer, ByVal register As MuxedROModule.stMuxedRO) As Integer
-        Dim hexValue As Integer, binValue As String
+        Dim hexValue As String, binValue As String
 
         hexValue = Device(deviceIndex).MuxedReadOnly(register.Address)
         binValue = Hex2Bin(hexValue, -1)
