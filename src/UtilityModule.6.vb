@@ -15,23 +15,23 @@ Partial Module UtilityModule
                 ' phase count. The value is capped by the matching trim register before one is
                 ' added. For example, ACTIVE_MAX 5 with ACTIVE_MAX_TRIM 3 gives 3 and then 4
                 ' phases, while ACTIVE_MAX 2 with trim 3 stays 2 and gives 3 phases.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX)
                 ' The cap only ever lowers the value, so the recorded count never exceeds the trim
                 ' value plus one.
-                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
-                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
+                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
                 ' One is added before the disable check so that a disabled loop ends at 0 rather
                 ' than 1.
                 Loop1Phases += 1
                 Loop2Phases += 1
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     ' DISABLE_OUTPUT is turned into a two-character binary string. Its last
                     ' character flags loop 1 and its first character flags loop 2.
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorRegisterList.Evsanor.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorRegisterList.Evsanor.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     ' Each loop is zeroed on its own flag, so either loop or both can end with 0
                     ' phases.
                     Loop2Phases = 0
@@ -42,17 +42,17 @@ Partial Module UtilityModule
             Case "EvsanorR1"
                 ' This uses the same clamp, add-one and disable steps as Evsanor, read from the
                 ' EvsanorR1 register list.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX)
-                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
-                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX)
+                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
+                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
                 Loop1Phases += 1
                 Loop2Phases += 1
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, EvsanorR1RegisterList.EvsanorR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
@@ -61,17 +61,17 @@ Partial Module UtilityModule
             Case "Saddleback"
                 ' This uses the same clamp, add-one and disable steps as Evsanor, read from the
                 ' Saddleback register list.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX)
-                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
-                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX)
+                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
+                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
                 Loop1Phases += 1
                 Loop2Phases += 1
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackRegisterList.Saddleback.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
@@ -80,17 +80,17 @@ Partial Module UtilityModule
             Case "SaddlebackR1"
                 ' This uses the same clamp, add-one and disable steps as Evsanor, read from the
                 ' SaddlebackR1 register list.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX)
-                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
-                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX)
+                If Loop1Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM) Then Loop1Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX_TRIM)
+                If Loop2Phases > UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM) Then Loop2Phases = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.LOOP_2_PHASE_ACTIVE_MAX_TRIM)
                 Loop1Phases += 1
                 Loop2Phases += 1
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
@@ -101,15 +101,15 @@ Partial Module UtilityModule
                 ' phase count directly. There is no trim clamp and no added one, so ACTIVE_MAX 4
                 ' records 4 phases. Moving a device between these two groups changes its count by
                 ' one.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR0RegisterList.SugarloafR0.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR0RegisterList.SugarloafR0.LOOP_2_PHASE_ACTIVE_MAX)
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR0RegisterList.SugarloafR0.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     ' Here the disable flag is the only thing that changes the value read from the
                     ' register.
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR0RegisterList.SugarloafR0.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
@@ -117,13 +117,13 @@ Partial Module UtilityModule
                 Exit Select
             Case "SugarloafR1"
                 ' This follows the SugarloafR0 handling: no clamp and no added one.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR1RegisterList.SugarloafR1.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR1RegisterList.SugarloafR1.LOOP_2_PHASE_ACTIVE_MAX)
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR1RegisterList.SugarloafR1.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, SugarloafR1RegisterList.SugarloafR1.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
@@ -131,13 +131,13 @@ Partial Module UtilityModule
                 Exit Select
             Case "Rangeley"
                 ' This follows the SugarloafR0 handling: no clamp and no added one.
-                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.LOOP_1_PHASE_ACTIVE_MAX)
-                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.LOOP_2_PHASE_ACTIVE_MAX)
+                Dim Loop1Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, RangeleyRegisterList.Rangeley.LOOP_1_PHASE_ACTIVE_MAX)
+                Dim Loop2Phases As Integer = UsbCommandModule.GetWordRegisterValue(DeviceIndex, RangeleyRegisterList.Rangeley.LOOP_2_PHASE_ACTIVE_MAX)
                 'If the loop 1 output is disabled then the # of phases is 0
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, RangeleyRegisterList.Rangeley.DISABLE_OUTPUT), 2).Substring(1) = 1 Then
                     Loop1Phases = 0
                 End If
-                If Int2Bin(UsbCommandModule.GetWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
+                If Int2Bin(UsbCommandModule.GetWordRegisterValue(DeviceIndex, RangeleyRegisterList.Rangeley.DISABLE_OUTPUT), 2).Substring(0, 1) = 1 Then
                     Loop2Phases = 0
                 End If
                 Device(DeviceIndex).LoopNumber(0).NumberOfPhases = Loop1Phases
