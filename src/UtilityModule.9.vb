@@ -47,7 +47,7 @@ Partial Module UtilityModule
         ' These families read the field through GetWordRegisterValue; all others use
         ' GetRegisterValue.
         Select Case Device(SelectedDeviceIndex).Family
-            Case "Evsanor", "Evsanor", "Saddleback", "SaddlebackR1",
+            Case "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1",
                  "SugarloafR0", "SugarloafR1", "Rangeley"
                 RegisterValue = GetWordRegisterValue(SelectedDeviceIndex, Register)
             Case Else
@@ -209,13 +209,19 @@ Partial Module UtilityModule
         End If
     End Function
     Sub UpdateBufferValue(register As stRegisterList, registerValue As Integer)
-        If registerValue > 2 ^ register.Length Then registerValue = 2 ^ register.Length
+        If registerValue > 2 ^ register.Length - 1 Then registerValue = 2 ^ register.Length - 1
+        Dim byteAddress As Integer = register.Address
+        Dim bitOffset As Integer = register.Offset
+        If bitOffset > 7 Then
+            byteAddress += 1
+            bitOffset -= 8
+        End If
         Dim RejisterAddressValue As String = Hex2Bin(Device(SelectedDeviceIndex).LocalBuffer _
-                                                     (register.Address))
+                                                     (byteAddress))
         ' The field is spliced into the byte's bit string. Bits before Offset and after
         ' Offset+Length are kept.
-        RejisterAddressValue = RejisterAddressValue.Substring(0, register.Offset) + Int2Bin(registerValue, register.Length) + RejisterAddressValue.Substring(register.Offset + register.Length)
-        Device(SelectedDeviceIndex).LocalBuffer(register.Address) = Bin2Hex(RejisterAddressValue)
+        RejisterAddressValue = RejisterAddressValue.Substring(0, bitOffset) + Int2Bin(registerValue, register.Length) + RejisterAddressValue.Substring(bitOffset + register.Length)
+        Device(SelectedDeviceIndex).LocalBuffer(byteAddress) = Bin2Hex(RejisterAddressValue)
     End Sub
 
     Public Function DecodeLinear11Value(pmbusCommand As Integer) As Single
@@ -250,7 +256,7 @@ Partial Module UtilityModule
         End If
         Dim tmp As String = Byte2Bin(byteValue_second) + Byte2Bin(byteValue_first)
 
-        Dim value_flt As Single = Sbin2Sng(tmp)
+        Dim value_flt As Single = Bin2Int(tmp, False)
         ' The exponent is fixed, so one count is 1/256. Example: "01","80" is 384, and 384 / 256 =
         ' 1.5.
         Dim exponent_flt As Single = -8
