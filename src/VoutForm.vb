@@ -135,7 +135,7 @@ Public Class VoutForm
                         ucVout(i).LoopVout(l).lblLoop.Text = Device(i).LoopNumber(l).LoopText
 
                         Dim VoutIndex As Integer = Command2Index(i, l, "VOUT_MODE")
-                        Dim VoutExponetBin As String = Byte2Bin(Device(i).LoopNumber(0).PMBusReadBuffer(VoutIndex, 1))
+                        Dim VoutExponetBin As String = Byte2Bin(Device(i).LoopNumber(l).PMBusReadBuffer(VoutIndex, 1))
                         ' With an eight-digit binary string, dropping the first three digits keeps
                         ' the low five bits of VOUT_MODE. PMBus linear mode reads these as a
                         ' two's-complement exponent, so 0x17 leaves 10111, which is -9.
