@@ -469,4 +469,23 @@ Public Class SaddlebackTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub R1PhaseCurrentCalibrationTurnsTelemetryBackOnWhenItEnds()
+        Dim chip = Connect("IR35219", &H15)
+        Poke(chip, SaddlebackR1.L0_ICC_MAX, 40)
+        Dim main = Global.BelbeTia.My.MyProject.Forms.MainForm
+        main.tsmEnableTelemetryUpdate.Checked = True
+        Dim polling As Boolean = CheckBoardStatus
+        Open(Of SaddlebackR1PhaseCurrentCalibration)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Phase Current Calibration",
+            Sub(f)
+                Dim yes = Answer("Yes"), ok = Answer("OK")
+                f.btnCalibratePhaseCurrent.PerformClick()
+                yes.Stop() : ok.Stop()
+                Assert.Contains("Disabling automatic updates", f.txtCalibratePhaseCurrentsOutput.Text)
+                Assert.Contains("completed successfully", f.txtCalibratePhaseCurrentsOutput.Text)
+            End Sub)
+        CheckBoardStatus = polling
+        Assert.True(main.tsmEnableTelemetryUpdate.Checked)
+    End Sub
+
 End Class
