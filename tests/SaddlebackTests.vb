@@ -488,4 +488,20 @@ Public Class SaddlebackTests
         Assert.True(main.tsmEnableTelemetryUpdate.Checked)
     End Sub
 
+    <Fact>
+    Public Sub R1PowerSavingLoop1OffTimeLeavesTheLoop2PhaseDeltas()
+        Dim chip = Connect("IR35219", &H15)
+        Poke(chip, SaddlebackR1.LOOP_2_PHASE3_DELTA, 2)
+        i2cReadSaddlebackR1Device()
+        Open(Of SaddlebackR1PowerSaving)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Power Saving",
+            Sub(f)
+                f.tkbLoop2Phase4Delta.Value = 5
+                f.nudLoop1OffTimeAdj.Value = 3
+                Assert.Equal(2, f.tkbLoop2Phase3Delta.Value)
+                f.btnApply.PerformClick()
+            End Sub)
+        Assert.Equal(2, Word(chip, SaddlebackR1.LOOP_2_PHASE3_DELTA))
+        Assert.Equal(3, Word(chip, SaddlebackR1.L0_DE_OFF_TIME_ADJ))
+    End Sub
+
 End Class
