@@ -194,8 +194,8 @@ Partial Public Class SugarloafR0PIDUC
         ' scale.
         For i = 1 To (NoDivisionMajorZ - 1)
             gZout.DrawLine(myPen, HorzDashPt3, HorzDashPt4)
-            HorzDashPt3.Y = CInt(HorzDashPt3.Y - sglVertDivision)
-            HorzDashPt4.Y = CInt(HorzDashPt4.Y - sglVertDivision)
+            HorzDashPt3.Y = CInt(HorzDashPt1.Y - sglVertDivision * (i + 1))
+            HorzDashPt4.Y = HorzDashPt3.Y
         Next
 
         'create horizontal gridlines - Zout Open Loop - single Red Line
@@ -215,8 +215,8 @@ Partial Public Class SugarloafR0PIDUC
         ' the two sets apart.
         For i = 1 To (NoDivisionMajorZOL - 1)
             gZout.DrawLine(myPen2, HorzDashPt3, HorzDashPt4)
-            HorzDashPt3.Y = CInt(HorzDashPt3.Y - sglVertDivision)
-            HorzDashPt4.Y = CInt(HorzDashPt4.Y - sglVertDivision)
+            HorzDashPt3.Y = CInt(HorzDashPt1.Y - sglVertDivision * (i + 1))
+            HorzDashPt4.Y = HorzDashPt3.Y
         Next
 
         myPen.Dispose()
@@ -316,6 +316,8 @@ Partial Public Class SugarloafR0PIDUC
 
             If IsCurveValid = True Then
                 DrawPath.AddLine(xPt1, yPt1, xPt2, yPt2)
+            Else
+                DrawPath.StartFigure()
             End If
         Next
         Dim PenCurve As New Pen(Color.Green, 2)
@@ -407,7 +409,7 @@ Partial Public Class SugarloafR0PIDUC
             If IsCurveValid = True Then
                 DrawPath.AddLine(xPt1, yPt1, xPt2, yPt2)
             Else
-
+                DrawPath.StartFigure()
             End If
 
         Next
