@@ -207,6 +207,9 @@ Partial Public Class SugarloafR1PIDUC
             bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
             CalculateBodePhaseGain()
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, "Pole/Zero to PID")
+            bodeCrossoverFreq = -1 : bodePhaseMargin = -1 : bodeGainMargin = -1
+            CalculateBodePhaseGain()
         End Try
     End Sub
 
