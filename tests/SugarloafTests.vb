@@ -424,4 +424,29 @@ Public Class SugarloafTests
         user.Stop()
     End Sub
 
+    ''' <summary>
+    ''' Opens the PID tool of the connected chip; user acts on loop 1's panel, then the tool is
+    ''' cancelled. The panels are made in Load after the device is read, so user waits for them.
+    ''' </summary>
+    Private Shared Sub OnPidLoop1(Of TForm As Form, TPanel As UserControl)(user As Action(Of TPanel))
+        Dim act As Action(Of TForm) = Nothing
+        act = Sub(f)
+                  If Not f.Controls.OfType(Of TPanel).Any() Then WhenOpen(act) : Exit Sub
+                  user(f.Controls.OfType(Of TPanel).First())
+                  CType(f.Controls.Find("btnCancel", True).First(), Button).PerformClick()
+              End Sub
+        OpenDesignTool(DeviceControl(), "PID", act)
+    End Sub
+
+    <Fact>
+    Public Sub PidShowsNoCrossoverWhenTheGainStaysBelowZero()
+        ' Kp 0: the loop gain stays below 0 dB over the whole plot
+        Dim shown As New List(Of String)
+        Connect("XDPE132G5A")
+        OnPidLoop1(Of SugarloafR0PID, SugarloafR0PIDUC)(Sub(uc) shown.Add(uc.txtCrossOverFreq.Text))
+        Connect("XDPE132G5B")
+        OnPidLoop1(Of SugarloafR1PID, SugarloafR1PIDUC)(Sub(uc) shown.Add(uc.txtCrossOverFreq.Text))
+        Assert.Equal({"---", "---"}, shown)
+    End Sub
+
 End Class
