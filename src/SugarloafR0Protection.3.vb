@@ -12,12 +12,13 @@ Partial Public Class SugarloafR0Protection
         Dim i1Loop1ThrVoltPhase, i2Loop1ThrVoltPhase As Single
         Dim i1Loop2ThrVoltPhase, i2Loop2ThrVoltPhase As Single
 
-        ' The orange status back color acts as a busy flag against re-entry. It is only cleared at
-        ' the end of this method.
+        ' The orange status back color acts as a busy flag against re-entry. It is cleared in the
+        ' Finally at the end of this method, so a failed update does not leave it set.
         If tssMessage.BackColor = Color.Orange Then
             Exit Sub 'Do not update when in progress of Communication
         End If
         tssMessage.BackColor = Color.Orange
+        Try
 
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.L0_CMD_OT_WARN_LIMIT, trkLoop1OvtpThresh.Value)
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR0RegisterList.SugarloafR0.L1_CMD_OT_WARN_LIMIT, trkLoop2OvtpThresh.Value)
@@ -262,7 +263,9 @@ Partial Public Class SugarloafR0Protection
                 tssMessage.ForeColor = Color.Red
             End If
         End If
-        tssMessage.BackColor = Color.White
+        Finally
+            tssMessage.BackColor = Color.White
+        End Try
 
     End Sub
 
