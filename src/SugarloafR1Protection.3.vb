@@ -20,6 +20,7 @@ Partial Public Class SugarloafR1Protection
         Else
             tssMessage.BackColor = Color.Orange
         End If
+        Try
 
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.L0_CMD_OT_WARN_LIMIT, trkLoop1OvtpThresh.Value)
         UsbCommandModule.UpdateWordRegisterValue(GlobalVariables.SelectedDeviceIndex, SugarloafR1RegisterList.SugarloafR1.L1_CMD_OT_WARN_LIMIT, trkLoop2OvtpThresh.Value)
@@ -207,7 +208,9 @@ Partial Public Class SugarloafR1Protection
                 tssMessage.ForeColor = Color.Red
             End If
         End If
-        tssMessage.BackColor = Color.White
+        Finally
+            tssMessage.BackColor = Color.White
+        End Try
     End Sub
     ''' <summary>
     ''' Conver the value for the parameters related to PMBus into two bytes so that can be sent to the register values
