@@ -82,7 +82,7 @@ Public Class SugarloafR0Programmer
                 .BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
                 ' User squares run right to left from x = 451, 13 apart, with an extra 4-pixel gap
                 ' after every four. Square 4 sits at 451 - 52 - 4 = 395 before scaling.
-                .Location = New Point((451 - 13 * Index - Index \ 4 * 4) * Xscale, 48 * Yscale)
+                .Location = New Point((451 - 13 * Index - (Index \ 4) * 4) * Xscale, 48 * Yscale)
                 .Size = New Size(14 * Xscale, 14 * Yscale)
                 .Text = Index.ToString
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -698,8 +698,8 @@ SkipLeft:
 
     ''' <summary>
     ''' Refreshes Device(deviceIndex).Buffer pages 0, 4 and 6, then pages 7, 8, 10 and 11, using two
-    ''' requests. Each copy runs only when UsbError from its own request is 0, and the returned
-    ''' value reflects the last request.
+    ''' requests. Each copy runs only when UsbError from its own request is 0. A failed first
+    ''' request returns its error at once; otherwise the returned value reflects the last request.
     ''' </summary>
     Private Function ReadSugarloafR0Fast(ByVal deviceIndex As Integer) As Integer
         '*** Request and Read the NVM, Group 0, 1 and 2 Data (Cnfg, Trim and User)
@@ -737,6 +737,7 @@ SkipLeft:
                 Next addressIndex
             Next groupIndex
         End If
+        If UsbError <> 0 Then Return (UsbError)
         '*** Request and Read the User Image Data
         UsbIOBuffer(0) = &H7
         UsbIOBuffer(1) = 0
