@@ -365,9 +365,11 @@ label:
 
         End While
         ' Reached only when the loop ends without a jump, that is when User is unchecked or X has
-        ' reached 25.
-        txtLog.AppendText("    The User section has no more write locations available." & vbCrLf)
-        txtLog.AppendText("    You will need a new device to program a new configuration file." & vbCrLf)
+        ' reached 25; the message is for the second case only.
+        If chkUser.Checked Then
+            txtLog.AppendText("    The User section has no more write locations available." & vbCrLf)
+            txtLog.AppendText("    You will need a new device to program a new configuration file." & vbCrLf)
+        End If
 
 label:
         ' Every path ends here. LoadOtpUser runs, the device is read back, and the squares are
@@ -411,6 +413,10 @@ label:
         Dim PassFail As Integer
 
         PassFail = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.NVM_COMMAND.Address, registerData)
+        If PassFail <> 0 Then
+            txtLog.AppendText("    Error : check USB/i2c cconnection" & vbCrLf)
+            Return False
+        End If
         System.Threading.Thread.Sleep(10)
 
         Dim registerValue As String
@@ -455,6 +461,10 @@ label:
         Dim PassFail As Integer
 
         PassFail = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.NVM_COMMAND.Address, registerData)
+        If PassFail <> 0 Then
+            txtLog.AppendText("Error : check USB/i2c cconnection" & vbCrLf)
+            Return False
+        End If
         ' Same sequence as ProgramCnfg, but with a different command code and a 100 ms wait before
         ' polling.
         System.Threading.Thread.Sleep(100)
@@ -512,10 +522,10 @@ label:
         PassFail = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.NVM_COMMAND.Address, registerData)
 
         ' A single status read follows this wait, with no polling loop, so the 500 ms has to cover
-        ' the whole write.
+        ' the whole write. A failed command write skips the read and takes the connection-error path.
         System.Threading.Thread.Sleep(500)
 
-        PassFail = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.NVM_COMMAND.Address)
+        If PassFail = 0 Then PassFail = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR1RegisterList.SugarloafR1.NVM_COMMAND.Address)
 
         If PassFail = 0 Then
             registerValue = Byte2Bin(UsbIOBuffer(2))
