@@ -363,6 +363,10 @@ SkipLeft:
         Dim registerData As String = GetWordRegisterData(SelectedDeviceIndex, SugarloafR0.NVM_COMMAND.Address)
 
         Dim status As Integer = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.NVM_COMMAND.Address, registerData)
+        If status <> 0 Then
+            txtLog.AppendText("    Error : check USB/i2c cconnection" & vbCrLf)
+            Return False
+        End If
         Thread.Sleep(10)
         Dim Waitindex As Integer = 0
         Dim biCnfgData As String
@@ -396,6 +400,10 @@ SkipLeft:
         Dim registerData As String = GetWordRegisterData(SelectedDeviceIndex, SugarloafR0.NVM_COMMAND.Address)
 
         Dim status As Integer = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.NVM_COMMAND.Address, registerData)
+        If status <> 0 Then
+            txtLog.AppendText("Error : check USB/i2c cconnection" & vbCrLf)
+            Return False
+        End If
         ' Same sequence as ProgramCnfg, with command code 22 and a longer first wait of 100 ms.
         Thread.Sleep(100)
         Dim Waitindex As Integer = 0
@@ -442,11 +450,13 @@ SkipLeft:
 
         status = pmbWriteRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.NVM_COMMAND.Address, registerData)
         ' Only one status read is made, after 500 ms. If the first status character is still 0,
-        ' the function falls through to the timeout path.
+        ' the function falls through to the timeout path. A failed command write skips the read
+        ' and takes the connection-error path.
         Thread.Sleep(500)
 
 
-        Dim read As Integer = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.NVM_COMMAND.Address)
+        Dim read As Integer = status
+        If status = 0 Then read = pmbReadRegisterFast(Device(SelectedDeviceIndex).Family, Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress, SugarloafR0.NVM_COMMAND.Address)
         Dim result As String
         If read = 0 Then
             result = Byte2Bin(UsbIOBuffer(2))
