@@ -809,6 +809,7 @@ label:
                 Next pageIndex
             Next busIndex
         End If
+        If UsbError <> 0 Then Return UsbError
         UsbIOBuffer(0) = 7
         UsbIOBuffer(1) = 0
         UsbIOBuffer(2) = 12
