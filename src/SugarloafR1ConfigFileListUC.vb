@@ -3,6 +3,7 @@ Imports System.IO
 
 Public Class SugarloafR1ConfigFileListUC
     Private _configFile As String 'the file name and path
+    Private _lastDirectory As String 'folder of the last chosen file
     Public Sub New()
         MyBase.New()
         'This call is required by the Windows Form Designer.
@@ -28,6 +29,7 @@ Public Class SugarloafR1ConfigFileListUC
             .Filter = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
             .FilterIndex = 1
             .Title = "Open File"
+            .InitialDirectory = _lastDirectory
             .CheckFileExists = False
         End With
         If ofd.ShowDialog = DialogResult.OK Then
@@ -61,7 +63,7 @@ Public Class SugarloafR1ConfigFileListUC
                 End If
             End Try
             lblConfigFile.ForeColor = If(loadFailed, Color.Red, Color.Black)
-            ofd.InitialDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\"))
+            _lastDirectory = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\"))
             ofd.Dispose()
             ofd = Nothing
         Else
