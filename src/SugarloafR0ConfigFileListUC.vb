@@ -3,6 +3,7 @@ Imports System.IO
 Public Class SugarloafR0ConfigFileListUC
 
     Private _configFile As String
+    Private _configDir As String
     Sub New()
         InitializeComponent()
     End Sub
@@ -28,6 +29,7 @@ Public Class SugarloafR0ConfigFileListUC
             .FilterIndex = 1
             .Title = "Open File"
             .CheckFileExists = False
+            .InitialDirectory = _configDir
         End With
 
         If fd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -60,7 +62,7 @@ Public Class SugarloafR0ConfigFileListUC
                 End If
             End Try
             Me.lblConfigFile.ForeColor = If(loadFailed, Color.Red, Color.Black)
-            fd.InitialDirectory = fd.FileName.Substring(0, fd.FileName.LastIndexOf("\"))
+            _configDir = fd.FileName.Substring(0, fd.FileName.LastIndexOf("\"))
             fd.Dispose()
             fd = Nothing
         Else

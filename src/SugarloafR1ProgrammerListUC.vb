@@ -6,6 +6,7 @@ Imports Microsoft.VisualBasic
 Public Class SugarloafR1ProgrammerListUC
 
     Private _configFile As String
+    Private _configDir As String
     Private Sub lblConfigFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblConfigFile.Click
 
         Dim configFileDialog As New OpenFileDialog
@@ -25,6 +26,7 @@ Public Class SugarloafR1ProgrammerListUC
             .FilterIndex = 1
             .Title = "Open File"
             .CheckFileExists = False
+            .InitialDirectory = _configDir
         End With
 
         If configFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -64,7 +66,7 @@ Public Class SugarloafR1ProgrammerListUC
 
 
             lblConfigFile.ForeColor = Color.Black
-            configFileDialog.InitialDirectory = configFileDialog.FileName.Substring(0, configFileDialog.FileName.LastIndexOf("\"))
+            _configDir = configFileDialog.FileName.Substring(0, configFileDialog.FileName.LastIndexOf("\"))
             configFileDialog.Dispose()
             configFileDialog = Nothing
 
