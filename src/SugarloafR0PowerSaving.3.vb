@@ -213,7 +213,6 @@ Partial Public Class SugarloafR0PowerSaving
 
         ' 62.5 ns per step, so 3 shows 187.5 ns.
         lblLoop1OffTimeAdj.Text = (CDbl(nudLoop1OffTimeAdj.Value) * 62.5).ToString + " ns"
-        tkbLoop2Phase3Delta.Value = tkbLoop2Phase4Delta.Value
 
     End Sub
 
