@@ -449,4 +449,21 @@ Public Class SugarloafTests
         Assert.Equal({"---", "---"}, shown)
     End Sub
 
+    <Fact>
+    Public Sub R1ProgrammerCnfgAloneDoesNotSayTheUserSectionIsFull()
+        Connect("XDPE132G5B")
+        Dim log As String = Nothing
+        WhenOpen(Of SugarloafR1Programmer)(Sub(f)
+                                               f.btnCheckMtpLeft.PerformClick()
+                                               f.chkCnfg.Checked = True
+                                               f.chkUser.Checked = False
+                                               f.btnProgram.PerformClick()
+                                               log = f.txtLog.Text
+                                               f.Close()
+                                           End Sub)
+        OpenUtility(DeviceControl(), 1)
+        Assert.Contains("programming succeeded", log)
+        Assert.DoesNotContain("no more write locations", log)
+    End Sub
+
 End Class
