@@ -143,7 +143,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_PHASE_CURRENT_LIMIT, 100, 150, "recommended range is 50A to 75A ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KP, 60, 90, "normal range is 60 to 90 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KI, 50, 70, "normal range is 50 to 70 dec ", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 89, 127, "normal range is 95 to 127 dec ", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KD, 95, 127, "normal range is 95 to 127 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE1, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_KPOLE2, 2, 6, "normal range is 2 to 6", False)
         ' This expects 1 here but 0 for L1_DIODE_EMU_X2, and the notes tie the choice to output
@@ -251,7 +251,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_PHASE_CURRENT_LIMIT, 100, 150, "recommended range is 50A to 75A ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KP, 60, 90, "normal range is 60 to 90 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KI, 50, 70, "normal range is 50 to 70 dec ", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KD, 89, 127, "normal range is 95 to 127 dec ", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KD, 95, 127, "normal range is 95 to 127 dec ", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KPOLE1, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_KPOLE2, 2, 6, "normal range is 2 to 6", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_DIODE_EMU_X2, 0, "set to 0 with less COUT", False)
