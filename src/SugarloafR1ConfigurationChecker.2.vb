@@ -266,7 +266,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
         ' Same LINEAR11 encoding as CMD_VIN_ON, with 0.25V per code. The upper bound 61472 (8V)
         ' equals CMD_VIN_ON's lower bound, so the two accepted ranges meet only at 8V.
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61466, 61472, "normal range is 6V to 8V", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61464, 61472, "normal range is 6V to 8V", False)
         ' 192 is 0xC0: bits 7:6 of the fault response byte are set and the retry and delay fields
         ' are zero.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_IOUT_OC_FAULT_RESPONSE, 192, "Recommended OCP fault response: Shutdown", False)
@@ -379,7 +379,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         ' Same LINEAR11 bounds as loop L0: 8V to 10V at 0.25V per code.
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
         ' Same LINEAR11 bounds as loop L0: 61472 is 8V.
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_OFF, 61466, 61472, "normal range is 6V to 8V", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_OFF, 61464, 61472, "normal range is 6V to 8V", False)
         ' 0xC0, the same fault response byte as loop L0.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_CMD_IOUT_OC_FAULT_RESPONSE, 192, "Recommended OCP fault response: Shutdown", False)
         ' Same LINEAR11 bounds as loop L0: 13V to 15V at 1/16 V per code.

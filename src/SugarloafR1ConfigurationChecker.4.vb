@@ -243,7 +243,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
         ' Same exponent -2 as VIN_ON. The upper bound 61472 is the lowest accepted VIN_ON, 8V, so
         ' registers at both edges would give equal on and off thresholds.
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61466, 61472, "normal range is 6V to 8V", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VIN_OFF, 61464, 61472, "normal range is 6V to 8V", False)
         ' 192 is 0xC0. In the PMBus fault-response byte, bits 7:6 both set select shutdown, and
         ' the retry and delay fields below them are zero.
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_IOUT_OC_FAULT_RESPONSE, 192, "Recommended OCP fault response: Shutdown", False)
@@ -343,7 +343,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_COMMAND, 2458, 4096, "normal VOUT range is 0.6V to 1V", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_TRANSITION_RATE, 59393, 59512, "normal range is 0.125 to 15 mV/usec", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
-        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_OFF, 61466, 61472, "normal range is 6V to 8V", False)
+        CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_OFF, 61464, 61472, "normal range is 6V to 8V", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_CMD_IOUT_OC_FAULT_RESPONSE, 192, "Recommended OCP fault response: Shutdown", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_OV_FAULT_LIMIT, 57552, 57584, "normal range is 13V to 15V", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_DROOP, 0, 26, "normal range of load lines is 0 to 0.25m", False)
