@@ -230,7 +230,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_SVID_VOUT_OFFSET, 0, "set offset to 0", False)
         CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_SVT_IOUT_SCALE, 0, "set IOUT scaling to 100% (no scaling)", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_SVI_IOUT_OC_FAULT_LIMIT, 50, 511, "set slow OCP between 50A and 1022A", False)
-        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VOUT_MODE, 14, "set VOUT_MODE to -12", False)
+        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VOUT_MODE, 20, "set VOUT_MODE to -12", False)
         ' The command is a mantissa scaled by 2^-12, matching the -12 exponent named for
         ' VOUT_MODE. 2458 / 4096 is about 0.600V and 4096 / 4096 is 1.000V.
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L0_CMD_VOUT_COMMAND, 2458, 4096, "normal VOUT range is 0.6V to 1V", False)
@@ -339,7 +339,7 @@ Partial Public Class SugarloafR1ConfigurationChecker
         ' Each count is 2A: 50 gives 100A and 250 gives 500A. Loop 0 uses the same lower bound
         ' with a higher upper bound of 511.
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_SVI_IOUT_OC_FAULT_LIMIT, 50, 250, "set slow OCP between 100A and 500A", False)
-        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_MODE, 14, "set VOUT_MODE to -12", False)
+        CheckRegisterValue(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_MODE, 20, "set VOUT_MODE to -12", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_COMMAND, 2458, 4096, "normal VOUT range is 0.6V to 1V", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VOUT_TRANSITION_RATE, 59393, 59512, "normal range is 0.125 to 15 mV/usec", False)
         CheckRegisterRange(SugarloafR1RegisterList.SugarloafR1.L1_CMD_VIN_ON, 61472, 61480, "normal range is 8V to 10V", False)
