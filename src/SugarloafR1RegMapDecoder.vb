@@ -14,7 +14,7 @@ Public Class SugarloafR1RegMapDecoder
     ' Class Variables
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public lvwDecode As ListView
-    Private lvwDecodeItem(500, 3) As String     ' 500 x 4 (reg, value, decoded value, group)
+    Private lvwDecodeItem(600, 3) As String     ' 600 x 4 (reg, value, decoded value, group)
     Private loop1StartIndex As Integer = 0      ' shows which index in the data log is the start of Loop 1 
     Private loop2StartIndex As Integer = 0      ' shows which index in the data log is the start of Loop 2
     Dim reg(500, 7) As String                   ' used for storing the SugarloafR1RegDesigner
@@ -90,6 +90,7 @@ Public Class SugarloafR1RegMapDecoder
 
             Next
         Catch ex As Exception
+            MessageBox.Show("Register scan stopped; later registers are not listed." & vbCrLf & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         ' j becomes the last filled index. If nothing was added it is -1, and the loop below does
@@ -189,7 +190,7 @@ Public Class SugarloafR1RegMapDecoder
             i2 = i2 + 1
         Next
 
-        ' Length / 4 is 501 rows, so this copies to the end of the array, including empty rows.
+        ' Length / 4 is 601 rows, so this copies to the end of the array, including empty rows.
         For row = loop2StartIndex To lvwDecodeItem.Length / 4 - 1
             For j3 = 0 To 2
                 lvwDecodeItem3(i3, j3) = lvwDecodeItem(row, j3)
