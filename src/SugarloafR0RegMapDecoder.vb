@@ -78,6 +78,8 @@ Public Class SugarloafR0RegMapDecoder
                     newItem = lvwLoop1RegDecode.Items.Add(lvwDecodeItem(index, 0))
                 Case "Loop1"
                     newItem = lvwLoop2RegDecode.Items.Add(lvwDecodeItem(index, 0))
+                Case Else
+                    Continue For
             End Select
 
 
