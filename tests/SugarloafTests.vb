@@ -466,4 +466,16 @@ Public Class SugarloafTests
         Assert.DoesNotContain("no more write locations", log)
     End Sub
 
+    <Fact>
+    Public Sub R1SystemSettingsWritesAnOddFrequencyAbove1023()
+        Connect("XDPE132G5B")
+        OpenDesignTool(Of SugarloafR1SystemSettings)(DeviceControl(), "System Settings",
+            Sub(f)
+                f.nudLoop1Fsw.Value = 1535
+                f.btnOK.PerformClick()
+            End Sub)
+        ' exponent 1, mantissa 767: 0x0AFF
+        Assert.Equal(&HAFF, ChipField(R1.L0_CMD_FREQUENCY_SWITCH))
+    End Sub
+
 End Class
