@@ -478,4 +478,27 @@ Public Class SugarloafTests
         Assert.Equal(&HAFF, ChipField(R1.L0_CMD_FREQUENCY_SWITCH))
     End Sub
 
+    <Fact>
+    Public Sub R1ConfigurationCheckerHoldsToTheStatedRanges()
+        Connect("XDPE132G5B")
+        PokeField(R1.L0_CMD_VIN_OFF, 61464)     ' 6V
+        PokeField(R1.L0_KD, 90)
+        PokeField(R1.L0_CMD_VOUT_MODE, 20)      ' exponent -12
+        Assert.Equal(0, Read())
+        Dim found As New List(Of String)
+        WhenOpen(Of SugarloafR1ConfigurationChecker)(
+            Sub(f)
+                For Each mode In {1, 3}
+                    f.cboSelectConfigMode.SelectedIndex = mode
+                    f.btnChecker.PerformClick()
+                    found.AddRange(f.lvwWarningItems.Items.Cast(Of ListViewItem).Select(Function(i) mode & ":" & i.SubItems(1).Text))
+                Next
+                f.Close()
+            End Sub)
+        OpenUtility(DeviceControl(), 6)
+        Assert.DoesNotContain("1:" & R1.L0_CMD_VIN_OFF.Name, found)
+        Assert.Contains("1:" & R1.L0_KD.Name, found)
+        Assert.DoesNotContain("3:" & R1.L0_CMD_VOUT_MODE.Name, found)
+    End Sub
+
 End Class
