@@ -501,4 +501,26 @@ Public Class SugarloafTests
         Assert.DoesNotContain("3:" & R1.L0_CMD_VOUT_MODE.Name, found)
     End Sub
 
+    <Fact>
+    Public Sub R1RegisterMapDecoderListsEveryLoop2RowAtTheDesignerLevel()
+        Dim level = Board.UserLevel
+        Try
+            Using login As New UserLevelForm
+                login.Show()
+                login.txtPassword.Text = "mountain"
+                login.btnOK.PerformClick()
+            End Using
+            Connect("XDPE132G5B")
+            Dim rows As String() = Nothing
+            WhenOpen(Of SugarloafR1RegMapDecoder)(Sub(f)
+                                                      rows = f.lvwLoop2RegDecode.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+                                                      f.Close()
+                                                  End Sub)
+            OpenUtility(DeviceControl(), 5)
+            Assert.Equal("L1_CMD_MFR_I2C_ADDRESS", rows.Last)
+        Finally
+            Board.UserLevel = level
+        End Try
+    End Sub
+
 End Class
