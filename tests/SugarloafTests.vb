@@ -523,4 +523,13 @@ Public Class SugarloafTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub R0LoadlineApplyLiesInsideTheForm()
+        Connect("XDPE132G5A")
+        Using f As New SugarloafR0LoadlineNTC
+            f.Show()
+            Assert.True(f.ClientRectangle.Contains(f.btnApply.Bounds))
+        End Using
+    End Sub
+
 End Class
