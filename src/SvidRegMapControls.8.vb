@@ -482,21 +482,21 @@ Partial Public Class SvidRegMapControls
         Me.performReadAll()
         ' After five failures the expectation flips: every checked register must now resist the
         ' write. The same list is passed as both arguments.
-        ErrorString = Me.checkWriteProtectionOn(userCheckRegs, userCheckRegs, "55")
+        ErrorString = Me.checkWriteProtectionOn(userCheckRegs, userCheckRegs, Hex2Int("55"))
         If Not (ErrorString = "") And userLockoutError = "" Then
             lockoutTestPass = False
             userLockoutError = "After 5 incorrect user passwords, you are not locked out of the user section"
         End If
 
         'Trim After 5 incorrect Trim passwords, you are not locked out of the trim section
-        ErrorString = Me.checkWriteProtectionOn(trimCheckRegs, trimCheckRegs, "55")
+        ErrorString = Me.checkWriteProtectionOn(trimCheckRegs, trimCheckRegs, Hex2Int("55"))
         If Not (ErrorString = "") And trimLockoutError = "" Then
             lockoutTestPass = False
             trimLockoutError = "After 5 incorrect trim passwords, you are not locked out of the trim section"
         End If
 
         'Cnfg After 5 incorrect cnfg passwords, you are not locked out of the cnfg section
-        ErrorString = Me.checkWriteProtectionOn(cnfgCheckRegs, cnfgCheckRegs, "55")
+        ErrorString = Me.checkWriteProtectionOn(cnfgCheckRegs, cnfgCheckRegs, Hex2Int("55"))
         If Not (ErrorString = "") And cnfgLockoutError = "" Then
             lockoutTestPass = False
             cnfgLockoutError = "After 5 incorrect cnfg passwords, you are not locked out of the cnfg section"
