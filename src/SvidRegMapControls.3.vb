@@ -401,10 +401,10 @@ Partial Public Class SvidRegMapControls
         ' from the stored password.
         If testPwLSB Then
             If userPwLSB <> 0 Then
-                performWrite(deviceAddress, userPwLSBRegister, userPwLSB - 1)
+                performWrite(deviceAddress, userPwLSBRegister, Hex(userPwLSB - 1))
                 Device(SelectedDeviceIndex).Buffer(userPwLSBRegister) = Hex(userPwLSB - 1)
             Else
-                performWrite(deviceAddress, userPwLSBRegister, userPwLSB + 1)
+                performWrite(deviceAddress, userPwLSBRegister, Hex(userPwLSB + 1))
                 Device(SelectedDeviceIndex).Buffer(userPwLSBRegister) = Hex(userPwLSB + 1)
             End If
         End If
@@ -417,9 +417,9 @@ Partial Public Class SvidRegMapControls
     Private Sub goodUserPassword()
         Dim lsb As Integer = userPwLSBRegister
         Dim msb As Integer = userPwMSBRegister
-        performI2CWrite(deviceAddress, msb, Hex(userPwMSB))
+        performI2CWrite(deviceAddress, msb, userPwMSB)
         Device(SelectedDeviceIndex).Buffer(msb) = Hex(userPwMSB)
-        performI2CWrite(deviceAddress, lsb, Hex(userPwLSB))
+        performI2CWrite(deviceAddress, lsb, userPwLSB)
         Device(SelectedDeviceIndex).Buffer(lsb) = Hex(userPwLSB)
     End Sub
 
