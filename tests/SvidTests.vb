@@ -335,4 +335,50 @@ Public Class SvidTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub MfEmulatorGetRegTakesAOneDigitRegister()
+        Connect("svidbl1")
+        Dim frm As New SvidMFEmulator
+        frm.Show()
+        frm.nudStQkAddress.Value = 5
+        frm.txtStQkReg.Text = "0"
+        frm.btnStGetReg.PerformClick()
+        Assert.Equal("12", frm.txtStQkRxData.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MfEmulatorLetsGoOfAFileItCouldNotLoad()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "svidtests_short.csv")
+        IO.File.WriteAllText(file, "1,2,3" & vbCrLf)
+        Dim frm As New SvidMFEmulator
+        frm.Show()
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.GetType().Name = "MessageBoxForm" Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            AnswerFileDialog(file)
+            frm.btnStLoad.PerformClick()
+            Using IO.File.Open(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            End Using
+        Finally
+            closer.Dispose()
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegisterToolRunTestCanBeClickedAgain()
+        Dim frm As New SvidRegMapControls
+        frm.Show()
+        frm.txtDeviceAddress.Text = "4A"
+        frm.btnRunTest.PerformClick()
+        Assert.True(frm.btnRunTest.Enabled)
+        frm.Close()
+    End Sub
+
 End Class
