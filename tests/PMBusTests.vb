@@ -372,4 +372,24 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ManhattanModelPanelReadsBackTheModelItWrote()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR38064", &H11, &H51, host)
+        InitManhattanAddressDict()
+        Try
+            ' MFR_MODEL (9Ah) is a one-byte block on this family, not among the basic commands.
+            loopPanel.radAllCommands.Checked = True
+            Dim panel = Pick(Of C9AUC)(loopPanel, "MFR_MODEL")
+            panel.txtMFRModel.Text = "5A"
+            panel.btnWrite.PerformClick()
+            panel.txtMFRModel.Text = ""
+            panel.btnRead.PerformClick()
+            Assert.Equal("5A", panel.txtMFRModel.Text)
+        Finally
+            loopPanel.radBasicCommands.Checked = True
+            host.Close()
+        End Try
+    End Sub
+
 End Class
