@@ -78,6 +78,8 @@ Partial Module UsbCommandModule
                     ' This runs after every pass and reads Buffer, not the chip, so the value left
                     ' after the last pass is the one kept.
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, RangeleyRegisterList.Rangeley.LATCHED_PROG)
+                Else
+                    Return UsbError
                 End If
                 If UsbIOBuffer(0) > 0 Then
                     UsbError = -2
@@ -230,6 +232,8 @@ Partial Module UsbCommandModule
                     'will be used mainly when loading the registers from eeprom without a device connected
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.PROG_PIN_VALUE)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SaddlebackRegisterList.Saddleback.PROG_PIN_VALUE)
+                Else
+                    Return UsbError
                 End If
                 If UsbIOBuffer(0) > 0 Then
                     UsbError = -2
@@ -297,6 +301,8 @@ Partial Module UsbCommandModule
                     'will be used mainly when loading the registers from eeprom without a device connected
                     Device(SelectedDeviceIndex).I2CAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.PROG_PIN_VALUE)
                     Device(SelectedDeviceIndex).PMBusAddressOffset = GetWordRegisterValue(SelectedDeviceIndex, SaddlebackR1RegisterList.SaddlebackR1.PROG_PIN_VALUE)
+                Else
+                    Return UsbError
                 End If
                 If UsbIOBuffer(0) > 0 Then
                     UsbError = -2
