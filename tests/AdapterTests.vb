@@ -310,4 +310,17 @@ Public Class AdapterTests
         user.Stop()
     End Sub
 
+    <Fact>
+    Public Sub WholeDeviceWriteReachesTheLastRegistersOfItsThirdPage()
+        Connect(OneChip)
+        SelectDevice("IR35221", &H12)
+        Assert.Equal(0, UsbCommandModule.i2cReadEvsanorDevice())
+        Dim image = GlobalVariables.Device(0).Buffer
+        ' Page 6 is the third page of the first request; FDh and FEh are the last registers it sends.
+        image(&H6FD) = "5A" : image(&H6FE) = "A5"
+        Assert.Equal(0, UsbCommandModule.i2cWriteAcadiaDevice())
+        Dim chip = EmulatedAdapter.Current.ChipAt(&H12)
+        Assert.Equal({&H5A, &HA5}, {CInt(chip.Memory(&H6FD)), CInt(chip.Memory(&H6FE))})
+    End Sub
+
 End Class
