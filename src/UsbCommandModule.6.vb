@@ -29,7 +29,7 @@ Partial Module UsbCommandModule
             ' The reply length must match the family's record layout exactly, or the read below
             ' counts as failed. An unlisted family leaves numberOfBytesNeeded and Delay at 0.
             Select Case GlobalVariables.Device(deviceNo).Family
-                Case "Manhattan"
+                Case "Manhattan", "ManhattanSVID"
                     numberOfBytesNeeded = 249
                     Delay = 44
                 Case "Evsanor", "EvsanorR1"
@@ -83,7 +83,7 @@ Partial Module UsbCommandModule
                 ' the bytes its entry uses, or every later entry is misaligned.
                 Dim i As Integer = 0
                 Select Case GlobalVariables.Device(deviceNo).Family
-                    Case "Manhattan"
+                    Case "Manhattan", "ManhattanSVID"
                         For j = 0 To PMBusCommandList.NoManhattanPMBusCommand - 1
                             If PMBusCommandList.ManhattanPMBusCommand(j).Type = "W" Then
                                 'Word (4-digit Hex) written as a set of 2 Hex Numbers

@@ -60,7 +60,7 @@ Partial Module UsbCommandModule
                     End If
                 Next
 
-            Case "Manhattan"
+            Case "Manhattan", "ManhattanSVID"
 
                 ' This family always fills loop 0 and ignores loopNo.
                 For I = 0 To PMBusCommandList.NoManhattanPMBusCommand - 1
