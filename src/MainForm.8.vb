@@ -277,7 +277,7 @@ Partial Public Class MainForm
                                     ' At silicon version 3 the flavor cannot be told from the ID
                                     ' alone, so it comes from a live register read. A result other
                                     ' than 1 or 2 gives the combined name.
-                                    CnfgGpo = ReadCnfgRegister(SugarloafR1RegisterList.SugarloafR1.CNFG_GPR_0.Address)
+                                    CnfgGpo = I2cReadReg(CByte(mPMBus), SugarloafR1RegisterList.SugarloafR1.CNFG_GPR_0.Address)
                                     Select Case CnfgGpo
                                         Case 1
                                             ScanResult(deviceCount).PartNumber = "XDPE132G5D"
