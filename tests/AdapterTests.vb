@@ -323,4 +323,19 @@ Public Class AdapterTests
         Assert.Equal({&H5A, &HA5}, {CInt(chip.Memory(&H6FD)), CInt(chip.Memory(&H6FE))})
     End Sub
 
+    <Fact>
+    Public Sub AutoPopulateNamesASiliconThreeChipByItsConfigRegister()
+        ' CNFG_GPR_0 (register 0) of a silicon 3 chip tells the D (1) from the H (2) flavour.
+        Connect("[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
+                "[chip]" & vbLf & "i2c = 0x17" & vbLf & "pmbus = 0x5C, 0x5D" & vbLf & "product_id = '|'" & vbLf & "silicon = 3" & vbLf & "0x000 = 0x0002" & vbLf)
+        GlobalVariables.DoNotShowScanOptionAgain = True
+        Dim main As New MainForm
+        main.Show()
+
+        main.tsbPopulateDevice.PerformClick()
+
+        Assert.Equal({"XDPE132G5H"}, GlobalVariables.Device.Select(Function(d) d.PartNumber).ToArray())
+        main.Close()
+    End Sub
+
 End Class
