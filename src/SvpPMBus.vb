@@ -163,7 +163,7 @@ Public Class SvpPMBus
                 Dim exponent As Integer
                 Dim one_volt_data As Byte()
                 Dim vout_read As Byte()
-                Dim vout_int As Integer
+                Dim vout_int As Double
 
                 one_volt_data = New Byte() {}
                 ' Each branch pairs a VOUT_MODE byte with data that decodes to 1 V. For example,
@@ -184,7 +184,7 @@ Public Class SvpPMBus
                 vout_read = UsbCommandModule.pmbRead(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, read_vout_struc.Code, 2)
                 ' The first byte read supplies the high 8 bits. The 16-bit unsigned result is
                 ' scaled by 2^exponent.
-                vout_int = CInt(UtilityModule.Bin2Int(UtilityModule.Int2Bin(vout_read(0), 8) & UtilityModule.Int2Bin(vout_read(1), 8), False) * (2 ^ exponent))
+                vout_int = CDbl(UtilityModule.Bin2Int(UtilityModule.Int2Bin(vout_read(0), 8) & UtilityModule.Int2Bin(vout_read(1), 8), False) * (2 ^ exponent))
 
                 If vout_int > 1 - tolerance And vout_int < 1 + tolerance Then
                 Else
@@ -763,7 +763,7 @@ Public Class SvpPMBus
         ' This is one bus read per conversion. A case that converts three times reads VOUT_MODE
         ' three times.
         Dim result() As Byte = UsbCommandModule.pmbRead(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, data_struc.Code, 1)
-        Dim value As Integer = Bin2Int(CStr(result(0)), False)
+        Dim value As Integer = result(0)
         Dim new_value As Integer
         If (value = &H14) Then
             new_value = -12
