@@ -392,4 +392,26 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SvpVoutMaxTestSetsTheOutputATenthOfAVoltAboveTheMaximum()
+        Dim host As Form = Nothing
+        OpenLoop("IR35221", &H12, &H52, host)
+        GlobalVariables.Device(0).LoopNumber(1).PMBusAddress = &H53
+        Dim rail = Chip(&H52)
+        ' VOUT_MODE 18h: exponent -8, so 0.1 V is 25.6 steps.
+        rail.Poke(rail.Slot(0, &H20), &H18)
+        Dim svp As New SvpPMBus
+        Try
+            svp.Show()
+            svp.cboPMBusCommands.SelectedIndex = svp.cboPMBusCommands.Items.IndexOf("24 VOUT_MAX")
+            svp.chkValidData.Checked = True
+            svp.btnRunPMBusTest.PerformClick()
+            Dim word = Function(code As Integer) rail.Peek(rail.Slot(0, code)) + 256 * rail.Peek(rail.Slot(0, code) + 1)
+            Assert.InRange(word(&H21) - word(&H24), 25, 26)
+        Finally
+            svp.Close()
+            host.Close()
+        End Try
+    End Sub
+
 End Class
