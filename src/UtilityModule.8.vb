@@ -509,7 +509,7 @@ Partial Module UtilityModule
                     LastSampleCountOut = 0
                 End If
                 Dim MantissaEnergy As Single = Bin2Int(Byte2Bin(data(2)) & Byte2Bin(data(1)), False)
-                Dim MSB As Integer = Byte2Bin(data(3))
+                Dim MSB As Integer = Bin2Int(Byte2Bin(data(3)), False)
                 EnergyCount = MSB * MaxDirectFormatValue + MantissaEnergy
                 Dim Power As Single = (EnergyCount - LastEnergyCountOut) / (SampleCount - LastSampleCountOut)
                 LastEnergyCountOut = EnergyCount
@@ -625,10 +625,9 @@ Partial Module UtilityModule
             Case &HC8
                 Mantissa = Byte2Bin(data(1)).Substring(5, 3) + Byte2Bin(data(0))
                 nVoutExponent = Byte2Bin(data(1)).Substring(0, 5)
-                ' The exponent is read through Bin2Int, so it can only be 0 to 31 and never scales
-                ' down. The text uses the default Single-to-string conversion with no fixed
-                ' decimals. &HCC does the same.
-                DecodedValue = Sbin2Sng(Mantissa) * (2 ^ Bin2Int(nVoutExponent, False))
+                ' The text uses the default Single-to-string conversion with no fixed decimals.
+                ' &HCC does the same.
+                DecodedValue = Sbin2Sng(Mantissa) * (2 ^ Sbin2Sng(nVoutExponent))
                 tempString = DecodedValue.ToString() + " C"
             Case &HC9
                 Mantissa = Byte2Bin(data(1)).Substring(5, 3) + Byte2Bin(data(0))
@@ -647,7 +646,7 @@ Partial Module UtilityModule
             Case &HCC
                 Mantissa = Byte2Bin(data(1)).Substring(5, 3) + Byte2Bin(data(0))
                 nVoutExponent = Byte2Bin(data(1)).Substring(0, 5)
-                DecodedValue = Sbin2Sng(Mantissa) * (2 ^ Bin2Int(nVoutExponent, False))
+                DecodedValue = Sbin2Sng(Mantissa) * (2 ^ Sbin2Sng(nVoutExponent))
                 tempString = DecodedValue.ToString() + " C"
 
             Case &HCE
