@@ -33,7 +33,7 @@ Partial Module UtilityModule
             OrganizationValue = "Unknown Organization"
         End Try
         Try
-            Dim textOut As New StreamWriter(targetFile.FileName)
+            Using textOut As New StreamWriter(targetFile.FileName)
             GlobalVariables.Device(deviceIndex).ConfigFile = targetFile.FileName
 
             Dim inputdialog As New RangeleyRegMapPassword("User Password  0x")
@@ -52,7 +52,7 @@ Partial Module UtilityModule
 
             RegString(RegLength) = "//OpenPower GUI build : " & My.Application.Info.Version.Build
             RegLength = RegLength + 1
-            RegString(RegLength) = "//Device : Rangeley " & GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).PartNumber
+            RegString(RegLength) = "//Device : Rangeley " & GlobalVariables.Device(deviceIndex).PartNumber
             RegLength = RegLength + 1
             RegString(RegLength) = "//Created Date : " & System.DateTime.Now.ToString("G", format)
             RegLength = RegLength + 1
@@ -175,7 +175,9 @@ Partial Module UtilityModule
                 textOut.WriteLine(RegString(k))
             Next k
             textOut.Close()
+            End Using
         Catch ex As Exception
+            MsgBox("Error: The config file could not be saved. " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -214,6 +216,7 @@ Partial Module UtilityModule
         End If
 
         Dim textOut As New StreamWriter(targetFile.FileName)
+        Try
         GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).ConfigFile = targetFile.FileName
 
         Dim inputdialog As New BrotherRegMapPassword("User Password  0x")
@@ -262,7 +265,7 @@ Partial Module UtilityModule
                         crcArray(crcArraylength) = "&H" & OTPPassword.Substring(0, 2)
                         crcArraylength = crcArraylength + 1
                     Else
-                        crcArray(crcArraylength) = "&H" & GlobalVariables.Device(SelectedDeviceIndex).Buffer(k)
+                        crcArray(crcArraylength) = "&H" & GlobalVariables.Device(deviceIndex).Buffer(k)
                         crcArraylength = crcArraylength + 1
                     End If
                 End If
@@ -288,7 +291,7 @@ Partial Module UtilityModule
                         crcArray(crcArraylength) = "&H" & OTPPassword.Substring(0, 2)
                         crcArraylength = crcArraylength + 1
                     Else
-                        crcArray(crcArraylength) = "&H" & GlobalVariables.Device(SelectedDeviceIndex).Buffer(k)
+                        crcArray(crcArraylength) = "&H" & GlobalVariables.Device(deviceIndex).Buffer(k)
                         crcArraylength = crcArraylength + 1
                     End If
                 End If
@@ -308,7 +311,9 @@ Partial Module UtilityModule
         For k = 0 To RegLength - 1
             textOut.WriteLine(RegString(k))
         Next k
-        textOut.Close()
+        Finally
+            textOut.Close()
+        End Try
         targetFile.Dispose()
         targetFile = Nothing
     End Sub
