@@ -43,6 +43,7 @@ Partial Module UtilityModule
 
         Dim sw As StreamWriter
         sw = New StreamWriter(targetFile.FileName)
+        Try
 
         GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).ConfigFile = targetFile.FileName
 
@@ -52,8 +53,8 @@ Partial Module UtilityModule
             addr = "0000"
             If .ShowDialog() = DialogResult.OK Then
                 addr = .txtPassword.Text
-                passwordform.Dispose()
             End If
+            passwordform.Dispose()
         End With
 
         Dim dateformat As CultureInfo
@@ -76,7 +77,7 @@ Partial Module UtilityModule
         lineCount = lineCount + 1
         Obj = regKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
 
-        Lines(lineCount) = "//Company : " & Obj.GetValue("RegisteredOrganization", "").ToString
+        Lines(lineCount) = "//Company : " & If(Obj Is Nothing, "", Obj.GetValue("RegisteredOrganization", "").ToString)
         lineCount = lineCount + 1
         Dim PMBusData As String = ""
 
@@ -200,7 +201,9 @@ Partial Module UtilityModule
             sw.WriteLine(Lines(i))
         Next i
 
-        sw.Close()
+        Finally
+            sw.Close()
+        End Try
 
     End Sub
     Public Function LoadSaddlebackRegisterMap(ByVal deviceIndex As Integer, ByVal targetFile As FileDialog) As String()
@@ -381,6 +384,7 @@ Partial Module UtilityModule
 
         Dim sw As StreamWriter
         sw = New StreamWriter(targetFile.FileName)
+        Try
         GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).ConfigFile = targetFile.FileName
 
         Dim passwordform As New SaddlebackR1RegMapPassword("User Password  0x")
@@ -390,8 +394,8 @@ Partial Module UtilityModule
             addr = "0000"
             If r = Windows.Forms.DialogResult.OK Then
                 addr = .txtPassword.Text
-                passwordform.Dispose()
             End If
+            passwordform.Dispose()
         End With
 
         Dim dateformat As CultureInfo
@@ -534,7 +538,9 @@ Partial Module UtilityModule
             sw.WriteLine(Lines(i))
         Next i
 
-        sw.Close()
+        Finally
+            sw.Close()
+        End Try
     End Sub
 
 #End Region
