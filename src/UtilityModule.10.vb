@@ -413,6 +413,7 @@ Partial Module UtilityModule
         End If
 
         Dim MapFileStream As New StreamWriter(targetFile.FileName)
+        Try
 
         GlobalVariables.Device(deviceIndex).ConfigFile = targetFile.FileName
         Dim UserPassword As String = "0000"
@@ -495,7 +496,10 @@ Partial Module UtilityModule
 
         'Write last line
         MapFileStream.WriteLine(":00000001FF")
-        MapFileStream.Close()
+        Finally
+            MapFileStream.Close()
+            RegL0.Close()
+        End Try
     End Function
 
 

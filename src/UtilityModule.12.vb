@@ -28,6 +28,8 @@ Partial Module UtilityModule
             Dim CurVerRegKey As Microsoft.Win32.RegistryKey
             CurVerRegKey = LocalMachineKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
             OrganizationValue = CurVerRegKey.GetValue("RegisteredOrganization").ToString()        'user computer settings
+            CurVerRegKey.Close()
+            LocalMachineKey.Close()
 
         Catch ex As Exception
             OrganizationValue = "Unknown Organization"
@@ -41,8 +43,8 @@ Partial Module UtilityModule
             OTPPassword = "0000"
             If inputdialog.ShowDialog = DialogResult.OK Then
                 OTPPassword = inputdialog.txtPassword.Text
-                inputdialog.Dispose()
             End If
+            inputdialog.Dispose()
 
             Dim format As System.Globalization.CultureInfo
             format = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
@@ -224,8 +226,8 @@ Partial Module UtilityModule
         OTPPassword = "0000"
         If inputdialog.ShowDialog = DialogResult.OK Then
             OTPPassword = inputdialog.txtPassword.Text
-            inputdialog.Dispose()
         End If
+        inputdialog.Dispose()
 
         Dim format As System.Globalization.CultureInfo
         format = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
@@ -241,6 +243,8 @@ Partial Module UtilityModule
         Dim CurVerRegKey As Microsoft.Win32.RegistryKey
         CurVerRegKey = LocalMachineKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
         RegString(RegLength) = "//Company : " & CurVerRegKey.GetValue("RegisteredOrganization", "").ToString()        'user computer settings
+        CurVerRegKey.Close()
+        LocalMachineKey.Close()
         RegLength = RegLength + 1
 
         Dim crcArray As Byte()

@@ -78,6 +78,8 @@ Partial Module UtilityModule
         Obj = regKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
 
         Lines(lineCount) = "//Company : " & If(Obj Is Nothing, "", Obj.GetValue("RegisteredOrganization", "").ToString)
+        If Obj IsNot Nothing Then Obj.Close()
+        regKey.Close()
         lineCount = lineCount + 1
         Dim PMBusData As String = ""
 
@@ -378,6 +380,8 @@ Partial Module UtilityModule
             Dim Obj As RegistryKey
             Obj = regKey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
             organization = Obj.GetValue("RegisteredOrganization").ToString
+            Obj.Close()
+            regKey.Close()
         Catch ex As Exception
             organization = "Unknown Organization"
         End Try
