@@ -382,6 +382,7 @@ Partial Module UtilityModule
             If MapFileStream IsNot Nothing Then
                 MapFileStream.Close()
             End If
+            EvsanorSelector.Dispose()
         End Try
         Return FileHexContents
     End Function

@@ -364,6 +364,7 @@ Partial Module UtilityModule
             Exit Function
         Finally
             If ConfigFile IsNot Nothing Then ConfigFile.Close()
+            FrmSelector.Dispose()
         End Try
 
         LoadRangeleyRegisterMap = REGS

@@ -351,6 +351,7 @@ Partial Module UtilityModule
             If sr IsNot Nothing Then
                 sr.Close()
             End If
+            configSelector.Dispose()
         End Try
         Return Buffer
     End Function

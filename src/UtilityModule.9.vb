@@ -473,6 +473,7 @@ Partial Module UtilityModule
         Finally
             ' The reader is closed on every exit path, including the CRC and family rejections.
             If SrRead IsNot Nothing Then SrRead.Close()
+            fMicSelector.Dispose()
         End Try
 
         Return tmpBuffer
