@@ -315,7 +315,7 @@ Partial Module UtilityModule
                 MapFileStream = New StreamReader(targetFile.FileName)
 
                 MapFileContent = MapFileStream.ReadLine
-                Do Until MapFileContent = Nothing
+                Do Until MapFileContent Is Nothing
                     If MapFileContent.Contains("//CRC32") Then
                         Exit Do
                     Else
@@ -323,7 +323,7 @@ Partial Module UtilityModule
                     End If
                 Loop
 
-                If MapFileContent <> Nothing Then
+                If MapFileContent IsNot Nothing Then
 
                     'CRC32 check
                     MultiImageCRC32 = MapFileContent.Substring(12)
@@ -345,7 +345,7 @@ Partial Module UtilityModule
                     MapFileStream.BaseStream.Position = 0
 
                     MapFileContent = MapFileStream.ReadLine
-                    While MapFileContent.Contains("//")
+                    While MapFileContent.Contains("//") OrElse MapFileContent = ""
                         MapFileContent = MapFileStream.ReadLine
                     End While
                     While MapFileContent <> ""

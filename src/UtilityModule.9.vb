@@ -394,17 +394,15 @@ Partial Module UtilityModule
 
                 SrRead = New StreamReader(targetFile.FileName)
                 Line = SrRead.ReadLine
-                ' In VB an empty line compares equal to Nothing. So this search stops at the first
-                ' empty line or at end of file, and either way the file is treated as having no
-                ' CRC.
-                Do Until Line = Nothing
+                ' At end of file the file is treated as having no CRC.
+                Do Until Line Is Nothing
                     If Line.Contains("//CRC32") Then
                         Exit Do
                     End If
                     Line = SrRead.ReadLine
                 Loop
 
-                If Line <> Nothing Then 'CRC exists
+                If Line IsNot Nothing Then 'CRC exists
 
                     Crc = Line.Substring(12)
                     Line = SrRead.ReadLine
@@ -428,7 +426,7 @@ Partial Module UtilityModule
                     SrRead.DiscardBufferedData()
                     SrRead.BaseStream.Position = 0
                     Line = SrRead.ReadLine
-                    Do Until Not Line.Contains("//")
+                    Do Until Not Line.Contains("//") AndAlso Line <> ""
                         Line = SrRead.ReadLine
                     Loop
                     ' Data runs until an empty line or end of file. Addresses of 0xC00 or above
