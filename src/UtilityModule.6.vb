@@ -338,14 +338,13 @@ Partial Module UtilityModule
         End Select
     End Sub
     ''' <summary>
-    ''' Resets VRMode to VR12.0 and resets LANLETRAMode to SVI1 unless it is already SVI3. Both writes go
-    ''' to the device at GlobalVariables.SelectedDeviceIndex.
+    ''' Resets VRMode to VR12.0 and resets LANLETRAMode to SVI1 unless it is already SVI3.
     ''' </summary>
     Public Sub UpdateVRMode(ByVal DeviceIndex As Integer)
         Dim NewMode As String = "VR12.0"
         Dim NewLANLETRA As String = "SVI1"
-        GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).VRMode = NewMode
+        GlobalVariables.Device(DeviceIndex).VRMode = NewMode
         ' An LANLETRAMode of SVI3 is kept. Any other value, including an empty one, becomes SVI1.
-        If GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LANLETRAMode <> "SVI3" Then GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).LANLETRAMode = NewLANLETRA
+        If GlobalVariables.Device(DeviceIndex).LANLETRAMode <> "SVI3" Then GlobalVariables.Device(DeviceIndex).LANLETRAMode = NewLANLETRA
     End Sub
 End Module
