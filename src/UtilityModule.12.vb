@@ -193,7 +193,7 @@ Partial Module UtilityModule
         Dim WarningMessage As String
         WarningMessage = ""
 
-        If GetWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.AUTO_LOW_POWER_EN) = 1 Then
+        If GetWordRegisterValue(deviceIndex, BrotherRegisterList.Brother.AUTO_LOW_POWER_EN) = 1 Then
             WarningMessage = "auto_low_power_en 0x0040[10:10] will be set to 0."
         End If
 
@@ -204,7 +204,7 @@ Partial Module UtilityModule
             WarningMessage = WarningMessage & vbCrLf & vbCrLf & "Please click Ok to proceed. Click Cancel will end the saving process."
             Dim Warningresult As Microsoft.VisualBasic.MsgBoxResult = MsgBox(WarningMessage, style)
             If Warningresult = MsgBoxResult.Ok Then
-                UpdateWordRegisterValue(SelectedDeviceIndex, BrotherRegisterList.Brother.AUTO_LOW_POWER_EN, 0)
+                UpdateWordRegisterValue(deviceIndex, BrotherRegisterList.Brother.AUTO_LOW_POWER_EN, 0)
             Else
                 Exit Sub
             End If
@@ -219,7 +219,7 @@ Partial Module UtilityModule
 
         Dim textOut As New StreamWriter(targetFile.FileName)
         Try
-        GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).ConfigFile = targetFile.FileName
+        GlobalVariables.Device(deviceIndex).ConfigFile = targetFile.FileName
 
         Dim inputdialog As New BrotherRegMapPassword("User Password  0x")
         Dim OTPPassword As String
