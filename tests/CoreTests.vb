@@ -118,4 +118,35 @@ Public Class CoreTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PMBusDecodeReadsANegativeTemperatureExponentAndTheOutputRolloverByte()
+        NewDevice("XDPE162C5")
+        ' MFR temperature words F832h in LINEAR11: 50 x 2^-1 = 25 C.
+        Assert.Equal("25 C", UtilityModule.PMBusDecode(&HC8, {&H32, &HF8}))
+        Assert.Equal("25 C", UtilityModule.PMBusDecode(&HCC, {&H32, &HF8}))
+        ' Output energy: the rollover byte goes from 1 to 2 over 100 samples.
+        UtilityModule.PMBusDecode(&H87, {6, 0, 0, 1, 100, 0, 0})
+        Dim watts = Single.Parse(UtilityModule.PMBusDecode(&H87, {6, 0, 0, 2, 200, 0, 0}).Replace(" W", ""))
+        Assert.InRange(watts, MaxDirectFormatValue / 100 * 0.99F, MaxDirectFormatValue / 100 * 1.01F)
+    End Sub
+
+    ''' <summary>
+    ''' A text config file whose header comments hold a blank line before the CRC32 line is
+    ''' checked and loaded, by each loader that searches for that line.
+    ''' </summary>
+    <Fact>
+    Public Sub ConfigFileWithABlankLineBeforeItsCrc32IsLoaded()
+        Dim body() As String = {"//Device Family : Test", "0010 5A FF", "0BFF 00 FF"}
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "CoreTests-blank.txt")
+        IO.File.WriteAllLines(file, {"// Add comments here.", "", "//CRC32 : 0x" & Hex(UtilityModule.CalculateCRC32(body, body.Length)).PadLeft(8, "0"c)}.Concat(body))
+        Dim loaders As New Dictionary(Of String, Func(Of Integer, FileDialog, String())) From {
+            {"XDPE162C5", AddressOf UtilityModule.LoadRangeleyRegisterMap},
+            {"XDPE132G5A", AddressOf UtilityModule.LoadSugarloafR0RegisterMap},
+            {"XDPE132G5B", AddressOf UtilityModule.LoadSugarloafR1RegisterMap}}
+        For Each entry In loaders
+            NewDevice(entry.Key)
+            Assert.Equal("5A", entry.Value(0, New OpenFileDialog With {.FileName = file})(&H10))
+        Next
+    End Sub
+
 End Class
