@@ -276,4 +276,24 @@ Public Class ToolsTests
         Return found
     End Function
 
+    <Fact>
+    Public Sub VoutDecodesEachLoopWithItsOwnVoutMode()
+        ' IR35221: VOUT_COMMAND 0200h is 1 V at loop 2's exponent -9 (VOUT_MODE 17h), 2 V at loop 1's -8.
+        Dim main As MainForm = StartBoard(WriteAdapterFile("[chip]", "i2c = 0x12", "pmbus = 0x52, 0x53", "product_id = 'j'", "silicon = 0", "command_register = 0x84",
+                                                           "page0 0x20 = 0x18", "page0 0x21 = 0x0100", "page1 0x20 = 0x17", "page1 0x21 = 0x0200"), 2)
+        Login(main)
+        Dim evsanor As Integer = Device.FindIndex(Function(d) d.Family = "Evsanor")
+        main.tsbVout.PerformClick()
+        Dim f As VoutForm = Application.OpenForms.OfType(Of VoutForm)().Single()
+        Try
+            Pump(Function() f.tssMessage.Text = "Ready")
+            Dim row As DeviceVoutUC = f.SplitContainer1.Panel1.Controls.OfType(Of DeviceVoutUC)().ElementAt(evsanor)
+            Assert.Equal(1D, row.LoopVout(0).nudVout.Value)
+            Assert.Equal(1D, row.LoopVout(1).nudVout.Value)
+        Finally
+            f.Close()
+            main.Close()
+        End Try
+    End Sub
+
 End Class
