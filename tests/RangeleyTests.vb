@@ -647,4 +647,24 @@ Public Class RangeleyTests
         Assert.All(rows, Sub(r) Assert.Equal(r.SubItems(3).Text, r.SubItems(5).Text))
     End Sub
 
+    <Fact>
+    Public Sub ConfigSaveThatCannotBeWrittenTellsTheUser()
+        Connect()
+        Dim told As Boolean = False
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.GetType().Name = "MessageBoxForm" Then told = True : f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            ' A one-digit password has no low byte for USER_PASSWORD.
+            SaveConfig(Path.GetTempFileName(), "1")
+            Assert.True(told)
+        Finally
+            closer.Dispose()
+        End Try
+    End Sub
+
 End Class
