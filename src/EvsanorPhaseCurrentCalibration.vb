@@ -16,6 +16,8 @@ Public Class EvsanorPhaseCurrentCalibration
     ' Stores whether or not manual controls were loaded in (to avoid duplicate controls)
     ' </summary>
     Private manualControlsAlreadyLoaded As Boolean = False
+    Private telemetryWasEnabled As Boolean = False
+    Private boardStatusWasEnabled As Boolean = False
 
     ''' <summary>
     ''' Opened per calibration run and closed by CleanupVRTT or on connection failure.
@@ -95,6 +97,8 @@ Public Class EvsanorPhaseCurrentCalibration
             ' the calibration reads and writes.
             If MainForm.tsmEnableTelemetryUpdate.Checked Then
                 Log("Disabling automatic updates so they do not interfere with testing.")
+                telemetryWasEnabled = True
+                boardStatusWasEnabled = UsbCommandModule.CheckBoardStatus
                 MainForm.tsmEnableTelemetryUpdate.Checked = False
                 UsbCommandModule.CheckBoardStatus = False
                 Log("")
@@ -870,6 +874,13 @@ Public Class EvsanorPhaseCurrentCalibration
         End If
 
         Me.Cursor = Cursors.Arrow
+
+        If telemetryWasEnabled Then
+            MainForm.tsmEnableTelemetryUpdate.Checked = True
+            UsbCommandModule.CheckBoardStatus = boardStatusWasEnabled
+            telemetryWasEnabled = False
+        End If
+
         oWrite.Close()
 
     End Sub

@@ -5,6 +5,8 @@ Public Class EvsanorR1PhaseCurrentCalibration
     Dim deviceIndex As Integer
     Dim lstListOfPhaseGainNuds As New List(Of NumericUpDown)
     Dim manualControlsAlreadyLoaded As Boolean = False
+    Dim telemetryWasEnabled As Boolean = False
+    Dim boardStatusWasEnabled As Boolean = False
     ''' <summary>
     ''' It is opened at the start of each calibration run and must be closed on every path that
     ''' leaves the run.
@@ -89,6 +91,8 @@ Public Class EvsanorR1PhaseCurrentCalibration
         ' with the test's bus accesses.
         If MainForm.tsmEnableTelemetryUpdate.Checked Then
             Log("Disabling automatic updates so they do not interfere with testing.")
+            telemetryWasEnabled = True
+            boardStatusWasEnabled = CheckBoardStatus
             MainForm.tsmEnableTelemetryUpdate.Checked = False
             CheckBoardStatus = False
             Log("")
@@ -789,6 +793,11 @@ Public Class EvsanorR1PhaseCurrentCalibration
             Log(message)
         End If
         Cursor = Cursors.Arrow
+        If telemetryWasEnabled Then
+            MainForm.tsmEnableTelemetryUpdate.Checked = True
+            CheckBoardStatus = boardStatusWasEnabled
+            telemetryWasEnabled = False
+        End If
         oWrite.Close()
     End Sub
     ''' <summary>

@@ -7,6 +7,8 @@ Public Class SaddlebackPhaseCurrentCalibration
     Private deviceIndex As Integer
     Private lstListOfPhaseGainNuds As New List(Of NumericUpDown)
     Private manualControlsAlreadyLoaded As Boolean = False
+    Private telemetryWasEnabled As Boolean = False
+    Private boardStatusWasEnabled As Boolean = False
     Private oWrite As StreamWriter
     Dim TargetLoopNumber As Integer = 0
     Dim OtherLoopNumber As Integer = 1
@@ -68,6 +70,8 @@ Public Class SaddlebackPhaseCurrentCalibration
         If MainForm.tsmEnableTelemetryUpdate.Checked Then
             'Shut off telemetry
             Log("Disabling automatic updates so they do not interfere with testing.")
+            telemetryWasEnabled = True
+            boardStatusWasEnabled = CheckBoardStatus
             MainForm.tsmEnableTelemetryUpdate.Checked = False
             CheckBoardStatus = False
             Log("")
@@ -903,6 +907,13 @@ Public Class SaddlebackPhaseCurrentCalibration
         End If
 
         Me.Cursor = Cursors.Arrow
+
+        If telemetryWasEnabled Then
+            MainForm.tsmEnableTelemetryUpdate.Checked = True
+            CheckBoardStatus = boardStatusWasEnabled
+            telemetryWasEnabled = False
+        End If
+
         oWrite.Close()
 
     End Sub
