@@ -273,7 +273,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                 Log("Error writing to Phase Gating")
                 Log("Error code: " & WriteSuccess)
                 tssMessage.ForeColor = Color.Red
-                oWrite.Close()
+                CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                 Exit Sub
             End If
 
@@ -292,7 +292,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                     tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & WriteSuccess
                     Log("Error writing to L1 select_phase")
                     tssMessage.ForeColor = Color.Red
-                    oWrite.Close()
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -302,7 +302,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                     Log("Error writing to L1 px_select")
                     tssMessage.Text = "Write failure when writing to px_select. Error code: " & WriteSuccess
                     tssMessage.ForeColor = Color.Red
-                    oWrite.Close()
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -356,7 +356,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                                 tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & WriteSuccess
                                 Log("Error writing to L1 select_phase")
                                 tssMessage.ForeColor = Color.Red
-                                oWrite.Close()
+                                CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                                 Exit Sub
                             End If
                             PhaseIoutMeasured(i) = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.PX_FILT_I)
@@ -478,7 +478,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                     tssMessage.Text = "Write failure when writing to l0_select_phase. Error code: " & WriteSuccess
                     Log("Error writing to L1 select_phase")
                     tssMessage.ForeColor = Color.Red
-                    oWrite.Close()
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
                 Dim Iout8APxFiltI As Integer = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.PX_FILT_I)

@@ -319,6 +319,7 @@ Public Class SaddlebackPhaseCurrentCalibration
                 Log("Error writing to Phase Gating")
                 Log("Error code: " & iSuccess)
                 tssMessage.ForeColor = System.Drawing.Color.Red
+                CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                 Exit Sub
             End If
 
@@ -342,6 +343,7 @@ Public Class SaddlebackPhaseCurrentCalibration
                     tssMessage.Text = "Write failure when writing to " & "l0_select_phase." & " Error code: " & iSuccess
                     Log("Error writing to L1 select_phase")
                     tssMessage.ForeColor = System.Drawing.Color.Red
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -351,6 +353,7 @@ Public Class SaddlebackPhaseCurrentCalibration
                     Log("Error writing to L1 px_select")
                     tssMessage.Text = "Write failure when writing to " & "px_select." & " Error code: " & iSuccess
                     tssMessage.ForeColor = System.Drawing.Color.Red
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
 
@@ -407,6 +410,7 @@ Public Class SaddlebackPhaseCurrentCalibration
                                 tssMessage.Text = "Write failure when writing to " & "l0_select_phase." & " Error code: " & iSuccess
                                 Log("Error writing to L1 select_phase")
                                 tssMessage.ForeColor = System.Drawing.Color.Red
+                                CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                                 Exit Sub
                             End If
                             ' The raw count is fitted directly against the requested amps, so a
@@ -557,6 +561,7 @@ Public Class SaddlebackPhaseCurrentCalibration
                     tssMessage.Text = "Write failure when writing to " & "l0_select_phase." & " Error code: " & iSuccess
                     Log("Error writing to L1 select_phase")
                     tssMessage.ForeColor = System.Drawing.Color.Red
+                    CleanupVRTT("Register communication failure. Aborting Phase Current Calibration.")
                     Exit Sub
                 End If
                 Dim Iavg As Integer = GetWordRegisterValue(deviceIndex, PX_FILT_I)
