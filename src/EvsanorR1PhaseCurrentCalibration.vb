@@ -520,7 +520,7 @@ Public Class EvsanorR1PhaseCurrentCalibration
                     Dim CurrentRegister_BinVal As String = Int2Bin(CurrentRegValue, 6)
                     Dim CurrentRegister_Int As Integer = Bin2Int(CurrentRegister_BinVal, True)
                     Dim CurrentOffsetValue As Single = CurrentRegister_Int * 0.25
-                    Dim ValueToWriteToRegisterInt As Integer = CInt(CurrentOffsetValue + IoutDifference) 'resolution. This value needs to be multiplied by 0.25*
+                    Dim ValueToWriteToRegisterInt As Single = CurrentOffsetValue + IoutDifference 'resolution. This value needs to be multiplied by 0.25*
 
                     If ValueToWriteToRegisterInt > 7.75 Then
                         CleanupVRTT("Current Offset is higher than the maximum offset value: " & ValueToWriteToRegisterInt)

@@ -608,7 +608,7 @@ Public Class SaddlebackPhaseCurrentCalibration
 
 
                     ' Calculate new offset, then make sure it does not exceed range
-                    Dim iCurrentOffset_Amps_New As Integer = CInt(iCurrentOffset_Amps + Iavg_Delta)
+                    Dim iCurrentOffset_Amps_New As Single = iCurrentOffset_Amps + Iavg_Delta
                     ' 7.75 and -8 are the limits of a 6-bit signed count times 0.25 A: 31 × 0.25
                     ' and -32 × 0.25.
                     If iCurrentOffset_Amps_New > 7.75 Then
