@@ -901,6 +901,8 @@ Public Class EvsanorR1PhaseCurrentCalibration
                 AddHandler buttonRead.Click, AddressOf ReadButton_Click
             Next
 
+            btnCalibratePhaseCurrent.Visible = False
+            txtCalibratePhaseCurrentsOutput.Visible = False
             manualControlsAlreadyLoaded = True
         Else
             For Each ctrl As Control In Me.Controls

@@ -1018,6 +1018,8 @@ Public Class SaddlebackPhaseCurrentCalibration
                 Me.Controls.Add(btnReadButton)
                 AddHandler btnReadButton.Click, AddressOf ReadButton_Click
             Next
+            btnCalibratePhaseCurrent.Visible = False
+            txtCalibratePhaseCurrentsOutput.Visible = False
             manualControlsAlreadyLoaded = True
 
         Else
