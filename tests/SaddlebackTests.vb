@@ -504,4 +504,29 @@ Public Class SaddlebackTests
         Assert.Equal(3, Word(chip, SaddlebackR1.L0_DE_OFF_TIME_ADJ))
     End Sub
 
+    <Fact>
+    Public Sub PhaseCurrentCalibrationTurnsTelemetryBackOnAfterTheRun()
+        Dim chip = Connect("IR35223", &H14)
+        Poke(chip, Saddleback.L0_ICC_MAX, 40)
+        Dim polling As Boolean = CheckBoardStatus
+        Dim telemetry = Global.BelbeTia.My.MyProject.Forms.MainForm.tsmEnableTelemetryUpdate
+        telemetry.Checked = True
+        CheckBoardStatus = True
+        Open(Of SaddlebackPhaseCurrentCalibration)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "Phase Current Calibration",
+            Sub(f)
+                Dim yes = Answer("Yes"), ok = Answer("OK")
+                f.btnCalibratePhaseCurrent.PerformClick()
+                yes.Stop() : ok.Stop()
+                Assert.Contains("Disabling automatic updates", f.txtCalibratePhaseCurrentsOutput.Text)
+                Assert.Contains("completed successfully", f.txtCalibratePhaseCurrentsOutput.Text)
+                Assert.True(telemetry.Checked)
+                Assert.True(CheckBoardStatus)
+                ' The first switch to manual mode hides the automatic mode's button and output.
+                f.mnuManualCalibrationMode.PerformClick()
+                Assert.False(f.btnCalibratePhaseCurrent.Visible)
+                Assert.False(f.txtCalibratePhaseCurrentsOutput.Visible)
+            End Sub)
+        CheckBoardStatus = polling
+    End Sub
+
 End Class
