@@ -35,8 +35,8 @@ Public Class RangeleyConfigFileListUC
             _configFile = ofd.FileName
             Try
 
-                ' Reading stops at the first empty line. A malformed line ends the load, and
-                ' values stored before it stay in the table.
+                ' Reading stops at the first empty line. A malformed line ends the load with a
+                ' message and clears the file choice; values stored before it stay in the table.
                 sr = New System.IO.StreamReader(ofd.FileName)
                 s = sr.ReadLine
 
@@ -62,7 +62,11 @@ Public Class RangeleyConfigFileListUC
 
                 End While
             Catch ex As Exception
-
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                ofd.Dispose()
+                Return
             Finally
                 If sr IsNot Nothing Then
                     sr.Close()

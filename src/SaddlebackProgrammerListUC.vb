@@ -30,8 +30,8 @@ Public Class SaddlebackProgrammerListUC
             Me.lblConfigFile.Text = configFileOFD.FileName.Substring(configFileOFD.FileName.LastIndexOf("\") + 1)
             _configFile = configFileOFD.FileName
 
-            ' Any parse or index error ends reading silently; rows already stored in the table
-            ' stay there.
+            ' Any parse or index error ends reading with a message and clears the file choice;
+            ' rows already stored in the table stay there.
             Try
                 inFile = New StreamReader(configFileOFD.FileName)
                 inLine = inFile.ReadLine ' Read config file line by line
@@ -54,6 +54,11 @@ Public Class SaddlebackProgrammerListUC
                     inLine = inFile.ReadLine
                 Loop
             Catch ex As Exception
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                Me.lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                configFileOFD.Dispose()
+                Return
             Finally
                 If inFile IsNot Nothing Then inFile.Close()
             End Try

@@ -33,7 +33,8 @@ Public Class SaddlebackR1ConfigFileListUC
                 ' reading also stops at the first blank line.
                 Do Until dataLine = ""
                     ' A line shorter than two characters, or one with no space, throws here; the
-                    ' catch ends loading there and keeps the entries already stored.
+                    ' catch ends loading there with a message, clears the file choice and keeps the
+                    ' entries already stored.
                     If dataLine.Substring(0, 2) <> "//" Then
                         location = CInt("&H" & (dataLine.Substring(0, dataLine.IndexOf(" "))))
                         ' Addresses of 0xC00 (3072) and above are skipped.
@@ -45,6 +46,11 @@ Public Class SaddlebackR1ConfigFileListUC
                     dataLine = configFile.ReadLine
                 Loop
             Catch ex As Exception
+                MsgBox("The selected file is not a valid config file." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
+                lblConfigFile.Text = "Click to select a config file"
+                _configFile = Nothing
+                oFile.Dispose()
+                Return
             Finally
                 If configFile IsNot Nothing Then configFile.Close()
             End Try
