@@ -231,9 +231,9 @@ Public Class EvsanorR1SystemSettings
             End If
 
 
-            ' This assignment replaces the summed pmbWriteRegister results, so only this call
+            ' This result is added to the summed pmbWriteRegister results, so any failed write
             ' decides the status message below.
-            isSuccess = i2cWriteEvsanorDevice()
+            isSuccess += i2cWriteEvsanorDevice()
 
 
             ' 0 means success and -1 means the USB adapter did not respond. Any other value points

@@ -299,10 +299,10 @@ Public Class SugarloafR0SystemSettings
             Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value + useAddressOffset
             Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value + useAddressOffset
 
-            ' This assignment replaces the summed pmbWriteRegister results, so only this write's
-            ' result picks the message. 0 means ready, -1 means a USB problem, and any other value
-            ' means a device or i2c problem.
-            status = i2cWriteSugarloafR0Device()
+            ' This result is added to the summed pmbWriteRegister results, so any failed write
+            ' picks the message. 0 means ready, -1 means a USB problem, and any other value means
+            ' a device or i2c problem.
+            status += i2cWriteSugarloafR0Device()
             If status = 0 Then
                 MainForm.tssMessage.Text = "Ready"
                 MainForm.tssMessage.ForeColor = Color.Black
