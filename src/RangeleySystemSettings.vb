@@ -153,8 +153,8 @@ Public Class RangeleySystemSettings
                     ' example, 200 gives (200-128)*2 = 144 steps and (248-144)*0.00625 = 0.650 V.
                     tempvoltage *= 2
 
-                    ' Raw codes 248 to 255 show "Off".
-                    If nudLoop1Vboot.Value > 247 Then
+                    ' Raw codes 252 to 255 show "Off".
+                    If tempvoltage > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format(((248 - tempvoltage) * 0.00625), "0.000") & " V"
@@ -421,7 +421,7 @@ Public Class RangeleySystemSettings
                     tempvoltage -= 128
                     tempvoltage *= 2
 
-                    If nudLoop1Vboot.Value > 247 Then
+                    If tempvoltage > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format(((248 - tempvoltage) * 0.00625), "0.000") & " V"

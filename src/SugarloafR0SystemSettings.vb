@@ -135,8 +135,8 @@ Public Class SugarloafR0SystemSettings
                     ' 0.650 V. Raw 128 gives 1.550 V.
                     calVboot -= 128
                     calVboot *= 2
-                    ' Loop 1 tests the raw value here, so raw 248 to 255 show "Off".
-                    If nudLoop1Vboot.Value > 247 Then
+                    ' Loop 1 tests the doubled value here, so only raw 252 to 255 show "Off".
+                    If calVboot > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format((248 - calVboot) * 0.00625, "0.000") & " V"
@@ -360,7 +360,7 @@ Public Class SugarloafR0SystemSettings
                 Else
                     calVboot -= 128
                     calVboot *= 2
-                    If nudLoop1Vboot.Value > 247 Then
+                    If calVboot > 247 Then
                         lblLoop1Vboot.Text = "Off"
                     Else
                         lblLoop1Vboot.Text = Format((248 - calVboot) * 0.00625, "0.000") & " V"
