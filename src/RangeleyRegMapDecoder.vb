@@ -36,8 +36,8 @@ Public Class RangeleyRegMapDecoder
         'calculate register quantity
         regQty = reg.Length / 8
 
-        ' Any exception, including running past row 700 of lvwDecodeItem, ends the fill silently.
-        ' Rows filled so far are still shown.
+        ' Any exception, including running past row 700 of lvwDecodeItem, ends the fill with a
+        ' message. Rows filled so far are still shown.
         Try
             Do While (n < regQty)
 
@@ -73,7 +73,7 @@ Public Class RangeleyRegMapDecoder
             Loop
 
         Catch ex As Exception
-
+            MessageBox.Show("The register list is incomplete: " & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         'Clean up data

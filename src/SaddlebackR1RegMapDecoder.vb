@@ -21,8 +21,8 @@ Public Class SaddlebackR1RegMapDecoder
         ' Assumes eight columns per row, so 501 rows of 8 give 4008 elements and 501 registers.
         numberOfRegisters = reg.Length / 8
 
-        ' An exception, such as passing 1001 rows, stops the scan, but rows filled so far are
-        ' still shown.
+        ' An exception, such as passing 1001 rows, stops the scan with a message, but rows filled
+        ' so far are still shown.
         Try
             While k < numberOfRegisters
 
@@ -52,7 +52,7 @@ Public Class SaddlebackR1RegMapDecoder
                 k = k + 1
             End While
         Catch ex As Exception
-
+            MessageBox.Show("The register list is incomplete: " & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         ' i ends one past the last filled row; with none, -1 skips the loop.

@@ -57,6 +57,7 @@ Public Class SaddlebackRegMapDecoder
                 j += 1
             End While
         Catch ex As Exception
+            MessageBox.Show("The register list is incomplete: " & ex.Message, "Register Decode", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         ' Turns the count into the last filled index; with no rows it becomes -1 and the fill loop
