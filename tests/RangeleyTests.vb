@@ -667,4 +667,21 @@ Public Class RangeleyTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SystemSettingsShowsTheVoltageOfALanletraLoop1BootCodeUnder252()
+        Connect()
+        PokeField(R.DEVICE_PERSONALITY, 1)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        UpdateDeviceMode(0)
+        Dim shown As String = Nothing
+        OpenDesignTool(Of RangeleySystemSettings)(DeviceControl(), "System Settings",
+            Sub(f)
+                ' Code 250 is (250 - 128) * 2 = 244 steps, (248 - 244) * 6.25 mV above 0 V.
+                f.nudLoop1Vboot.Value = 250
+                shown = f.lblLoop1Vboot.Text
+                f.Close()
+            End Sub)
+        Assert.Equal("0.025 V", shown)
+    End Sub
+
 End Class
