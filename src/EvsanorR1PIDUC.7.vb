@@ -246,8 +246,10 @@ Partial Public Class EvsanorR1PIDUC
 
             If DrfValid Then
                 ' GraphicsPath.AddLine joins each new segment to the last point of the figure, so
-                ' a dropped stretch is bridged by a straight line rather than left as a gap.
+                ' a dropped stretch starts a new figure and is left as a gap.
                 g1_path.AddLine(xstrt, ystrt, xend, yend)
+            Else
+                g1_path.StartFigure()
             End If
         Next
 
@@ -329,6 +331,7 @@ Partial Public Class EvsanorR1PIDUC
             If DrfValid Then
                 g1_path.AddLine(xstrt, ystrt, xend, yend)
             Else
+                g1_path.StartFigure()
             End If
         Next
 

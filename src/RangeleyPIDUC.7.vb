@@ -346,9 +346,8 @@ Partial Public Class RangeleyPIDUC
         PixCountA = (((PWM_pk2pk * 1.0E-03) - ZoutGain(0)) * yLinearScale) + YTop
         PixCountB = (((PWM_pk2pk * 1.0E-03) - ZoutGain(1)) * yLinearScale) + YTop
 
-        ' All segments go into one open figure, so GraphicsPath joins each added line to the
-        ' previous one. A dropped stretch therefore shows as a straight link between the nearest
-        ' kept points, not as a gap.
+        ' GraphicsPath joins each added line to the previous one, so a dropped stretch starts a
+        ' new figure and shows as a gap.
         Dim gainCoords As New Drawing2D.GraphicsPath
         Dim static_gainCoords As Boolean
         ' A segment is kept only if both ends lie strictly inside the plot area. Values at exactly
@@ -370,7 +369,7 @@ Partial Public Class RangeleyPIDUC
             static_gainCoords = (PixCountA > YTop And PixCountB > YTop) And _
                 (PixCountA < ((picZoutPlot.Height - YBottom)) And PixCountB < ((picZoutPlot.Height - YBottom)))
 
-            If static_gainCoords Then gainCoords.AddLine(PixCountX, PixCountA, PixCountY, PixCountB) 'Ygain
+            If static_gainCoords Then gainCoords.AddLine(PixCountX, PixCountA, PixCountY, PixCountB) Else gainCoords.StartFigure() 'Ygain
         Next i
 
         Dim pGainPen As Pen
@@ -471,7 +470,7 @@ Partial Public Class RangeleyPIDUC
             static_gainCoords = (PixCountA > YTop And PixCountB > YTop) And _
                 (PixCountA < ((picZoutPlot.Height - YBottom)) And PixCountB < ((picZoutPlot.Height - YBottom)))
 
-            If static_gainCoords Then gainCoords.AddLine(PixCountX, PixCountA, PixCountY, PixCountB) 'Ygain
+            If static_gainCoords Then gainCoords.AddLine(PixCountX, PixCountA, PixCountY, PixCountB) Else gainCoords.StartFigure() 'Ygain
         Next i
 
         Dim gPen As Pen

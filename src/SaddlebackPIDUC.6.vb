@@ -275,7 +275,7 @@ Partial Public Class SaddlebackPIDUC
 
         If zoomToPlot Then
             ' GraphicsPath joins each added line to the end of the previous one. When segments are
-            ' skipped, a straight bridge is drawn across the gap.
+            ' skipped, the loop below starts a new figure, so the gap stays open.
             myBraidPath.AddLine(x1st, y1st, x2nd, y2nd)
         End If
 
@@ -290,6 +290,8 @@ Partial Public Class SaddlebackPIDUC
             zoomToPlot = y1st > marginTop And y2nd > marginTop And y1st < (picZoutPlot.Height - marginBottom) And y2nd < (picZoutPlot.Height - marginBottom)
             If zoomToPlot Then
                 myBraidPath.AddLine(x1st, y1st, x2nd, y2nd)
+            Else
+                myBraidPath.StartFigure()
             End If
         Next J
 
@@ -379,6 +381,8 @@ Partial Public Class SaddlebackPIDUC
             zoomToPlot = y1st > marginTop And y2nd > marginTop And y1st < (picZoutPlot.Height - marginBottom) And y2nd < (picZoutPlot.Height - marginBottom)
             If zoomToPlot Then
                 myBraidPath.AddLine(x1st, y1st, x2nd, y2nd)
+            Else
+                myBraidPath.StartFigure()
             End If
         Next J
 
