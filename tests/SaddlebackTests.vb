@@ -437,6 +437,8 @@ Public Class SaddlebackTests
         ' Loop 1's first phase reads 7/8 of its current (gain code -16) plus 1 A (offset code 4).
         Poke(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_1, 48)
         Poke(chip, SaddlebackR1.PH1_CURRENT_OFFSET, 4)
+        Dim telemetry = Global.BelbeTia.My.MyProject.Forms.MainForm.tsmEnableTelemetryUpdate
+        telemetry.Checked = True
         Dim polling As Boolean = CheckBoardStatus
         Open(Of SaddlebackR1PhaseCurrentCalibration)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Phase Current Calibration",
             Sub(f)
@@ -448,6 +450,8 @@ Public Class SaddlebackTests
         CheckBoardStatus = polling
         Assert.Equal(0, Word(chip, SaddlebackR1.ISNS_USER_GAIN_PHASE_1))
         Assert.Equal(0, Word(chip, SaddlebackR1.PH1_CURRENT_OFFSET))
+        ' The run turned telemetry updates off and turns them back on when it ends.
+        Assert.True(telemetry.Checked)
     End Sub
 
     <Fact>
@@ -467,25 +471,6 @@ Public Class SaddlebackTests
         Finally
             Board.UserLevel = level
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub R1PhaseCurrentCalibrationTurnsTelemetryBackOnWhenItEnds()
-        Dim chip = Connect("IR35219", &H15)
-        Poke(chip, SaddlebackR1.L0_ICC_MAX, 40)
-        Dim main = Global.BelbeTia.My.MyProject.Forms.MainForm
-        main.tsmEnableTelemetryUpdate.Checked = True
-        Dim polling As Boolean = CheckBoardStatus
-        Open(Of SaddlebackR1PhaseCurrentCalibration)(Shown(New SaddlebackR1DeviceUC), "tabDesignTools", "Phase Current Calibration",
-            Sub(f)
-                Dim yes = Answer("Yes"), ok = Answer("OK")
-                f.btnCalibratePhaseCurrent.PerformClick()
-                yes.Stop() : ok.Stop()
-                Assert.Contains("Disabling automatic updates", f.txtCalibratePhaseCurrentsOutput.Text)
-                Assert.Contains("completed successfully", f.txtCalibratePhaseCurrentsOutput.Text)
-            End Sub)
-        CheckBoardStatus = polling
-        Assert.True(main.tsmEnableTelemetryUpdate.Checked)
     End Sub
 
     <Fact>
