@@ -13,7 +13,7 @@ Partial Public Class SaddlebackR1PIDUC
         End Set
     End Property
 
-    ' The family's per-phase tables (UtilityModule.4.vb) for this loop.
+    ' The family's per-phase tables (UtilityModule.PidScaling.vb) for this loop.
     Private Function ModifyKp(ByVal value As Integer, ByVal phases As Integer) As Integer
         Return UtilityModule.ModifyKp("SaddlebackR1", value, _loopNumber)
     End Function

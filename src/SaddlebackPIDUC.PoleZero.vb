@@ -3,7 +3,7 @@ Imports System.Math
 Partial Public Class SaddlebackPIDUC
     Inherits System.Windows.Forms.UserControl
 
-    ' The family's per-phase tables (UtilityModule.4.vb) for this loop.
+    ' The family's per-phase tables (UtilityModule.PidScaling.vb) for this loop.
     Private Function ModifyKp(ByVal value As Integer, ByVal phases As Integer) As Integer
         Return UtilityModule.ModifyKp("Saddleback", value, _loopNumber)
     End Function
