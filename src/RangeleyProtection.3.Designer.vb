@@ -1,4 +1,0 @@
-Partial Class RangeleyProtection
-    Inherits System.Windows.Forms.Form
-
-End Class

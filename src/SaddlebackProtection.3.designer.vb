@@ -1,4 +1,0 @@
-Partial Class SaddlebackProtection
-    Inherits System.Windows.Forms.Form
-
-End Class
