@@ -625,7 +625,6 @@ Public Class EmulatedAdapter
         Dim length = frame(0) + frame(1) * 256
         Dim command = frame(2)
         If frame.Length = 3 AndAlso length <> 1 Then Exit Sub       ' the old adapters' set-flag frame
-        Dim f = frame
         ' the FPGA that drives the SVID and AVS buses sits on the SVID002 only
         If PartCode <> 2 AndAlso ((command >= &HF AndAlso command <= &H15) OrElse command = &H1B OrElse command = &H1C) Then Exit Sub
         Select Case command
@@ -641,63 +640,63 @@ Public Class EmulatedAdapter
             Case &H1F
                 Reply({CByte(If(EnableHigh, &H80, 0))})
             Case &H0
-                SpeedKHz = f(3)
+                SpeedKHz = frame(3)
             Case &H3
-                Reply({CByte(BusWrite(f(3) >> 1, Slice(f, 5, f(4))))})
+                Reply({CByte(BusWrite(frame(3) >> 1, Slice(frame, 5, frame(4))))})
             Case &H4
-                ReplyRead(f(3) >> 1, New Byte() {}, f(4), 0)
+                ReplyRead(frame(3) >> 1, New Byte() {}, frame(4), 0)
             Case &H5
-                Dim written = Slice(f, 6, f(5))
-                Dim nack = BusWrite(f(3) >> 1, written, True)
-                ReplyRead(f(3) >> 1, written, f(4), nack)
+                Dim written = Slice(frame, 6, frame(5))
+                Dim nack = BusWrite(frame(3) >> 1, written, True)
+                ReplyRead(frame(3) >> 1, written, frame(4), nack)
             Case &H6
-                Dim count = f(4) + f(5) * 256
-                Dim data = Slice(f, 6, count + 1)
-                Reply({CByte(BusWrite(f(3) >> 1, data))})
+                Dim count = frame(4) + frame(5) * 256
+                Dim data = Slice(frame, 6, count + 1)
+                Reply({CByte(BusWrite(frame(3) >> 1, data))})
             Case &H2
-                Dim nack = BusWrite(f(4) >> 1, {f(3)}, True)
-                ReplyRead(f(4) >> 1, {f(3)}, 256, nack)
+                Dim nack = BusWrite(frame(4) >> 1, {frame(3)}, True)
+                ReplyRead(frame(4) >> 1, {frame(3)}, 256, nack)
             Case &H9
-                MultiTransaction(f)
+                MultiTransaction(frame)
             Case &HB
-                Scan(f(3) <> 0)
+                Scan(frame(3) <> 0)
             Case &HC
-                PageRead(f)
+                PageRead(frame)
             Case &HD
-                PageWrite(f)
+                PageWrite(frame)
             Case &H7
-                BoardStatus(f)
+                BoardStatus(frame)
             Case &HE
-                DeviceStatus(f)
+                DeviceStatus(frame)
             Case &H8
-                PMBusDump(f)
+                PMBusDump(frame)
             Case &HF
-                Array.Copy(f, 4, FpgaFrames, f(13) * 9, 9)
+                Array.Copy(frame, 4, FpgaFrames, frame(13) * 9, 9)
                 avsLoaded = False
             Case &H10
                 ' 32 frames' replies a read, the next 32 with the next read
                 Reply(Slice(SvidReplies, svidRead, 64))
                 svidRead = (svidRead + 64) Mod SvidReplies.Length
             Case &H11
-                FpgaRegisters(f(4)) = f(5)
+                FpgaRegisters(frame(4)) = frame(5)
                 ' load = 1 sends the frames; in the SVI2 modes (register 15 bits 1-3) no SVID regulator answers;
                 ' 2 captures the SVI2 telemetry
-                If f(4) = 10 AndAlso f(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
-                If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
-                If f(4) = 10 AndAlso f(5) = 1 AndAlso Not avsLoaded Then RunSvi2Frames()
-                If f(4) = 10 AndAlso f(5) = 2 Then Svi2Telemetry()
+                If frame(4) = 10 AndAlso frame(5) = 1 AndAlso avsLoaded Then RunAvsFrames()
+                If frame(4) = 10 AndAlso frame(5) = 1 AndAlso Not avsLoaded AndAlso (FpgaRegisters(15) And &HE) = 0 Then RunSvidFrames()
+                If frame(4) = 10 AndAlso frame(5) = 1 AndAlso Not avsLoaded Then RunSvi2Frames()
+                If frame(4) = 10 AndAlso frame(5) = 2 Then Svi2Telemetry()
             Case &H12
-                Reply({FpgaRegisters(f(4))})
+                Reply({FpgaRegisters(frame(4))})
             Case &H13
-                Reply(Slice(FpgaFrames, (f(4) * 64 + f(5)) Mod (FpgaFrames.Length - 64), 64))
+                Reply(Slice(FpgaFrames, (frame(4) * 64 + frame(5)) Mod (FpgaFrames.Length - 64), 64))
             Case &H14
-                Reply(Slice(FpgaRegisters, f(3), 8))
+                Reply(Slice(FpgaRegisters, frame(3), 8))
             Case &H15
-                FpgaRegisters(&H15) = f(3)
+                FpgaRegisters(&H15) = frame(3)
             Case &H1B
-                Reply(Slice(AvsReplies, 0, 4 * f(4)))
+                Reply(Slice(AvsReplies, 0, 4 * frame(4)))
             Case &H1C
-                Array.Copy(f, 4, AvsFrames, f(12) * 8, 8)
+                Array.Copy(frame, 4, AvsFrames, frame(12) * 8, 8)
                 avsLoaded = True
         End Select
     End Sub
