@@ -462,18 +462,18 @@ Public Class EmulatedAdapter
         Dim command = data(0)
         If IsWriteProtected(chip, chip.PMBusPage, command) AndAlso data.Length > 1 Then Return 3
         Select Case command
-            Case &H0
+            Case cmdPAGE
                 If data.Length > 1 Then chip.PMBusPage = data(1)
-            Case &H3
+            Case cmdCLEAR_FAULTS
                 ' the status commands; a 256-register chip's mapped ones sit in its mask registers, which stay
                 ForEachLoop(chip, chip.PMBusPage, Sub(l)
-                                                      For code = &H78 To &H80
+                                                      For code = cmdSTATUS_BYTE To cmdSTATUS_MFR_SPECIFIC
                                                           If chip.Mapped(code) Then Continue For
                                                           chip.Poke(chip.Slot(l, code), 0)
                                                           chip.Poke(chip.Slot(l, code) + 1, 0)
                                                       Next
                                                   End Sub)
-            Case &H5
+            Case cmdPAGE_PLUS_WRITE
                 ' block: count, page, command, data
                 If data.Length >= 4 Then
                     Dim inner(data.Length - 4) As Byte
@@ -485,9 +485,9 @@ Public Class EmulatedAdapter
                     chip.LastWrite = data
                     If nack <> 0 Then Return nack + 2
                 End If
-            Case &H1B
+            Case cmdSMBALERT_MASK
                 If data.Length >= 3 Then ForEachLoop(chip, chip.PMBusPage, Sub(l) chip.Masks(l * 256 + data(1)) = data(2))
-            Case &HD0
+            Case cmdMFR_REG_ACCESS
                 If chip.Paged AndAlso data.Length >= 6 AndAlso data(1) = 4 AndAlso Not IsTelemetrySlot(chip, data(2) + data(3) * 256) Then
                     Dim index = data(2) + data(3) * 256
                     chip.Poke(index, data(4))
@@ -515,11 +515,11 @@ Public Class EmulatedAdapter
     End Sub
 
     Private Shared Function IsWriteProtected(chip As EmulatedChip, page As Integer, command As Byte) As Boolean
-        Dim wp = chip.Peek(chip.Slot(page And 1, &H10))
+        Dim wp = chip.Peek(chip.Slot(page And 1, cmdWRITE_PROTECT))
         Select Case wp
-            Case &H80 : Return command <> &H10
-            Case &H40 : Return Not {&H10, &H1, &H0}.Contains(command)
-            Case &H20 : Return Not {&H10, &H1, &H0, &H2, &H21}.Contains(command)
+            Case &H80 : Return command <> cmdWRITE_PROTECT
+            Case &H40 : Return Not {cmdWRITE_PROTECT, cmdOPERATION, cmdPAGE}.Contains(command)
+            Case &H20 : Return Not {cmdWRITE_PROTECT, cmdOPERATION, cmdPAGE, cmdON_OFF_CONFIG, cmdVOUT_COMMAND}.Contains(command)
         End Select
         Return False
     End Function
@@ -537,19 +537,19 @@ Public Class EmulatedAdapter
             If chip.Mapped(data(0)) Then chip.Written(index)
         Next
         Select Case data(0)
-            Case &H1, &H21, &H25, &H26
-                Dim operation = chip.Peek(chip.CommandIndex(loopIndex, &H1, 0, 1))
-                Dim source = &H21
-                If (operation And &H30) = &H10 Then source = &H26
-                If (operation And &H30) = &H20 Then source = &H25
+            Case cmdOPERATION, cmdVOUT_COMMAND, cmdVOUT_MARGIN_HIGH, cmdVOUT_MARGIN_LOW
+                Dim operation = chip.Peek(chip.CommandIndex(loopIndex, cmdOPERATION, 0, 1))
+                Dim source = cmdVOUT_COMMAND
+                If (operation And &H30) = &H10 Then source = cmdVOUT_MARGIN_LOW
+                If (operation And &H30) = &H20 Then source = cmdVOUT_MARGIN_HIGH
                 For i = 0 To 1
-                    chip.Poke(chip.CommandIndex(loopIndex, &H8B, i, 2), If((operation And &H80) = 0, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, source, i, 2))))
+                    chip.Poke(chip.CommandIndex(loopIndex, cmdREAD_VOUT, i, 2), If((operation And &H80) = 0, CByte(0), chip.Peek(chip.CommandIndex(loopIndex, source, i, 2))))
                 Next
         End Select
     End Sub
 
     Private Shared Function IsTelemetry(command As Integer) As Boolean
-        Return command >= &H88 AndAlso command <= &H97
+        Return command >= cmdREAD_VIN AndAlso command <= cmdREAD_PIN
     End Function
 
     ''' <summary>A byte of a read-only telemetry command in a paged chip's register memory.</summary>
@@ -568,9 +568,9 @@ Public Class EmulatedAdapter
         Dim command = written(0)
         Dim loopIndex = chip.PMBusPage And 1
         Select Case command
-            Case &H0
+            Case cmdPAGE
                 result(0) = CByte(chip.PMBusPage)
-            Case &H6
+            Case cmdPAGE_PLUS_READ
                 ' process call: count, page, command; answer: count, data
                 If written.Length >= 4 AndAlso count > 0 Then
                     Dim page = chip.PMBusPage
@@ -580,14 +580,14 @@ Public Class EmulatedAdapter
                     result(0) = CByte(count - 1)
                     Array.Copy(data, 0, result, 1, count - 1)
                 End If
-            Case &H1B
+            Case cmdSMBALERT_MASK
                 Dim status = written(written.Length - 1)
                 Dim mask As Byte = 0
                 chip.Masks.TryGetValue(loopIndex * 256 + status, mask)
                 ' a block: its count, then the mask
                 result(0) = 1
                 If count > 1 Then result(1) = mask
-            Case &HD0
+            Case cmdMFR_REG_ACCESS
                 If chip.Paged AndAlso written.Length >= 3 Then
                     Dim index = written(1) + written(2) * 256
                     For i = 0 To count - 1
@@ -1134,9 +1134,9 @@ Public Class EmulatedAdapter
                 If entry.Command = "SMBALERT_MASK" Then
                     Dim statuses As Byte() = If(family = 0, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E}, New Byte() {&H7A, &H7B, &H7C, &H7D, &H7E, &H80})
                     For Each status In statuses
-                        Dim mask = PMBusRead(chip, New Byte() {&H1B, 1, status}, 2)(1)
+                        Dim mask = PMBusRead(chip, New Byte() {cmdSMBALERT_MASK, 1, status}, 2)(1)
                         If newLayout Then
-                            dump.AddRange({status, mask, Pec(New Byte() {a8, &H1B, status, CByte(a8 Or 1), mask})})
+                            dump.AddRange({status, mask, Pec(New Byte() {a8, cmdSMBALERT_MASK, status, CByte(a8 Or 1), mask})})
                         Else
                             dump.AddRange({CByte(0), status, mask})
                         End If
