@@ -89,8 +89,8 @@ Public Module LoadTester
         If chip Is Nothing OrElse Not chip.Paged Then Exit Sub
         Dim mantissa As Integer = CInt(Math.Round(DrawnCurrent() * 8)) And &H7FF
         Dim word As Integer = (&H1D << 11) Or mantissa
-        chip.Poke(chip.Slot(loadLoop, &H8C), CByte(word And &HFF))
-        chip.Poke(chip.Slot(loadLoop, &H8C) + 1, CByte(word >> 8))
+        chip.Poke(chip.Slot(loadLoop, cmdREAD_IOUT), CByte(word And &HFF))
+        chip.Poke(chip.Slot(loadLoop, cmdREAD_IOUT) + 1, CByte(word >> 8))
         Dim list As Object
         Select Case GlobalVariables.Device(GlobalVariables.SelectedDeviceIndex).Family
             Case "Evsanor" : list = New Evsanor
