@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports System.Threading
 
 ''' <summary>
-''' The tools MainForm opens (issue 7), each reached from MainForm against the adapter stand-in
+''' The tools MainForm opens, each reached from MainForm against the adapter stand-in
 ''' with one IR38064 (Manhattan) chip: I2C 0x11, PMBus 0x51.
 ''' </summary>
 Public Class ToolsTests
