@@ -299,7 +299,7 @@ Public Class EvsanorTests
 
     <Fact>
     Public Sub PhaseCurrentCalibrationOfAnR1DeviceDrivesTheLoad()
-        Dim chip = Connect("IR35221R1", &H13)
+        Connect("IR35221R1", &H13)
         Dim polling As Boolean = CheckBoardStatus
         Dim form = Shown(New EvsanorR1PhaseCurrentCalibration)
         Dim no = Answer("No")

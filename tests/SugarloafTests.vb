@@ -280,7 +280,6 @@ Public Class SugarloafTests
         Connect("XDPE132G5A")
         PokeField(R0.L1_FC_P, 13)
         Assert.Equal(0, Read())
-        Dim loop2 As ListView = Nothing
         Dim text As String = Nothing
         WhenOpen(Of SugarloafR0RegMapDecoder)(Sub(f)
                                                   text = String.Join("|", f.lvwLoop2RegDecode.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text))

@@ -206,7 +206,7 @@ Public Class SvidTests
 
     <Fact>
     Public Sub Svi3LoopFieldWriteReadsBack()
-        Dim adapter As EmulatedAdapter = Connect("svidbl1")
+        Connect("svidbl1")
         GlobalVariables.Device.Clear()
         Dim device As New DeviceClass("XDPE162C5")
         device.i2cAddress = &H18
