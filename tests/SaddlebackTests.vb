@@ -177,7 +177,7 @@ Public Class SaddlebackTests
     Public Sub ProtectionOpensWithTheDeviceValuesAndKeepsTheVinOvResponse()
         Dim chip = Connect("IR35223", &H14)
         Poke(chip, Saddleback.L0_CMD_OT_FAULT_LIMIT, 110)
-        chip.Memory(&H600 + 2 * &H55) = &HC0 : chip.Memory(&H600 + 2 * &H55 + 1) = &HE0
+        chip.Memory(Saddleback.L0_CMD_VIN_OV_FAULT_LIMIT.Address) = &HC0 : chip.Memory(Saddleback.L0_CMD_VIN_OV_FAULT_LIMIT.Address + 1) = &HE0
         i2cReadSaddlebackDevice()
         Open(Of SaddlebackProtection)(Shown(New SaddlebackDeviceUC), "tabDesignTools", "Protection",
             Sub(f)
@@ -187,7 +187,7 @@ Public Class SaddlebackTests
                 f.btnApply.PerformClick()
             End Sub)
         Assert.Equal(&H80, Word(chip, Saddleback.L0_CMD_VIN_OV_FAULT_RESPONSE))
-        Assert.Equal(&HE0C0, chip.Memory(&H600 + 2 * &H55 + 1) * 256 + chip.Memory(&H600 + 2 * &H55))
+        Assert.Equal(&HE0C0, chip.Memory(Saddleback.L0_CMD_VIN_OV_FAULT_LIMIT.Address + 1) * 256 + chip.Memory(Saddleback.L0_CMD_VIN_OV_FAULT_LIMIT.Address))
         Assert.Equal(110, Word(chip, Saddleback.L0_CMD_OT_FAULT_LIMIT))
     End Sub
 
@@ -205,7 +205,7 @@ Public Class SaddlebackTests
                 f.btnApply.PerformClick()
             End Sub)
         ' 1 V - 0.05 V = 0.95 V, 243 steps of 1/256 V.
-        Assert.Equal(243, chip.Memory(&H600 + 2 * &H44 + 1) * 256 + chip.Memory(&H600 + 2 * &H44))
+        Assert.Equal(243, chip.Memory(Saddleback.L0_CMD_VOUT_UV_FAULT_LIMIT.Address + 1) * 256 + chip.Memory(Saddleback.L0_CMD_VOUT_UV_FAULT_LIMIT.Address))
     End Sub
 
     <Fact>
@@ -327,8 +327,8 @@ Public Class SaddlebackTests
         Assert.Equal(3, Word(chip, SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX))
         Assert.Equal(1, Word(chip, SaddlebackR1.CNFG_TSEN_SEL_MODE_TSEN1))
         Assert.Equal(1, Word(chip, SaddlebackR1.VCC_UV_EN))
-        Assert.Equal(CInt(1.2 * 256), chip.Memory(&H600 + 2 * &H21 + 1) * 256 + chip.Memory(&H600 + 2 * &H21))
-        Assert.Equal(600, chip.Memory(&H600 + 2 * &H33 + 1) * 256 + chip.Memory(&H600 + 2 * &H33))
+        Assert.Equal(CInt(1.2 * 256), chip.Memory(SaddlebackR1.L0_CMD_VOUT_COMMAND.Address + 1) * 256 + chip.Memory(SaddlebackR1.L0_CMD_VOUT_COMMAND.Address))
+        Assert.Equal(600, chip.Memory(SaddlebackR1.L0_CMD_FREQUENCY_SWITCH.Address + 1) * 256 + chip.Memory(SaddlebackR1.L0_CMD_FREQUENCY_SWITCH.Address))
     End Sub
 
     <Fact>
@@ -404,8 +404,8 @@ Public Class SaddlebackTests
     <Fact>
     Public Sub StandardDesignsComeFromTheirInputsThroughTheWizard()
         Dim image = SaddlebackR1DesignWindowConfigFiles.SaddlebackIR3521910Plus0
-        Assert.Equal("01", image(&H600 + 2 * &H21 + 1))
-        Assert.Equal("00", image(&H600 + 2 * &H21))
+        Assert.Equal("01", image(SaddlebackR1.L0_CMD_VOUT_COMMAND.Address + 1))
+        Assert.Equal("00", image(SaddlebackR1.L0_CMD_VOUT_COMMAND.Address))
         Assert.Equal(9, Convert.ToInt32(image(SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Address + 1) & image(SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Address), 16) >> (16 - SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Offset - SaddlebackR1.LOOP_1_PHASE_ACTIVE_MAX.Length) And 15)
     End Sub
 
