@@ -28,9 +28,9 @@ Public Class CoreTests
 
         ' IOUT_OC_FAULT_LIMIT (&H46) is kept at register 68, high byte first.
         dev.LocalBuffer(68) = "D3" : dev.LocalBuffer(69) = "20"   ' exponent -6, mantissa 800
-        Assert.Equal(12.5F, UtilityModule.DecodeLinear11Value(&H46))
+        Assert.Equal(12.5F, UtilityModule.DecodeLinear11Value(cmdIOUT_OC_FAULT_LIMIT))
         dev.LocalBuffer(68) = "D7" : dev.LocalBuffer(69) = "F0"   ' exponent -6, mantissa -16
-        Assert.Equal(-0.25F, UtilityModule.DecodeLinear11Value(&H46))
+        Assert.Equal(-0.25F, UtilityModule.DecodeLinear11Value(cmdIOUT_OC_FAULT_LIMIT))
     End Sub
 
     <Fact>
@@ -122,11 +122,11 @@ Public Class CoreTests
     Public Sub PMBusDecodeReadsANegativeTemperatureExponentAndTheOutputRolloverByte()
         NewDevice("XDPE162C5")
         ' MFR temperature words F832h in LINEAR11: 50 x 2^-1 = 25 C.
-        Assert.Equal("25 C", UtilityModule.PMBusDecode(&HC8, {&H32, &HF8}))
-        Assert.Equal("25 C", UtilityModule.PMBusDecode(&HCC, {&H32, &HF8}))
+        Assert.Equal("25 C", UtilityModule.PMBusDecode(cmdMFR_TEMP_PEAK, {&H32, &HF8}))
+        Assert.Equal("25 C", UtilityModule.PMBusDecode(cmdMFR_TEMP_VALLEY, {&H32, &HF8}))
         ' Output energy: the rollover byte goes from 1 to 2 over 100 samples.
-        UtilityModule.PMBusDecode(&H87, {6, 0, 0, 1, 100, 0, 0})
-        Dim watts = Single.Parse(UtilityModule.PMBusDecode(&H87, {6, 0, 0, 2, 200, 0, 0}).Replace(" W", ""))
+        UtilityModule.PMBusDecode(cmdREAD_EOUT, {6, 0, 0, 1, 100, 0, 0})
+        Dim watts = Single.Parse(UtilityModule.PMBusDecode(cmdREAD_EOUT, {6, 0, 0, 2, 200, 0, 0}).Replace(" W", ""))
         Assert.InRange(watts, MaxDirectFormatValue / 100 * 0.99F, MaxDirectFormatValue / 100 * 1.01F)
     End Sub
 

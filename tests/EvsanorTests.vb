@@ -78,11 +78,11 @@ Public Class EvsanorTests
     ''' <summary>Both loops' READ_VIN and READ_IOUT (LINEAR11, exponent 0) and READ_VOUT (VOUT_MODE exponent -8).</summary>
     Private Shared Sub Telemetry(chip As EmulatedChip, vin As Integer, vout As Double, iout As Integer)
         For l = 0 To 1
-            chip.Poke(chip.Slot(l, &H88), CByte(vin))
-            chip.Poke(chip.Slot(l, &H20), &H18)
-            chip.Poke(chip.Slot(l, &H8B), CByte(CInt(vout * 256) And &HFF))
-            chip.Poke(chip.Slot(l, &H8B) + 1, CByte(CInt(vout * 256) >> 8))
-            chip.Poke(chip.Slot(l, &H8C), CByte(iout))
+            chip.Poke(chip.Slot(l, cmdREAD_VIN), CByte(vin))
+            chip.Poke(chip.Slot(l, cmdVOUT_MODE), &H18)
+            chip.Poke(chip.Slot(l, cmdREAD_VOUT), CByte(CInt(vout * 256) And &HFF))
+            chip.Poke(chip.Slot(l, cmdREAD_VOUT) + 1, CByte(CInt(vout * 256) >> 8))
+            chip.Poke(chip.Slot(l, cmdREAD_IOUT), CByte(iout))
         Next
     End Sub
 
@@ -236,22 +236,22 @@ Public Class EvsanorTests
         Dim form = Shown(New EvsanorR1Offset)
         form.nudLoop1IoutOffset.Value = 1.5D
         form.btnOK.PerformClick()
-        Assert.Equal(&HF006, chip.Memory(chip.Slot(0, &H39) + 1) * 256 + chip.Memory(chip.Slot(0, &H39)))
+        Assert.Equal(&HF006, chip.Memory(chip.Slot(0, cmdIOUT_CAL_OFFSET) + 1) * 256 + chip.Memory(chip.Slot(0, cmdIOUT_CAL_OFFSET)))
     End Sub
 
     <Fact>
     Public Sub ProtectionFormOpensWithTheDeviceValuesAndKeepsTheVinOvResponse()
         Dim chip = Connect("IR35221R1", &H13)
         Poke(chip, EvsanorR1.L0_CMD_OT_FAULT_LIMIT, 110)
-        chip.Memory(chip.Slot(0, &H55)) = &HC0 : chip.Memory(chip.Slot(0, &H55) + 1) = &HE0
+        chip.Memory(chip.Slot(0, cmdVIN_OV_FAULT_LIMIT)) = &HC0 : chip.Memory(chip.Slot(0, cmdVIN_OV_FAULT_LIMIT) + 1) = &HE0
         i2cReadEvsanorR1Device()
         Dim form = Shown(New EvsanorR1Protection)
         Assert.Equal(110, form.trkLoop1MaxTemp.Value)
         Assert.Equal("110 C", form.lblL1OTP.Text)
         form.cboVin1OVResponse.SelectedIndex = 1
         form.btnApply.PerformClick()
-        Assert.Equal(&H80, CInt(chip.Memory(chip.Slot(0, &H56))))
-        Assert.Equal(&HE0C0, chip.Memory(chip.Slot(0, &H55) + 1) * 256 + chip.Memory(chip.Slot(0, &H55)))
+        Assert.Equal(&H80, CInt(chip.Memory(chip.Slot(0, cmdVIN_OV_FAULT_RESPONSE))))
+        Assert.Equal(&HE0C0, chip.Memory(chip.Slot(0, cmdVIN_OV_FAULT_LIMIT) + 1) * 256 + chip.Memory(chip.Slot(0, cmdVIN_OV_FAULT_LIMIT)))
         Assert.Equal(110, Word(chip, EvsanorR1.L0_CMD_OT_FAULT_LIMIT))
     End Sub
 

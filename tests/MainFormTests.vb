@@ -337,12 +337,12 @@ Public Class MainFormTests
             GlobalVariables.Device(0).i2cAddress = &H11
             GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H51
             Dim chip = EmulatedAdapter.Current.ChipAt(&H51)
-            chip.Poke(chip.Slot(0, &H79), &H4)
+            chip.Poke(chip.Slot(0, cmdSTATUS_WORD), &H4)
 
             frm.tsbClearFault.PerformClick()
 
             Assert.Equal("Ready", frm.tssMessage.Text)
-            Assert.Equal(0, CInt(chip.Peek(chip.Slot(0, &H79))))
+            Assert.Equal(0, CInt(chip.Peek(chip.Slot(0, cmdSTATUS_WORD))))
         Finally
             frm.Close()
             Environment.SetEnvironmentVariable("BELBETIA_ADAPTER", Nothing)

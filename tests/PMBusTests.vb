@@ -57,11 +57,11 @@ Public Class PMBusTests
         Dim host As Form = Nothing
         OpenLoop("XDPE132G5A", &H16, &H5A, host)
         Try
-            Assert.Equal(0, pmbWriteWord(CByte(&H5A * 2), &H44, &H34, &H12))
-            Assert.Equal(&H1234, Chip(&H5A).Peek(Chip(&H5A).Slot(0, &H44)) + 256 * Chip(&H5A).Peek(Chip(&H5A).Slot(0, &H44) + 1))
-            Assert.Equal(0, pmbWriteByte(CByte(&H5A * 2), &H50, &H80))
+            Assert.Equal(0, pmbWriteWord(CByte(&H5A * 2), cmdVOUT_UV_FAULT_LIMIT, &H34, &H12))
+            Assert.Equal(&H1234, Chip(&H5A).Peek(Chip(&H5A).Slot(0, cmdVOUT_UV_FAULT_LIMIT)) + 256 * Chip(&H5A).Peek(Chip(&H5A).Slot(0, cmdVOUT_UV_FAULT_LIMIT) + 1))
+            Assert.Equal(0, pmbWriteByte(CByte(&H5A * 2), cmdOT_FAULT_RESPONSE, &H80))
             ' No chip answers at 0x70.
-            Assert.Equal(-2, pmbWriteWord(CByte(&H70 * 2), &H44, 1, 2))
+            Assert.Equal(-2, pmbWriteWord(CByte(&H70 * 2), cmdVOUT_UV_FAULT_LIMIT, 1, 2))
         Finally
             host.Close()
         End Try
@@ -77,33 +77,33 @@ Public Class PMBusTests
             Dim otResponse = Pick(Of C50UC)(loopPanel, "OT_FAULT_RESPONSE")
             otResponse.radShutdown.Checked = True
             otResponse.btnWrite.PerformClick()
-            Assert.Equal(&H80, rail.Peek(rail.Slot(0, &H50)))
+            Assert.Equal(&H80, rail.Peek(rail.Slot(0, cmdOT_FAULT_RESPONSE)))
             Assert.Equal(Color.FromArgb(0, 192, 0).ToArgb, CType(otResponse.picWrite.Image, Bitmap).GetPixel(8, 8).ToArgb)
             ' No chip answers at 0x70: the red icon.
             GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H70
             otResponse.btnWrite.PerformClick()
             Assert.Equal(Color.Red.ToArgb, CType(otResponse.picWrite.Image, Bitmap).GetPixel(8, 8).ToArgb)
             GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H5A
-            rail.Poke(rail.Slot(0, &H50), 0)
+            rail.Poke(rail.Slot(0, cmdOT_FAULT_RESPONSE), 0)
             otResponse.btnRead.PerformClick()
             Assert.True(otResponse.radIgnore.Checked)
 
             ' A word scaled by VOUT_MODE: exponent -9 (VOUT_MODE 17h), VOUT_OV_FAULT_LIMIT 1.5 V = 0300h.
-            rail.Poke(rail.Slot(0, &H20), &H17)
-            rail.Poke(rail.Slot(0, &H40), &H0)
-            rail.Poke(rail.Slot(0, &H40) + 1, &H3)
+            rail.Poke(rail.Slot(0, cmdVOUT_MODE), &H17)
+            rail.Poke(rail.Slot(0, cmdVOUT_OV_FAULT_LIMIT), &H0)
+            rail.Poke(rail.Slot(0, cmdVOUT_OV_FAULT_LIMIT) + 1, &H3)
             loopPanel.btnReadOnce.PerformClick()
             Dim ovFault = Pick(Of C40UC)(loopPanel, "VOUT_OV_FAULT_LIMIT")
             Assert.Equal(1.5D, ovFault.nudVout.Value)
             ovFault.nudVout.Value = 1.25D
             ovFault.btnWrite.PerformClick()
-            Assert.Equal(&H280, rail.Peek(rail.Slot(0, &H40)) + 256 * rail.Peek(rail.Slot(0, &H40) + 1))
+            Assert.Equal(&H280, rail.Peek(rail.Slot(0, cmdVOUT_OV_FAULT_LIMIT)) + 256 * rail.Peek(rail.Slot(0, cmdVOUT_OV_FAULT_LIMIT) + 1))
 
             ' A LINEAR11 word: IOUT_OC_FAULT_LIMIT.
             Dim ocFault = Pick(Of C46UC)(loopPanel, "IOUT_OC_FAULT_LIMIT")
             ocFault.nudIoutOCFaultLimit.Value = 60
             ocFault.btnWrite.PerformClick()
-            Dim word = rail.Peek(rail.Slot(0, &H46)) + 256 * rail.Peek(rail.Slot(0, &H46) + 1)
+            Dim word = rail.Peek(rail.Slot(0, cmdIOUT_OC_FAULT_LIMIT)) + 256 * rail.Peek(rail.Slot(0, cmdIOUT_OC_FAULT_LIMIT) + 1)
             Assert.Equal(60.0F, LinearDataFormat2Value(New Byte() {CByte(word And &HFF), CByte(word >> 8)}))
 
             ' A block: MFR_MODEL.
@@ -128,7 +128,7 @@ Public Class PMBusTests
             Dim fsw = Pick(Of C33UC)(loopPanel, "FREQUENCY_SWITCH")
             fsw.nudVout.Value = 1535
             fsw.btnWrite.PerformClick()
-            Assert.Equal(&HAFF, rail.Peek(rail.Slot(0, &H33)) + 256 * rail.Peek(rail.Slot(0, &H33) + 1))
+            Assert.Equal(&HAFF, rail.Peek(rail.Slot(0, cmdFREQUENCY_SWITCH)) + 256 * rail.Peek(rail.Slot(0, cmdFREQUENCY_SWITCH) + 1))
         Finally
             host.Close()
         End Try
@@ -141,7 +141,7 @@ Public Class PMBusTests
         Dim rail = Chip(&H52)
         Try
             ' The low byte scaled as (255 + 3) / 400 = 64.5%.
-            rail.Poke(rail.Slot(0, &H94), &HFF)
+            rail.Poke(rail.Slot(0, cmdREAD_DUTY_CYCLE), &HFF)
             Dim duty = Pick(Of C94UC)(loopPanel, "READ_DUTY_CYCLE")
             duty.btnRead.PerformClick()
             Assert.Equal(Format(0.645, "#0.0%"), duty.lblVout.Text)
@@ -163,8 +163,8 @@ Public Class PMBusTests
 
             ' OT_FAULT: STATUS_WORD bit 2 (TEMPERATURE), STATUS_TEMPERATURE bit 7; the USB timer
             ' reads the loop while the PMBus panel is the active one.
-            rail.Poke(rail.Slot(0, &H79), &H4)
-            rail.Poke(rail.Slot(0, &H7D), &H80)
+            rail.Poke(rail.Slot(0, cmdSTATUS_WORD), &H4)
+            rail.Poke(rail.Slot(0, cmdSTATUS_TEMPERATURE), &H80)
             GlobalVariables.ActivePanel = "PMBus"
             Dim deadline = DateTime.Now.AddSeconds(6)
             Dim temperature = loopPanel.pnlStatus.Controls.OfType(Of Label)().First(Function(l) l.Text = "2: TEMPERATURE")
@@ -187,7 +187,7 @@ Public Class PMBusTests
         Dim rail = Chip(&H5A)
         Try
             Dim mfr = Pick(Of C80UC)(loopPanel, "STATUS_MFR_SPECIFIC")
-            rail.Poke(rail.Slot(0, &H80), &H1)
+            rail.Poke(rail.Slot(0, cmdSTATUS_MFR_SPECIFIC), &H1)
             mfr.btnRead.PerformClick()
             Assert.Equal(Color.Red, mfr.lblBit0.ForeColor)
         Finally
@@ -203,8 +203,8 @@ Public Class PMBusTests
         Try
             ' MFR_TEMP_VALLEY F832h in LINEAR11: 50 x 2^-1 = 25 C.
             Dim valley = Pick(Of CCCUC)(loopPanel, "MFR_TEMP_VALLEY")
-            rail.Poke(rail.Slot(0, &HCC), &H32)
-            rail.Poke(rail.Slot(0, &HCC) + 1, &HF8)
+            rail.Poke(rail.Slot(0, cmdMFR_TEMP_VALLEY), &H32)
+            rail.Poke(rail.Slot(0, cmdMFR_TEMP_VALLEY) + 1, &HF8)
             valley.btnRead.PerformClick()
             Assert.Equal(25D, valley.nudTempValley.Value)
         Finally
@@ -220,8 +220,8 @@ Public Class PMBusTests
         Try
             ' MFR_IOUT_VALLEY 012Ch in LINEAR11: 300 x 2^0 = 300 A, within loop 1's 0 to 1023 A.
             Dim valley = Pick(Of CCBUC)(loopPanel, "MFR_IOUT_VALLEY")
-            rail.Poke(rail.Slot(0, &HCB), &H2C)
-            rail.Poke(rail.Slot(0, &HCB) + 1, &H1)
+            rail.Poke(rail.Slot(0, cmdMFR_IOUT_VALLEY), &H2C)
+            rail.Poke(rail.Slot(0, cmdMFR_IOUT_VALLEY) + 1, &H1)
             valley.btnRead.PerformClick()
             Assert.Equal(300D, valley.nudIoutValley.Value)
         Finally
@@ -344,12 +344,12 @@ Public Class PMBusTests
         Dim rail = Chip(&H5A)
         Try
             ' Exponent -8 (VOUT_MODE 18h): the largest trim is 7FFFh, 32767 x 2^-8 = 127.996 V.
-            rail.Poke(rail.Slot(0, &H20), &H18)
+            rail.Poke(rail.Slot(0, cmdVOUT_MODE), &H18)
             loopPanel.btnReadOnce.PerformClick()
             Dim trim = Pick(Of C22UC)(loopPanel, "VOUT_TRIM")
             trim.nudVoutTrim.SetValue(200)
             trim.btnWrite.PerformClick()
-            Assert.Equal(&H7FFF, rail.Peek(rail.Slot(0, &H22)) + 256 * rail.Peek(rail.Slot(0, &H22) + 1))
+            Assert.Equal(&H7FFF, rail.Peek(rail.Slot(0, cmdVOUT_TRIM)) + 256 * rail.Peek(rail.Slot(0, cmdVOUT_TRIM) + 1))
         Finally
             host.Close()
         End Try
@@ -399,7 +399,7 @@ Public Class PMBusTests
         GlobalVariables.Device(0).LoopNumber(1).PMBusAddress = &H53
         Dim rail = Chip(&H52)
         ' VOUT_MODE 18h: exponent -8, so 0.1 V is 25.6 steps.
-        rail.Poke(rail.Slot(0, &H20), &H18)
+        rail.Poke(rail.Slot(0, cmdVOUT_MODE), &H18)
         Dim svp As New SvpPMBus
         Try
             svp.Show()
@@ -407,7 +407,7 @@ Public Class PMBusTests
             svp.chkValidData.Checked = True
             svp.btnRunPMBusTest.PerformClick()
             Dim word = Function(code As Integer) rail.Peek(rail.Slot(0, code)) + 256 * rail.Peek(rail.Slot(0, code) + 1)
-            Assert.InRange(word(&H21) - word(&H24), 25, 26)
+            Assert.InRange(word(cmdVOUT_COMMAND) - word(cmdVOUT_MAX), 25, 26)
         Finally
             svp.Close()
             host.Close()

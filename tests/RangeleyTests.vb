@@ -59,10 +59,10 @@ Public Class RangeleyTests
     ''' <summary>Both loops' READ_VIN 12 V, READ_VOUT 1 V (VOUT_MODE exponent -8) and READ_IOUT 25 A in the chip.</summary>
     Private Shared Sub Telemetry()
         For l = 0 To 1
-            Chip().Poke(Chip().Slot(l, &H88), 12)
-            Chip().Poke(Chip().Slot(l, &H20), &H18)
-            Chip().Poke(Chip().Slot(l, &H8B) + 1, 1)
-            Chip().Poke(Chip().Slot(l, &H8C), 25)
+            Chip().Poke(Chip().Slot(l, cmdREAD_VIN), 12)
+            Chip().Poke(Chip().Slot(l, cmdVOUT_MODE), &H18)
+            Chip().Poke(Chip().Slot(l, cmdREAD_VOUT) + 1, 1)
+            Chip().Poke(Chip().Slot(l, cmdREAD_IOUT), 25)
         Next
     End Sub
 
@@ -244,14 +244,14 @@ Public Class RangeleyTests
                 f.btnOK.PerformClick()
             End Sub)
         ' 1 V - 2 * 50 mV = 0.9 V, in steps of 2^-8 V: 230.
-        Assert.Equal(230, Chip().Peek(Chip().Slot(0, &H44)) + 256 * Chip().Peek(Chip().Slot(0, &H44) + 1))
+        Assert.Equal(230, Chip().Peek(Chip().Slot(0, cmdVOUT_UV_FAULT_LIMIT)) + 256 * Chip().Peek(Chip().Slot(0, cmdVOUT_UV_FAULT_LIMIT) + 1))
     End Sub
 
     <Fact>
     Public Sub ProtectionWritesAFixedOvpLimitWhoseCountRoundsUpToTheNextByte()
         Connect()
         Telemetry()
-        Chip().Poke(Chip().Slot(0, &H8B), 230) : Chip().Poke(Chip().Slot(0, &H8B) + 1, 0)
+        Chip().Poke(Chip().Slot(0, cmdREAD_VOUT), 230) : Chip().Poke(Chip().Slot(0, cmdREAD_VOUT) + 1, 0)
         Assert.Equal(0, i2cReadRangeleyDevice())
         OpenDesignTool(Of RangeleyProtection)(DeviceControl(), "Protection",
             Sub(f)
@@ -260,7 +260,7 @@ Public Class RangeleyTests
                 f.btnOK.PerformClick()
             End Sub)
         ' 230/256 V + 2 * 50 mV, in steps of 2^-8 V: 255.6, which rounds to 256.
-        Assert.Equal(256, Chip().Peek(Chip().Slot(0, &H40)) + 256 * Chip().Peek(Chip().Slot(0, &H40) + 1))
+        Assert.Equal(256, Chip().Peek(Chip().Slot(0, cmdVOUT_OV_FAULT_LIMIT)) + 256 * Chip().Peek(Chip().Slot(0, cmdVOUT_OV_FAULT_LIMIT) + 1))
     End Sub
 
     <Fact>
@@ -494,8 +494,8 @@ Public Class RangeleyTests
     Public Sub DeviceStatusShowsVauxAndKeepsThePhaseActiveOfTheChip()
         Connect()
         PokeField(R.PACKAGE_CONFIG, 1)                      ' Vaux shown
-        Chip().Poke(Chip().Slot(0, &HC4), &H80)             ' MFR_READ_VAUX 0280h: 5 V
-        Chip().Poke(Chip().Slot(0, &HC4) + 1, 2)
+        Chip().Poke(Chip().Slot(0, cmdMFR_READ_VAUX), &H80) ' MFR_READ_VAUX 0280h: 5 V
+        Chip().Poke(Chip().Slot(0, cmdMFR_READ_VAUX) + 1, 2)
         Chip().Memory(R.L0_PHASE_ACTIVE.Address) = &HF
         Assert.Equal(0, i2cReadRangeleyDevice())
         CheckBoardStatus = True

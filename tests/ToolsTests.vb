@@ -178,8 +178,8 @@ Public Class ToolsTests
                 row.chkShow.Checked = True
                 f.btnWrite.PerformClick()
 
-                Assert.Equal(7, Chip().Peek(Chip().CommandIndex(0, &H60, 0, 2)))
-                Assert.Equal(3, Chip().Peek(Chip().CommandIndex(0, &H61, 0, 2)))
+                Assert.Equal(7, Chip().Peek(Chip().CommandIndex(0, cmdTON_DELAY, 0, 2)))
+                Assert.Equal(3, Chip().Peek(Chip().CommandIndex(0, cmdTON_RISE, 0, 2)))
             End Sub)
         main.Close()
     End Sub
@@ -197,8 +197,8 @@ Public Class ToolsTests
                 f.btnSetVout.PerformClick()
 
                 ' 0.999 V at exponent -8: 255.744, rounded to 256 = &H100
-                Assert.Equal(CByte(&H0), Chip().Peek(Chip().CommandIndex(0, &H21, 0, 2)))
-                Assert.Equal(CByte(&H1), Chip().Peek(Chip().CommandIndex(0, &H21, 1, 2)))
+                Assert.Equal(CByte(&H0), Chip().Peek(Chip().CommandIndex(0, cmdVOUT_COMMAND, 0, 2)))
+                Assert.Equal(CByte(&H1), Chip().Peek(Chip().CommandIndex(0, cmdVOUT_COMMAND, 1, 2)))
             End Sub)
         main.Close()
     End Sub
