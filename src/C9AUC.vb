@@ -94,7 +94,7 @@ Public Class C9AUC
             tempByteArray(1) = CByte("&H" & txtMFRModel.Text.PadLeft(4, "0").Substring(0, 2))
       End Select
 
-      writeError = pmbWriteBlock(SelectedDeviceIndex, SelectedLoopIndex, CByte(&H9A), tempByteArray)
+      writeError = pmbWriteBlock(SelectedDeviceIndex, SelectedLoopIndex, cmdMFR_MODEL, tempByteArray)
 
       If writeError = 0 Then
          picWrite.Image = My.Resources.Resources.Ok

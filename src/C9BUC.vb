@@ -101,7 +101,7 @@ Public Class C9BUC
 
         End Select
 
-        errCode = pmbWriteBlock(SelectedDeviceIndex, SelectedLoopIndex, CByte(&H9B), writeByte)
+        errCode = pmbWriteBlock(SelectedDeviceIndex, SelectedLoopIndex, cmdMFR_REVISION, writeByte)
 
         If errCode = 0 Then
             picWrite.Image = My.Resources.Ok

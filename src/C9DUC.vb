@@ -54,7 +54,7 @@ Public Class C9DUC
         End Try
 
 
-        RetValue = UsbCommandModule.pmbWriteBlock(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, CByte(&H9D), uiData)
+        RetValue = UsbCommandModule.pmbWriteBlock(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, cmdMFR_DATE, uiData)
         '
         If RetValue = 0 Then
             picWrite.Image = My.Resources.Ok

@@ -159,7 +159,7 @@ Partial Public Class I2CBusDebugger
 
                                         ' This goes through the block write, unlike the word
                                         ' writes in the "W"/"RW" case.
-                                        pmbWriteBlock(SelectedDeviceIndex, LoopNumber, CByte(&H5), WriteData)
+                                        pmbWriteBlock(SelectedDeviceIndex, LoopNumber, cmdPAGE_PLUS_WRITE, WriteData)
 
                                         If (NackPosition <> 0) Then
                                             ' The readback uses the chosen command's code and

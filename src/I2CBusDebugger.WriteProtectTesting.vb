@@ -107,7 +107,7 @@ Partial Public Class I2CBusDebugger
                         ' Block layout: page, then the command code, then the data bytes.
                         Dim PPWData As New List(Of Byte) From {CByte(i), PMBusCmd.Code}
                         PPWData.AddRange(WriteData.Take(PMBusCmd.NumberOfBytes))
-                        pmbWriteBlock(SelectedDeviceIndex, i, CByte(&H5), PPWData.ToArray())
+                        pmbWriteBlock(SelectedDeviceIndex, i, cmdPAGE_PLUS_WRITE, PPWData.ToArray())
 
                         Dim NewData() As Byte = pmbRead(SelectedDeviceIndex, i, PMBusCmd.Code, PMBusCmd.NumberOfBytes)
                         Dim OriginalRead As String = "", PPWRead As String = "", NewRead As String = ""
