@@ -45,7 +45,7 @@ Public Class C40UC
 
         picRead.Image = Nothing
         picWrite.Image = Nothing
-        data = pmbReadWord(pmbAddress, &H40)
+        data = pmbReadWord(pmbAddress, cmdVOUT_OV_FAULT_LIMIT)
         If UsbError = 0 Then
             picRead.Image = My.Resources.Ok
             Dim readBack As Single = Bin2Int(Byte2Bin(data(1)) & Byte2Bin(data(0)), False) * Pow(2, Me.exponent)
@@ -69,7 +69,7 @@ Public Class C40UC
             MsgBox("VOUT_OV_FAULT_LIMIT must be greater than zero!")
         Else
             Dim data_temp As Single = Round(nudVout.Value / (2 ^ Me.exponent))
-            result = pmbWriteWord(pmbAddress, &H40, CByte(data_temp Mod 256), CByte(data_temp \ 256))
+            result = pmbWriteWord(pmbAddress, cmdVOUT_OV_FAULT_LIMIT, CByte(data_temp Mod 256), CByte(data_temp \ 256))
             If result = 0 Then
                 picWrite.Image = My.Resources.Ok
             Else

@@ -45,7 +45,7 @@ Public Class C44UC
 
         picRead.Image = Nothing
         picWrite.Image = Nothing
-        data = pmbReadWord(pmbAddress, &H44)
+        data = pmbReadWord(pmbAddress, cmdVOUT_UV_FAULT_LIMIT)
         If UsbError = 0 Then
             picRead.Image = My.Resources.Ok
             Dim readBack As Single = Bin2Int(Byte2Bin(data(1)) & Byte2Bin(data(0)), False) * Pow(2, Me.exponent)
@@ -69,7 +69,7 @@ Public Class C44UC
             MsgBox("VOUT_UV_FAULT_LIMIT must be greater than zero!")
         Else
             Dim data_temp As Single = Round(nudVout.Value / (2 ^ Me.exponent))
-            result = pmbWriteWord(pmbAddress, &H44, CByte(data_temp Mod 256), CByte(data_temp \ 256))
+            result = pmbWriteWord(pmbAddress, cmdVOUT_UV_FAULT_LIMIT, CByte(data_temp Mod 256), CByte(data_temp \ 256))
             If result = 0 Then
                 picWrite.Image = My.Resources.Ok
             Else

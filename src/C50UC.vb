@@ -25,7 +25,7 @@ Public Class C50UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
-        bytOTFaultResponse = pmbReadByte(pmbAddress, &H50)
+        bytOTFaultResponse = pmbReadByte(pmbAddress, cmdOT_FAULT_RESPONSE)
         If UsbError = 0 Then
             picRead.Image = My.Resources.Ok
             Select Case bytOTFaultResponse
@@ -54,7 +54,7 @@ Public Class C50UC
             bytOTFaultResponse = &H80
         End If
 
-        intReturned = pmbWriteByte(pmbAddress, &H50, bytOTFaultResponse)
+        intReturned = pmbWriteByte(pmbAddress, cmdOT_FAULT_RESPONSE, bytOTFaultResponse)
         If intReturned = 0 Then
             picWrite.Image = My.Resources.Ok
         Else

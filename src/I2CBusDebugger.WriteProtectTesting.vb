@@ -28,9 +28,9 @@ Partial Public Class I2CBusDebugger
         If psCommands Is Nothing Then Return lines
 
         For Each WriteProtectValue As Byte In New Byte() {&H80, &H40, &H20, &H0}
-            pmbWrite(deviceIndex, loopNumber, &H10, New Byte() {WriteProtectValue})
+            pmbWrite(deviceIndex, loopNumber, cmdWRITE_PROTECT, New Byte() {WriteProtectValue})
             For Each Command As stPMBusCommand In psCommands
-                If Command.Type <> "RW" Or Command.NumberOfBytes = 0 Or Command.Code = &H10 Then Continue For
+                If Command.Type <> "RW" Or Command.NumberOfBytes = 0 Or Command.Code = cmdWRITE_PROTECT Then Continue For
                 Dim OriginalData() As Byte = pmbRead(deviceIndex, loopNumber, Command.Code, Command.NumberOfBytes)
                 ' Only a value other than the present one shows whether the write took.
                 Dim ValidData As List(Of Byte()) = PMBusDataGenerator.GenerateValidPMBusData(deviceIndex, loopNumber, Command, False, "STANDARD").
