@@ -21,11 +21,11 @@ Partial Public Class SaddlebackDesignWizard
 
     ''' <summary>L (nH) and Cout (uF) go in as the register designer's help gives: 1024 * 20.833 / L in 8 bits, Cout in 50 uF units.</summary>
     Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, inductance As Single, cout As Single)
-        EncodeLinear16Value(loopIndex, &H21, vout)
-        EncodeLinear11Value(loopIndex, &H29)
-        EncodeLinear11Value(loopIndex, &H28, droop)
-        EncodeLinear11Value(loopIndex, &H33, fsw)
-        EncodeLinear11Value(loopIndex, &H46, ioutMax)
+        EncodeLinear16Value(loopIndex, cmdVOUT_COMMAND, vout)
+        EncodeLinear11Value(loopIndex, cmdVOUT_SCALE_LOOP)
+        EncodeLinear11Value(loopIndex, cmdVOUT_DROOP, droop)
+        EncodeLinear11Value(loopIndex, cmdFREQUENCY_SWITCH, fsw)
+        EncodeLinear11Value(loopIndex, cmdIOUT_OC_FAULT_LIMIT, ioutMax)
         UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_INDUCTANCE_RECIPROCAL, Saddleback.L1_INDUCTANCE_RECIPROCAL), Math.Min(255, Math.Round(1024 * 20.833 / inductance)))
         UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_DVID_CAP_UP, Saddleback.L1_DVID_CAP_UP), Math.Round(cout / 50))
         UpdateBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_DVID_CAP_DOWN, Saddleback.L1_DVID_CAP_DOWN), Math.Round(cout / 50))
@@ -76,11 +76,11 @@ Partial Public Class SaddlebackDesignWizard
 
     ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills; Cout (the banks' sum) comes back in the first bank, in 50 uF units.</summary>
     Private Sub LoadLoopInputs(loopIndex As Integer, vout As NumericUpDown, scale1 As RadioButton, scale0p5 As RadioButton, droop As NumericUpDown, fsw As NumericUpDown, ioutMax As NumericUpDown, inductance As NumericUpDown)
-        SetValue(vout, DecodeLinear16Value(loopIndex, &H21))
-        If DecodeLinear11Value(loopIndex, &H29) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
-        SetValue(droop, DecodeLinear11Value(loopIndex, &H28))
-        SetValue(fsw, DecodeLinear11Value(loopIndex, &H33))
-        SetValue(ioutMax, DecodeLinear11Value(loopIndex, &H46))
+        SetValue(vout, DecodeLinear16Value(loopIndex, cmdVOUT_COMMAND))
+        If DecodeLinear11Value(loopIndex, cmdVOUT_SCALE_LOOP) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
+        SetValue(droop, DecodeLinear11Value(loopIndex, cmdVOUT_DROOP))
+        SetValue(fsw, DecodeLinear11Value(loopIndex, cmdFREQUENCY_SWITCH))
+        SetValue(ioutMax, DecodeLinear11Value(loopIndex, cmdIOUT_OC_FAULT_LIMIT))
         Dim reciprocal As Integer = GetBufferValue(If(loopIndex = LOOP_1, Saddleback.L0_INDUCTANCE_RECIPROCAL, Saddleback.L1_INDUCTANCE_RECIPROCAL))
         If reciprocal <> 0 Then SetValue(inductance, 1024 * 20.833 / reciprocal)
         SetValue(If(loopIndex = LOOP_1, nudL1Bank1Cap, nudL2Bank1Cap), 50)

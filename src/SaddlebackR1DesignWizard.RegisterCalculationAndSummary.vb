@@ -21,12 +21,12 @@ Partial Public Class SaddlebackR1DesignWizard
 
     ''' <summary>L (nH) and Cout (uF) go in as the register designer's help gives: 1024 * 20.833 / L in 8 bits, Cout in 50 uF units.</summary>
     Private Sub CalculateLoopRegisters(loopIndex As Integer, vout As Single, droop As Single, fsw As Single, ioutMax As Single, ocResponse As Integer, inductance As Single, cout As Single)
-        EncodeLinear16Value(loopIndex, &H21, vout)
-        EncodeLinear11Value(loopIndex, &H29)
-        EncodeLinear11Value(loopIndex, &H28, droop)
-        EncodeLinear11Value(loopIndex, &H33, fsw)
-        EncodeLinear11Value(loopIndex, &H46, ioutMax)
-        If ocResponse >= 0 Then EncodeLinear11Value(loopIndex, &H47, ocResponse)
+        EncodeLinear16Value(loopIndex, cmdVOUT_COMMAND, vout)
+        EncodeLinear11Value(loopIndex, cmdVOUT_SCALE_LOOP)
+        EncodeLinear11Value(loopIndex, cmdVOUT_DROOP, droop)
+        EncodeLinear11Value(loopIndex, cmdFREQUENCY_SWITCH, fsw)
+        EncodeLinear11Value(loopIndex, cmdIOUT_OC_FAULT_LIMIT, ioutMax)
+        If ocResponse >= 0 Then EncodeLinear11Value(loopIndex, cmdIOUT_OC_FAULT_RESPONSE, ocResponse)
         With SaddlebackR1RegisterList.SaddlebackR1
             UpdateBufferValue(If(loopIndex = LOOP_1, .L0_INDUCTANCE_RECIPROCAL, .L1_INDUCTANCE_RECIPROCAL), Math.Min(255, Math.Round(1024 * 20.833 / inductance)))
             UpdateBufferValue(If(loopIndex = LOOP_1, .L0_DVID_CAP_UP, .L1_DVID_CAP_UP), Math.Round(cout / 50))
@@ -114,11 +114,11 @@ Partial Public Class SaddlebackR1DesignWizard
 
     ''' <summary>A loop's inputs back from the registers CalculateLoopRegisters fills; Cout (the banks' sum) comes back in the first bank, in 50 uF units.</summary>
     Private Sub LoadLoopInputs(loopIndex As Integer, vout As NumericUpDown, scale1 As RadioButton, scale0p5 As RadioButton, droop As NumericUpDown, fsw As NumericUpDown, ioutMax As NumericUpDown, ocResponse As ComboBox, inductance As NumericUpDown)
-        SetValue(vout, DecodeLinear16Value(loopIndex, &H21))
-        If DecodeLinear11Value(loopIndex, &H29) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
-        SetValue(droop, DecodeLinear11Value(loopIndex, &H28) * 5 / 256)
-        SetValue(fsw, DecodeLinear11Value(loopIndex, &H33))
-        SetValue(ioutMax, DecodeLinear11Value(loopIndex, &H46))
+        SetValue(vout, DecodeLinear16Value(loopIndex, cmdVOUT_COMMAND))
+        If DecodeLinear11Value(loopIndex, cmdVOUT_SCALE_LOOP) = 0.5 Then scale0p5.Checked = True Else scale1.Checked = True
+        SetValue(droop, DecodeLinear11Value(loopIndex, cmdVOUT_DROOP) * 5 / 256)
+        SetValue(fsw, DecodeLinear11Value(loopIndex, cmdFREQUENCY_SWITCH))
+        SetValue(ioutMax, DecodeLinear11Value(loopIndex, cmdIOUT_OC_FAULT_LIMIT))
         With SaddlebackR1RegisterList.SaddlebackR1
             ocResponse.SelectedIndex = Array.IndexOf({&HC0, &HF0, &HF8}, GetBufferValue(If(loopIndex = LOOP_1, .L0_CMD_IOUT_OC_FAULT_RESPONSE, .L1_CMD_IOUT_OC_FAULT_RESPONSE)))
             Dim reciprocal As Integer = GetBufferValue(If(loopIndex = LOOP_1, .L0_INDUCTANCE_RECIPROCAL, .L1_INDUCTANCE_RECIPROCAL))
