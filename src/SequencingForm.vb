@@ -219,7 +219,7 @@ Public Class SequencingForm
         MrwBufferIndex = MrwBufferIndex + 1
         MrwCmdBuffer(MrwBufferIndex) = CByte(2)
         MrwBufferIndex = MrwBufferIndex + 1
-        MrwCmdBuffer(MrwBufferIndex) = CByte(0)         'PAGE
+        MrwCmdBuffer(MrwBufferIndex) = cmdPAGE
         MrwBufferIndex = MrwBufferIndex + 1
         MrwCmdBuffer(MrwBufferIndex) = CByte(loopNo)    'add loop no.
         MrwBufferIndex = MrwBufferIndex + 1
