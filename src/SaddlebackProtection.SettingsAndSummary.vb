@@ -17,32 +17,32 @@ Partial Public Class SaddlebackProtection
         ' OCP mode codes as UpdateRegister writes them, limits in A
         cboLoop1OCPMode.SelectedIndex = Array.IndexOf(New Integer() {0, 192, 248, 240}, GetWordRegisterValue(dev, r.L0_CMD_IOUT_OC_FAULT_RESPONSE))
         cboLoop2OCPMode.SelectedIndex = Array.IndexOf(New Integer() {0, 192, 248, 240}, GetWordRegisterValue(dev, r.L1_CMD_IOUT_OC_FAULT_RESPONSE))
-        SetValue(nudLoop1OCP, GetPmbRegisterValue(dev, 0, 70))
-        SetValue(nudLoop2OCP, GetPmbRegisterValue(dev, 1, 70))
+        SetValue(nudLoop1OCP, GetPmbRegisterValue(dev, 0, cmdIOUT_OC_FAULT_LIMIT))
+        SetValue(nudLoop2OCP, GetPmbRegisterValue(dev, 1, cmdIOUT_OC_FAULT_LIMIT))
         SetValue(nudLoop1IccMax, GetWordRegisterValue(dev, r.L0_ICC_MAX))
         SetValue(nudLoop2IccMax, GetWordRegisterValue(dev, r.L1_ICC_MAX))
         SetValue(nudLoop1PhaseCurrentLimit, GetWordRegisterValue(dev, r.L0_PHASE_CURRENT_LIMIT) / 2)
         SetValue(nudLoop2PhaseCurrentLimit, GetWordRegisterValue(dev, r.L1_PHASE_CURRENT_LIMIT) / 2)
 
         ' Vin UV (1/4 V steps) and OV (1/16 V steps)
-        SetValue(trkVin1On, GetPmbRegisterValue(dev, 0, 53) * 4)
-        SetValue(trkVin2On, GetPmbRegisterValue(dev, 1, 53) * 4)
-        SetValue(trkVin1Off, GetPmbRegisterValue(dev, 0, 54) * 4)
-        SetValue(trkVin2Off, GetPmbRegisterValue(dev, 1, 54) * 4)
-        SetValue(trkVin1OVFaultLimit, GetPmbRegisterValue(dev, 0, 85) * 16)
-        SetValue(trkVin2OVFaultLimit, GetPmbRegisterValue(dev, 1, 85) * 16)
+        SetValue(trkVin1On, GetPmbRegisterValue(dev, 0, cmdVIN_ON) * 4)
+        SetValue(trkVin2On, GetPmbRegisterValue(dev, 1, cmdVIN_ON) * 4)
+        SetValue(trkVin1Off, GetPmbRegisterValue(dev, 0, cmdVIN_OFF) * 4)
+        SetValue(trkVin2Off, GetPmbRegisterValue(dev, 1, cmdVIN_OFF) * 4)
+        SetValue(trkVin1OVFaultLimit, GetPmbRegisterValue(dev, 0, cmdVIN_OV_FAULT_LIMIT) * 16)
+        SetValue(trkVin2OVFaultLimit, GetPmbRegisterValue(dev, 1, cmdVIN_OV_FAULT_LIMIT) * 16)
         cboVin1OVResponse.SelectedIndex = If(GetWordRegisterValue(dev, r.L0_CMD_VIN_OV_FAULT_RESPONSE) = 0, 0, 1)
         cboVin2OVResponse.SelectedIndex = If(GetWordRegisterValue(dev, r.L1_CMD_VIN_OV_FAULT_RESPONSE) = 0, 0, 1)
         chkVinEnableUVP.Checked = Int2Bln(GetWordRegisterValue(dev, r.VIN_UVP_EN))
 
         ' Vout OVP/UVP: relative thresholds from their fields, fixed ones from the step between
-        ' the output voltage (139) and the limit (64 OV, 68 UV), 50 mV a step
+        ' the output voltage (READ_VOUT) and the OV or UV fault limit, 50 mV a step
         cboFixedOVPThreshold.SelectedIndex = GetWordRegisterValue(dev, r.FIXED_OVP_THRESH)
         chkEnFocedFixedOVP.Checked = Int2Bln(GetWordRegisterValue(dev, r.FORCE_FIXED_OVP))
-        RestoreVoutThreshold(0, r.L0_RELATIVE_OVP_THRESH_EN, r.L0_RELATIVE_OVP_THRESH, 64, 1, cboLoop1ReltiveOVPThrEn, cboLoop1OvpThreshold)
-        RestoreVoutThreshold(1, r.L1_RELATIVE_OVP_THRESH_EN, r.L1_RELATIVE_OVP_THRESH, 64, 1, cboLoop2ReltiveOVPThrEn, cboLoop2OvpThreshold)
-        RestoreVoutThreshold(0, r.L0_RELATIVE_UVP_THRESH_EN, r.L0_RELATIVE_UVP_THRESH, 68, -1, cboLoop1ReltiveUVPThrEn, cboLoop1UvpThreshold)
-        RestoreVoutThreshold(1, r.L1_RELATIVE_UVP_THRESH_EN, r.L1_RELATIVE_UVP_THRESH, 68, -1, cboLoop2ReltiveUVPThrEn, cboLoop2UvpThreshold)
+        RestoreVoutThreshold(0, r.L0_RELATIVE_OVP_THRESH_EN, r.L0_RELATIVE_OVP_THRESH, cmdVOUT_OV_FAULT_LIMIT, 1, cboLoop1ReltiveOVPThrEn, cboLoop1OvpThreshold)
+        RestoreVoutThreshold(1, r.L1_RELATIVE_OVP_THRESH_EN, r.L1_RELATIVE_OVP_THRESH, cmdVOUT_OV_FAULT_LIMIT, 1, cboLoop2ReltiveOVPThrEn, cboLoop2OvpThreshold)
+        RestoreVoutThreshold(0, r.L0_RELATIVE_UVP_THRESH_EN, r.L0_RELATIVE_UVP_THRESH, cmdVOUT_UV_FAULT_LIMIT, -1, cboLoop1ReltiveUVPThrEn, cboLoop1UvpThreshold)
+        RestoreVoutThreshold(1, r.L1_RELATIVE_UVP_THRESH_EN, r.L1_RELATIVE_UVP_THRESH, cmdVOUT_UV_FAULT_LIMIT, -1, cboLoop2ReltiveUVPThrEn, cboLoop2UvpThreshold)
 
         ' Vaux
         chkVauxEn.Checked = Int2Bln(GetWordRegisterValue(dev, r.CFG_VAUX_ENABLE))
@@ -64,7 +64,7 @@ Partial Public Class SaddlebackProtection
         If cboEnable.SelectedIndex = 1 Then
             cboThreshold.SelectedIndex = GetWordRegisterValue(SelectedDeviceIndex, relative)
         Else
-            Dim vout As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, 139, True)
+            Dim vout As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, cmdREAD_VOUT, True)
             Dim limit As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, limitCommand, True)
             Dim index As Integer = CInt((limit - vout) * direction / 0.05) - 1
             cboThreshold.SelectedIndex = Math.Max(0, Math.Min(cboThreshold.Items.Count - 1, index))

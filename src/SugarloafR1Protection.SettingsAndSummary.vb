@@ -18,31 +18,31 @@ Partial Public Class SugarloafR1Protection
         ' OCP mode codes as UpdateRegister writes them, limits in A
         cboLoop1OCPMode.SelectedIndex = Array.IndexOf(New Integer() {0, 192, 248, 240}, GetWordRegisterValue(dev, r.L0_CMD_IOUT_OC_FAULT_RESPONSE))
         cboLoop2OCPMode.SelectedIndex = Array.IndexOf(New Integer() {0, 192, 248, 240}, GetWordRegisterValue(dev, r.L1_CMD_IOUT_OC_FAULT_RESPONSE))
-        SetValue(nudLoop1OCP, GetPmbRegisterValue(dev, 0, &H46))
-        SetValue(nudLoop2OCP, GetPmbRegisterValue(dev, 1, &H46))
+        SetValue(nudLoop1OCP, GetPmbRegisterValue(dev, 0, cmdIOUT_OC_FAULT_LIMIT))
+        SetValue(nudLoop2OCP, GetPmbRegisterValue(dev, 1, cmdIOUT_OC_FAULT_LIMIT))
         SetValue(nudLoop1IccMax, GetWordRegisterValue(dev, r.L0_ICC_MAX))
         SetValue(nudLoop2IccMax, GetWordRegisterValue(dev, r.L1_ICC_MAX))
         SetValue(nudLoop1PhaseCurrentLimit, GetWordRegisterValue(dev, r.L0_PHASE_CURRENT_LIMIT) / 2)
         SetValue(nudLoop2PhaseCurrentLimit, GetWordRegisterValue(dev, r.L1_PHASE_CURRENT_LIMIT) / 2)
 
         ' Vin UV (1/4 V steps) and OV (1/16 V steps)
-        SetValue(trkVin1On, GetPmbRegisterValue(dev, 0, &H35) * 4)
-        SetValue(trkVin2On, GetPmbRegisterValue(dev, 1, &H35) * 4)
-        SetValue(trkVin1Off, GetPmbRegisterValue(dev, 0, &H36) * 4)
-        SetValue(trkVin2Off, GetPmbRegisterValue(dev, 1, &H36) * 4)
-        SetValue(trkVin1OVFaultLimit, GetPmbRegisterValue(dev, 0, &H55) * 16)
-        SetValue(trkVin2OVFaultLimit, GetPmbRegisterValue(dev, 1, &H55) * 16)
+        SetValue(trkVin1On, GetPmbRegisterValue(dev, 0, cmdVIN_ON) * 4)
+        SetValue(trkVin2On, GetPmbRegisterValue(dev, 1, cmdVIN_ON) * 4)
+        SetValue(trkVin1Off, GetPmbRegisterValue(dev, 0, cmdVIN_OFF) * 4)
+        SetValue(trkVin2Off, GetPmbRegisterValue(dev, 1, cmdVIN_OFF) * 4)
+        SetValue(trkVin1OVFaultLimit, GetPmbRegisterValue(dev, 0, cmdVIN_OV_FAULT_LIMIT) * 16)
+        SetValue(trkVin2OVFaultLimit, GetPmbRegisterValue(dev, 1, cmdVIN_OV_FAULT_LIMIT) * 16)
         cboVin1OVResponse.SelectedIndex = If(GetWordRegisterValue(dev, r.L0_CMD_VIN_OV_FAULT_RESPONSE) = 0, 0, 1)
         cboVin2OVResponse.SelectedIndex = If(GetWordRegisterValue(dev, r.L1_CMD_VIN_OV_FAULT_RESPONSE) = 0, 0, 1)
         chkVinEnableUVP.Checked = Int2Bln(GetWordRegisterValue(dev, r.VIN_UVP_EN))
 
         ' Vout OVP/UVP: relative thresholds from their fields, absolute ones from the step between
-        ' the output voltage (&H8B) and the limit (&H40 OV, &H44 UV), 50 mV a step
+        ' the output voltage (READ_VOUT) and the OV or UV fault limit, 50 mV a step
         cboFixedOVPThreshold.SelectedIndex = GetWordRegisterValue(dev, r.FIXED_OVP_THRESH)
-        RestoreVoutThreshold(0, r.L0_RELATIVE_OVP_THRESH_EN, r.L0_RELATIVE_OVP_THRESH, &H40, 1, cboLoop1ReltiveOVPThrEn, cboLoop1OvpThreshold)
-        RestoreVoutThreshold(1, r.L1_RELATIVE_OVP_THRESH_EN, r.L1_RELATIVE_OVP_THRESH, &H40, 1, cboLoop2ReltiveOVPThrEn, cboLoop2OvpThreshold)
-        RestoreVoutThreshold(0, r.L0_RELATIVE_UVP_THRESH_EN, r.L0_RELATIVE_UVP_THRESH, &H44, -1, cboLoop1ReltiveUVPThrEn, cboLoop1UvpThreshold)
-        RestoreVoutThreshold(1, r.L1_RELATIVE_UVP_THRESH_EN, r.L1_RELATIVE_UVP_THRESH, &H44, -1, cboLoop2ReltiveUVPThrEn, cboLoop2UvpThreshold)
+        RestoreVoutThreshold(0, r.L0_RELATIVE_OVP_THRESH_EN, r.L0_RELATIVE_OVP_THRESH, cmdVOUT_OV_FAULT_LIMIT, 1, cboLoop1ReltiveOVPThrEn, cboLoop1OvpThreshold)
+        RestoreVoutThreshold(1, r.L1_RELATIVE_OVP_THRESH_EN, r.L1_RELATIVE_OVP_THRESH, cmdVOUT_OV_FAULT_LIMIT, 1, cboLoop2ReltiveOVPThrEn, cboLoop2OvpThreshold)
+        RestoreVoutThreshold(0, r.L0_RELATIVE_UVP_THRESH_EN, r.L0_RELATIVE_UVP_THRESH, cmdVOUT_UV_FAULT_LIMIT, -1, cboLoop1ReltiveUVPThrEn, cboLoop1UvpThreshold)
+        RestoreVoutThreshold(1, r.L1_RELATIVE_UVP_THRESH_EN, r.L1_RELATIVE_UVP_THRESH, cmdVOUT_UV_FAULT_LIMIT, -1, cboLoop2ReltiveUVPThrEn, cboLoop2UvpThreshold)
 
         ' PACKAGE_CONFIG: the last two bits are 01 for Vaux, 00 for TSEN2
         packageConfig = Int2Bin(GetWordRegisterValue(dev, r.PACKAGE_CONFIG), 5)
@@ -77,7 +77,7 @@ Partial Public Class SugarloafR1Protection
         If cboEnable.SelectedIndex = 1 Then
             cboThreshold.SelectedIndex = GetWordRegisterValue(SelectedDeviceIndex, relative)
         Else
-            Dim vout As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, &H8B, True)
+            Dim vout As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, cmdREAD_VOUT, True)
             Dim limit As Single = GetPmbRegisterValue(SelectedDeviceIndex, loopNo, limitCommand, True)
             Dim index As Integer = CInt((limit - vout) * direction / 0.05) - 1
             cboThreshold.SelectedIndex = Math.Max(0, Math.Min(cboThreshold.Items.Count - 1, index))
