@@ -410,9 +410,9 @@ Partial Public Class SvidMFEmulator
                 ' Registers 12 and 13 form a 16-bit count, scaled by 41.67 ns. Example: 16 and 1
                 ' give 272 counts, which is 11334 ns, shown as 11.33 μs.
                 ReadFpgaReg(12)
-                Dim tmpL As Byte = FpgaRxData(0)
+                Dim timeLowByte As Byte = FpgaRxData(0)
                 ReadFpgaReg(13)
-                tempTime = (tmpL + FpgaRxData(0) * 256) * 41.67
+                tempTime = (timeLowByte + FpgaRxData(0) * 256) * 41.67
                 If tempTime > 999.0F Then
                     tempTime = tempTime * 0.001
                     lblStDvidTime.Text = Format(tempTime, "###0.00") & " μs"
@@ -460,9 +460,9 @@ Partial Public Class SvidMFEmulator
                     ReceiveSvidFrame()
                     System.Threading.Thread.Sleep(5)
                     ReadFpgaReg(12)
-                    Dim tmpL As Byte = FpgaRxData(0)
+                    Dim timeLowByte As Byte = FpgaRxData(0)
                     ReadFpgaReg(13)
-                    tempTime = (tmpL + FpgaRxData(0) * 256) * 41.67
+                    tempTime = (timeLowByte + FpgaRxData(0) * 256) * 41.67
                     If tempTime > 999.0F Then
                         tempTime = tempTime * 0.001
                         lblStDvidTime.Text = Format(tempTime, "###0.00") & " μs"
