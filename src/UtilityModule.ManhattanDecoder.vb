@@ -13,7 +13,8 @@ Partial Module UtilityModule
     ''' family is only passed on to FastSlewRate.
     ''' </summary>
     Private Function DecodeRegisterValueManhattan(ByVal family As String, ByVal command As String, ByVal value As Integer) As String
-        Dim Delay As Single
+        ' The VID step in volts (5 mV), used by VoutMax and the VID and output offsets.
+        Dim Delay As Single = 0.005
         Dim VR_Mode() As String = {"150 mV", "200 mV", "250 mV", "325 mV", "350 mV", "375 mV", "400 mV", "500 mV"}
         Dim Thrm_cal() As String = {"25%", "50%", "75%", "100%"}
         Dim Dly_Tune() As String = {"0.1 ns", "1.4 ns", "2.44 ns", "4.5 ns"}

@@ -182,6 +182,13 @@ Public Class BrotherManhattanTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ManhattanDecoderShowsTheLoopVoltagesIn5mVSteps()
+        ' VID 1 is 0.25 V; the output offset counts 5 mV a code.
+        Assert.Equal("0.25 V", DecodeRegisterValue("Manhattan", "loop_1_VoutMax", 1))
+        Assert.Equal("50 mV", DecodeRegisterValue("Manhattan", "loop_1_vout_offset", 10))
+    End Sub
+
     ''' <summary>Clicks every tile of a tab and returns the dialogs that opened, closing each as a user would.</summary>
     Private Shared Function OpenEveryTile(tab As Control) As List(Of String)
         Dim opened As New List(Of String), seen As New HashSet(Of Form)
