@@ -173,10 +173,10 @@ Public Class C46UC
     End Sub
 
     Private Sub nudIoutOCFaultLimit_ValueChanged(sender As Object, e As EventArgs) Handles nudIoutOCFaultLimit.ValueChanged
-        ' Snaps odd values to even to match the 2 A step. CInt rounds halves to even, so 3 becomes
-        ' 4, 5 becomes 4 and 7 becomes 8. The new value is even, so the nested ValueChanged does
-        ' nothing.
-        If nudIoutOCFaultLimit.Value Mod 2 <> 0 Then
+        ' Snaps odd values to even to match the 2 A step; Manhattan keeps its 0.5 A step. CInt
+        ' rounds halves to even, so 3 becomes 4, 5 becomes 4 and 7 becomes 8. The new value is
+        ' even, so the nested ValueChanged does nothing.
+        If nudIoutOCFaultLimit.Value Mod 2 <> 0 AndAlso Device(SelectedDeviceIndex).Family <> "Manhattan" Then
             SetValue(nudIoutOCFaultLimit, CInt(nudIoutOCFaultLimit.Value / 2) * 2)
         End If
     End Sub

@@ -414,4 +414,23 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ManhattanOcFaultLimitKeepsItsHalfAmpStep()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR38064", &H11, &H51, host)
+        InitManhattanAddressDict()
+        Try
+            ' Manhattan's IOUT_OC_FAULT_LIMIT steps by 0.5 A: 117.5 A is mantissa 235 at exponent -1.
+            Dim ocFault = Pick(Of C46UC)(loopPanel, "IOUT_OC_FAULT_LIMIT")
+            ocFault.nudIoutOCFaultLimit.Value = 117.5D
+            Assert.Equal(117.5D, ocFault.nudIoutOCFaultLimit.Value)
+            ocFault.btnWrite.PerformClick()
+            ocFault.nudIoutOCFaultLimit.Value = 0
+            ocFault.btnRead.PerformClick()
+            Assert.Equal(117.5D, ocFault.nudIoutOCFaultLimit.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class
