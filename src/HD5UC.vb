@@ -2,7 +2,8 @@
 ''' Reads and writes the byte at command code &amp;HD5 for the selected loop.
 ''' </summary>
 Public Class HD5UC
-    Private vidStep As Single
+    ' 5 mV per VID step, as the PMBUS_SVID_OFFSET panel (DD5UC) scales the same code.
+    Private vidStep As Single = 0.005
 
     Public Sub New()
 
@@ -81,7 +82,7 @@ Public Class HD5UC
     Private value As Single
     Private Sub nudScale_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudVout.ValueChanged
 
-        lblVout.Text = ((49 + value) * vidStep).ToString + " V"
+        lblVout.Text = ((49 + nudVout.Value) * vidStep).ToString + " V"
     End Sub
     ''' <summary>
     ''' Until this runs the control keeps the NumericUpDown default range of 0 to 100; 0 to 255

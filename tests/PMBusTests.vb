@@ -433,4 +433,17 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SvidVoutOffsetLabelShowsTheVidVoltage()
+        Dim panel As New HD5UC
+        Try
+            panel.CustomizeUC()
+            ' VID 151 at 5 mV a step: (49 + 151) x 0.005 = 1 V.
+            panel.nudVout.Value = 151
+            Assert.Equal("1 V", panel.lblVout.Text)
+        Finally
+            panel.Dispose()
+        End Try
+    End Sub
+
 End Class
