@@ -48,6 +48,7 @@ Partial Class HEAUC
         '
         Me.nudMfrIout2Max.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.nudMfrIout2Max.Location = New System.Drawing.Point(67, 17)
+        Me.nudMfrIout2Max.Maximum = New Decimal(New Integer() {255, 0, 0, 0})
         Me.nudMfrIout2Max.Name = "nudMfrIout2Max"
         Me.nudMfrIout2Max.Size = New System.Drawing.Size(102, 31)
         Me.nudMfrIout2Max.TabIndex = 953
