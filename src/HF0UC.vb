@@ -27,11 +27,12 @@ Public Class HF0UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
+        data = pmbReadWord(address, hpSYSTEM_PWR_IN_LIMIT)
         If UsbError <> VI_SUCCESS Then Exit Sub
 
         ' The high byte's string comes first, so its leading five characters form the exponent and
         ' everything after them the mantissa.
-        str = Int2Bin(data(1), -1) & Int2Bin(data(0), -1)
+        str = Int2Bin(data(1), 8) & Int2Bin(data(0), 8)
         Dim exp, mantissa As Integer
         exp = Bin2Int(str.Substring(0, 5), False)
         mantissa = Bin2Int(str.Substring(5), False)
@@ -51,12 +52,13 @@ Public Class HF0UC
         picRead.Image = Nothing
         picWrite.Image = Nothing
 
+        data = pmbReadWord(address, hpSYSTEM_PWR_IN_LIMIT)
         If UsbError <> VI_SUCCESS Then
             picRead.Image = My.Resources.Close
             Exit Sub
         End If
 
-        str = Int2Bin(data(1), -1) & Int2Bin(data(0), -1)
+        str = Int2Bin(data(1), 8) & Int2Bin(data(0), 8)
         Dim exp, mantissa As Integer
         exp = Bin2Int(str.Substring(0, 5), False)
         mantissa = Bin2Int(str.Substring(5), False)

@@ -446,4 +446,27 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub IoutMaxAndPowerInLimitPanelsReadTheDevice()
+        Dim host As Form = Nothing
+        OpenLoop("IR35221", &H12, &H52, host)
+        Dim rail = Chip(&H52)
+        Dim iout2Max As New HEAUC
+        Dim powerInLimit As New HF0UC
+        host.Controls.Add(iout2Max)
+        host.Controls.Add(powerInLimit)
+        Try
+            ' MFR_IOUT2_MAX (EAh) 200 A.
+            rail.Poke(rail.Slot(0, &HEA), 200)
+            iout2Max.UpdateUC()
+            Assert.Equal(200D, iout2Max.nudMfrIout2Max.Value)
+            ' SYSTEM_PWR_IN_LIMIT (F0h) 0064h in LINEAR11: 100 x 2^0 = 100 W.
+            rail.Poke(rail.Slot(0, &HF0), &H64)
+            powerInLimit.UpdateUC()
+            Assert.Equal(100D, powerInLimit.nudValue.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class
