@@ -76,6 +76,8 @@ Public Class HF0UC
         picWrite.Image = Nothing
 
         Dim status As Integer
+        ' Exponent 0, so the value is the mantissa; its 0 to 255 range fits the low byte.
+        status = pmbWriteWord(address, SelectedLoopIndex, hpSYSTEM_PWR_IN_LIMIT, CByte(nudValue.Value), 0)
         If status <> VI_SUCCESS Then
             picWrite.Image = My.Resources.Close
             Exit Sub

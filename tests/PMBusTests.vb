@@ -447,10 +447,11 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
-    Public Sub IoutMaxAndPowerInLimitPanelsReadTheDevice()
+    Public Sub IoutMaxAndPowerInLimitPanelsReadAndWriteTheDevice()
         Dim host As Form = Nothing
         OpenLoop("IR35221", &H12, &H52, host)
         Dim rail = Chip(&H52)
+        Dim word = Function(code As Integer) rail.Peek(rail.Slot(0, code)) + 256 * rail.Peek(rail.Slot(0, code) + 1)
         Dim iout2Max As New HEAUC
         Dim powerInLimit As New HF0UC
         host.Controls.Add(iout2Max)
@@ -464,6 +465,9 @@ Public Class PMBusTests
             rail.Poke(rail.Slot(0, &HF0), &H64)
             powerInLimit.UpdateUC()
             Assert.Equal(100D, powerInLimit.nudValue.Value)
+            powerInLimit.nudValue.Value = 150
+            powerInLimit.btnWrite.PerformClick()
+            Assert.Equal(150, word(&HF0))
         Finally
             host.Close()
         End Try
