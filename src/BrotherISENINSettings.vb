@@ -8,7 +8,7 @@ Public Class BrotherISENINSettings
 
     Dim vinMin As Single
     Dim vinNom As Single
-    Dim efficiency As Integer
+    Dim efficiency As Single
     Dim voutMax As Single
     Dim ioutMax As Single
     Dim phaseNum As Integer
@@ -43,9 +43,8 @@ Public Class BrotherISENINSettings
     Private Sub RefreshData()
         vinMin = Convert.ToSingle(nudVinMin.Value)
         vinNom = Convert.ToSingle(nudVinMax.Value)
-        ' Convert.ToInt32 rounds to the nearest whole number, e.g. 85 gives 0.85, which becomes 1,
-        ' and 50 gives 0.5, which becomes 0.
-        efficiency = Convert.ToInt32(nudEfficiency.Value / 100)
+        ' A fraction, e.g. 85 gives 0.85.
+        efficiency = Convert.ToSingle(nudEfficiency.Value / 100)
         voutMax = Convert.ToSingle(nudVoutMax.Value)
         ioutMax = Convert.ToSingle(nudIoutMax.Value)
         phaseNum = Convert.ToInt32(nudPhaseNum.Value)
