@@ -20,7 +20,7 @@ Public Class HE8UC
         If UsbError = 0 Then
             ' The character at index 7 of the binary string is taken as bit 0, as in the help
             ' text. A 0 selects SVI, and any other value selects PMBus.
-            If Int2Bin(ReadByte, -1).Substring(7, 1) = 0 Then
+            If Int2Bin(ReadByte, 8).Substring(7, 1) = 0 Then
                 radSVI.Checked = True
             Else
                 radPMBus.Checked = True
@@ -44,7 +44,7 @@ Public Class HE8UC
 
         'Set the svi/pmbus radio buttons
         If UsbError = 0 Then
-            If Int2Bin(ReadByte, -1).Substring(7, 1) = 0 Then
+            If Int2Bin(ReadByte, 8).Substring(7, 1) = 0 Then
                 radSVI.Checked = True
             Else
                 radPMBus.Checked = True

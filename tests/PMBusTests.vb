@@ -473,4 +473,24 @@ Public Class PMBusTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SviPmbusSelectPanelReadsBitZero()
+        Dim host As Form = Nothing
+        OpenLoop("IR35221", &H12, &H52, host)
+        Dim rail = Chip(&H52)
+        Dim selectPanel As New HE8UC
+        host.Controls.Add(selectPanel)
+        Try
+            ' E8h bit 0: 1 selects PMBus, 0 SVI.
+            rail.Poke(rail.Slot(0, &HE8), 1)
+            selectPanel.UpdateUC()
+            Assert.True(selectPanel.radPMBus.Checked)
+            rail.Poke(rail.Slot(0, &HE8), 0)
+            selectPanel.UpdateUC()
+            Assert.True(selectPanel.radSVI.Checked)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
 End Class
