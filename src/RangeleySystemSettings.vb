@@ -33,12 +33,9 @@ Public Class RangeleySystemSettings
         Dim temploop1Phase As Integer = Device(SelectedDeviceIndex).LoopNumber(0).NumberOfPhases
         Dim temploop2Phase As Integer = Device(SelectedDeviceIndex).LoopNumber(1).NumberOfPhases
 
-        ' Loop 1 is shown with at least 1 phase even if the device reports 0. Loop 2 may stay at
-        ' 0, which its handler displays as "Disable".
+        ' Either loop may load as 0, which its handler displays as "Disable".
         If temploop1Phase > nudLoop1Phase.Maximum Then
             SetValue(nudLoop1Phase, nudLoop1Phase.Maximum)
-        ElseIf temploop1Phase = 0 Then
-            SetValue(nudLoop1Phase, 1)
         Else
             SetValue(nudLoop1Phase, temploop1Phase)
         End If

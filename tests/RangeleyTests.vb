@@ -316,6 +316,15 @@ Public Class RangeleyTests
     End Sub
 
     <Fact>
+    Public Sub SystemSettingsKeepsADisabledLoop1Disabled()
+        Connect()
+        PokeField(R.DISABLE_OUTPUT, 1)
+        Assert.Equal(0, i2cReadRangeleyDevice())
+        OpenDesignTool(Of RangeleySystemSettings)(DeviceControl(), "System Settings", Sub(f) f.btnOK.PerformClick())
+        Assert.Equal(1, ChipField(R.DISABLE_OUTPUT))
+    End Sub
+
+    <Fact>
     Public Sub DvidAdvancedKeepsTheDecaySettingsInTheMap()
         Connect()
         Dim closed As Boolean = False
