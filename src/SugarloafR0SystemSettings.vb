@@ -22,8 +22,6 @@ Public Class SugarloafR0SystemSettings
         'System Settings Tab
         If numberOfPhaseOnLoop1 > nudLoop1Phase.Maximum Then
             SetValue(nudLoop1Phase, nudLoop1Phase.Maximum)
-        ElseIf numberOfPhaseOnLoop1 = 0 Then
-            SetValue(nudLoop1Phase, 1)
         Else
             SetValue(nudLoop1Phase, numberOfPhaseOnLoop1)
         End If

@@ -25,12 +25,10 @@ Public Class SugarloafR1SystemSettings
         Dim loop1PhaseCount As Integer = Device(SelectedDeviceIndex).LoopNumber(0).NumberOfPhases
         Dim loop2PhaseCount As Integer = Device(SelectedDeviceIndex).LoopNumber(1).NumberOfPhases
 
-        ' Loop 1 never loads as 0 (disabled); a stored 0 shows as 1. The Maximum clamp keeps the
-        ' value inside the control's range.
+        ' Loop 1 may load as 0, which shows "Disable". The Maximum clamp keeps the value inside
+        ' the control's range.
         If loop1PhaseCount > nudLoop1Phase.Maximum Then
             SetValue(nudLoop1Phase, nudLoop1Phase.Maximum)
-        ElseIf loop1PhaseCount = 0 Then
-            SetValue(nudLoop1Phase, 1)
         Else
             SetValue(nudLoop1Phase, loop1PhaseCount)
         End If

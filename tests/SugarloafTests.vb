@@ -243,6 +243,20 @@ Public Class SugarloafTests
     End Sub
 
     <Fact>
+    Public Sub SystemSettingsKeepADisabledLoop1Disabled()
+        Connect("XDPE132G5A")
+        PokeField(R0.DISABLE_OUTPUT, 1)
+        Assert.Equal(0, Read())
+        OpenDesignTool(Of SugarloafR0SystemSettings)(DeviceControl(), "System Settings", Sub(f) f.btnOK.PerformClick())
+        Assert.Equal(1, ChipField(R0.DISABLE_OUTPUT))
+        Connect("XDPE132G5B")
+        PokeField(R1.DISABLE_OUTPUT, 1)
+        Assert.Equal(0, Read())
+        OpenDesignTool(Of SugarloafR1SystemSettings)(DeviceControl(), "System Settings", Sub(f) f.btnOK.PerformClick())
+        Assert.Equal(1, ChipField(R1.DISABLE_OUTPUT))
+    End Sub
+
+    <Fact>
     Public Sub R0PackageConfigSettingsWritesThePinFunctions()
         Connect("XDPE132G5A")
         PokeField(R0.PACKAGE_CONFIG, 0)
