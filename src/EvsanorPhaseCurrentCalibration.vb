@@ -288,6 +288,13 @@ Public Class EvsanorPhaseCurrentCalibration
 
                 ValueChangedFlag = False
 
+                ' The first pass set the original limit back before its loop tests, so a second
+                ' pass raises it to 42 A again for its phase tests.
+                If RunCount > 0 Then
+                    Log("Set IOUT_OC_FAULT_LIMIT to 42A")
+                    pmbWriteWord(PMBusAddress, TargetLoopNumber, pmbusCmd.CMD_IOUT_OC_FAULT_LIMIT, IoutOCFaultLimitByteLow, IoutOCFaultLimitByteHigh)
+                End If
+
                 'ENABLE PHASE GATING
                 Log("Enable Phase Gating")
                 returnWriteError = WriteWordRegister(deviceIndex, EvsanorRegisterList.Evsanor.PHASE_GATE, 1)

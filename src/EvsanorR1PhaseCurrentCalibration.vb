@@ -264,6 +264,12 @@ Public Class EvsanorR1PhaseCurrentCalibration
         ' any gain or offset, and there are never more than two passes.
         Do
             RetryTuning = False
+            ' The first pass wrote the original limit back before its loop tests, so a second
+            ' pass raises it to 42 A again for its phase tests.
+            If NumberOfRuns > 0 Then
+                Log("Set IOUT_OC_FAULT_LIMIT to 42A")
+                pmbWriteWord(PMBus_Address, TargetLoopNumber, &H46, OrigIoutLimitLowByte, OrigIoutLimitHighByte)
+            End If
             Log("Enable Phase Gating")
             ' With phase gating on and one phase selected, the load current is read through
             ' PX_FILT_I one phase at a time.

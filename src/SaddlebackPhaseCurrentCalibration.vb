@@ -304,6 +304,12 @@ Public Class SaddlebackPhaseCurrentCalibration
 
         Do
             bPhaseIoutSlopeCommandSent = False
+            ' The first pass set the original limit back before its loop tests, so a second pass
+            ' raises it to 42 A again for its phase tests.
+            If iTuneLoopCounter > 0 Then
+                Log("Set IOUT_OC_FAULT_LIMIT to 42A")
+                pmbWriteWord(LoopPMBusAddress, TargetLoopNumber, C_CMD_IOUT_OC_FAULT_LIMIT, Loop_Phase_Iout_Oc_Fault_Limit_High_Byte, Loop_Phase_Iout_Oc_Fault_Limit_Low_Byte)
+            End If
 
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ''                                                                       ''

@@ -339,6 +339,13 @@ Public Class SaddlebackR1PhaseCurrentCalibration
                 ' Reset the value of tuneagain to false
                 tuneAgain = False
 
+                ' The first pass set the original limit back before its loop tests, so a second
+                ' pass raises it to 42 A again for its phase tests.
+                If tuneCount > 0 Then
+                    Log("Set IOUT_OC_FAULT_LIMIT to 42A")
+                    pmbWriteWord(pmbusAddress, TargetLoopNumber, &H46, byte0, byte1)
+                End If
+
                 Log("Enable Phase Gating")
                 ' Phase gating is enabled at the start of every pass and disabled near its end,
                 ' before the loop-level measurements.

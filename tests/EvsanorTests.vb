@@ -314,6 +314,30 @@ Public Class EvsanorTests
     End Sub
 
     <Fact>
+    Public Sub PhaseCurrentCalibrationOfAnR1DeviceRunsItsSecondPassWithThe42ALimit()
+        Dim chip = Connect("IR35221R1", &H13)
+        Poke(chip, EvsanorR1.L0_ICC_MAX, 40)
+        ' Loop 1's first phase reads 1 A high (offset code 4), so the first pass mends it and a second pass runs.
+        Poke(chip, EvsanorR1.PH1_CURRENT_OFFSET, 4)
+        Dim polling As Boolean = CheckBoardStatus
+        Dim form = Shown(New EvsanorR1PhaseCurrentCalibration)
+        ' IOUT_OC_FAULT_LIMIT of loop 1 each time 32 A is set on the phase
+        Dim limits As New List(Of Single)
+        AddHandler form.txtCalibratePhaseCurrentsOutput.TextChanged,
+            Sub()
+                If form.txtCalibratePhaseCurrentsOutput.Text.EndsWith("Set Current to 32 A" & Environment.NewLine) Then
+                    limits.Add(LinearDataFormat2Value({chip.Peek(chip.Slot(0, &H46)), chip.Peek(chip.Slot(0, &H46) + 1)}))
+                End If
+            End Sub
+        Dim yes = Answer("Yes")
+        form.btnCalibratePhaseCurrent.PerformClick()
+        yes.Stop()
+        CheckBoardStatus = polling
+        Assert.Contains("Run #2", form.txtCalibratePhaseCurrentsOutput.Text)
+        Assert.Equal({42.0F, 42.0F}, limits.ToArray)
+    End Sub
+
+    <Fact>
     Public Sub PhaseCurrentCalibrationWritesThePhaseGainAndOffsetItComputed()
         Dim chip = Connect("IR35221", &H12)
         Poke(chip, Evsanor.L0_ICC_MAX, 40)
