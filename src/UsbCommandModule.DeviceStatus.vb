@@ -42,7 +42,7 @@ Partial Module UsbCommandModule
                 OutBytesCount = OutBytesCount + 14
             Case "Evsanor", "EvsanorR1"
                 InBytesCount = InBytesCount + 4
-                OutBytesCount = OutBytesCount + 44
+                OutBytesCount = OutBytesCount + 47
             Case "Saddleback", "SaddlebackR1"
                 InBytesCount = InBytesCount + 4
                 OutBytesCount = OutBytesCount + 54
@@ -98,7 +98,7 @@ Partial Module UsbCommandModule
                 InBytes(BytesWritten) = CByte(Device(Delay).LoopNumber(0).PMBusAddress * 2)
                 BytesWritten = BytesWritten + 1
                 DelayCount = DelayCount + 20
-                OutBytesCount = OutBytesCount + 44
+                OutBytesCount = OutBytesCount + 47
             Case "Saddleback", "SaddlebackR1"
                 InBytes(BytesWritten) = &HC
                 BytesWritten = BytesWritten + 1

@@ -324,6 +324,17 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub DeviceStatusOfAnEvsanorDecodesItsSecondLoop()
+        ' loop 2's READ_VIN is 12 V (LINEAR11 0xF030); its block ends the 47-byte reply
+        Connect(OneChip & "page1 0x88 = 0xF030" & vbLf)
+        SelectDevice("IR35221", &H12)
+        GlobalVariables.Device(0).LoopNumber(0).PMBusAddress = &H52
+        GetType(UsbCommandModule).GetMethod("GetDeviceStatus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Assert.Equal(0, UsbCommandModule.UsbError)
+        Assert.Equal(12.0F, CSng(GlobalVariables.Device(0).LoopNumber(1)(0)))
+    End Sub
+
+    <Fact>
     Public Sub AutoPopulateNamesASiliconThreeChipByItsConfigRegister()
         ' CNFG_GPR_0 (register 0) of a silicon 3 chip tells the D (1) from the H (2) flavour.
         Connect("[adapter]" & vbLf & "serial = usb4bl1" & vbLf & "part = 3" & vbLf &
