@@ -213,7 +213,7 @@ Partial Public Class MainForm
             GlobalVariables.ShowFloatingStatus = True
             ' A selected node at Level 0 is the tree root, so the floating status is shown only
             ' when a node below the root is selected and device status has been added.
-            If FloatingStatus.DeviceStatusAdded And (trvDeviceMgr.SelectedNode.Level <> 0) Then FloatingStatus.Show()
+            If FloatingStatus.DeviceStatusAdded AndAlso trvDeviceMgr.SelectedNode IsNot Nothing AndAlso (trvDeviceMgr.SelectedNode.Level <> 0) Then FloatingStatus.Show()
         Else
             GlobalVariables.ShowFloatingStatus = False
             FloatingStatus.Hide()

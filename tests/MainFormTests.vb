@@ -349,4 +349,23 @@ Public Class MainFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub FloatingStatusMenuWithNoNodeSelectedAfterADeviceIsDeleted()
+        Dim frm = OpenMainForm()
+        Try
+            frm.tsmIR38060.PerformClick()
+            frm.trvDeviceMgr.SelectedNode = frm.trvDeviceMgr.Nodes("Board").Nodes(0)
+            frm.tsmDeleteDevice.PerformClick()
+            frm.trvDeviceMgr.SelectedNode = Nothing
+
+            frm.tsmShowFloatingStatus.PerformClick()
+
+            Assert.True(GlobalVariables.ShowFloatingStatus)
+        Finally
+            frm.tsmShowFloatingStatus.Checked = False
+            GlobalVariables.ShowFloatingStatus = False
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
