@@ -30,7 +30,7 @@ Public Class SaddlebackDataLogger
                 LogCounter = 0
                 oLogger = New System.IO.StreamWriter(sdlgFileSave.FileName)
 
-                strFn = "Vin,Vout A,Iout A,Vout B,Iout B"
+                strFn = "Vin,Iout A,Temp A,Iout B,Temp B"
                 ' These columns must stay in the order WriteDataLogger appends them. The box is
                 ' read again on every row.
                 If chkReadSvidIout.Checked Then

@@ -514,4 +514,30 @@ Public Class SaddlebackTests
         CheckBoardStatus = polling
     End Sub
 
+    <Fact>
+    Public Sub DataLoggerHeaderNamesTheColumnsOfItsRows()
+        Connect("IR35223", &H14)
+        Dim polling As Boolean = CheckBoardStatus
+        CheckBoardStatus = False
+        Device(0).LoopNumber(0)(INDX_Vin) = 12 : Device(0).LoopNumber(0)(INDX_Iout) = 5 : Device(0).LoopNumber(0)(INDX_Temp) = 40
+        Device(0).LoopNumber(1)(INDX_Iout) = 3 : Device(0).LoopNumber(1)(INDX_Temp) = 35
+        Dim file As String = Path.Combine(Path.GetTempPath(), "saddleback-data-log.csv")
+        IO.File.Delete(file)
+        Dim logger As New SaddlebackDataLogger
+        Try
+            logger.Show()
+            logger.nudLogInterval.Value = 3 : logger.nudDataLogS.Value = 2
+            Dim pick = MainFormTests.AnswerFileDialog(file)
+            logger.btnDataLog.PerformClick()
+            pick.Dispose()
+            WaitFor(Function() logger.btnDataLog.Text = "Start")
+        Finally
+            logger.Close()
+            CheckBoardStatus = polling
+        End Try
+        Dim lines = IO.File.ReadAllLines(file)
+        Assert.Equal({"Vin=12.0", "Iout A=5.000", "Temp A=40.00", "Iout B=3.000", "Temp B=35.00"},
+                     lines(0).Split(","c).Zip(lines(1).Split(","c), Function(h, v) h & "=" & v).ToArray())
+    End Sub
+
 End Class
