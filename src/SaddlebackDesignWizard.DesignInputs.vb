@@ -70,9 +70,9 @@ Partial Public Class SaddlebackDesignWizard
 
         ' The device write runs only if this write to the application succeeded.
         errorCode = SaveSettings()
-        KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
-        Device(SelectedDeviceIndex) = DeviceInDesign
         If errorCode = 0 Then
+            KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
+            Device(SelectedDeviceIndex) = DeviceInDesign
             picWriteToGUIorDevice.BackgroundImage = My.Resources.Ok
             ttDesignWizard.SetToolTip(picWriteToGUIorDevice, "Successfully wrote to GUI!")
             writtenToGUIOrDevice = True
