@@ -53,7 +53,7 @@ Partial Public Class SaddlebackR1DesignWizard
     End Sub
 
     Private Sub btnSaveToGUI_Click(sender As Object, e As EventArgs)
-        SaveSettings()
+        If SaveSettings() <> 0 Then Exit Sub
         'replace the selected device with DeviceInDesign
         KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
         Device(SelectedDeviceIndex) = DeviceInDesign
@@ -105,9 +105,9 @@ Partial Public Class SaddlebackR1DesignWizard
 
         result = SaveSettings()
         'replace the selected device with DeviceInDesign
-        KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
-        Device(SelectedDeviceIndex) = DeviceInDesign
         If result = 0 Then
+            KeepDeviceIdentity(DeviceInDesign, Device(SelectedDeviceIndex))
+            Device(SelectedDeviceIndex) = DeviceInDesign
             picWriteToGUIorDevice.BackgroundImage = My.Resources.Ok
             ttDesignWizard.SetToolTip(picWriteToGUIorDevice, "Successfully wrote to GUI!")
             writtenToGUIOrDevice = True
