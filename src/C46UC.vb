@@ -131,8 +131,9 @@ Public Class C46UC
                 ' 510 A is mantissa 255 at exponent +1.
                 nudIoutOCFaultLimit.Maximum = 510
                 nudIoutOCFaultLimit.ReadOnly = False
-                nudIoutOCFaultLimit.Increment = 1
+                nudIoutOCFaultLimit.Increment = 2
             Case "SugarloafR0", "SugarloafR1"
+                btnWrite.Visible = True
                 If SelectedLoopIndex = 0 Then
                     AppendRegularText(txtHelp, "The IOUT_OC_FAULT_LIMIT command sets the threshold, in amperes, for the overcurrent fault condition. " & vbNewLine & vbNewLine)
                     AppendRegularText(txtHelp, "The range is 0 to 1022A with a resolution of 2A. Only an exponent of +1 is accepted." & vbNewLine & vbNewLine)
