@@ -332,6 +332,10 @@ Public Class PMBusTests
             panel.txtVoutMask.Text = ""
             panel.btnRead.PerformClick()
             Assert.Equal("C0", panel.txtVoutMask.Text)
+            ' An empty box stops the writes and shows the failure icon.
+            panel.txtVoutMask.Text = ""
+            panel.btnWrite.PerformClick()
+            Assert.Equal(Color.Red.ToArgb, CType(panel.picWrite.Image, Bitmap).GetPixel(8, 8).ToArgb)
         Finally
             host.Close()
         End Try
@@ -428,6 +432,28 @@ Public Class PMBusTests
             ocFault.nudIoutOCFaultLimit.Value = 0
             ocFault.btnRead.PerformClick()
             Assert.Equal(117.5D, ocFault.nudIoutOCFaultLimit.Value)
+        Finally
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OcFaultLimitStepsBy2AAndShowsWriteAgainForASugarloaf()
+        Dim host As Form = Nothing
+        Dim loopPanel = OpenLoop("IR35221", &H12, &H52, host)
+        Try
+            Dim ocFault = Pick(Of C46UC)(loopPanel, "IOUT_OC_FAULT_LIMIT")
+            ocFault.nudIoutOCFaultLimit.Value = 0
+            ocFault.nudIoutOCFaultLimit.UpButton()
+            Assert.Equal(2D, ocFault.nudIoutOCFaultLimit.Value)
+            ' Loop index 2 of an Evsanor hides Write; a Sugarloaf chosen next can write again.
+            SelectedLoopIndex = 2
+            ocFault.CustomizeUC()
+            Assert.False(ocFault.btnWrite.Visible)
+            Device(0) = New DeviceClass("XDPE132G5A")
+            SelectedLoopIndex = 0
+            ocFault.CustomizeUC()
+            Assert.True(ocFault.btnWrite.Visible)
         Finally
             host.Close()
         End Try
