@@ -78,8 +78,14 @@ Public Class C1BUC
             ' 1BH - SMBALERT_MASK
             Case "Rangeley", "Evsanor", "EvsanorR1", "Saddleback", "SaddlebackR1", "SugarloafR0", "SugarloafR1"
                 For i = 0 To 5
-                    ' Text "C0" gives 192; empty or non-hex text throws.
-                    Value = CByte("&H" & txtMask(i).Text)
+                    ' Text "C0" gives 192; empty or non-hex text stops the writes and shows the
+                    ' failure icon.
+                    Try
+                        Value = CByte("&H" & txtMask(i).Text)
+                    Catch ex As Exception
+                        picWrite.Image = My.Resources.Close
+                        Exit Sub
+                    End Try
                     ' The status code goes in the low byte and the mask in the high byte. Resp
                     ' keeps only the last write's result.
                     Resp = pmbWriteWord(PMBusAddress, GlobalVariables.SelectedLoopIndex, 27, MyMaskArray(i), Value)
