@@ -322,11 +322,11 @@ Public Class EvsanorTests
         Dim polling As Boolean = CheckBoardStatus
         Dim form = Shown(New EvsanorR1PhaseCurrentCalibration)
         ' IOUT_OC_FAULT_LIMIT of loop 1 each time 32 A is set on the phase
-        Dim limits As New List(Of Single)
+        Dim limits As New List(Of Integer)
         AddHandler form.txtCalibratePhaseCurrentsOutput.TextChanged,
             Sub()
                 If form.txtCalibratePhaseCurrentsOutput.Text.EndsWith("Set Current to 32 A" & Environment.NewLine) Then
-                    limits.Add(LinearDataFormat2Value({chip.Peek(chip.Slot(0, &H46)), chip.Peek(chip.Slot(0, &H46) + 1)}))
+                    limits.Add(chip.Peek(chip.Slot(0, &H46) + 1) * 256 + chip.Peek(chip.Slot(0, &H46)))
                 End If
             End Sub
         Dim yes = Answer("Yes")
@@ -334,7 +334,8 @@ Public Class EvsanorTests
         yes.Stop()
         CheckBoardStatus = polling
         Assert.Contains("Run #2", form.txtCalibratePhaseCurrentsOutput.Text)
-        Assert.Equal({42.0F, 42.0F}, limits.ToArray)
+        ' 42 A at exponent +1, the only exponent the part accepts: 21 x 2.
+        Assert.Equal({&H815, &H815}, limits.ToArray)
     End Sub
 
     <Fact>
