@@ -45,6 +45,7 @@ Public Class BrotherDeviceSettings
         nudRsense.ValueChanged, _
         nudVoutOVMargin.ValueChanged, _
         nudOringFETRdson.ValueChanged, _
+        nudIinOCMargin.ValueChanged, _
         cboRedundancy.SelectedIndexChanged
 
         RefreshData()

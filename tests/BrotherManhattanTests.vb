@@ -281,6 +281,19 @@ Public Class BrotherManhattanTests
     End Sub
 
     <Fact>
+    Public Sub BrotherDeviceSettingsRecalculatesTheCurrentLimitWhenItsMarginChanges()
+        Connect("IR35220", &H10)
+        Using form As New BrotherDeviceSettings
+            form.Show()
+            form.nudRsense.Value = 200
+            form.nudIinOCMargin.Value = 2.4D
+            form.btnApply.PerformClick()
+        End Using
+        ' 86.5 A over 7 phases, times the 2.4 margin and 200 mOhm, rounds to 6; the trim is 6 + 1.
+        Assert.Equal(7, GetWordRegisterValue(0, BrotherRegisterList.Brother.IIN_OC_THRESH))
+    End Sub
+
+    <Fact>
     Public Sub BrotherDeviceOperatingModeWritesTheChip()
         Connect("IR35220", &H10)
         Using form As New BrotherDeviceOperatingMode
