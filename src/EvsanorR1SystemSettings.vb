@@ -214,9 +214,9 @@ Public Class EvsanorR1SystemSettings
             UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.I2C_DEVICE_ADDR, nudI2cAddress.Value)
             isSuccess += pmbWriteRegister(EvsanorR1RegisterList.EvsanorR1.I2C_DEVICE_ADDR.Address)
 
-            Device(SelectedDeviceIndex).i2cAddress = nudI2cAddress.Value
-            Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value
-            Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value
+            Device(SelectedDeviceIndex).i2cAddress = nudI2cAddress.Value + latchedPROG
+            Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value + latchedPROG
+            Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value + latchedPROG
 
             If Device(SelectedDeviceIndex).LoopNumber(0).VoutControlMode = "PMBus" Then
                 UpdateWordRegisterValue(SelectedDeviceIndex, EvsanorR1RegisterList.EvsanorR1.L0_CMD_VOUT_COMMAND, CInt(nudLoop1Vboot.Value))

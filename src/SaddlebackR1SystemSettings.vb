@@ -203,10 +203,10 @@ Public Class SaddlebackR1SystemSettings
 
             UpdateWordRegisterValue(SelectedDeviceIndex, SaddlebackR1.I2C_DEVICE_ADDR, nudI2cAddress.Value)
             tempStatus = tempStatus + pmbWriteRegister(SaddlebackR1.I2C_DEVICE_ADDR.Address)
-            Device(SelectedDeviceIndex).i2cAddress = nudI2cAddress.Value
+            Device(SelectedDeviceIndex).i2cAddress = nudI2cAddress.Value + addressOffset
 
-            Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value
-            Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value
+            Device(SelectedDeviceIndex).LoopNumber(0).PMBusAddress = nudLoop1PMBus.Value + addressOffset
+            Device(SelectedDeviceIndex).LoopNumber(1).PMBusAddress = nudLoop2PMBus.Value + addressOffset
 
             ' Vboot is staged again just before the block write, so it matches the boxes at the
             ' moment of writing.
