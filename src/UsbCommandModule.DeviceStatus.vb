@@ -127,7 +127,7 @@ Partial Module UsbCommandModule
                 InBytes(BytesWritten) = CByte(Device(Delay).i2cAddress * 2)
                 BytesWritten = BytesWritten + 1
                 DelayCount = DelayCount + 4
-                OutBytesCount = OutBytesCount + 8
+                OutBytesCount = OutBytesCount + 28
             Case "SugarloafR0"
                 InBytes(BytesWritten) = &H10
                 BytesWritten = BytesWritten + 1
@@ -568,10 +568,9 @@ Partial Module UsbCommandModule
                         BytesReadIndex = BytesReadIndex + 2
                         For TempLp2 = 0 To 15
                             ' Phase currents here take two bytes each, low byte first, and the
-                            ' same greater-than-127 fold as the single-byte families is applied to
-                            ' the combined value.
+                            ' combined value is folded as a signed 16-bit word.
                             TempInt = OutBytes(BytesReadIndex + 1) * 256 + OutBytes(BytesReadIndex)
-                            If TempInt > 127 Then TempInt = TempInt - 256
+                            If TempInt > 32767 Then TempInt = TempInt - 65536
                             Device(Delay).PhaseCurrent(TempLp2) = TempInt
                             BytesReadIndex = BytesReadIndex + 2
                         Next
@@ -661,7 +660,7 @@ Partial Module UsbCommandModule
                         BytesReadIndex = BytesReadIndex + 2
                         For TempLp2 = 0 To 15
                             TempInt = OutBytes(BytesReadIndex + 1) * 256 + OutBytes(BytesReadIndex)
-                            If TempInt > 127 Then TempInt = TempInt - 256
+                            If TempInt > 32767 Then TempInt = TempInt - 65536
                             Device(Delay).PhaseCurrent(TempLp2) = TempInt
                             BytesReadIndex = BytesReadIndex + 2
                         Next
@@ -739,7 +738,7 @@ Partial Module UsbCommandModule
                         BytesReadIndex = BytesReadIndex + 2
                         For TempLp2 = 0 To 15
                             TempInt = OutBytes(BytesReadIndex + 1) * 256 + OutBytes(BytesReadIndex)
-                            If TempInt > 127 Then TempInt = TempInt - 256
+                            If TempInt > 32767 Then TempInt = TempInt - 65536
                             Device(Delay).PhaseCurrent(TempLp2) = TempInt
                             BytesReadIndex = BytesReadIndex + 2
                         Next

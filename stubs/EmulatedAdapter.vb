@@ -1080,10 +1080,12 @@ Public Class EmulatedAdapter
                 Reply({Alive(a8), Alive(pmb8)})
                 Reply(LoopBytes(chip, 0, ManhattanLoop).Take(12))
             Case &HB, &H7
-                ' flags, Vin, Vaux (2), Iin of loop 0 and 1, the Vout word's high byte
+                ' flags, Vin, Vaux (2), Iin of loop 0 and 1, the Vout word's high byte, then 20 bytes
+                ' (to the 28 the program reads) that no register of the family holds
                 Dim b = BrotherRegisterList.Brother
                 Reply({Alive(a8)})
                 Reply(If(chip Is Nothing, New Byte(6) {}, {CByte(0), CByte(chip.Field(b.VIN_VALUE)), CByte(0), CByte(0), CByte(chip.Field(b.IIN_VALUE)), CByte(0), CByte(chip.Field(b.VINP_VALUE))}))
+                Reply(New Byte(19) {})
             Case Else
                 ' i2cOK, PMBusOK, then address, alert, enables, two temperatures, Vcc, phase faults
                 ' and currents (and Vaux on the 0x10/0x14 families, low byte first), then the two
