@@ -231,12 +231,15 @@ Public Class RangeleyRegMapDecoder
             resultSheet(2).Name = "Loop 2"
 
 
-            Workbook.SaveAs(saveBoardConfig.FileName)
-            ' Dropping the references and forcing a collection lets the COM wrappers release, so
-            ' the hidden Excel process can end.
-            resultSheet = Nothing
-            Workbook = Nothing
-            excelApp.Quit()
+            Try
+                Workbook.SaveAs(saveBoardConfig.FileName)
+            Finally
+                ' Dropping the references and forcing a collection lets the COM wrappers release,
+                ' so the hidden Excel process can end, whether the save worked or threw.
+                resultSheet = Nothing
+                Workbook = Nothing
+                excelApp.Quit()
+            End Try
             excelApp = Nothing
             GC.Collect()
 

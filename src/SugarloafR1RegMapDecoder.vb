@@ -256,14 +256,16 @@ Public Class SugarloafR1RegMapDecoder
             SheetArray(2).Range("A2").Resize(500, 3).Value = lvwDecodeItem3
             SheetArray(2).Name = "Loop 2"
 
-            objBook.SaveAs(SaveFileDialog1.FileName)
+            Try
+                objBook.SaveAs(SaveFileDialog1.FileName)
+            Finally
+                ' Dropping the references and collecting lets the COM objects be released, so the
+                ' hidden Excel process can exit, whether the save worked or threw.
+                SheetArray = Nothing
 
-            ' Dropping the references and collecting lets the COM objects be released, so the
-            ' hidden Excel process can exit.
-            SheetArray = Nothing
-
-            objBook = Nothing
-            objExcel.Quit()
+                objBook = Nothing
+                objExcel.Quit()
+            End Try
 
             objExcel = Nothing
             GC.Collect()
