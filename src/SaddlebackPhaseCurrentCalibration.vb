@@ -870,9 +870,9 @@ Public Class SaddlebackPhaseCurrentCalibration
         Dim Length As Integer = Xdata.Length
 
         Dim SumX As Integer = 0
-        Dim SumY As Integer = 0
+        Dim SumY As Single = 0
         Dim SumXpow2 As Integer = 0
-        Dim SumXandY As Integer = 0
+        Dim SumXandY As Single = 0
 
         Dim Xmean As Single = 0
         Dim Ymean As Single = 0
