@@ -190,6 +190,9 @@ Partial Public Class SaddlebackDesignWizard
 
                 Dim Iteration As Integer
                 For Iteration = 0 To GlobalVariables.TotalDevice - 1
+                    ' The device being designed takes its own section, and every other device its own
+                    ' settings.
+                    Dim DeviceToSave As DeviceClass = If(Iteration = SelectedDeviceIndex, DeviceInDesign, GlobalVariables.Device(Iteration))
                     file.WriteLine("//", ci)
                     file.WriteLine("// Device No. " & (Iteration + 1).ToString, ci)
                     file.WriteLine("//", ci)
@@ -210,9 +213,9 @@ Partial Public Class SaddlebackDesignWizard
                                     Dim i2cBufferAddr As Integer = &HC0
                                     file.WriteLine("Buffer:")
                                     For i = 0 To i2cBufferAddr - 1
-                                        PMBusData = DeviceInDesign.Buffer(i * 16)
+                                        PMBusData = DeviceToSave.Buffer(i * 16)
                                         For j = 1 To 15
-                                            PMBusData = String.Concat(PMBusData, " ", DeviceInDesign.Buffer(i * 16 + j))
+                                            PMBusData = String.Concat(PMBusData, " ", DeviceToSave.Buffer(i * 16 + j))
                                         Next
                                         file.Write(PMBusData & ControlChars.CrLf, ci)
                                     Next
@@ -241,13 +244,13 @@ Partial Public Class SaddlebackDesignWizard
                                 Case "WizardError" 'Do not save the instance variable in WizardError
                                 Case "loadDefaultValues"
                                 Case Else
-                                    variable = propertyInfo.GetValue(DeviceInDesign, Nothing)
+                                    variable = propertyInfo.GetValue(DeviceToSave, Nothing)
                                     file.WriteLine(Name & ": " & If(variable Is Nothing, "Nothing", variable.ToString))
                             End Select
                             props.Add(Name)
                         End If
                     Next
-                    For i = 0 To DeviceInDesign.NumberOfLoops - 1
+                    For i = 0 To DeviceToSave.NumberOfLoops - 1
                         file.WriteLine("//", ci)
                         file.WriteLine("// LoopClass" & (i + 1), ci)
                         Dim LoopClassType As Type = GetType(DeviceClass.LoopClass)
@@ -268,7 +271,7 @@ Partial Public Class SaddlebackDesignWizard
                                     Dim k As Integer
                                     file.WriteLine("PresetPIDs:")
                                     For k = 0 To 9
-                                        PMBusData = DeviceInDesign.LoopNumber(i).PresetPIDs(k).Kp & " " & DeviceInDesign.LoopNumber(i).PresetPIDs(k).Ki & " " & DeviceInDesign.LoopNumber(i).PresetPIDs(k).Kd & " " & DeviceInDesign.LoopNumber(i).PresetPIDs(k).Kpole1 & " " & DeviceInDesign.LoopNumber(i).PresetPIDs(k).Kpole2
+                                        PMBusData = DeviceToSave.LoopNumber(i).PresetPIDs(k).Kp & " " & DeviceToSave.LoopNumber(i).PresetPIDs(k).Ki & " " & DeviceToSave.LoopNumber(i).PresetPIDs(k).Kd & " " & DeviceToSave.LoopNumber(i).PresetPIDs(k).Kpole1 & " " & DeviceToSave.LoopNumber(i).PresetPIDs(k).Kpole2
                                         file.Write(PMBusData & ControlChars.CrLf, ci)
                                     Next
                                 Case "PresetATALoadDesign"
@@ -276,11 +279,11 @@ Partial Public Class SaddlebackDesignWizard
                                     Dim k As Integer
                                     file.WriteLine("PresetATAs:")
                                     For k = 0 To 9
-                                        PMBusData = DeviceInDesign.LoopNumber(i).PresetATAs(k).P & " " & DeviceInDesign.LoopNumber(i).PresetATAs(k).D & " " & DeviceInDesign.LoopNumber(i).PresetATAs(k).Hth & " " & DeviceInDesign.LoopNumber(i).PresetATAs(k).Lth & " " & DeviceInDesign.LoopNumber(i).PresetATAs(k).Shape & " " & DeviceInDesign.LoopNumber(i).PresetATAs(k).DiodeBrake
+                                        PMBusData = DeviceToSave.LoopNumber(i).PresetATAs(k).P & " " & DeviceToSave.LoopNumber(i).PresetATAs(k).D & " " & DeviceToSave.LoopNumber(i).PresetATAs(k).Hth & " " & DeviceToSave.LoopNumber(i).PresetATAs(k).Lth & " " & DeviceToSave.LoopNumber(i).PresetATAs(k).Shape & " " & DeviceToSave.LoopNumber(i).PresetATAs(k).DiodeBrake
                                         file.Write(PMBusData & ControlChars.CrLf, ci)
                                     Next
                                 Case Else
-                                    variable = propertyInfo.GetValue(DeviceInDesign.LoopNumber(i), Nothing)
+                                    variable = propertyInfo.GetValue(DeviceToSave.LoopNumber(i), Nothing)
                                     file.WriteLine(Name & ": " & If(variable Is Nothing, "Nothing", variable.ToString))
                             End Select
                         Next

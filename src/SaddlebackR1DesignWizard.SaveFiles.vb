@@ -226,6 +226,9 @@ Partial Public Class SaddlebackR1DesignWizard
                 OutputFile.WriteLine("Board : " & DeviceInDesign.DeviceText, nullCultureInfo)
 
                 For loopNum = 0 To GlobalVariables.TotalDevice - 1
+                    ' The device being designed takes its own section, and every other device its own
+                    ' settings.
+                    Dim deviceToSave As DeviceClass = If(loopNum = SelectedDeviceIndex, DeviceInDesign, GlobalVariables.Device(loopNum))
                     OutputFile.WriteLine("//", nullCultureInfo)
                     OutputFile.WriteLine("// Device No. " & (loopNum + 1).ToString, nullCultureInfo)
                     OutputFile.WriteLine("//", nullCultureInfo)
@@ -254,9 +257,9 @@ Partial Public Class SaddlebackR1DesignWizard
                                     OutputFile.WriteLine("Buffer:")
 
                                     For k = 0 To regCount - 1
-                                        tempString = DeviceInDesign.Buffer(k * 16)
+                                        tempString = deviceToSave.Buffer(k * 16)
                                         For bufferCounter = 1 To 15
-                                            tempString &= " " & DeviceInDesign.Buffer(k * 16 + bufferCounter)
+                                            tempString &= " " & deviceToSave.Buffer(k * 16 + bufferCounter)
                                         Next
                                         OutputFile.Write(tempString & vbCrLf, nullCultureInfo)
                                     Next
@@ -269,7 +272,7 @@ Partial Public Class SaddlebackR1DesignWizard
                                     'These variables are not saved
 
                                 Case Else
-                                    varValue = pi.GetValue(DeviceInDesign, Nothing)
+                                    varValue = pi.GetValue(deviceToSave, Nothing)
                                     OutputFile.WriteLine(varName & ": " & If(varValue Is Nothing, "Nothing", varValue.ToString))
                             End Select
                             strings.Add(varName)
@@ -277,7 +280,7 @@ Partial Public Class SaddlebackR1DesignWizard
                         End If
                     Next
 
-                    For i = 0 To DeviceInDesign.NumberOfLoops - 1
+                    For i = 0 To deviceToSave.NumberOfLoops - 1
                         OutputFile.WriteLine("//", nullCultureInfo)
                         OutputFile.WriteLine("// LoopClass" & (i + 1), nullCultureInfo)
                         Dim p2 As System.Type
@@ -301,26 +304,26 @@ Partial Public Class SaddlebackR1DesignWizard
                                 Case "PresetPIDs"
                                     OutputFile.WriteLine("PresetPIDs:")
                                     For j As Integer = 0 To 9
-                                        outputString = DeviceInDesign.LoopNumber(i).PresetPIDs(j).Kp & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetPIDs(j).Ki & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetPIDs(j).Kd & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetPIDs(j).Kpole1 & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetPIDs(j).Kpole2
+                                        outputString = deviceToSave.LoopNumber(i).PresetPIDs(j).Kp & " " & _
+                                        deviceToSave.LoopNumber(i).PresetPIDs(j).Ki & " " & _
+                                        deviceToSave.LoopNumber(i).PresetPIDs(j).Kd & " " & _
+                                        deviceToSave.LoopNumber(i).PresetPIDs(j).Kpole1 & " " & _
+                                        deviceToSave.LoopNumber(i).PresetPIDs(j).Kpole2
                                         OutputFile.Write(outputString & vbCrLf, nullCultureInfo)
                                     Next
                                 Case "PresetATAs"
                                     OutputFile.WriteLine("PresetATAs:")
                                     For j As Integer = 0 To 9
-                                        outputString = DeviceInDesign.LoopNumber(i).PresetATAs(j).P & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetATAs(j).D & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetATAs(j).Hth & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetATAs(j).Lth & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetATAs(j).Shape & " " & _
-                                        DeviceInDesign.LoopNumber(i).PresetATAs(j).DiodeBrake
+                                        outputString = deviceToSave.LoopNumber(i).PresetATAs(j).P & " " & _
+                                        deviceToSave.LoopNumber(i).PresetATAs(j).D & " " & _
+                                        deviceToSave.LoopNumber(i).PresetATAs(j).Hth & " " & _
+                                        deviceToSave.LoopNumber(i).PresetATAs(j).Lth & " " & _
+                                        deviceToSave.LoopNumber(i).PresetATAs(j).Shape & " " & _
+                                        deviceToSave.LoopNumber(i).PresetATAs(j).DiodeBrake
                                         OutputFile.Write(outputString & vbCrLf, nullCultureInfo)
                                     Next
                                 Case Else
-                                    varValue2 = ppi.GetValue(DeviceInDesign.LoopNumber(i), Nothing)
+                                    varValue2 = ppi.GetValue(deviceToSave.LoopNumber(i), Nothing)
                                     OutputFile.WriteLine(varName2 & ": " & If(varValue2 Is Nothing, "Nothing", varValue2.ToString))
                             End Select
                         Next

@@ -365,6 +365,45 @@ Public Class SaddlebackTests
     End Sub
 
     <Fact>
+    Public Sub DesignWizardSavesEachDeviceOfTheBoardInItsDesignFile()
+        Connect("IR35219", &H15)
+        i2cReadSaddlebackR1Device()
+        Device.Add(New DeviceClass("IR35223") With {.i2cAddress = &H14})
+        TotalDevice = 2
+        Dim file As String = Path.Combine(Path.GetTempPath(), "saddleback-board-design.txt")
+        IO.File.Delete(file)
+        Dim level As String = Board.UserLevel
+        Board.UserLevel = "ICDESIGN"
+        Dim password As New Timer With {.Interval = 100}
+        AddHandler password.Tick, Sub()
+                                      Dim f = Application.OpenForms.OfType(Of SaddlebackR1RegMapPassword).FirstOrDefault
+                                      If f Is Nothing Then Exit Sub
+                                      f.txtPassword.Text = "0000"
+                                      f.btnOK.PerformClick()
+                                  End Sub
+        Try
+            Dim uc = Shown(New SaddlebackR1DeviceUC)
+            Descendants(uc).OfType(Of TabControl).First.SelectedTab = uc.tabDesignWindow
+            Application.DoEvents()
+            Dim w = uc.ucDesignWindow.Wizard
+            w.btnStartNewDesign.PerformClick()
+            w.btnNext.PerformClick()
+            w.chkWarningItemCheckAll.Checked = True
+            w.btnNext.PerformClick()
+            Dim pick = MainFormTests.AnswerFileDialog(file)
+            password.Start()
+            w.btnNext.PerformClick()
+            pick.Stop()
+        Finally
+            password.Stop()
+            Board.UserLevel = level
+        End Try
+        Dim sections = IO.File.ReadAllText(Path.ChangeExtension(file, ".pcd")).Split({"// Device No. "}, StringSplitOptions.None)
+        Assert.Contains("PartNumber: IR35219", sections(1))
+        Assert.Contains("PartNumber: IR35223", sections(2))
+    End Sub
+
+    <Fact>
     Public Sub DesignWizardsWriteALoadedDesignBackWithTheChipsDvidCapacitance()
         Dim file As String = Path.Combine(Path.GetTempPath(), "saddleback-dvid-design.txt")
         Dim loadNextWrite = Sub(loadExisting As Button, nextPage As Button, write As Button)
