@@ -180,8 +180,8 @@ Public Class EvsanorPhaseCurrentCalibration
 
             Dim IccStaticSlope As Integer() = Nothing
 
-            ReadRegister(deviceIndex, EvsanorRegisterList.Evsanor.L0_ICC_MAX)
-            Dim ICC_MAX As Single = GetWordRegisterValue(deviceIndex, EvsanorRegisterList.Evsanor.L0_ICC_MAX)
+            ReadRegister(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, EvsanorRegisterList.Evsanor.L0_ICC_MAX, EvsanorRegisterList.Evsanor.L1_ICC_MAX))
+            Dim ICC_MAX As Single = GetWordRegisterValue(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, EvsanorRegisterList.Evsanor.L0_ICC_MAX, EvsanorRegisterList.Evsanor.L1_ICC_MAX))
             ' Load points are 10 %, 50 % and 100 % of ICC_MAX, floored to whole amps. Example:
             ' ICC_MAX 100 gives 10, 50 and 100 A. The variable names do not match these fractions.
             Dim IccOneThirdLoad As Integer = Math.Floor(ICC_MAX * 0.1)

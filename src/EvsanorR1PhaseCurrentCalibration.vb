@@ -170,8 +170,8 @@ Public Class EvsanorR1PhaseCurrentCalibration
         ' Example: 0x17 is 00010111, so the exponent is 10111, which is -9.
         VoutModeExponent = Bin2Int(VoutMode_Bin.Substring(3), True)
 
-        ReadRegister(deviceIndex, EvsanorR1RegisterList.EvsanorR1.L0_ICC_MAX)
-        Dim Icc_Max As Single = GetWordRegisterValue(deviceIndex, EvsanorR1RegisterList.EvsanorR1.L0_ICC_MAX)
+        ReadRegister(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, EvsanorR1RegisterList.EvsanorR1.L0_ICC_MAX, EvsanorR1RegisterList.EvsanorR1.L1_ICC_MAX))
+        Dim Icc_Max As Single = GetWordRegisterValue(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, EvsanorR1RegisterList.EvsanorR1.L0_ICC_MAX, EvsanorR1RegisterList.EvsanorR1.L1_ICC_MAX))
 
         ' The tuning points are 10%, 50% and 100% of ICC_MAX, truncated to whole amps. Example: an
         ' ICC_MAX of 45 A gives 4, 22 and 45 A.

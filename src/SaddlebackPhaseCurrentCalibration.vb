@@ -174,8 +174,8 @@ Public Class SaddlebackPhaseCurrentCalibration
         ' while the other reads use the Linear format on their own.
         VoutExponent = Bin2Int(VoutModeBinary.Substring(3), True)
 
-        ReadRegister(deviceIndex, L0_ICC_MAX)
-        Dim Loop_ICCMax As Single = CSng(GetWordRegisterValue(deviceIndex, L0_ICC_MAX))
+        ReadRegister(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, L0_ICC_MAX, L1_ICC_MAX))
+        Dim Loop_ICCMax As Single = CSng(GetWordRegisterValue(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, L0_ICC_MAX, L1_ICC_MAX)))
 
         ' The test points are 10 %, 50 % and 100 % of icc_max, rounded down. For example, 150 A
         ' gives {15, 75, 150}. The loop offset step uses only the first entry.

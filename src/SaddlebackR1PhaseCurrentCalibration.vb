@@ -216,10 +216,10 @@ Public Class SaddlebackR1PhaseCurrentCalibration
             intVoutExponent = Bin2Int(intVoutExponentInBinary.Substring(3), True)
 
             ' Get Icc_max so that we know how high the currents should be. 
-            ReadRegister(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L0_ICC_MAX)
-            ' L0_ICC_MAX is read whichever loop is targeted. It sets the loop test currents and is
-            ' shown in the confirmation box.
-            Dim iccMax As Single = GetWordRegisterValue(deviceIndex, SaddlebackR1RegisterList.SaddlebackR1.L0_ICC_MAX)
+            ReadRegister(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, SaddlebackR1RegisterList.SaddlebackR1.L0_ICC_MAX, SaddlebackR1RegisterList.SaddlebackR1.L1_ICC_MAX))
+            ' The targeted loop's icc_max sets the loop test currents and is shown in the
+            ' confirmation box.
+            Dim iccMax As Single = GetWordRegisterValue(deviceIndex, If(TargetLoopNumber = CONST_LOOP_NO_1, SaddlebackR1RegisterList.SaddlebackR1.L0_ICC_MAX, SaddlebackR1RegisterList.SaddlebackR1.L1_ICC_MAX))
 
             ' Calculate the values we need for the load levels being produced by the IKEN tool. 
             Dim intCurrentInPercent As Integer = CInt(Math.Floor(iccMax * 0.1)) '⇐ 10% value for icc_max
