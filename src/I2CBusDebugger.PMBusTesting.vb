@@ -371,12 +371,13 @@ Partial Public Class I2CBusDebugger
                 ' activate iout_oc warning         
 
 
-                Dim fltOriginalVOUT_COMMAND As Single = getUnsignedValueAccordingToVOUT_MODE(bytearr)
+                Dim fltOriginalVOUT_COMMAND As Single = LinearDataFormat2Value(bytearr)
 
 
                 Dim fltOriginalVOUT_COMMAND_less_point_5 As Single = fltOriginalVOUT_COMMAND - 0.5
                 Dim fltOriginalVOUT_COMMAND_plus_point_5 As Single = fltOriginalVOUT_COMMAND + 0.5
 
+                MsgBox("Please adjust the load current to, or slightly below, " & fltOriginalVOUT_COMMAND_less_point_5 & "A")
                 UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, GlobalVariables.SelectedLoopIndex, cmdCode, bytearr)
 
                 lstFaultsObservedSetEachFaults = PMBusDataGenerator.readDeviceFaults
@@ -390,6 +391,7 @@ Partial Public Class I2CBusDebugger
                     If boolFaultFound = False Then bTestPassed = False : Exit For
                 Next
 
+                MsgBox("Please adjust the load current to, or slightly above, " & fltOriginalVOUT_COMMAND_plus_point_5 & "A")
                 lstFaultsExpectedToSetEachFaults.Add("None of the Above")
                 lstFaultsExpectedToSetEachFaults.Add("IOUT/POUT Fault or Warning")
                 lstFaultsExpectedToSetEachFaults.Add("IOUT_OC_WARNING")
@@ -427,7 +429,7 @@ Partial Public Class I2CBusDebugger
                 'check that the warning took place for iout under voltage.. and watch for faults
                 'check that the warning took place for IUT UV (and if VIN_UV fault happened.. then what? )
 
-                Dim fltOriginalVOUT_COMMAND As Single = getUnsignedValueAccordingToVOUT_MODE(bytearr)
+                Dim fltOriginalVOUT_COMMAND As Single = LinearDataFormat2Value(bytearr)
 
                 Dim fltOriginalVOUT_COMMAND_minus_point_1 As Single = fltOriginalVOUT_COMMAND - 0.1
                 Dim fltOriginalVOUT_COMMAND_plus_point_1 As Single = fltOriginalVOUT_COMMAND + 0.1

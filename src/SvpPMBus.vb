@@ -459,10 +459,11 @@ Public Class SvpPMBus
             Case &H47
 
             Case &H4A
-                Dim limit_value As Single = CSng(getUnsignedValueAccordingToVOUT_MODE(data_in))
+                Dim limit_value As Single = LinearDataFormat2Value(data_in)
                 Dim below_limit As Single = CSng(limit_value - 0.5)
                 Dim above_limit As Single = CSng(limit_value + 0.5)
 
+                MsgBox("Please adjust the load current to, or slightly below, " & CStr(below_limit) & "A", MsgBoxStyle.OkOnly)
                 UsbCommandModule.pmbWrite(GlobalVariables.SelectedDeviceIndex, CByte(GlobalVariables.SelectedLoopIndex), command.Code, data_in)
                 lstActualFaults = PMBusDataGenerator.readDeviceFaults()
 
@@ -482,6 +483,7 @@ Public Class SvpPMBus
                     End If
                 Next
 
+                MsgBox("Please adjust the load current to, or slightly above, " & CStr(above_limit) & "A", MsgBoxStyle.OkOnly)
                 lstExpectedFaults.Add("None of the Above")
                 ' The strings must match the text returned by readDeviceFaults exactly.
                 lstExpectedFaults.Add("IOUT/POUT Fault or Warning")
@@ -510,7 +512,7 @@ Public Class SvpPMBus
             Case &H56
 
             Case &H58
-                Dim limit_value As Single = CSng(getUnsignedValueAccordingToVOUT_MODE(data_in))
+                Dim limit_value As Single = LinearDataFormat2Value(data_in)
                 Dim below_limit As Single = CSng(limit_value - 0.1)
                 Dim above_limit As Single = CSng(limit_value + 0.1)
 

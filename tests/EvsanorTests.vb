@@ -51,13 +51,15 @@ Public Class EvsanorTests
         Return control
     End Function
 
-    ''' <summary>Answers the next message box with the button of the given text.</summary>
-    Private Shared Function Answer(buttonText As String) As Timer
+    ''' <summary>Answers the next message box with the button of the given text; asked gets the text of each box answered.</summary>
+    Friend Shared Function Answer(buttonText As String, Optional asked As List(Of String) = Nothing) As Timer
         Dim user As New Timer With {.Interval = 100}
         AddHandler user.Tick, Sub()
                                   For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
                                       Dim b = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
-                                      If b IsNot Nothing Then b.PerformClick()
+                                      If b Is Nothing Then Continue For
+                                      asked?.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                      b.PerformClick()
                                   Next
                               End Sub
         user.Start()

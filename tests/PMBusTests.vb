@@ -419,6 +419,35 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub SvpWarnLimitTestsAskForTheLoadAndTheInputAroundTheLimit()
+        Dim host As Form = Nothing
+        OpenLoop("IR35221", &H12, &H52, host)
+        GlobalVariables.Device(0).LoopNumber(1).PMBusAddress = &H53
+        ' As loop 1 last read them, in LINEAR11: 30 A is 60 x 2^-1, and 7.5 V is 30 x 2^-2.
+        Dim limits As New Dictionary(Of String, Byte()) From {{"4A IOUT_OC_WARN_LIMIT", {&H3C, &HF8}}, {"58 VIN_UV_WARN_LIMIT", {&H1E, &HF0}}}
+        Dim asked As New List(Of String)
+        Dim svp As New SvpPMBus
+        Dim ok = EvsanorTests.Answer("OK", asked)
+        Try
+            svp.Show()
+            svp.chkValidData.Checked = True
+            For Each limit In limits
+                Dim row = CommandName2Index(0, 0, limit.Key.Substring(3))
+                GlobalVariables.Device(0).LoopNumber(0).PMBusReadBuffer(row, 1) = limit.Value(0)
+                GlobalVariables.Device(0).LoopNumber(0).PMBusReadBuffer(row, 2) = limit.Value(1)
+                svp.cboPMBusCommands.SelectedIndex = svp.cboPMBusCommands.Items.IndexOf(limit.Key)
+                svp.btnRunPMBusTest.PerformClick()
+            Next
+            Assert.Contains("load current to, or slightly above, 30.5A", String.Join("|", asked))
+            Assert.Contains("input voltage to, or slightly below, 7.4V", String.Join("|", asked))
+        Finally
+            ok.Stop()
+            svp.Close()
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ManhattanOcFaultLimitKeepsItsHalfAmpStep()
         Dim host As Form = Nothing
         Dim loopPanel = OpenLoop("IR38064", &H11, &H51, host)
